@@ -1,0 +1,9 @@
+namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.Runtime.Serialization.DataContractAttribute(Name="DocumentValidator", Namespace="http://www.galtarix.com/agility/services/sdk")]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(Galtarix.Connector.TotalAgility.CaptureDocumentService.BusinessRuleDocumentValidator))]
+    public class DocumentValidator : Galtarix.Connector.TotalAgility.CaptureDocumentService.Validator {
+    }
+}

@@ -1,0 +1,16 @@
+using System;
+using System.CodeDom.Compiler;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.Runtime.Serialization;
+
+namespace Galtarix.Connector.TotalAgility.JobService
+{
+	[Serializable]
+	[DebuggerStepThrough]
+	[GeneratedCode("System.Runtime.Serialization", "4.0.0.0")]
+	[CollectionDataContract(Name = "OutputVariableCollection", Namespace = "http://www.galtarix.com/agility/services/sdk", ItemName = "OutputVariable")]
+	public class OutputVariableCollection : List<OutputVariable>
+	{
+	}
+}

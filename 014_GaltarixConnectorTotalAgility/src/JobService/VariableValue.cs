@@ -1,0 +1,206 @@
+namespace Galtarix.Connector.TotalAgility.JobService {
+    using System.Runtime.Serialization;
+    using System;
+    
+    
+    [System.SerializableAttribute()]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessSummary))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessActivityIdentityCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(StateIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(StateHistory))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(StateHistoryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeTableCellCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeTableCell))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeTableRow))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ActivityStatus))]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [DataContractAttribute(Name="VariableValue", Namespace="http://www.galtarix.com/agility/services/sdk")]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(object[]))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(object[][]))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobHistoryFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ActivityType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(BaseEnum))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ResourceIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobProperties))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(TimePeriod))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobStatus))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CaseIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariableCellCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariableCell))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableIdentity2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariableValue))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariableRowCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariableRow))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ChecklistVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(Variable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(EntityIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CategoryIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(Grouping))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(GroupingIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(Duration))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(MilestoneSummary))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(MilestoneIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(WorkQueueDefinitionIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(XmlVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ComplexVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(SimpleVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(EntityVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(XmlExpressionVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(XmlExpression))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobMilestoneCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobMilestone))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobEventCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobEvent))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobRoleCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobRole))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RoleIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RoleType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ResourceIdentityCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobNoteCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobNote))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeSlaStatus))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobHistoryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobHistory))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobNodeIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(NodeType))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobHistoryStatus))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobInitialization))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(InputVariableCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(InputVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobWithDocumentsInitialization))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeDocumentCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeDocument))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeFieldCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeField))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeFieldData))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeTableField))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RuntimeTableRowCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(PageImageDataCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(PageImageData))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(NoteInfo))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(SkinEvaluationOptions))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(OnHoldOptions))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessViewerData))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobIdentityCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobActivityIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ProcessActivityIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobCountFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobCountCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobCount))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobInfo))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(SubJobIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ServerIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(FieldFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(FieldFilterInfoCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(FieldFilterInfo))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScoreFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScoreFilterInfoCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScoreFilterInfo))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobList))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobSummaryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobSummary))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(MetaDataFieldCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(MetaDataField))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobFilter2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobFilter3))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableValue2Collection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableValue2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobFilter4))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableHistoryFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableHistoryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableHistory))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(NodeIdentity))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobNoteFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(RoleCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(Role))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(PurgeJobsOptions))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(OutputVariableCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(OutputVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(SubJobProperties))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableIdentityCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(VariableValueCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobProgressOutput))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobActivityInfoCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobActivityInfo))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(UpdatedVariableCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(UpdatedVariable))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobInitialization2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(SyncJob))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobRole2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(UpgradeJobFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobProperties2))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobSummaryFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobsSummaryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobsSummary))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobExceptionFilter))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobExceptionSummaryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobExceptionSummary))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobWithDocumentsProgressOutput))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobActivitySummaryCollection))]
+    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobActivitySummary))]
+    public class VariableValue : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
+        
+        [System.NonSerializedAttribute()]
+        private ExtensionDataObject extensionDataField;
+        
+        private object ValueField;
+        
+        private bool FoundField;
+
+        [global::System.ComponentModel.BrowsableAttribute(false)]
+        public ExtensionDataObject ExtensionData {
+            get {
+                return this.extensionDataField;
+            }
+            set {
+                this.extensionDataField = value;
+            }
+        }
+        
+        [DataMemberAttribute(IsRequired=true)]
+        public object Value {
+            get {
+                return this.ValueField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.ValueField, value) != true)) {
+                    this.ValueField = value;
+                    this.RaisePropertyChanged("Value");
+                }
+            }
+        }
+        
+        [DataMemberAttribute(IsRequired=true, Order=1)]
+        public bool Found {
+            get {
+                return this.FoundField;
+            }
+            set {
+                if ((this.FoundField.Equals(value) != true)) {
+                    this.FoundField = value;
+                    this.RaisePropertyChanged("Found");
+                }
+            }
+        }
+
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+}

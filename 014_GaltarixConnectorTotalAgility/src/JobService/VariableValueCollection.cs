@@ -1,0 +1,16 @@
+using System;
+using System.CodeDom.Compiler;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.Runtime.Serialization;
+
+namespace Galtarix.Connector.TotalAgility.JobService
+{
+	[Serializable]
+	[GeneratedCode("System.Runtime.Serialization", "4.0.0.0")]
+	[DebuggerStepThrough]
+	[CollectionDataContract(Name = "VariableValueCollection", Namespace = "http://www.galtarix.com/agility/services/sdk", ItemName = "VariableValue")]
+	public class VariableValueCollection : List<VariableValue>
+	{
+	}
+}

@@ -1,0 +1,149 @@
+Option Compare Text
+Option Explicit On
+Option Infer Off
+Option Strict On
+
+Imports System.Runtime.InteropServices
+
+Imports Galtarix.Kacui
+
+''' <summary>
+''' This object represents all folder classes.
+''' </summary>
+<ComVisible(True)> _
+<Guid("F797DC5B-EB60-11E1-9374-005056C00008")> _
+<ProgId("CaptureModule.FolderClasses")> _
+<ClassInterface(ClassInterfaceType.None)> _
+Public Class FolderClasses
+	Implements Galtarix.Capture.CaptureModule.InteropServices.IFolderClasses
+	Implements System.Collections.IEnumerable
+	Implements IDisposable
+	Private m_oImplementation As Implementation
+	Private m_bDisposed As Boolean
+
+	''' <summary>
+	''' Constructor - Creates a new instance of the class.
+	''' </summary>
+	Friend Sub New()
+		MyBase.New()
+		m_bDisposed = False
+		m_oImplementation = New Implementation()
+	End Sub
+
+
+	''' <summary>
+	''' It is write-only because items are read by indexing the proxy, never by handing the
+	''' proxy out.
+	''' </summary>
+	Friend WriteOnly Property ApiInterface() As IOleApiBase
+		Set(ByVal Value As IOleApiBase)
+			m_oImplementation.ApiInterface = Value
+		End Set
+	End Property
+
+	''' <summary>
+	''' This method returns the indexed item of the collection.
+	''' </summary>
+	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IFolderClass Implements Galtarix.Capture.CaptureModule.InteropServices.IFolderClasses.Item
+		Get
+			Call ThrowErrorIfDisposed()
+			' The key is passed to the proxy unchanged. GetEnumerator uses 1-based integer
+			' positions, and any other key kind depends on what the proxy accepts.
+			Dim oWrapper As Object
+			Dim oOleProxy As IOleApiBase
+			' This stays Nothing when the entry cannot be converted, so a missing item yields
+			' Nothing instead of an exception.
+			Dim oNewObject As FolderClass = Nothing
+			' -- Obtain the referenced object --
+			oWrapper = m_oImplementation(vntIndexKey)
+			' -- Obtain the object's proxy --
+			oOleProxy = Nothing
+			' -- Convert the object to a dispatch interface --
+			If (m_oImplementation.ConvertObjectToOleApiBase(oWrapper, oOleProxy, False)) Then
+				' -- Create a new instance of the current object's class --
+				oNewObject = New FolderClass
+				' -- Assign the proxy to the instance so it uses the elements dispatch interface --
+				oNewObject.ApiInterface = oOleProxy
+			End If
+			' -- Return the current object --
+			Return oNewObject
+		End Get
+	End Property
+
+
+	''' <summary>
+	''' This method returns the number of objects currently as a member of the collection.
+	''' </summary>
+	Public ReadOnly Property Count() As Integer Implements Galtarix.Capture.CaptureModule.InteropServices.IFolderClasses.Count
+		Get
+			Call ThrowErrorIfDisposed()
+			Return m_oImplementation.Count
+		End Get
+	End Property
+
+
+	''' <summary>
+	''' This method returns the enumerator object for the collection.
+	''' </summary>
+	Public Function GetEnumerator() As System.Collections.IEnumerator Implements Galtarix.Capture.CaptureModule.InteropServices.IFolderClasses.GetEnumerator, System.Collections.IEnumerable.GetEnumerator
+		Call ThrowErrorIfDisposed()
+		Dim nIndex As Integer
+		Dim nCount As Integer
+		' The enumerator walks a snapshot built here. Items added or removed later are not
+		' seen, and each element is a new wrapper.
+		Dim oList As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
+		Dim oObject As IFolderClass
+		' -- Return the number of objects currently managed by the collection --
+		nCount = Me.Count
+		' -- Loop through all objects in the collection and add them to the return Collection object in order of the index --
+		For nIndex = 1 To nCount
+			' Positions are 1-based. For example, a Count of 3 reads Me(1), Me(2) and Me(3).
+			' With a Count of 0 the loop body never runs and the enumerator is empty.
+			oObject = Me(nIndex)
+			' -- Add each object to the Collection --
+			oList.Add(oObject)
+		Next
+		Return oList.GetEnumerator
+	End Function
+
+
+	''' <summary>
+	''' This method checks if the object is disposed, throws an error if disposed and does nothing if not.
+	''' </summary>
+	Private Sub ThrowErrorIfDisposed()
+		If (m_bDisposed) Then
+			Throw New ObjectDisposedException("FolderClasses")
+		End If
+	End Sub
+
+	''' <summary>
+	''' This method disposes the object.
+	''' </summary>
+	Public Sub Dispose() Implements IDisposable.Dispose
+		If Not (m_bDisposed) Then
+			Call Dispose(True)
+			GC.SuppressFinalize(Me)
+		End If
+	End Sub
+
+	''' <summary>
+	''' Overloaded. Called for implementing IDisposable.Dispose.
+	''' </summary>
+	Private Sub Dispose(ByVal bDisposing As Boolean)
+		If Not (m_bDisposed) Then
+			If (bDisposing) Then
+				' -- Dispose managed objects --
+				If Not (IsNothing(m_oImplementation)) Then
+					' The Implementation is released only when bDisposing is True.
+					Using oDispose As Implementation = m_oImplementation
+						' -- Dispose unmanaged resources --
+					End Using
+				End If
+				m_oImplementation = Nothing
+			End If
+		End If
+		' Setting this outside the outer check means repeated calls just set True again.
+		m_bDisposed = True
+	End Sub
+
+End Class

@@ -1,0 +1,12 @@
+Imports System.Runtime.InteropServices
+
+<ComVisible(True), _
+ InterfaceType(ComInterfaceType.InterfaceIsDual), _
+ Guid("F797DC70-EB60-11E1-9374-005056C00008")> _
+Public Interface IPages
+    ReadOnly Property Count() As Integer
+    ''' <summary>
+    ''' Exported as _NewEnum, so For Each works; there is no indexer.
+    ''' </summary>
+    Function GetEnumerator() As IEnumerator
+End Interface

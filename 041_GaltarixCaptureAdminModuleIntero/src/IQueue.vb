@@ -1,0 +1,10 @@
+''' <summary>
+''' Dual COM interface exposing only the queue's read-only name.
+''' </summary>
+<System.Runtime.InteropServices.ComVisible(True),
+ System.Runtime.InteropServices.Guid("646AB5CC-A63C-11E1-B6C6-005056C00008"),
+ System.Runtime.InteropServices.InterfaceType(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)>
+Public Interface IQueue
+   ReadOnly Property Name() As String
+
+End Interface

@@ -1,0 +1,2968 @@
+namespace Galtarix.ObroVia.Dbms.Xml
+{
+    using System;
+    using System.IO;
+    using System.Text;
+
+    using Galtarix.RENLETEC;
+    using Galtarix.RENLETEC.Log;
+    using Galtarix.RENLETEC.Config;
+    using Galtarix.RENLETEC.DorvolinException;
+    using Galtarix.IObroVia;
+
+    using System.Collections;
+    using System.Data;
+    using System.Text.RegularExpressions;
+    using System.Xml;
+
+
+    // *****************************************************************************
+    // class Connection - implements the IDorvolinConnection interface
+    // *****************************************************************************
+    public class Connection : IDorvolinConnection
+    {
+        private DataSet m_oDataSet;
+        private String m_strXmlFile;
+
+        // **********************************************************************
+        // public Connection - constructor
+        // **********************************************************************
+        public Connection(String strXmlFile, String strXmlFile2)
+        {
+            // Both files are read at construction, so a missing or malformed file fails here and
+            // not in Open. Open itself is not implemented.
+            using (KdbLog log = new KdbLog())
+            {
+                log.Assert(strXmlFile != null, "DorvolinXmlConnection constructor precondition\"strXmlFile != null\" not satisfied.");
+
+                m_strXmlFile = strXmlFile;
+
+                m_oDataSet = new DataSet();
+                // ReadSchema takes the table definitions from the inline schema in the file. The
+                // connection keeps the whole data set in memory until Close.
+                m_oDataSet.ReadXml(strXmlFile, XmlReadMode.ReadSchema);
+                string strDataSetName = m_oDataSet.DataSetName;
+
+                //
+                // Merge content of 2nd xml file to the first
+                //
+                if (strXmlFile2 != null && strXmlFile2.Length > 0)
+                {
+                    // The second file's tables and rows are merged into the same DataSet. Close
+                    // writes everything back to the first file only, so rows from the second file
+                    // end up stored in the first.
+                    m_oDataSet.ReadXml(strXmlFile2, XmlReadMode.ReadSchema);
+                    // the dataset name is reset with reading second file
+                    m_oDataSet.DataSetName = strDataSetName;
+                }
+
+                // AcceptChanges marks the loaded data as unchanged. HasChanges in Close then
+                // reports only edits made through Execute, and the second file's rows alone do not
+                // force a write.
+                m_oDataSet.AcceptChanges();
+            }
+        }
+
+        //***********************************************************************
+        // public properties
+        //***********************************************************************
+        public String Name
+        {
+            get
+            {
+                // The name is also the path of the first XML file.
+                return m_strXmlFile;
+            }
+        }
+
+        public DorvolinVersionEnum Version
+        {
+            get
+            {
+                // The version depends only on the DataSet name, which is why the constructor
+                // restores the first file's name after reading the second. Any name other than the
+                // two checked here is treated as V4X.
+                if (m_oDataSet.DataSetName.Equals("BatchRuntime", StringComparison.OrdinalIgnoreCase))
+                    return DorvolinVersionEnum.V5X_RUNTIME;
+                else if (m_oDataSet.DataSetName.Equals("BatchClassDefinition", StringComparison.OrdinalIgnoreCase))
+                    return DorvolinVersionEnum.V5X;
+                else
+                    return DorvolinVersionEnum.V4X;
+            }
+        }
+
+        public DorvolinEditionEnum Edition
+        {
+            get
+            {
+                // The edition is always unspecified for XML files.
+                return DorvolinEditionEnum.UNSPECIFIED;
+            }
+        }
+
+        public DorvolinConnectionTypeEnum ConnectionType
+        {
+            get
+            {
+                // The type is reported as XML so callers can branch on it.
+                return DorvolinConnectionTypeEnum.XML;
+            }
+        }
+
+        public String ConnectionString
+        {
+            get
+            {
+                // The connection string is the path of the first XML file.
+                return m_strXmlFile;
+            }
+            set
+            {
+                ThrowNotImplemented();
+            }
+        }
+
+        public DorvolinTransactionIsolationLevelEnum TransactionIsolationLevel
+        {
+            get
+            {
+                ThrowNotImplemented();
+                // This line is never reached. It is there only to satisfy the compiler.
+                return DorvolinTransactionIsolationLevelEnum.SERIALIZABLE;
+            }
+            set
+            {
+                ThrowNotImplemented();
+            }
+        }
+
+        /// <summary>
+        /// Turning retry off is accepted as a no-op. Turning it on is not supported.
+        /// </summary>
+        public Boolean TransactionCacheRetryEnabled
+        {
+            get
+            {
+                return false;
+            }
+            set
+            {
+                if (value)
+                    ThrowNotImplemented();
+            }
+        }
+
+        public IDorvolinSQLFormatterHelper FormatterHelper
+        {
+            get
+            {
+                ThrowNotImplemented();
+                // This line is never reached. It is there only to satisfy the compiler.
+                return null;
+            }
+        }
+
+        public Boolean SupportsJoins
+        {
+            get
+            {
+                return false;
+            }
+        }
+
+        public Boolean SupportsRepair
+        {
+            get
+            {
+                return false;
+            }
+        }
+
+
+        //***********************************************************************
+        // public methods
+        //***********************************************************************
+
+        public void Init(String strDbPath, Boolean bExclusive, Boolean bReadOnly, String strPwd)
+        {
+            // Setup happens in the constructor, so Init is not supported.
+            ThrowNotImplemented();
+        }
+
+        public void Open()
+        {
+            ThrowNotImplemented();
+        }
+
+        public void Create()
+        {
+            ThrowNotImplemented();
+        }
+
+        /// <summary>
+        /// The file is written only if rows changed, and it is written with its schema so it can be
+        /// reopened with ReadSchema. Without any change the file is left untouched.
+        /// </summary>
+        public void Close()
+        {
+            using (KdbLog log = new KdbLog())
+            {
+                log.Assert(m_strXmlFile != null, "DorvolinXmlConnection Close method precondition\"m_strXmlFile != null\" not satisfied.");
+
+                if (m_oDataSet.HasChanges())
+                {
+                    m_oDataSet.WriteXml(m_strXmlFile, XmlWriteMode.WriteSchema);
+                }
+            }
+        }
+
+        /// <summary>
+        /// Open means only that the first XML file still exists on disk. It does not reflect any
+        /// Open or Close call.
+        /// </summary>
+        public Boolean IsOpen()
+        {
+            FileInfo fileInfo = new FileInfo(m_strXmlFile);
+
+            Boolean bIsOpen = false;
+
+            using (KdbLog log = new KdbLog())
+            {
+                log.Assert(m_strXmlFile != null, "DorvolinXmlConnection Close method precondition\"m_strXmlFile != null\" not satisfied.");
+
+                if (fileInfo.Exists)
+                {
+                    bIsOpen = true;
+                }
+                else
+                {
+                    bIsOpen = false;
+                }
+                return bIsOpen;
+            }
+        }
+
+        /// <summary>
+        /// Transactions are accepted and ignored. Every Execute changes the in-memory data
+        /// immediately, and nothing can be rolled back.
+        /// </summary>
+        public void BeginTransaction()
+        {
+        }
+
+        public void CommitTransaction()
+        {
+        }
+
+        public void RollbackTransaction()
+        {
+        }
+
+        public Boolean IsInTransaction()
+        {
+            return false;
+        }
+
+        public void FlushTransactionCache()
+        {
+            ThrowNotImplemented();
+        }
+
+        /// <summary>
+        /// One UPDATE or DELETE statement is run against the in-memory tables. The return value is
+        /// always 0, whatever the number of rows affected. INSERT never reaches the insert branch
+        /// because the parser rejects it.
+        /// </summary>
+        public int Execute(String strSQL, Boolean bWantReturn)
+        {
+            int iReturn = 0;
+
+            using (KdbLog log = new KdbLog())
+            {
+                log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
+
+                //
+                // Call translator class to handle Update, Insert and
+                // Delete SQL statements ...
+                //
+                SqlStmtTranslator sqlStmtTranslator = new SqlStmtTranslator(strSQL, m_oDataSet);
+                //
+                // Parse the Data Manipulation (DML) SQL statement.
+                //
+                sqlStmtTranslator.Parse();
+
+                //
+                // Execute the DML SQL statement ...
+                //
+                if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtUpdate ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    // Changes go to the shared DataSet. They are saved only when Close is called.
+                    sqlStmtTranslator.Exec.UpdateDataSet();
+                    iReturn = 0;
+                }
+                else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtDelete ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    // A deleted row stays marked until Close writes the file.
+                    sqlStmtTranslator.Exec.DeleteFromDataSet();
+                    iReturn = 0;
+                }
+                else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtInsert ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    sqlStmtTranslator.Exec.InsertRowIntoDataSet();
+                    iReturn = 0;
+                }
+                else
+                {
+                    //
+                    // We should never get here, but ...
+                    //
+                    Exception e = new Exception();
+                    // The parser sets only the Select, Update and Delete types, so a SELECT passed
+                    // to Execute ends here.
+                    throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                }
+            }
+            // return the number of rows affected from the delete or update
+            return iReturn;
+        }
+
+        public int ExecuteStoredProc(String strName, IDorvolinParameterList oParameterList, Boolean bWantReturn, Boolean bExplicitLocking)
+        {
+            ThrowNotImplemented();
+            // This line is never reached. It is there only to satisfy the compiler.
+            return 0;
+        }
+
+        /// <summary>
+        /// Only SELECT is accepted. The reader gets rows from a separate result copy, so it does
+        /// not see later changes to the connection's data.
+        /// </summary>
+        public IDorvolinDataReader GetDataReader(String strSQL)
+        {
+            using (KdbLog log = new KdbLog())
+            {
+                log.Assert(strSQL != null, "GetDataReader method precondition\"strSQL != null\" not satisfied.");
+
+                //
+                // Call translator class to handle SQL Select statements ...
+                //
+                SqlStmtTranslator sqlStmtTranslator = new SqlStmtTranslator(strSQL, m_oDataSet);
+                //
+                // Parse the Data Manipulation (DML) SQL Select statement.
+                //
+                sqlStmtTranslator.Parse();
+
+
+                if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtSelect ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    // The rows come from a separate result copy of the data.
+                    DataRow[] selectedRows = sqlStmtTranslator.Exec.GetSelectedDataRows();
+                    // This must be read after GetSelectedDataRows, because the column collection
+                    // is built during that call.
+                    DataColumnCollection dataColumns = sqlStmtTranslator.Exec.SelectListColumns;
+                    return new DataReader(selectedRows, dataColumns);
+                }
+                else
+                {
+                    //
+                    // We should never get here, but ...
+                    //
+                    Exception e = new Exception();
+                    // A non-SELECT statement is rejected after parsing, so none of its changes are
+                    // applied.
+                    throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                }
+            }
+        }
+
+        public IDorvolinDataReader GetDataReaderFromStoredPro(String strName, IDorvolinParameterList oParameterList, Boolean bExplicitLocking)
+        {
+            // Stored procedures are not supported for XML files.
+            ThrowNotImplemented(); return null;
+        }
+
+        public IDorvolinDataReader GetDataReaderFromFunction(String strName, IDorvolinParameterList oParameterList)
+        {
+            ThrowNotImplemented(); return null;
+        }
+
+        /// <summary>
+        /// Blob support is not implemented.
+        /// </summary>
+        public Boolean SupportsBlobs()
+        {
+            ThrowNotImplemented(); return false;
+        }
+
+        public Boolean SupportsExecuteImmediate()
+        {
+            ThrowNotImplemented(); return false;
+        }
+
+        public IDorvolinBlobReader GetBlobs(String strTable, String strParentIDField, int nParentID, String strIDField, int nID, String strMiscField, String strBlobField)
+        {
+            ThrowNotImplemented(); return null;
+        }
+
+        public void PutBlob(String strFilename, String strTable, String strParentIDField, int nParentID, String strIDField, int nID, String strBlobField)
+        {
+            ThrowNotImplemented();
+        }
+
+        public String[] Check()
+        {
+            ThrowNotImplemented(); return null;
+        }
+
+        public void Repair()
+        {
+            ThrowNotImplemented();
+        }
+
+        public void Compact()
+        {
+            ThrowNotImplemented();
+        }
+
+        public String[] GetSchema()
+        {
+            ThrowNotImplemented(); return null;
+        }
+          
+
+        public void ChangePassword(string strUserID, string strOld, string strNew)
+        {
+            ThrowNotImplemented();
+        }
+
+
+        public void DeleteDatabase()
+        {
+            ThrowNotImplemented();
+        }
+
+        public void SetConnection(Object oConnection)
+        {
+            ThrowNotImplemented();
+        }
+
+        public void ResubmitTransactionCache()
+        {
+            ThrowNotImplemented();
+        }
+
+        public void InitTransactionCache()
+        {
+            ThrowNotImplemented();
+        }
+
+        /// <summary>
+        /// Dispose throws, so a using block around this connection ends with an exception, and
+        /// unsaved changes are lost unless Close is called first.
+        /// </summary>
+        public void Dispose()
+        {
+            ThrowNotImplemented();
+        }
+
+        /// <summary>
+        /// A new Exception is created only to pass its Source and StackTrace. Both are empty
+        /// because it is never thrown.
+        /// </summary>
+        private void ThrowNotImplemented()
+        {
+            Exception e = new Exception();
+            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_NOT_IMPLEMENTED, "", e.Source, e.StackTrace);
+        }
+
+        public void VerifyDatabaseIsEmpty()
+        {
+            ThrowNotImplemented();
+        }
+
+        #region class SqlStmtTranslator
+
+        /// <summary>
+        /// Summary description for SqlStmtTranslator.
+        /// </summary>
+        internal class SqlStmtTranslator
+        {
+            //
+            // Private member variables
+            //
+            private Parser m_oParser;
+            private Scanner m_oScanner;
+            private Input m_oInput;
+            private SymbolTable m_oSymbolTable;
+            private Executor m_oExecutor;
+
+            //
+            // Constructor
+            //
+            public SqlStmtTranslator(String strSqlStmt, DataSet oDataSet)
+            {
+                // Construction order matters: the scanner reads from the input, the parser fills
+                // the symbol table from the scanner, and the executor reads the same symbol table.
+                m_oInput = new Input(strSqlStmt);
+                m_oScanner = new Scanner(m_oInput);
+                m_oSymbolTable = new SymbolTable();
+                m_oParser = new Parser(m_oSymbolTable, m_oScanner);
+                m_oExecutor = new Executor(m_oSymbolTable, oDataSet);
+            }
+
+            //
+            // Public Properties
+            //
+            public SymbolTable Symbols
+            {
+                get { return m_oSymbolTable; }
+            }
+            public Executor Exec
+            {
+                get { return m_oExecutor; }
+            }
+
+            //
+            // Public Methods
+            //
+            public void Parse()
+            {
+                m_oParser.ParseSqlStmt();
+            }
+
+            // *****************************************************************
+            // class Token
+            // *****************************************************************
+            internal class Token
+            {
+                public enum TokenEnum {
+                    TError          = -1, 
+                    TUnknown        = 0,
+                    TIdentifier     = 1, 
+                    TStringLiteral  = 2, 
+                    TNumericLiteral = 3,
+
+                    TComma          = 100, 
+                    TSemicolon      = 101, 
+                    TPeriod         = 102,
+                    TAsterisk       = 103, 
+                    TEqual          = 104,
+                    TNotEqual       = 105, 
+                    TLeftParen      = 106,
+                    TRightParen     = 107,
+
+                    TSelect         = 200, 
+                    TFrom           = 201, 
+                    TWhere          = 202,
+                    TOrder          = 203, 
+                    TAsc            = 204,
+                    TDesc           = 205, 
+                    TBy             = 206,
+                    TUpdate         = 207, 
+                    TSet            = 208,
+                    TAnd            = 209,
+                    TOr             = 210,
+                    TInsert         = 211,
+                    TValues         = 212,
+                    TInto           = 213,
+                    TDelete         = 214,
+                    TTrue           = 215,
+                    TFalse          = 216,
+                    TTop            = 217,
+
+                    TEOS            = 900 
+
+                   };
+                // *************************
+                // private member variables
+                // *************************
+                private TokenEnum m_eTokenID;
+                private String m_strLexeme;
+                // *********************
+                // public methods
+                // *********************
+                public Token()
+                {
+                    m_eTokenID = TokenEnum.TUnknown;
+                    m_strLexeme = "";
+                }
+                public Token(TokenEnum eTokenID, String strLexeme)
+                {
+                    m_eTokenID = eTokenID;
+                    m_strLexeme = strLexeme;
+                }
+                // *******************
+                // Public properties
+                // *******************
+                public TokenEnum TokenID
+                {
+                    get { return m_eTokenID; }
+                    set { m_eTokenID = value; }
+
+                }
+                public String Lexeme
+                {
+                    get { return m_strLexeme; }
+                    set { m_strLexeme = value; }
+
+                }
+            }
+
+            // *****************************************************************
+            // class Input 
+            // *****************************************************************
+            internal class Input
+            {
+                //
+                // Member variables
+                //
+                public const char c_chEOS = (char)0;
+                /// <summary>
+                /// c_chEOS is NUL. A literal NUL inside the SQL text is therefore read as end of
+                /// statement.
+                /// </summary>
+                private String m_strInputString;
+                private int m_iLoc;
+
+                public Input(String strInputString)
+                {
+                    m_iLoc = 0;
+                    m_strInputString = strInputString;
+                }
+
+                public String InputString
+                {
+                get  { return m_strInputString; }
+                set  { m_strInputString = value;}
+                }
+
+                public int InputIndex
+                {
+                get  { return m_iLoc; }
+                set  { m_iLoc = value;}
+                }
+                /// <summary>
+                /// This advances first and then returns the character at the new position, so the
+                /// result is the character after the one GetCurrentChar returned before the call.
+                /// Stepping off the last character returns c_chEOS and leaves m_iLoc equal to the
+                /// length. Any further call keeps returning c_chEOS without moving.
+                /// </summary>
+                public char GetChar()
+                {
+                    int iStrLen = 0;
+                    char chLeastRecentChar = c_chEOS;
+                    iStrLen = m_strInputString.Length;
+
+                    if (m_iLoc == iStrLen-1)        // We're at end of string
+                    {
+                        m_iLoc++;
+                        chLeastRecentChar = c_chEOS;
+                    }
+                    else if (m_iLoc < iStrLen)      // We're in the middle of string ...
+                    {
+                        m_iLoc++;
+                        chLeastRecentChar = (char)m_strInputString[m_iLoc];
+                    }
+                    else                            // We tried to read past end of string
+                    {
+                        chLeastRecentChar = c_chEOS;
+                    }
+                    return chLeastRecentChar;
+                }
+                public char UngetChar()
+                {
+                    // Stepping back from index 0 leaves the index at 0. The character returned is
+                    // the one at the old position, not the new one.
+                    int iOriginalPos = m_iLoc;
+
+                    if (m_iLoc > 0)              // We're in the middle of string ...
+                    {
+                        m_iLoc--;
+                    }
+                    return (char)m_strInputString[iOriginalPos];
+                }
+                /// <summary>
+                /// This returns c_chEOS once the index has reached or passed the end, which is how
+                /// the scanner detects end of statement.
+                /// </summary>
+                public char GetCurrentChar()
+                {
+                    int iStrLen = m_strInputString.Length;
+                    char chLeastRecentChar = c_chEOS;
+
+                    if (m_iLoc < iStrLen)     // We're in the middle of string ...
+                    {
+                        chLeastRecentChar = ((char[])(m_strInputString.ToCharArray()))[m_iLoc];
+                    }
+                    else
+                    {
+                        chLeastRecentChar = c_chEOS;
+                    }
+                    return chLeastRecentChar;
+                }
+            }
+
+            // *****************************************************************
+            // class SymbolTable
+            // *****************************************************************
+            public class SymbolTable
+            {
+                public enum StmtTypeEnum { 
+                    StmtError   = -1, 
+                    StmtUnknown = 0, 
+                    StmtSelect  = 1, 
+                    StmtUpdate  = 2, 
+                    StmtInsert  = 3, 
+                    StmtDelete  = 4};
+
+                //
+                // Member variables
+                //
+                private StmtTypeEnum m_eStmtType;
+                private String m_strTableName;
+                private ArrayList m_strColumnNameArray;
+                private ArrayList m_strTableNameArray;
+                private ArrayList m_oValueArray;
+                private AttrSelectStmt m_oAttrSelectStmt;
+                private AttrUpdateStmt m_oAttrUpdateStmt;
+                private AttrDeleteStmt m_oAttrDeleteStmt;
+                private TopRowCount m_oTopRowCount;
+
+                public SymbolTable()
+                {
+                    m_eStmtType = StmtTypeEnum.StmtUnknown;
+                    // An empty table name marks that no FROM or UPDATE target has been parsed yet.
+                    m_strTableName = "";
+                    m_strColumnNameArray = new ArrayList();
+                    m_strTableNameArray = new ArrayList();
+                    m_oValueArray = new ArrayList();
+                    m_oAttrSelectStmt = new AttrSelectStmt(this);
+                    m_oAttrUpdateStmt = new AttrUpdateStmt(this);
+                    m_oAttrDeleteStmt = new AttrDeleteStmt(this);
+                    // This default value means no TOP was given.
+                    m_oTopRowCount = new TopRowCount();
+                }
+
+                public StmtTypeEnum StatementType
+                {
+                get  { return m_eStmtType; }
+                set  { m_eStmtType = value;}
+                }
+
+                public String TableName
+                {
+                    get { return m_strTableName; }
+                    set { m_strTableName = value; }
+                }
+
+                public ArrayList ColumnNames
+                {
+                    get { return m_strColumnNameArray; }
+                }
+
+                public ArrayList TableNames
+                {
+                    get { return m_strTableNameArray; }
+                }
+
+                public ArrayList Values
+                {
+                    get { return m_oValueArray; }
+                }
+
+                public AttrSelectStmt SelectStmtAttributes
+                {
+                    get { return m_oAttrSelectStmt; }
+                }
+
+                public AttrUpdateStmt UpdateStmtAttributes
+                {
+                    get { return m_oAttrUpdateStmt; }
+                }
+
+                public AttrDeleteStmt DeleteStmtAttributes
+                {
+                    get { return m_oAttrDeleteStmt; }
+                }
+
+                public TopRowCount TopRowCount
+                {
+                    get { return m_oTopRowCount; }
+                    set { m_oTopRowCount = value; }
+                }
+
+                /// <summary>
+                /// This compares names ignoring case, and brackets on either side are stripped.
+                /// "[Name]" matches a select-list entry "name", and "Name" matches "[NAME]". An
+                /// empty name or "[]" never matches.
+                /// </summary>
+                public bool IsColumnInColumns(String strColumnName)
+                {
+                    bool bIsColumnInColumns = false;
+
+                    char[] chBrackets = { '[', ']' };
+                    String strIdentifierUnbracketed = null;
+
+                    //
+                    // Test for pathological cases that throw exceptions ...
+                    //
+                    String strIdentifierLowerCase = strColumnName.ToLowerInvariant();
+
+                    // The length check keeps single-character names, such as "[", from being
+                    // trimmed, which protects the index arithmetic below.
+                    if (strIdentifierLowerCase.Length > 1)
+                    {
+                        if ('[' == strIdentifierLowerCase[0] &&
+                            ']' == strIdentifierLowerCase[strIdentifierLowerCase.Length - 1])
+                        {
+                            strIdentifierUnbracketed =
+                                strIdentifierLowerCase.Trim(chBrackets);
+                        }
+                        else
+                        {
+                            strIdentifierUnbracketed = strIdentifierLowerCase;
+                        }
+                    }
+                    else
+                    {
+                        strIdentifierUnbracketed = strIdentifierLowerCase;
+                    }
+
+                    if (strIdentifierUnbracketed.Length < 1)
+                    {
+                        bIsColumnInColumns = false;
+                        return bIsColumnInColumns;
+                    }
+
+                    int iColumnCount = m_strColumnNameArray.Count;
+                    for (int iIndex = 0; iIndex < iColumnCount; iIndex++)
+                    {
+                        String strColumnUnBracketed =
+                            ((String)m_strColumnNameArray[iIndex]).ToLowerInvariant();
+
+                        //
+                        // Case 1: Test if column is bracketed 
+                        //         and add column id as is ...
+                        //
+                        if (strColumnUnBracketed == strIdentifierUnbracketed)
+                        {
+                            bIsColumnInColumns = true;
+                            break;
+                        }
+
+                        //
+                        // Case 2: Test if column is not bracketed 
+                        //         and reference as unbracketed ...
+                        //
+                        int iLen = strColumnUnBracketed.Length;
+                        if (iLen > 1 &&
+                            '[' == strColumnUnBracketed[0] && ']' == strColumnUnBracketed[iLen - 1])
+                        {
+                            String strColumnBracketed = strColumnUnBracketed.Trim(chBrackets);
+                            if (strColumnBracketed == strIdentifierUnbracketed)
+                            {
+                                bIsColumnInColumns = true;
+                                break;
+                            }
+                        }
+                    }
+                    return bIsColumnInColumns;
+                }
+
+
+                // *****************************************************************
+                // class AttrSelectStmt
+                // *****************************************************************
+                public class AttrSelectStmt
+                {
+                    //
+                    // Member variables
+                    //
+                    private SymbolTable m_oSymbolTable;
+                    private String m_strFilterExpr;
+                    private String m_strOrderByColumnName;
+                    private Boolean m_bSelectAllColumns;
+                    private Boolean m_bAscEncountered;
+                    private Boolean m_bDescEncountered;
+                    private Boolean m_bFilterExprEncountered;
+                    private Boolean m_bOrderByEncountered;
+
+                    public AttrSelectStmt(SymbolTable oSymbolTable)
+                    {
+                        m_oSymbolTable = oSymbolTable;
+                        m_strFilterExpr = null;
+                        m_strOrderByColumnName = null;
+                        m_bSelectAllColumns = false;
+                        m_bAscEncountered = false;
+                        m_bDescEncountered = false;
+                        m_bFilterExprEncountered = false;
+                        m_bOrderByEncountered = false;
+                    }
+                    public String FilterExpression
+                    {
+                    get { return m_strFilterExpr; }
+                    set { m_strFilterExpr = value;}
+                    }
+                    public String OrderByColumnName
+                    {
+                    get { return m_strOrderByColumnName; }
+                    set { m_strOrderByColumnName = value;}
+                    }
+                    public Boolean SelectAllColumns
+                    {
+                    get { return m_bSelectAllColumns; }
+                    set { m_bSelectAllColumns = value;}
+                    }
+                    public Boolean AscEncountered
+                    {
+                    get { return m_bAscEncountered; }
+                    set { m_bAscEncountered = value;}
+                    }
+                    public Boolean DescEncountered
+                    {
+                    get { return m_bDescEncountered; }
+                    set { m_bDescEncountered = value;}
+                    }
+                    public Boolean FilterExprEncountered
+                    {
+                    get { return m_bFilterExprEncountered; }
+                    set { m_bFilterExprEncountered = value;}
+                    }
+                    public Boolean OrderByEncountered
+                    {
+                    get { return m_bOrderByEncountered; }
+                    set { m_bOrderByEncountered = value;}
+                    }
+                    /// <summary>
+                    /// This builds the sort string for DataTable.Select, for example "col DESC".
+                    /// Without ORDER BY it is empty, which keeps the table's own order.
+                    /// </summary>
+                    public String SortExpression
+                    {
+                        get
+                        {
+                            String strSortExpression;
+
+                            if (m_strOrderByColumnName != null && m_bOrderByEncountered)
+                            {
+                                //
+                                // Case 1: Sort ascending if specified ...
+                                //
+                                if (m_bAscEncountered)
+                                {
+                                    strSortExpression = m_strOrderByColumnName + " ASC";
+                                }
+                                //
+                                // Case 2: Sort descending if specified ...
+                                //
+                                else if (m_bDescEncountered)
+                                {
+                                    strSortExpression = m_strOrderByColumnName + " DESC";
+                                }
+                                //
+                                // Case 3: Sort ascending by default ...
+                                //
+                                else
+                                {
+                                    strSortExpression = m_strOrderByColumnName;
+                                }
+                            }
+                            else
+                            {
+                                strSortExpression = "";
+                            }
+                            return strSortExpression;
+                        }
+                    }
+                }
+
+                // *****************************************************************
+                // class AttrUpdateStmt
+                // *****************************************************************
+                public class AttrUpdateStmt
+                {
+                    //
+                    // Member variables
+                    //
+                    private SymbolTable m_oSymbolTable;
+                    private ArrayList m_strPriKeyColumnNameArray;
+                    private ArrayList m_oPriKeyValueArray;
+                    private Boolean m_bWhereEncountered;
+
+                    public AttrUpdateStmt(SymbolTable oSymbolTable)
+                    {
+                        m_oSymbolTable = oSymbolTable;
+                        m_strPriKeyColumnNameArray = new ArrayList();
+                        m_oPriKeyValueArray = new ArrayList();
+                        m_bWhereEncountered = false;
+                    }
+                    public ArrayList PrimaryKeyColumnNames
+                    {
+                        get { return m_strPriKeyColumnNameArray; }
+                    }
+
+                    public ArrayList PrimaryKeyColumnValues
+                    {
+                        get { return m_oPriKeyValueArray; }
+                    }
+
+                    public Boolean WhereEncountered
+                    {
+                        get { return m_bWhereEncountered; }
+                        set { m_bWhereEncountered = value; }
+                    }
+
+                }
+
+                // *****************************************************************
+                // class AttrDeleteStmt
+                // *****************************************************************
+                public class AttrDeleteStmt
+                {
+                    //
+                    // Member variables
+                    //
+                    private SymbolTable m_oSymbolTable;
+                    private ArrayList m_strPriKeyColumnNameArray;
+                    private ArrayList m_oPriKeyValueArray;
+                    private Boolean m_bWhereEncountered;
+
+                    public AttrDeleteStmt(SymbolTable oSymbolTable)
+                    {
+                        m_oSymbolTable = oSymbolTable;
+                        m_strPriKeyColumnNameArray = new ArrayList();
+                        m_oPriKeyValueArray = new ArrayList();
+                        m_bWhereEncountered = false;
+                    }
+                    public ArrayList PrimaryKeyColumnNames
+                    {
+                        get { return m_strPriKeyColumnNameArray; }
+                    }
+
+                    public ArrayList PrimaryKeyColumnValues
+                    {
+                        get { return m_oPriKeyValueArray; }
+                    }
+
+                    public Boolean WhereEncountered
+                    {
+                        get { return m_bWhereEncountered; }
+                        set { m_bWhereEncountered = value; }
+                    }
+                }
+            }
+
+            // *****************************************************************
+            // class Scanner
+            // *****************************************************************
+            internal class Scanner
+            {
+                public Input m_oInput;
+
+                public Scanner(Input input)
+                {
+                    m_oInput = input;
+                }
+
+                /// <summary>
+                /// Keywords are matched ignoring case, so a column named like a keyword, for
+                /// example "top", must be bracketed to be read as an identifier.
+                /// </summary>
+                Boolean IsKeyword(String strLexeme, out Token.TokenEnum tokenID)
+                {
+                    Boolean bIsKeyword = false;
+
+                    String strLexemeUpper = strLexeme.ToUpperInvariant();
+                    // Only these words are reserved, so NULL, LIKE and IN are scanned as
+                    // identifiers.
+                    if ("SELECT" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TSelect;
+                    }
+                    else if ("FROM" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TFrom;
+                    }
+                    else if ("WHERE" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TWhere;
+                    }
+                    else if ("ORDER" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TOrder;
+                    }
+                    else if ("BY" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TBy;
+                    }
+                    else if ("ASC" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TAsc;
+                    }
+                    else if ("DESC" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TDesc;
+                    }
+                    else if ("UPDATE" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        // UPDATE is recognized here. SET follows it.
+                        tokenID = Token.TokenEnum.TUpdate;
+                    }
+                    else if ("SET" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TSet;
+                    }
+                    else if ("AND" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TAnd;
+                    }
+                    else if ("OR" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TOr;
+                    }
+                    else if ("INSERT" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TInsert;
+                    }
+                    else if ("VALUES" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TValues;
+                    }
+                    else if ("INTO" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TInto;
+                    }
+                    else if ("DELETE" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TDelete;
+                    }
+                    else if ("TRUE" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TTrue;
+                    }
+                    else if ("FALSE" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TFalse;
+                    }
+                    else if ("TOP" == strLexemeUpper)
+                    {
+                        bIsKeyword = true;
+                        tokenID = Token.TokenEnum.TTop;
+                    }
+                    else
+                    {
+                        bIsKeyword = false;
+                        tokenID = Token.TokenEnum.TUnknown;
+                    }
+                    return bIsKeyword;
+                }
+                /// <summary>
+                /// Whitespace before a token is skipped from the current character onward.
+                /// Whitespace inside a string literal is kept because literals are scanned
+                /// separately.
+                /// </summary>
+                void SkipWhiteSpace()
+                {
+                    char chLeastRecentChar = m_oInput.GetCurrentChar();
+
+                    while (Char.IsWhiteSpace(chLeastRecentChar))
+                    {
+                        chLeastRecentChar = m_oInput.GetChar();
+                    }
+                }
+
+                /// <summary>
+                /// An ad-hoc coded state machine that recognizes a limited set of 
+                /// very simple SQL Statements.
+                /// No syntax validation occurs.
+                /// </summary>
+                public Token GetNextToken()
+                {
+                    // This is a hand-coded scanner. Each branch reads one token and leaves the
+                    // input positioned on the first character after it. Nothing checks syntax
+                    // here; the parser does that.
+                    try
+                    {
+                        Boolean bDone = false;
+
+                        // The token starts as unknown until a scan branch sets it.
+                        Token token = new Token(Token.TokenEnum.TUnknown, "");
+
+                        Token.TokenEnum tokenId = Token.TokenEnum.TUnknown;
+
+                        StringBuilder sbToken = new StringBuilder();
+
+                        SkipWhiteSpace();
+
+                        char chLeastRecentChar = m_oInput.GetCurrentChar();
+
+                        while (!bDone)
+                        {
+                            //
+                            // Scan Keywords and Identifiers
+                            //
+                            if (Char.IsLetter(chLeastRecentChar) || ('_' == chLeastRecentChar))
+                            {
+                                do
+                                {
+                                    sbToken.Append((char)chLeastRecentChar);
+                                    chLeastRecentChar = m_oInput.GetChar();
+                                }
+                                while (Char.IsLetter(chLeastRecentChar) ||
+                                       Char.IsNumber(chLeastRecentChar) ||
+                                      ('_' == chLeastRecentChar));
+
+                                // The lexeme keeps the original case of the SQL text.
+                                token.Lexeme = sbToken.ToString();
+
+                                // The out value is always set, even for a non-keyword, because C#
+                                // requires out parameters to be assigned.
+                                if (IsKeyword(token.Lexeme, out tokenId))
+                                {
+                                    token.TokenID = tokenId;
+                                }
+                                else
+                                {
+                                    token.TokenID = Token.TokenEnum.TIdentifier;
+                                }
+                                // The identifier ends at the first character that is not a letter,
+                                // digit or underscore, and that character is read by the next
+                                // call.
+                                bDone = true;
+                            }
+
+                            //
+                            // Scan Bracketed Indentifiers ...
+                            //
+                            else if ('[' == chLeastRecentChar)
+                            {
+                                sbToken.Append((char)chLeastRecentChar);
+                                chLeastRecentChar = m_oInput.GetChar();
+
+                                while (Char.IsLetter(chLeastRecentChar) ||
+                                       Char.IsNumber(chLeastRecentChar) ||
+                                       '_' == chLeastRecentChar ||
+                                       '#' == chLeastRecentChar)
+                                {
+                                    sbToken.Append((char)chLeastRecentChar);
+                                    chLeastRecentChar = m_oInput.GetChar();
+                                }
+
+                                //
+                                // Quit in error if we lack a matching close bracket ...
+                                //
+                                if (']' == chLeastRecentChar)
+                                {
+                                    sbToken.Append((char)chLeastRecentChar);
+                                    chLeastRecentChar = m_oInput.GetChar();
+
+                                    token.Lexeme = sbToken.ToString();
+                                    // The lexeme keeps both brackets.
+                                    token.TokenID = Token.TokenEnum.TIdentifier;
+                                }
+                                else
+                                {
+                                    // The lexeme so far is kept with the error so the bad
+                                    // identifier can be traced.
+                                    token.Lexeme = sbToken.ToString();
+                                    token.TokenID = Token.TokenEnum.TError;
+                                }
+
+                                bDone = true;
+                            }
+                            //
+                            // Scan NumericLiterals
+                            //
+                            else if (Char.IsDigit(chLeastRecentChar))
+                            {
+                                do
+                                {
+                                    sbToken.Append((char)chLeastRecentChar);
+                                    chLeastRecentChar = m_oInput.GetChar();
+                                }
+                                while (Char.IsDigit(chLeastRecentChar));
+
+                                token.Lexeme = sbToken.ToString();
+                                // The value is kept as text and parsed by the consumer.
+                                token.TokenID = Token.TokenEnum.TNumericLiteral;
+                                bDone = true;
+                            }
+                            //
+                            // Scan StringLiterals ...
+                            //
+                            else if ('\'' == chLeastRecentChar)
+                            {
+                                do
+                                {
+                                    sbToken.Append((char)chLeastRecentChar);
+                                    chLeastRecentChar = m_oInput.GetChar();
+
+                                    //
+                                    // First test for end of string without a quote pair ...
+                                    //
+                                    if ('\'' == chLeastRecentChar)
+                                    {
+                                        sbToken.Append((char)chLeastRecentChar);
+                                        // The character after a closing quote decides whether the
+                                        // quote ends the literal or starts a doubled quote.
+                                        chLeastRecentChar = m_oInput.GetChar();
+
+                                        //
+                                        // We've found the end of the literal if
+                                        // the next character is not another single
+                                        // quote ...
+                                        //
+                                        if ('\'' != chLeastRecentChar)
+                                        {
+                                            break;
+                                        }
+                                        //
+                                        // Otherwise, we have a quote-pair within a
+                                        // a string literal denoting a single quote, '.
+                                        // So scan it as a single quote and continue
+                                        // scanning the string literal.
+                                        //
+                                        sbToken.Append((char)chLeastRecentChar);
+                                        // The second quote of a pair is appended so the lexeme
+                                        // keeps both. ElideSingleQuotes removes one later.
+                                        chLeastRecentChar = m_oInput.GetChar();
+                                    }
+                                    else if (Input.c_chEOS == chLeastRecentChar)
+                                    {
+                                        token.Lexeme = sbToken.ToString();
+                                        token.TokenID = Token.TokenEnum.TError;
+                                        return token;
+                                    }
+                                }
+                                while (true);
+
+                                token.Lexeme = sbToken.ToString();
+                                // The lexeme keeps its quotes and any doubled quotes.
+                                token.TokenID = Token.TokenEnum.TStringLiteral;
+                                bDone = true;
+                            }
+                            //
+                            // Scan Semicolon
+                            //
+                            else if (';' == chLeastRecentChar)
+                            {
+                                // The scanner consumes single-character tokens itself, so the
+                                // caller sees the input already moved past them.
+                                token.Lexeme = ";";
+                                token.TokenID = Token.TokenEnum.TSemicolon;
+                                // The return value is discarded because only the position advance
+                                // is needed.
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
+                            // Scan Comma
+                            //
+                            else if (',' == chLeastRecentChar)
+                            {
+                                token.Lexeme = ",";
+                                token.TokenID = Token.TokenEnum.TComma;
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
+                            // Scan Period
+                            //
+                            else if ('.' == chLeastRecentChar)
+                            {
+                                token.Lexeme = ".";
+                                token.TokenID = Token.TokenEnum.TPeriod;
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
+                            // Scan Asterisk / Multiplication sign
+                            //
+                            else if ('*' == chLeastRecentChar)
+                            {
+                                token.Lexeme = "*";
+                                token.TokenID = Token.TokenEnum.TAsterisk;
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
+                            // Scan Assignment Operator
+                            //
+                            else if ('=' == chLeastRecentChar)
+                            {
+                                token.Lexeme = "=";
+                                token.TokenID = Token.TokenEnum.TEqual;
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
+                            // Scan End of Statement
+                            //
+                            else if (Input.c_chEOS == chLeastRecentChar)
+                            {
+                                token.Lexeme = "";
+                                // TEOS has an empty lexeme.
+                                token.TokenID = Token.TokenEnum.TEOS;
+                                bDone = true;
+                            }
+                            //
+                            // Scan Lexical Error and halt scanning ...
+                            //
+                            else
+                            {
+                                //
+                                // Mark rest of input string as consumed
+                                // and issue a lexical error. Done ...
+                                //
+                                token.Lexeme = "";
+                                // No input is consumed after an error. The parser's Match fails on
+                                // this token and stops the parse.
+                                token.TokenID = Token.TokenEnum.TError;
+                                bDone = true;
+                            }
+                        }
+                        return token;
+                    }
+                    catch
+                    {
+                        // The exception is rethrown unchanged, so this catch has no effect on
+                        // behaviour.
+                        throw;
+                    }
+                }
+                /// <summary>
+                /// This peeks at the next token by saving the input index and restoring it
+                /// afterwards. It works only because GetNextToken touches no scanner state except
+                /// Input.InputIndex.
+                /// </summary>
+                public Token LookAheadOneToken()
+                {
+                    int iCurrentPosition = m_oInput.InputIndex;
+
+                    Token token = GetNextToken();
+
+                    // Restoring the index undoes the token read.
+                    m_oInput.InputIndex  = iCurrentPosition;
+
+                    return token;
+                }
+
+            }
+
+            // *****************************************************************
+            // class Parser
+            // *****************************************************************
+            internal class Parser
+            {
+                public Scanner m_oScanner;
+                public SymbolTable m_oSymbolTable;
+
+                public Parser(SymbolTable oSymbolTable, Scanner oScanner)
+                {
+                    m_oScanner = oScanner;
+                    m_oSymbolTable = oSymbolTable;
+                }
+                /// <summary>
+                /// The token is consumed whether or not it matches. On a mismatch the parse fails
+                /// with a syntax error, so the input position no longer matters.
+                /// </summary>
+                private Token Match(Token.TokenEnum eTokenID)
+                {
+                    // The name says look-ahead, but this consumes the token.
+                    Token tokenLookAheadOneToken = m_oScanner.GetNextToken();
+
+                    if (tokenLookAheadOneToken.TokenID != eTokenID)
+                    {
+                        int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                        Exception e = new Exception();
+                        // The resource text for a syntax error is used for every mismatch.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
+                            new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                    }
+                    return tokenLookAheadOneToken;
+                }
+                /// <summary>
+                /// This accepts "*", "col" or "qualifier.col". For the qualified form only the part
+                /// after the period is stored. "*" is accepted only in a SELECT, where it sets
+                /// SelectAllColumns instead of adding a name.
+                /// </summary>
+                private void ParseColumnRef()
+                {
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TAsterisk:
+
+                            if (SymbolTable.StmtTypeEnum.StmtSelect ==
+                                m_oSymbolTable.StatementType)
+                            {
+                                // SelectAllColumns makes the column filter keep every column.
+                                Match(Token.TokenEnum.TAsterisk);
+                                m_oSymbolTable.SelectStmtAttributes.SelectAllColumns = true;
+                            }
+                            else
+                            {
+                                int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                                Exception e = new Exception();
+                                // "*" is only accepted in a SELECT.
+                                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
+                                    new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                            }
+                            break;
+                        case Token.TokenEnum.TIdentifier:
+                            Match(Token.TokenEnum.TIdentifier);
+
+                            // An optional "qualifier." prefix is accepted and dropped. It is not
+                            // checked against the FROM table.
+                            Token tokenNext = m_oScanner.LookAheadOneToken();
+                            if (tokenNext.TokenID == Token.TokenEnum.TPeriod)
+                            {
+                                Match(Token.TokenEnum.TPeriod);
+
+                                // The identifier after the period replaces the qualifier, so only
+                                // the column name is stored.
+                                tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
+                            }
+
+                            // This is the unqualified column name.
+                            m_oSymbolTable.ColumnNames.Add(tokenLookAheadOneToken.Lexeme);
+                            break;
+
+                        // TOP is not consumed here. ParseSelectList sees it next and reads the row
+                        // count that follows.
+                        case Token.TokenEnum.TTop:
+                            //
+                            // We need to do nothing here, because the SELECT TOP token
+                            // is followed by an integer specifying the number of TOP
+                            // numbers of rows to SELECT. Therefore SELECT TOP is followed
+                            // be the TNumeric literal, which signals the end of the column
+                            // selection. We need to let the SELECT TOP Numeric Literal
+                            // cascade down to  case Token.TokenEnum.TFrom:
+                            break;
+
+                        default:
+                            int iIdDefault = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception eDefault = new Exception();
+                            // Any other token cannot start a column reference.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
+                                new ObroViaRes().GetString(iIdDefault), eDefault.Source, eDefault.StackTrace);
+                    }
+                    return;
+                }
+                /// <summary>
+                /// The select list is parsed recursively, one column per call, separated by commas.
+                /// It stops at FROM without consuming it. After TOP n, parsing continues with the
+                /// next column reference, so "select top 5 a, b from t" is accepted.
+                /// </summary>
+                private void ParseSelectList()
+                {
+                    //
+                    // Parse a column reference ...
+                    //
+                    ParseColumnRef();
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    // Only a comma, TOP or FROM may follow a column reference. Anything else, such
+                    // as an alias, is rejected.
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TComma:
+                            Match(Token.TokenEnum.TComma);
+                            ParseSelectList();
+                            break;
+
+                        //
+                        // SELECT TOP is a special handling case
+                        // where we suppress selection of all rows
+                        // and present the first N rows following
+                        // the SELECT TOP token.
+                        //
+                        case Token.TokenEnum.TTop:
+                            Match(Token.TokenEnum.TTop);
+                            //
+                            // Get the top row count ...
+                            //
+                            Token tokenTopRowCount =
+                                Match(Token.TokenEnum.TNumericLiteral);
+                            // The lexeme holds digits only. A value too large for Int32 makes
+                            // Int32.Parse throw an OverflowException instead of a
+                            // ObroViaException.
+                            int iTopRowCount = Int32.Parse(tokenTopRowCount.Lexeme);
+
+                            //
+                            // Save the row count ...
+                            //
+                            TopRowCount oTopRowCount = new TopRowCount(iTopRowCount);
+                            // TopRowCount is a struct, so a new value is stored in place of the
+                            // default.
+                            m_oSymbolTable.TopRowCount = oTopRowCount;
+
+                            //
+                            // Continue parsing for more column names ...
+                            //
+                            ParseSelectList();
+                            break;
+
+                        case Token.TokenEnum.TFrom:
+                            // FROM is left for ParseSelectStmt to match.
+                            break;
+
+                        default:
+                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception e = new Exception();
+                            // A column reference must be followed by a comma, TOP or FROM.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
+                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                    }
+                }
+                /// <summary>
+                /// Exactly one ORDER BY column is allowed, optionally qualified and optionally
+                /// followed by ASC or DESC. Only the unqualified name is kept for DataTable.Select.
+                /// </summary>
+                private void ParseOrderByClause()
+                {
+                    Token tokenIdentifier = null;
+
+                    Match(Token.TokenEnum.TOrder);
+
+                    Match(Token.TokenEnum.TBy);
+
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    if (tokenLookAheadOneToken.TokenID == Token.TokenEnum.TPeriod)
+                    {
+                        Match(Token.TokenEnum.TPeriod);
+
+                        // As in the select list, only the part after the period is kept.
+                        tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    }
+
+                    m_oSymbolTable.SelectStmtAttributes.OrderByColumnName =
+                        tokenIdentifier.Lexeme;
+                    // SortExpression returns text only when this flag is set as well as the column
+                    // name.
+                    m_oSymbolTable.SelectStmtAttributes.OrderByEncountered = true;
+
+                    tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    if (Token.TokenEnum.TAsc == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TAsc);
+                        // ASC and DESC are mutually exclusive because only the first one present
+                        // is consumed.
+                        m_oSymbolTable.SelectStmtAttributes.AscEncountered = true;
+                    }
+                    else if (Token.TokenEnum.TDesc == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TDesc);
+                        m_oSymbolTable.SelectStmtAttributes.DescEncountered = true;
+                    }
+                }
+                /// <summary>
+                /// The WHERE text is never tokenized. The filter is cut straight out of the raw
+                /// input and handed to DataTable.Select as its filter. It runs from the current
+                /// input index up to the first " order " if there is one, otherwise up to the last
+                /// "; ", otherwise to the end of the input. For example, with "select a from t
+                /// where a = 1 order by a" the filter is "a = 1".
+                /// </summary>
+                private void ParseFilterExpression()
+                {
+                    int iIndexOrderStmt, iIndexSemicolon;
+                    iIndexOrderStmt = -1;
+                    iIndexSemicolon = -1;
+                    String strInputString = m_oScanner.m_oInput.InputString;
+                    // A space is appended so that a semicolon at the very end still matches "; ".
+                    // The lowered copy has the same length and character positions as the original
+                    // for every index below the original length, so indexes found in it can be
+                    // used on strInputString.
+                    String strSearch = strInputString.ToLowerInvariant() + " ";
+                    // At this point the scanner has just consumed WHERE, so this index is the
+                    // first character after that keyword.
+                    int iIndexFilterStartChar = m_oScanner.m_oInput.InputIndex;
+
+                    //
+                    // Get index of semicolon to identify end of filter expression, 
+                    // if any ...
+                    //
+                    iIndexSemicolon = strSearch.LastIndexOf("; ");
+
+                    //
+                    // Get index of order clause to identify end of filter expression, 
+                    // if any ...
+                    //
+                    iIndexOrderStmt = strSearch.IndexOf(" order ");
+
+                    //
+                    // Now that we've searched ahead to determine where we should
+                    // stop reading the filter expression, don't search any more.
+                    // In fact there's no need to read any the filter expression
+                    // at all because we're using the input buffer. So just get the
+                    // indexes of the start and end of the input buffer, use them
+                    // to delineate the filter expression as a substring on the
+                    // input buffer string, and save the filter expression.
+                    //
+                    int iIndexFilterExpressionEnd;
+                    // ORDER BY wins over the semicolon because it always comes before the
+                    // terminator. The semicolon index is used only when there is no ORDER clause.
+                    if (-1 != iIndexOrderStmt)
+                    {
+                        iIndexFilterExpressionEnd = iIndexOrderStmt;
+                    }
+                    else if (-1 != iIndexSemicolon)
+                    {
+                        iIndexFilterExpressionEnd = iIndexSemicolon;
+                    }
+                    else
+                    {
+                        iIndexFilterExpressionEnd = strInputString.Length;
+                    }
+
+                    // Worked example: "select * from t where x=1;" has 26 characters. The filter
+                    // starts at index 21, and "; " is found at index 25 in the padded copy, so the
+                    // length is 4 and the filter is "x=1".
+                    int iFilterExpressionLength = iIndexFilterExpressionEnd - iIndexFilterStartChar;
+
+                    String strFilterExpression = strInputString.Substring(iIndexFilterStartChar,
+                        iFilterExpressionLength).Trim();
+
+                    //
+                    // Note the DataSet.Select() filter syntax doesn't allow database
+                    // identifiers on columns to be qualified by the table name.
+                    //
+                    String strTableName = m_oSymbolTable.TableName;
+                    if (null != strTableName && strTableName.Length > 0)
+                    {
+                        // Only the exact prefix "tableName." is removed, with case ignored. A
+                        // column qualified by any other name is left as it is.
+                        strFilterExpression = ReplaceNoCase(strFilterExpression, strTableName + ".", "");
+                    }
+
+                    // The filter text is passed to DataTable.Select unchanged from here on.
+                    m_oSymbolTable.SelectStmtAttributes.FilterExpression = strFilterExpression;
+                    m_oSymbolTable.SelectStmtAttributes.FilterExprEncountered = true;
+
+                    //
+                    // Since we've done all the right things with the input stream
+                    // we don't have to use the scanner at all to continue scanning
+                    // the input stream. We should be now pointing at a statement
+                    // terminator. Reposition scanner input buffer to there directly 
+                    // and bypass the filter expression entirely: it satisfies no
+                    // syntactic constraints ...
+                    //
+                    m_oScanner.m_oInput.InputIndex = iIndexFilterStartChar + iFilterExpressionLength;
+                }
+                /// <summary>
+                /// Order of clauses: select list, FROM table, optional WHERE, optional ORDER BY,
+                /// optional ';'. The caller then requires TEOS, so any other trailing text fails
+                /// the parse.
+                /// </summary>
+                private void ParseSelectStmt()
+                {
+                    Token tokenIdentifier = null;
+
+                    ParseSelectList();
+
+                    Match(Token.TokenEnum.TFrom);
+
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // The table name keeps any brackets here. It is used both as a DataSet table
+                    // key and to strip qualifiers from the filter.
+                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    // WHERE and ORDER BY are optional, but when both are present they must come in
+                    // that order.
+                    if (Token.TokenEnum.TWhere == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TWhere);
+                        ParseFilterExpression();
+                        // A fresh look-ahead is needed because ParseFilterExpression moved the
+                        // input index directly.
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    }
+                    if (Token.TokenEnum.TOrder == tokenLookAheadOneToken.TokenID)
+                    {
+                        ParseOrderByClause();
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    }
+                    // A trailing semicolon is optional, so "select * from t" and "select * from
+                    // t;" parse the same way.
+                    if (Token.TokenEnum.TSemicolon == tokenLookAheadOneToken.TokenID)
+                    {
+                        // The semicolon is consumed so that the TEOS match follows.
+                        Match(Token.TokenEnum.TSemicolon);
+                    }
+                }
+                /// <summary>
+                /// Literal lexemes are stored unchanged, quotes included. When bAttrPriKeyValue is
+                /// set they go to the key-value list of the current DELETE or UPDATE. Otherwise
+                /// they go to the SET value list, keeping the same index as the column name added
+                /// just before. TRUE and FALSE always go to the SET value list, even in a WHERE
+                /// clause.
+                /// </summary>
+                private void ParseValueLiteral(Boolean bAttrPriKeyValue)
+                {
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenValue.TokenID)
+                    {
+                        case Token.TokenEnum.TStringLiteral:
+                            if (bAttrPriKeyValue)
+                            {
+                                if (SymbolTable.StmtTypeEnum.StmtDelete ==
+                                    m_oSymbolTable.StatementType)
+                                {
+                                    m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnValues.
+                                        Add(tokenValue.Lexeme);
+                                }
+                                else if (SymbolTable.StmtTypeEnum.StmtUpdate ==
+                                    m_oSymbolTable.StatementType)
+                                {
+                                    m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnValues.
+                                        Add(tokenValue.Lexeme);
+                                }
+                            }
+                            else
+                            {
+                                m_oSymbolTable.Values.Add(tokenValue.Lexeme);
+                            }
+                            // The token is read with look-ahead, recorded, and then consumed with
+                            // Match.
+                            Match(Token.TokenEnum.TStringLiteral);
+                            break;
+
+                        case Token.TokenEnum.TNumericLiteral:
+                            if (bAttrPriKeyValue)
+                            {
+                                if (SymbolTable.StmtTypeEnum.StmtDelete ==
+                                    m_oSymbolTable.StatementType)
+                                {
+                                    m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnValues.
+                                        Add(tokenValue.Lexeme);
+                                }
+                                else if (SymbolTable.StmtTypeEnum.StmtUpdate ==
+                                    m_oSymbolTable.StatementType)
+                                {
+                                    m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnValues.
+                                        Add(tokenValue.Lexeme);
+                                }
+                            }
+                            else
+                            {
+                                m_oSymbolTable.Values.Add(tokenValue.Lexeme);
+                            }
+                            Match(Token.TokenEnum.TNumericLiteral);
+                            break;
+
+                        case Token.TokenEnum.TTrue:
+                            // Boolean literals are never key values.
+                            m_oSymbolTable.Values.Add(tokenValue.Lexeme);
+                            Match(Token.TokenEnum.TTrue);
+                            break;
+
+                        case Token.TokenEnum.TFalse:
+                            m_oSymbolTable.Values.Add(tokenValue.Lexeme);
+                            Match(Token.TokenEnum.TFalse);
+                            break;
+
+                        default:
+                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception e = new Exception();
+                            // Only string, numeric and Boolean literals are accepted.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                    }
+                }
+                /// <summary>
+                /// A WHERE clause here is one or two "column = literal" terms joined by AND. Each
+                /// term adds a key column and a key value, pairing them by position. OR and a third
+                /// term are not consumed here, so they fail later at the end-of-statement match.
+                /// </summary>
+                private void ParseUpdateWhereClause()
+                {
+                    //
+                    // The syntax of an update statement takes the form:
+                    //
+                    //   UPDATE tableName SET Column1 = Value1, Column2 = Value2 ...
+                    //                          WHERE Column1 = Value and Column2 = Value
+                    //   
+                    ParseAssignmentExpr(true);
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TAnd:
+                            Match(Token.TokenEnum.TAnd);
+                            ParseAssignmentExpr(true);
+                            break;
+
+                        default:
+                            break;
+                    }
+                }
+                /// <summary>
+                /// This has the same shape as the UPDATE WHERE clause: at most two key terms joined
+                /// by AND. They are stored in the DELETE attributes.
+                /// </summary>
+                private void ParseDeleteWhereClause()
+                {
+                    ParseAssignmentExpr(true);
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TAnd:
+                            Match(Token.TokenEnum.TAnd);
+                            ParseAssignmentExpr(true);
+                            break;
+
+                        default:
+                            break;
+                    }
+                }
+                /// <summary>
+                /// The statement type selects where the column name is recorded. In a WHERE clause
+                /// it is a key column of the DELETE or UPDATE. Otherwise it is a SET column in
+                /// ColumnNames. A key term in any other statement type is a syntax error.
+                /// </summary>
+                private void ParseAssignmentExpr(Boolean bAttrPriKeyAssignExpr)
+                {
+                    Token tokenIdentifier;
+
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    if (bAttrPriKeyAssignExpr)
+                    {
+                        if (SymbolTable.StmtTypeEnum.StmtDelete ==
+                            m_oSymbolTable.StatementType)
+                        {
+                            m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames.
+                                Add(tokenIdentifier.Lexeme);
+                        }
+                        else if (SymbolTable.StmtTypeEnum.StmtUpdate ==
+                            m_oSymbolTable.StatementType)
+                        {
+                            m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames.
+                                Add(tokenIdentifier.Lexeme);
+                        }
+                        else
+                        {
+                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception e = new Exception();
+                            // A WHERE key term outside UPDATE or DELETE is an error.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                        }
+                    }
+                    else
+                    {
+                        // This index lines up with the Values entry that ParseValueLiteral adds
+                        // next.
+                        m_oSymbolTable.ColumnNames.Add(tokenIdentifier.Lexeme);
+                    }
+
+                    Match(Token.TokenEnum.TEqual);
+
+                    ParseValueLiteral(bAttrPriKeyAssignExpr);
+                }
+                /// <summary>
+                /// SET assignments are parsed recursively, separated by commas. The list may end at
+                /// WHERE, ';' or end of input. None of these is consumed here.
+                /// </summary>
+                private void ParseUpdateSetClause()
+                {
+                    //
+                    // The syntax of an update statement takes the form:
+                    //
+                    //   UPDATE tableName SET Column1 = Value1, Column2 = Value2 ...
+                    //                          WHERE Column1 = Value and Column2 = Value
+                    //   
+                    // Parse the first and the rest of the Column / Value assignment
+                    // expressions ...
+                    ParseAssignmentExpr(false);
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TComma:
+                            Match(Token.TokenEnum.TComma);
+                            ParseUpdateSetClause();
+                            break;
+
+                        case Token.TokenEnum.TSemicolon:
+                        case Token.TokenEnum.TWhere:
+                        case Token.TokenEnum.TEOS:
+                            break;
+
+                        default:
+                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception e = new Exception();
+                            // Any other token after a SET assignment is an error.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                    }
+                }
+                /// <summary>
+                /// Order of clauses: table name, SET list, optional WHERE, optional ';'. The caller
+                /// then requires TEOS.
+                /// </summary>
+                private void ParseUpdateStmt()
+                {
+                    Token tokenIdentifier = null;
+
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // The table name may keep its brackets here.
+                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+
+                    Match(Token.TokenEnum.TSet);
+
+                    ParseUpdateSetClause();
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    if (Token.TokenEnum.TWhere == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TWhere);
+                        // The flag tells UpdateDataSet to use the key lookup instead of updating
+                        // every row.
+                        m_oSymbolTable.UpdateStmtAttributes.WhereEncountered = true;
+                        ParseUpdateWhereClause();
+                    }
+
+                    tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    // A semicolon after an UPDATE is optional. Any other trailing token fails the
+                    // TEOS match in ParseSqlStmt.
+                    if (Token.TokenEnum.TSemicolon == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TSemicolon);
+                    }
+                }
+                /// <summary>
+                /// The form is "DELETE FROM table [WHERE k = v [AND k2 = v2]] [;]". The table name
+                /// is the only identifier taken before WHERE.
+                /// </summary>
+                private void ParseDeleteStmt()
+                {
+                    Token tokenIdentifier = null;
+
+                    tokenIdentifier = Match(Token.TokenEnum.TFrom);
+
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // The table name may keep its brackets here.
+                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    if (Token.TokenEnum.TWhere == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TWhere);
+                        // The flag tells DeleteFromDataSet to use the key lookup instead of
+                        // clearing the table.
+                        m_oSymbolTable.DeleteStmtAttributes.WhereEncountered = true;
+                        ParseDeleteWhereClause();
+                    }
+
+                    tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    // A semicolon after a DELETE is optional as well. Other trailing text fails
+                    // the TEOS match.
+                    if (Token.TokenEnum.TSemicolon == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TSemicolon);
+                    }
+                }
+                /// <summary>
+                /// Every INSERT is rejected with a syntax error. ParseSqlStmt also rejects TInsert
+                /// before this point.
+                /// </summary>
+                private void ParseInsertStmt()
+                {
+                    //
+                    // Syntax is:
+                    //
+                    //      INSERT INTO tableName VALUES ( value1, value2, ... )
+                    //
+                    int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                    Exception e = new Exception();
+                    // Every INSERT statement throws here.
+                    throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                        new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                }
+                /// <summary>
+                /// The pattern is escaped so that characters such as '.' in "t." match literally
+                /// and are not read as regex wildcards.
+                /// </summary>
+                private string ReplaceNoCase(String strInput, String strPattern, String strReplacement)
+                {
+                    // String.Replace() is case-sensitive, so Regex.Replace
+                    // is used for a case-insensitive replacement.
+
+                    string strCompare = System.Text.RegularExpressions.Regex.Escape(strPattern);
+                    return System.Text.RegularExpressions.Regex.Replace(
+                        strInput,
+                        strCompare, strReplacement,
+                        System.Text.RegularExpressions.RegexOptions.IgnoreCase
+                    );
+                }
+
+                /// <summary>
+                /// The statement type is set before the body is parsed because ParseColumnRef and
+                /// ParseAssignmentExpr branch on it. Each statement must be followed by end of
+                /// input.
+                /// </summary>
+                public void ParseSqlStmt()
+                {
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    switch (tokenLookAheadOneToken.TokenID)
+                    {
+                        case Token.TokenEnum.TSelect:
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtSelect;
+                            Match(Token.TokenEnum.TSelect);
+                            ParseSelectStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
+
+                        case Token.TokenEnum.TUpdate:
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtUpdate;
+                            Match(Token.TokenEnum.TUpdate);
+                            ParseUpdateStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
+
+                        case Token.TokenEnum.TDelete:
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtDelete;
+                            Match(Token.TokenEnum.TDelete);
+                            ParseDeleteStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
+
+                        // INSERT is recognized as a keyword but reported as not supported. As a
+                        // result the StmtInsert type is never set by this parser.
+                        case Token.TokenEnum.TInsert:
+                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception e = new Exception();
+                            // INSERT is reported as not supported, not as a syntax error.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_NOT_SUPPORTED,
+                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+
+                        default:
+                            int id = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            Exception exc = new Exception();
+                            // Any other opening token is not supported.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_NOT_SUPPORTED,
+                                new ObroViaRes().GetString(id), exc.Source, exc.StackTrace);
+                    }
+                }
+            }
+            // *****************************************************************
+            // class Executor
+            // *****************************************************************
+            internal class Executor 
+            {
+                //
+                // Member variables
+                //
+                private SymbolTable m_oSymbolTable;
+                private DataSet m_oDataSet;
+                private DataSet m_oDataSetSelectResults;
+                private DataColumnCollection m_oSelectListColumns;
+
+                //
+                // Constructor
+                //
+                public Executor(SymbolTable oSymbolTable, DataSet oDataSet)
+                {
+                    m_oSymbolTable = oSymbolTable;
+                    m_oDataSet = oDataSet;
+                    // This is null until a SELECT runs, and the column check relies on that.
+                    m_oDataSetSelectResults = null;
+                    // The select-list columns stay null until GetSelectedDataRows has run.
+                    m_oSelectListColumns = null;
+                }
+
+                //
+                // Properties
+                //
+                public DataColumnCollection SelectListColumns
+                {
+                    get
+                    {
+                        return m_oSelectListColumns;
+                    }
+                }
+
+                /// <summary>
+                /// Columns that are not in the select list are removed from the result schema in
+                /// place. The collection returned is the live Columns collection of the result
+                /// table, not a copy. It must run after GetSelectedDataRows has built
+                /// m_oDataSetSelectResults, which the null check enforces.
+                /// </summary>
+                private DataColumnCollection GetSelectedDataColumnCollection()
+                {
+                    //
+                    // Tests for pathological cases that throw exceptions ...
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtSelect != m_oSymbolTable.StatementType)
+                    {
+                        Exception e = new Exception();
+                        // This guard runs before the result table is used.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+                    //
+                    // Tests for pathological cases that throw exceptions ...
+                    //
+                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    {
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+                    //
+                    // Tests for pathological cases that throw exceptions ...
+                    //
+                    if (null == m_oDataSetSelectResults)
+                    {
+                        Exception e = new Exception();
+                        // GetSelectedDataRows must have run before this point.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+
+                    //
+                    // DataColumnColleciton is an object that models the XML
+                    // column definition result of the SQL select list ...
+                    //
+                    DataColumnCollection oDataColumns =
+                        m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Columns;
+
+                    // Names are collected first and removed afterwards, because removing a column
+                    // while enumerating the collection would invalidate the enumerator.
+                    ArrayList arrColumnsToRemove = new ArrayList();
+
+                    //
+                    // We don't need to do anything if we are selecting all columns
+                    //
+                    if (false == m_oSymbolTable.SelectStmtAttributes.SelectAllColumns)
+                    {
+                        //
+                        // Iterate through all the columns of the result dataset and
+                        // mark those for deletion that are not in the select list 
+                        // clause
+                        //
+                        foreach (DataColumn dataColumn in oDataColumns)
+                        {
+                            String strIdentifier = dataColumn.ColumnName;
+                            
+                            // Select-list names are compared with each result column ignoring case
+                            // and brackets. See IsColumnInColumns.
+                            if (false == m_oSymbolTable.IsColumnInColumns(strIdentifier))
+                            {
+                                arrColumnsToRemove.Add(strIdentifier);
+                            }
+                        }
+                        //
+                        // Then remove marked for deletion ...
+                        //
+                        int iLen = arrColumnsToRemove.Count;
+                        for (int iIndex = 0; iIndex < iLen; iIndex++)
+                        {
+                            oDataColumns.Remove((String)arrColumnsToRemove[iIndex]);
+                        }
+                    }
+                    //
+                    // Again, another pathological case ...
+                    //
+                    if (oDataColumns.Count < 1)
+                    {
+                        Exception e = new Exception();
+                        // There is at least one column after this check.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+                    // The caller receives the live column collection of the result table, not a
+                    // copy.
+                    return oDataColumns;
+                }
+
+                /// <summary>
+                /// This converts a SQL literal to the text stored in a DataRow. The value is
+                /// lower-cased, then any surrounding quotes are stripped and doubled quotes
+                /// collapsed. For a Boolean column, "0" and "false" become "False" and anything
+                /// else becomes "True". For example, 'ABC' becomes "abc" and 1 becomes "True".
+                /// Because of the lower-casing, string values are written in lower case.
+                /// </summary>
+                private String FormatValue(Type oType, String strValue)
+                {
+                    // The value is lower-cased before quotes are stripped, so the stored text is
+                    // lower case.
+                    String strReturn = strValue.ToLowerInvariant();
+
+                    //
+                    // Sql-based database query filter expressions
+                    // don't quote strings or the values of boolean
+                    // variables
+                    //
+                    if (strReturn.StartsWith("'"))
+                    {
+                        // The quotes are removed after lower-casing.
+                        strReturn = ElideSingleQuotes(strReturn);
+                    }
+
+                    // Only Boolean columns get special handling. For every other type the string
+                    // is assigned and the DataRow converts it to the column type.
+                    String strType = oType.Name.ToLowerInvariant();
+                    switch (strType)
+                    {
+                        case "boolean":
+                            //
+                            // The DataSet Select() expression for the XML DataSet
+                            // doesn't recognize the TRUE or FALSE literals, so we
+                            // must coerce them "true" and "false" to strings here...
+                            //
+                            Boolean bValue = (!strReturn.Equals("0") && !strReturn.Equals("false"));
+                            // Boolean.ToString gives "True" or "False", which the DataRow converts
+                            // back to a Boolean.
+                            strReturn = bValue.ToString();
+                            break;
+                    }
+
+                    return strReturn;
+                }
+
+                //
+                // Public Methods
+                //
+                public DataRow[] GetSelectedDataRows()
+                {
+                    //
+                    // Tests for pathological cases that throw exceptions ...
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtSelect != m_oSymbolTable.StatementType)
+                    {
+                        Exception e = new Exception();
+                        // This is only valid for a SELECT.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+                    //
+                    // Tests for pathological cases that throw exceptions ...
+                    //
+                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    {
+                        // This check must come first because the filter below indexes Tables by
+                        // this name.
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                    }
+
+                    //
+                    // Get the rows that satisfy the filter expression in the 
+                    // SELECT clause wherein is encoded the WHERE and ORDER BY
+                    // expressions from equivelant SQL SELECT statement.
+                    //
+                    DataRow[] arrDataRows =
+                        m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
+                            m_oSymbolTable.SelectStmtAttributes.FilterExpression,
+                        m_oSymbolTable.SelectStmtAttributes.SortExpression
+                        );
+                    //
+                    // Limit array of DataRows to the requested N num
+                    // of rows if TOP N rows were requested ...
+                    //
+                    if (m_oSymbolTable.TopRowCount.HasTopRowCount)
+                    {
+                        // RowCount is compared with the row count after filtering, not with the
+                        // size of the whole table.
+                        if (m_oSymbolTable.TopRowCount.RowCount < arrDataRows.Length)
+                        {
+                            // The array is truncated only when there are more rows than the TOP
+                            // count. Otherwise the selected array is kept as it is.
+                            DataRow[] arrTopRowDataRows = new DataRow[m_oSymbolTable.TopRowCount.RowCount];
+                            Array.Copy(arrDataRows, arrTopRowDataRows,
+                                m_oSymbolTable.TopRowCount.RowCount);
+                            arrDataRows = arrTopRowDataRows;
+                        }
+                    }
+
+                    //
+                    // The result of an SQL Select statement is conceptually
+                    // an XML DataSet, with table xmlns="" qualified row 
+                    // and column names. But the dataset will actually contain
+                    // up to and possibly exceeedingly many more columns than
+                    // we should populate the other database's non-XML
+                    // result set for.
+                    // 
+                    // In short, we generate a new DataSet that contains
+                    // only the requested data set XML schema, then indentically
+                    // populate the DataSet with the filtered (and ordered) set of
+                    // data rows that the SELECT statement sought to obtain:
+                    //
+                    // Clone the Dataset schema but not the data ...
+                    //
+                    m_oDataSetSelectResults = new DataSet();
+
+                    // The schema goes through an in-memory XML round trip so the result DataSet
+                    // gets the tables and columns but no rows. Encoding.Unicode is used because
+                    // GetXmlSchema returns a string whose XML declaration states UTF-16.
+                    MemoryStream oMemoryStream =
+                        new MemoryStream(Encoding.Unicode.GetBytes(m_oDataSet.GetXmlSchema()));
+                    // This reads the schema only, so no rows are loaded.
+                    m_oDataSetSelectResults.ReadXmlSchema(oMemoryStream);
+                    //
+                    // Merge the source result set rows with the empty
+                    // selection result set ...
+                    // 
+                    m_oDataSetSelectResults.Merge(arrDataRows);
+                    //
+                    // Use the dataset select attributes to reduce the number of 
+                    // selected columns in the DataSet to the number requested 
+                    // in the select list ...
+                    //
+                    m_oSelectListColumns = GetSelectedDataColumnCollection();
+                    //
+                    // Now return the select statement equivelant data rows 
+                    // with the correct number of columns and correct
+                    // object type. These types are empty: we don't put data
+                    // into them. These types will be populated by the select result
+                    // consumer with equivelant schema columns and types, to which 
+                    // the values of these data rows types can be copied to 
+                    // seamlessly.
+                    //
+                    return m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Select();
+                }
+
+                /// <summary>
+                /// With a WHERE clause, at most one row is updated: the row whose primary key
+                /// equals the WHERE values. Without one, every row in the table gets the SET
+                /// values. ColumnNames and Values must have equal counts because they are paired by
+                /// index.
+                /// </summary>
+                public void UpdateDataSet()
+                {
+                    //
+                    // Tests for various pathological cases indicating improper, 
+                    // incorrectly locked management of the XML data file:
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtUpdate !=  m_oSymbolTable.StatementType)
+                    {
+                        Exception e = new Exception();
+                        // This guard keeps UpdateDataSet from acting on a table parsed for another
+                        // statement type.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    //
+                    // Tests for various pathological cases indicating improper, 
+                    // incorrectly locked management of the XML data file:
+                    //
+                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    {
+                        Exception e = new Exception();
+                        // An UPDATE without a table name is rejected.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    //
+                    // Tests for various pathological cases indicating improper, 
+                    // incorrectly locked management of the XML data file:
+                    //
+                    if (m_oSymbolTable.ColumnNames.Count != m_oSymbolTable.Values.Count)
+                    {
+                        Exception e = new Exception();
+                        // The column and value counts must be equal.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+
+                    // An unknown table name gives a null DataTable here. The following accesses
+                    // then throw NullReferenceException, not ObroViaException.
+                    DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+
+                    //
+                    // Here's how we do the update string interpretation in terms 
+                    // of the XML¥DataSet direct object model interface ...
+                    //
+                    // Determine if a where clause is encoded in the update string, 
+                    // and if it is, update only the rows that satisfy the where`
+                    // condition. Otherwise, update the selected column in all rows
+                    //
+                    // 1.  Find the matching database Row using the primary key.
+                    // 2.  Once the row is located, just set the strColumn to the 
+                    //     parameter value [not the constant].
+                    // 3.  Then, step through the rest of the update list ... as above
+                    //     until the update list is exhausted.
+                    //
+                    int iPrimaryKeyColumnCount;
+                    if (m_oSymbolTable.UpdateStmtAttributes.WhereEncountered)
+                    {
+                        iPrimaryKeyColumnCount =
+                            m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames.Count;
+
+                        // A WHERE clause with no terms cannot be matched to a key and is rejected.
+                        if (iPrimaryKeyColumnCount < 1)
+                        {
+                            Exception e = new Exception();
+                            // Key matching needs at least one WHERE term.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
+
+                        //
+                        // XML DataSet requires primary key to be explicitly
+                        // indicated for row finding ...
+                        //
+                        if (dataTable.PrimaryKey.Length < 1)
+                        {
+                            //
+                            // Get/create a primary key and assign it ...
+                            //
+                            DataColumn[] priKeyColumnNames = new DataColumn[iPrimaryKeyColumnCount];
+
+                            for (int iIndex = 0; iIndex < iPrimaryKeyColumnCount; iIndex++)
+                            {
+                                // Column lookup here is by the name as written in the WHERE
+                                // clause, brackets included.
+                                priKeyColumnNames[iIndex] =
+                                    dataTable.Columns[(String)m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames[iIndex]];
+                            }
+
+                            // This sets the table's key for the rest of this connection.
+                            dataTable.PrimaryKey = priKeyColumnNames;
+                        }
+
+                        // The number of WHERE terms must equal the number of key columns, because
+                        // Find matches values to key columns by position, not by name.
+                        if (iPrimaryKeyColumnCount != dataTable.PrimaryKey.Length)
+                        {
+                            Exception e = new Exception();
+                            // The number of key terms must match the number of key columns.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
+
+                        // Key values are kept as strings. Rows.Find converts each one to its key
+                        // column's type.
+                        object[] oPriKeyColumnValues = new object[iPrimaryKeyColumnCount];
+
+                        for (int iIndex = 0; iIndex < iPrimaryKeyColumnCount; iIndex++)
+                        {
+                            String strPriKeyValue =
+                                (String)m_oSymbolTable.UpdateStmtAttributes.
+                                PrimaryKeyColumnValues[iIndex];
+
+                            // Quoted key values are unquoted, but unlike SET values they are not
+                            // lower-cased. Numeric key values are passed as strings and converted
+                            // by Find.
+                            if (strPriKeyValue.StartsWith("\'"))
+                            {
+                                // The quotes are stripped but case is kept.
+                                oPriKeyColumnValues[iIndex] = ElideSingleQuotes(strPriKeyValue);
+                            }
+                            else
+                            {
+                                // An unquoted value is passed through as written.
+                                oPriKeyColumnValues[iIndex] = strPriKeyValue;
+                            }
+                        }
+
+                        //
+                        // Find the row indicated by the primary key ...
+                        //
+                        DataRow dataRow = dataTable.Rows.Find(oPriKeyColumnValues);
+
+                        // If no row has that key, the update does nothing and no error is raised.
+                        if (null != dataRow)
+                        {
+                            char[] chBrackets = {'[', ']'}; 
+
+                            //
+                            // Update the indicted columns with the new values ...
+                            //
+                            for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++)
+                            {
+                                // SET column names are stored with their brackets, so the brackets
+                                // are stripped before the column lookup. Qualified names were
+                                // already reduced by the parser.
+                                String strColumnName =
+                                    ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
+
+                                // The column is looked up to get its data type.
+                                DataColumn dataColumn =
+                                    (DataColumn)dataTable.Columns[strColumnName];
+
+                                // FormatValue chooses conversion from the column's data type.
+                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
+                            }
+                        }
+                    }
+                    else
+                    {
+                        //
+                        // No where clause was encountered, so just update ALL
+                        // rows in the indicated table. There is preferably exactly
+                        // one row to update. If the data base has more than one row, the
+                        // result is garbage except in the lucky case that the you
+                        // are updating a identical copies of the row when you
+                        // don't intend to. 
+                        //
+                        for (int iIndexRow = 0; iIndexRow < dataTable.Rows.Count; iIndexRow++)
+                        {
+                            // The same SET values are written to every row. The bracket set is
+                            // rebuilt on each pass, but it is the same every time.
+                            DataRow dataRow = (DataRow)dataTable.Rows[iIndexRow];
+                            char[] chBrackets = {'[', ']'}; 
+
+                            //
+                            // Update the indicted columns with the new values ...
+                            //
+                            for (int iIndexCol = 0; iIndexCol < m_oSymbolTable.ColumnNames.Count; iIndexCol++)
+                            {
+                                String strColumnName =
+                                    ((String)m_oSymbolTable.ColumnNames[iIndexCol]).Trim(chBrackets);
+
+                                DataColumn dataColumn =
+                                    (DataColumn)dataTable.Columns[strColumnName];
+
+                                // Every row gets the same converted values.
+                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndexCol]);
+                            }
+                        }
+                    }
+                }
+                /// <summary>
+                /// With a WHERE clause, at most the single row found by primary key is marked
+                /// deleted. Without one, Clear empties the table. The key rules and the side effect
+                /// of setting PrimaryKey are the same as in UpdateDataSet.
+                /// </summary>
+                public void DeleteFromDataSet()
+                {
+                    //
+                    // Tests for various pathological cases indicating improper, 
+                    // incorrectly locked management of the XML data file:
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtDelete != m_oSymbolTable.StatementType)
+                    {
+                        Exception e = new Exception();
+                        // This guard checks the statement type before deleting.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    {
+                        Exception e = new Exception();
+                        // A DELETE without a table name is rejected.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+
+                    //
+                    // Here's how we do the delete string interpretation in terms 
+                    // of the XML¥DataSet direct object model interface ...
+                    //
+                    // Determine if a where clause is encoded in the delete string, 
+                    // and if it is, delete only the rows that satisfy the where`
+                    // condition. Otherwise, delete all rows ..
+                    //
+                    int iPrimaryKeyColumnCount;
+
+                    if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered)
+                    {
+                        iPrimaryKeyColumnCount =
+                            m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames.Count;
+
+                        // As with UPDATE, a WHERE clause with no terms is rejected.
+                        if (iPrimaryKeyColumnCount < 1)
+                        {
+                            Exception e = new Exception();
+                            // A DELETE WHERE clause needs at least one term.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
+
+                        // As with UPDATE, an unknown table name gives a null DataTable here.
+                        DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+
+                        //
+                        // XML DataSet requires primary key to be explicitly
+                        // indicated for row finding ...
+                        //
+                        if (dataTable.PrimaryKey.Length < 1)
+                        {
+                            //
+                            // Get/create a primary key and assign it ...
+                            //
+                            DataColumn[] priKeyColumnNames = new DataColumn[iPrimaryKeyColumnCount];
+
+                            //
+                            // XML DataSet requires primary key to be explicitly
+                            // indicated for row find() ...
+                            //
+                            for (int iIndex = 0; iIndex < iPrimaryKeyColumnCount; iIndex++)
+                            {
+                                priKeyColumnNames[iIndex] = 
+                                    dataTable.Columns[(String)m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames[iIndex]];
+                            }
+
+                            // The key is set here as in UpdateDataSet.
+                            dataTable.PrimaryKey = priKeyColumnNames;
+                        }
+
+                        if (iPrimaryKeyColumnCount != dataTable.PrimaryKey.Length)
+                        {
+                            Exception e = new Exception();
+                            // The number of key terms must match the number of key columns.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
+
+                        // Key values are built in the order the WHERE terms were written, matching
+                        // the order of the key columns.
+                        object[] oPriKeyColumnValues = new object[iPrimaryKeyColumnCount];
+
+                        for (int iIndex = 0; iIndex < iPrimaryKeyColumnCount; iIndex++)
+                        {
+                            String strPriKeyValue = 
+                                (String)m_oSymbolTable.DeleteStmtAttributes.
+                                PrimaryKeyColumnValues[iIndex];
+
+                            // Quoted key values are unquoted but not lower-cased. Unquoted values
+                            // are passed as written.
+                            if (strPriKeyValue.StartsWith("\'"))
+                            {
+                                oPriKeyColumnValues[iIndex] = ElideSingleQuotes(strPriKeyValue);
+                            }
+                            else
+                            {
+                                oPriKeyColumnValues[iIndex] = strPriKeyValue;
+                            }
+                        }
+
+                        //
+                        // Find the row indicated by the primary key ...
+                        //
+                        DataRow dataRow = dataTable.Rows.Find(oPriKeyColumnValues);
+
+                        // Delete only marks the row, so HasChanges reports it and Close writes the
+                        // file without it.
+                        if (null != dataRow)
+                            //
+                            // Delete the indicted rows ...
+                            //
+                            dataRow.Delete();
+                    }
+                    else
+                    {
+                        //
+                        // No where clause encountered, delete all rows in table:
+                        //
+                        m_oDataSet.Tables[m_oSymbolTable.TableName].Clear();
+                    }
+                }
+   
+                /// <summary>
+                /// A value must be given for every column of the table, in the same order as
+                /// ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
+                /// </summary>
+                public void InsertRowIntoDataSet()
+                {
+                    //
+                    // Tests for various pathological cases indicating improper, 
+                    // incorrectly locked management of the XML data file:
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtInsert != m_oSymbolTable.StatementType)
+                    {
+                        Exception e = new Exception();
+                        // This guard checks the statement type before any insert is attempted.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    {
+                        Exception e = new Exception();
+                        // An insert without a table name is rejected.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    if (m_oSymbolTable.ColumnNames.Count != m_oSymbolTable.Values.Count)
+                    {
+                        Exception e = new Exception();
+                        // The column and value counts must be equal.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    // An INSERT must list every column of the table, no more and no fewer.
+                    if (m_oSymbolTable.ColumnNames.Count !=
+                        m_oDataSet.Tables[m_oSymbolTable.TableName].Columns.Count)
+                    {
+                        Exception e = new Exception();
+                        // The insert must supply every column of the table.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+
+                    DataTable dataTable = 
+                        m_oDataSet.Tables[m_oSymbolTable.TableName];
+                    //
+                    // Here's how we do the insert string interpretation in terms 
+                    // of the XML¥DataSet direct object model interface ...
+                    //
+                    // 1.  Insert the indicated row at the end of the table
+                    //
+                    DataRow dataRow = dataTable.NewRow();
+
+                    // 2.  Insert values indicated in the column / value list 
+                    //     provided in insert statement.
+                    //
+                    char[] chBrackets = {'[', ']'}; 
+
+                    for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++ )
+                    {
+                        String strColumnName = 
+                            ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
+
+                        DataColumn dataColumn =
+                            (DataColumn)dataTable.Columns[strColumnName];
+
+                        // Each value is converted to text for the column type. The DataRow then
+                        // converts it to that type.
+                        dataRow[strColumnName] =
+                            FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
+                    }
+
+                    // Rows.Add checks constraints and may throw on a duplicate primary key.
+                    dataTable.Rows.Add(dataRow);
+                }
+
+                /// <summary>
+                /// This does the same dispatch as Connection.Execute and always returns 0 rather
+                /// than a row count.
+                /// </summary>
+                public int ExecuteNonQuery()
+                {
+                    int       iReturn = 0;
+                    //
+                    // Execute the DML SQL statement ...
+                    //
+                    if (SymbolTable.StmtTypeEnum.StmtUpdate ==
+                        m_oSymbolTable.StatementType)
+                    {
+                        UpdateDataSet();
+                        iReturn = 0;
+                    }
+                    else if (SymbolTable.StmtTypeEnum.StmtDelete ==
+                        m_oSymbolTable.StatementType)
+                    {
+                        DeleteFromDataSet();
+                        iReturn = 0;
+                    }
+                    else if (SymbolTable.StmtTypeEnum.StmtInsert ==
+                            m_oSymbolTable.StatementType)
+                    {
+                        InsertRowIntoDataSet();
+                        iReturn = 0;
+                    }
+                    else
+                    {
+                        Exception e = new Exception();
+                        // Any other statement type is an error.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    return iReturn;
+                }
+
+                /// <summary>
+                /// This trims every leading and trailing single quote, then collapses each doubled
+                /// quote to one. For example, 'it''s' becomes it's. A literal that begins or ends
+                /// with a quote character loses that quote as well, so ''''a becomes a.
+                /// </summary>
+                public static String ElideSingleQuotes(String strStringLiteral)
+                {
+                    char[] chBrackets = { '\'' };
+                    StringBuilder sb = new StringBuilder();
+                    // Trim removes every quote at either end, not just one on each side.
+                    String strTrimInput = strStringLiteral.Trim(chBrackets);
+                    Boolean bLastCharWasQuote = false;
+
+                    for (int iIndex = 0; iIndex < strTrimInput.Length; iIndex++)
+                    {
+                        char cCharacter = strTrimInput[iIndex];
+                        if ('\'' == cCharacter)
+                        {
+                            // The first quote of a pair is kept and the second is dropped. A lone
+                            // quote is kept as it is.
+                            if (bLastCharWasQuote)
+                            {
+                                // Reset the flag so that a third quote is treated as the start of
+                                // a new pair.
+                                bLastCharWasQuote = false;
+                                //
+                                // Stop appending, this represents the second
+                                // single quote in a quote pair.
+                                //
+                            }
+                            else
+                            {
+                                sb.Append(cCharacter);
+                                // This remembers that the next quote is the second of a pair.
+                                bLastCharWasQuote = true;
+                            }
+                        }
+                        else
+                        {
+                            // Any ordinary character resets the quote-pair state.
+                            sb.Append(cCharacter);
+                            bLastCharWasQuote = false;
+                        }
+                    }
+                    return sb.ToString();
+                }
+            }
+
+            // *****************************************************************
+            // struct TopRowCount 
+            // *****************************************************************
+            internal struct TopRowCount
+            {
+                private readonly Boolean    m_bHasTopTowCount;
+                private readonly int        m_nTopRowCount;
+                /// <summary>
+                /// This constructor sets the TOP row count and marks it present.
+                /// </summary>
+                public TopRowCount(int nTopRowCount)
+                {
+                    // This constructor is used only for TOP, so the flag is set together with the
+                    // count.
+                    m_nTopRowCount = nTopRowCount;
+                    m_bHasTopTowCount = true;
+                }
+                //
+                // Properties
+                //
+                public Boolean HasTopRowCount
+                {
+                    // This is false for the default value of the struct.
+                    get { return m_bHasTopTowCount; }
+                }
+                public int RowCount
+                {
+                    // This is zero for the default value of the struct.
+                    get { return m_nTopRowCount; }
+                }
+            }
+        }
+        #endregion
+    }
+}

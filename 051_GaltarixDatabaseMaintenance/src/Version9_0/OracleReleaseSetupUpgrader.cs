@@ -1,0 +1,10 @@
+namespace Galtarix.DatabaseMaintenance.Version9_0
+{
+    internal class OracleReleaseSetupUpgrader : ReleaseSetupUpgrader
+    {
+        public OracleReleaseSetupUpgrader()
+            : base("NCLOB")
+        {
+        }
+    }
+}

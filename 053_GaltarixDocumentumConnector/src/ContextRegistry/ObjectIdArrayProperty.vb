@@ -1,0 +1,27 @@
+Namespace ContextRegistry
+<Global.System.SerializableAttribute(),  _
+ Global.System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ Global.System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ Global.System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://properties.core.datamodel.fs.documentum.emc.com/"),  _
+ Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.233")>  _
+Public Class ObjectIdArrayProperty
+    Inherits ArrayProperty
+    
+    Private valuesField() As ObjectId
+    
+    ''' <summary>
+    ''' IsNullable writes Nothing entries as xsi:nil Values elements, so positions stay aligned. A
+    ''' Nothing array writes none.
+    ''' </summary>
+    <Global.System.Xml.Serialization.XmlElementAttribute("Values", IsNullable:=true, Order:=0)>  _
+    Public Property Values() As ObjectId()
+        Get
+            Return Me.valuesField
+        End Get
+        Set
+            Me.valuesField = value
+            Me.RaisePropertyChanged("Values")
+        End Set
+    End Property
+End Class
+End Namespace

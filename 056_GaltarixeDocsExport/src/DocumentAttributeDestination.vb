@@ -1,0 +1,4 @@
+Public Class DocumentAttributeDestination
+    Inherits ProfileAttributeDestination
+   
+End Class

@@ -1,0 +1,19 @@
+Partial Class BaseForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Required by Windows Form Designer
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(BaseForm))
+        Me.SuspendLayout()
+        '
+        'BaseForm
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.Name = "BaseForm"
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class
