@@ -851,7 +851,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// This is a custom exception class for Anywhere
     /// </summary>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class CannotCreateChildFromCurrentBatchException : Data.KfxException
+    public class CannotCreateChildFromCurrentBatchException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
@@ -893,7 +893,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// This is a custom exception class for Anywhere
     /// </summary>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class FailedToCreateChildBatchException : Data.KfxException
+    public class FailedToCreateChildBatchException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
@@ -935,7 +935,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// </summary>
     /// <remarks></remarks>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class InvalidArgumentException : Data.KfxException
+    public class InvalidArgumentException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
@@ -978,7 +978,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// </summary>
     /// <remarks></remarks>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class InvalidOperationException : Data.KfxException
+    public class InvalidOperationException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
@@ -1020,7 +1020,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// </summary>
     /// <remarks></remarks>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class LicensingException : Data.KfxException
+    public class LicensingException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
@@ -1062,7 +1062,7 @@ namespace Galtarix.Capture.SDK.CustomModule
     /// </summary>
     /// <remarks></remarks>
     [Microsoft.VisualBasic.CompilerServices.OptionText()]
-    public class LoginException : Data.KfxException
+    public class LoginException : Data.DorvolinException
     {
         /// <summary>
         /// Needed for setuploadframe
