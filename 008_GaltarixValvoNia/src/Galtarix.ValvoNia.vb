@@ -9,6 +9,7 @@ Imports System.Runtime.InteropServices
 '''Holds available macros
 ''' </summary>
 Friend Class MacroEntry
+    Implements IMacroEntry
     ''' <summary>
     ''' Macro ID
     ''' </summary>
@@ -131,7 +132,7 @@ Friend Class MacroEntry
     ''' properties is read-only. To change the name of a macro, reissue the
     ''' appropriate method in the <see cref="IValvoNia" />
     ''' interface</remarks>
-    Public ReadOnly Property Name() As String
+    Public ReadOnly Property Name() As String Implements IMacroEntry.Name
         Get
             ' Name never includes braces or the "$" marker. Compare against it, not
             ' DisplayName, when matching collection keys.
@@ -149,7 +150,7 @@ Friend Class MacroEntry
     ''' properties is read-only. To change the name of a macro, reissue the
     ''' appropriate method in the <see cref="IValvoNia" />
     ''' interface</remarks>
-    Public ReadOnly Property DisplayName() As String
+    Public ReadOnly Property DisplayName() As String Implements IMacroEntry.DisplayName
         Get
             ' The "$" marks a custom batch field. Name "Amount" gives "{$Amount}", while a
             ' built-in or environment entry named "Current Time" gives "{Current Time}".
@@ -170,7 +171,7 @@ Friend Class MacroEntry
     ''' properties is read-only. To change the flags of a macro, reissue the
     ''' appropriate method in the <see cref="IValvoNia" />
     ''' interface</remarks>
-    Public ReadOnly Property Flags() As Integer
+    Public ReadOnly Property Flags() As Integer Implements IMacroEntry.Flags
         Get
             ' This is a bit set of the MainModule lNeeds* and lNoDisplay values, so test it
             ' with And. For example, 5 And lNeedsBatch is nonzero. Custom fields always return
@@ -187,7 +188,7 @@ Friend Class MacroEntry
     ''' </returns>
     ''' <remarks>You cannot write to the macro's SQL Data Type
     ''' programatically; its properties is read-only.</remarks>
-    Public ReadOnly Property SqlType() As Integer
+    Public ReadOnly Property SqlType() As Integer Implements IMacroEntry.SqlType
         Get
             ' The value is one of the SQL_* codes in MainModule.
             Return m_lType
@@ -201,7 +202,7 @@ Friend Class MacroEntry
     ''' <returns>Macro's Text Value</returns>
     ''' <remarks>You cannot write to the macro's Text Value
     ''' programatically; its properties is read-only.</remarks>
-    Public ReadOnly Property TextValue() As String
+    Public ReadOnly Property TextValue() As String Implements IMacroEntry.TextValue
         Get
             Return m_sTextValue
         End Get
@@ -212,7 +213,7 @@ Friend Class MacroEntry
     ''' flag.
     ''' </summary>
     ''' <returns>Boolean value that represents if a macro is a batch field or not.</returns>
-    Public ReadOnly Property IsBatchField() As Boolean
+    Public ReadOnly Property IsBatchField() As Boolean Implements IMacroEntry.IsBatchField
         Get
             Return m_bIsBatchField
         End Get
@@ -222,7 +223,7 @@ Friend Class MacroEntry
     ''' Read-only property that allows programmatic access to is environmental variable flag.
     ''' </summary>
     ''' <returns>Boolean value that represents if a macro is an environmental variable or not.</returns>
-    Public ReadOnly Property IsEnvField() As Boolean
+    Public ReadOnly Property IsEnvField() As Boolean Implements IMacroEntry.IsEnvField
         Get
             Return m_bIsEnvField
         End Get

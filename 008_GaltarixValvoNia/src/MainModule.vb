@@ -225,7 +225,7 @@ Module MainModule
 
         ' The entry key is pEntry.Name, which equals strLocalizedName. So entryCollection and
         ' searchToUniversalName hold the same keys.
-        pEntry = New MacroEntry
+        pEntry = New Global.Galtarix.MacroInfo.MacroEntry
         pEntry.Init(nStringResource, strLocalizedName, nFlags, nType)
         ' All three maps compare keys with InvariantCultureIgnoreCase. So "batch id" and
         ' "Batch ID" are the same key, and the second Add throws ArgumentException. A Nothing

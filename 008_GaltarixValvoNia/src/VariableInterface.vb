@@ -2,6 +2,10 @@ Imports System.Globalization
 Imports Galtarix.ACSBST
 Imports Galtarix.AbsDB
 
+''' <summary>
+''' Created by ProgId too (046); the objects it is handed are released only where they are COM objects.
+''' </summary>
+<System.Runtime.InteropServices.ProgId("Galtarix.ValvoNiaCom.Interface")>
 Public Class VariableInterface
     Inherits Galtarix.MacroInfo.MacroInfo
     Implements Galtarix.IValvoNia.IVariableInterface
@@ -69,7 +73,7 @@ Public Class VariableInterface
     Public WriteOnly Property Session As AbsOpsSession
         Set(ByVal Value As AbsOpsSession)
             If Not m_oOpsSession Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oOpsSession)
+                If System.Runtime.InteropServices.Marshal.IsComObject(m_oOpsSession) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oOpsSession)
                 m_oOpsSession = Nothing
             End If
             m_oOpsSession = Value
@@ -1069,7 +1073,7 @@ GETOUT:
                 m_strInteractiveUser = Bst.GetInteractiveUser()
             Finally
                 Bst.Cleanup()
-                Runtime.InteropServices.Marshal.FinalReleaseComObject(Bst)
+                If System.Runtime.InteropServices.Marshal.IsComObject(Bst) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(Bst)
             End Try
         End If
 
@@ -1095,23 +1099,23 @@ GETOUT:
         If Not Me.disposedValue Then
             If disposing Then
                 If Not m_oOpsSession Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oOpsSession)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(m_oOpsSession) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oOpsSession)
                     m_oOpsSession = Nothing
                 End If
                 If Not m_oAdminSession Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oAdminSession)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(m_oAdminSession) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oAdminSession)
                     m_oAdminSession = Nothing
                 End If
                 If Not m_oBatchDef Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatchDef)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(m_oBatchDef) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatchDef)
                     m_oBatchDef = Nothing
                 End If
                 If Not m_oBatch Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatch)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(m_oBatch) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatch)
                     m_oBatch = Nothing
                 End If
                 If Not m_oDocument Is Nothing Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oDocument)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(m_oDocument) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oDocument)
                     m_oDocument = Nothing
                 End If
             End If
@@ -1128,4 +1132,12 @@ GETOUT:
     End Sub
 #End Region
 
+End Class
+
+''' <summary>
+''' The same expander under the ProgId of version 8.0, which 046 creates when CurrentVersion is "8.0".
+''' </summary>
+<System.Runtime.InteropServices.ProgId("ValvoNia.Interface")>
+Public Class ValvoNiaInterface
+    Inherits VariableInterface
 End Class

@@ -237,12 +237,18 @@ namespace Galtarix.RENLETEC.Configuration
         /// </summary>
         /// <param name="strPath">The path</param>
         /// <returns>The short path</returns>
-        [DllImport("kernel32.dll", CharSet = System.Runtime.InteropServices.CharSet.Auto)]
-        static extern int GetShortPathName(
-          [MarshalAs(UnmanagedType.LPTStr)] string strPath,
-          [MarshalAs(UnmanagedType.LPTStr)] StringBuilder strShortPath,
-          int nShortPathLength
-          );
+        static int GetShortPathName(string strPath, StringBuilder strShortPath, int nShortPathLength)
+        {
+            // There are no 8.3 names here: the short path is the path itself. As on Windows, a
+            // path that does not exist, or does not fit, gives 0.
+            if (string.IsNullOrEmpty(strPath) || !(File.Exists(strPath) || Directory.Exists(strPath)))
+                return 0;
+            if (strPath.Length >= nShortPathLength)
+                return strPath.Length + 1;
+            strShortPath.Length = 0;
+            strShortPath.Append(strPath);
+            return strPath.Length;
+        }
 
         /// <summary>
         /// Local Path of Ascent
@@ -376,6 +382,17 @@ namespace Galtarix.RENLETEC.Configuration
                 {
                     sm_nInstanceID = value;
                 }
+            }
+        }
+
+        /// <summary>
+        /// Whether logs write times with milliseconds: the registry setting MillisecondsLogging is 1.
+        /// </summary>
+        public static bool MillisecondsLogging
+        {
+            get
+            {
+                return GetRegistrySetting(cm_strMillisecondsLogging) == "1";
             }
         }
 
@@ -1149,10 +1166,11 @@ namespace Galtarix.RENLETEC.Configuration
 
             RegistryKey objSubKey = null;
 
-            // open the registry key
+            // open the registry key (no trailing backslash for the root itself: Mono's registry
+            // would keep "key\" apart from "key")
             if (bCurrentUserKey)
             {
-                String strFullPath = String.Format(@"{0}\{1}", cm_strACHKCU, strSubKey);
+                String strFullPath = String.Format(@"{0}\{1}", cm_strACHKCU, strSubKey).TrimEnd('\\');
                 objSubKey = Registry.CurrentUser.OpenSubKey(strFullPath, bWriteable);
 
                 // Only write access creates a missing key. Reads return null for a missing key.
@@ -1163,7 +1181,7 @@ namespace Galtarix.RENLETEC.Configuration
             }
             else
             {
-                String strFullPath = String.Format(@"{0}\{1}", cm_strACHKLM, strSubKey);
+                String strFullPath = String.Format(@"{0}\{1}", cm_strACHKLM, strSubKey).TrimEnd('\\');
                 // Opening HKLM for writing or creating the key there needs administrative rights,
                 // so the call can throw for ordinary users.
                 objSubKey = Registry.LocalMachine.OpenSubKey(strFullPath, bWriteable);
@@ -1196,15 +1214,19 @@ namespace Galtarix.RENLETEC.Configuration
         /// Proxy GetUserDefaultLCID for Win2000
         /// </summary>
         /// <returns></returns>
-        [DllImport("kernel32.dll", CharSet = CharSet.Auto)]
-        private static extern int GetUserDefaultLCID();
+        private static int GetUserDefaultLCID()
+        {
+            return CultureInfo.CurrentCulture.LCID;
+        }
 
         /// <summary>
         /// Proxy GetUserDefaultUILanguage for WinXP/2000Server
         /// </summary>
         /// <returns></returns>
-        [DllImport("Kernel32.dll", CharSet = CharSet.Auto)]
-        private static extern short GetUserDefaultUILanguage();
+        private static short GetUserDefaultUILanguage()
+        {
+            return (short)CultureInfo.CurrentUICulture.LCID;
+        }
 
         /// <summary>
         /// Determines whether the satellite folder exist.
@@ -1476,6 +1498,7 @@ namespace Galtarix.RENLETEC.Configuration
         private static readonly string cm_strStationID = "StationID";
         private static readonly string cm_strExePath = "ExePath";
         private static readonly string cm_strInstallType = "InstallType";
+        private static readonly string cm_strMillisecondsLogging = "MillisecondsLogging";
         private static readonly string cm_strlanguageKey = "CIName";
         private static readonly string cm_strPreviousLanguageKey = "PreviousLanguage";
 

@@ -272,6 +272,12 @@ namespace Galtarix.RENLETEC.Error
             : base(GetResourceName(oType, strResourceName), Assembly.GetCallingAssembly())
 		{
 		}
+
+		/// <summary>Construct from the named string table in the given assembly</summary>
+		protected DorvolinResourceManager(string strResFileName, Assembly oAssembly)
+            : base(strResFileName, oAssembly)
+		{
+		}
 		
 		/// <summary>Get a string resource in the default culture</summary>
 		/// <param name="nResId">A resource ID</param>

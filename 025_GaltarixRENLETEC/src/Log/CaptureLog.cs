@@ -22,6 +22,22 @@ namespace Galtarix.RENLETEC.Log
     public class CaptureLog : ICaptureLog
     {
         /// <summary>
+        /// Log level a caller passes as the line argument of LogError.
+        /// </summary>
+        public enum LogLevel
+        {
+            LOG_CHECKPOINT
+        }
+
+        /// <summary>
+        /// Component a caller passes as the package argument of LogError.
+        /// </summary>
+        public enum ComponentType
+        {
+            KF_UTILITIES
+        }
+
+        /// <summary>
         /// Each failed write attempt is retried up to this many times, so a single line can make 11
         /// tries in all.
         /// </summary>

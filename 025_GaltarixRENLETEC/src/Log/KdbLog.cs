@@ -114,8 +114,10 @@ namespace Galtarix.RENLETEC.Log
 			}
 		}
 		
-        [DllImport("Kernel32.dll", CharSet=CharSet.Auto)]
-		private static extern int GetProfileString(string strAppName, string strKeyName, string strDefault, string strReturn, int nSize);
+		private static int GetProfileString(string strAppName, string strKeyName, string strDefault, string strReturn, int nSize)
+		{
+			return Galtarix.RENLETEC.IO.INIFile.ReadProfileString(Galtarix.RENLETEC.IO.INIFile.WinIniPath, strAppName, strKeyName, strDefault, strReturn, nSize);
+		}
 
 		protected internal void TraceLine(string strMsg)
 		{
@@ -248,7 +250,7 @@ namespace Galtarix.RENLETEC.Log
 			// For efficiency, don't reopen win.ini on every Log instance creation
 			try 
 			{
-				string strWinIniPath = System.Environment.SystemDirectory + @"\..\win.ini";
+				string strWinIniPath = Galtarix.RENLETEC.IO.INIFile.WinIniPath;
 				DateTime dtWinIniWrite = File.GetLastWriteTime(strWinIniPath);
 				if (sm_dtWinIniUpdate == dtWinIniWrite)
 					return;

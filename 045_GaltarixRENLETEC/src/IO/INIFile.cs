@@ -1,3 +1,5 @@
+using System;
+using System.IO;
 using System.Runtime.InteropServices;
 using System.Text;
 
@@ -8,14 +10,65 @@ namespace Galtarix.RENLETEC.IO
     /// </summary>
     public class INIFile
         {
-        [DllImport("Kernel32.dll", EntryPoint = "GetProfileString", CharSet = CharSet.Auto)]
-        protected static extern int GetProfileString(string strAppName, 
+        protected static int GetProfileString(string strAppName, 
             string strKeyName, string strDefault, string strReturn, 
-            int nSize);
+            int nSize)
+            {
+            return ReadProfileString(WinIniPath, strAppName, strKeyName, strDefault, strReturn, nSize);
+            }
 
-        [DllImport("Kernel32.dll", EntryPoint = "GetPrivateProfileString", CharSet = CharSet.Auto)]
-        protected static extern int GetPrivateProfileString(string strAppName,
-            string strKeyName, string strDefault, string strReturn, int nSize, string strFilename);
+        protected static int GetPrivateProfileString(string strAppName,
+            string strKeyName, string strDefault, string strReturn, int nSize, string strFilename)
+            {
+            return ReadProfileString(strFilename, strAppName, strKeyName, strDefault, strReturn, nSize);
+            }
+
+        /// <summary>
+        /// win.ini, in the Windows folder (%windir%).
+        /// </summary>
+        internal static string WinIniPath
+            {
+            get { return Path.Combine(Environment.GetEnvironmentVariable("windir") ?? "", "win.ini"); }
+            }
+
+        /// <summary>
+        /// Reads [strAppName] strKeyName= from an ini file (names ignore case) and copies the value,
+        /// or strDefault, into the caller's buffer strReturn, as the Windows call does; returns the
+        /// number of characters copied.
+        /// </summary>
+        internal static unsafe int ReadProfileString(string strFile, string strAppName,
+            string strKeyName, string strDefault, string strReturn, int nSize)
+            {
+            string strValue = strDefault ?? "";
+            if (File.Exists(strFile))
+                {
+                bool bInSection = false;
+                foreach (string strRawLine in File.ReadAllLines(strFile))
+                    {
+                    string strLine = strRawLine.Trim();
+                    if (strLine.StartsWith("[") && strLine.EndsWith("]"))
+                        {
+                        bInSection = string.Equals(strLine.Substring(1, strLine.Length - 2).Trim(), strAppName, StringComparison.OrdinalIgnoreCase);
+                        continue;
+                        }
+                    int nEquals = strLine.IndexOf('=');
+                    if (bInSection && nEquals > 0 && string.Equals(strLine.Substring(0, nEquals).Trim(), strKeyName, StringComparison.OrdinalIgnoreCase))
+                        {
+                        strValue = strLine.Substring(nEquals + 1).Trim();
+                        break;
+                        }
+                    }
+                }
+            int nLength = Math.Min(strValue.Length, Math.Min(nSize, strReturn.Length) - 1);
+            fixed (char* pBuffer = strReturn)
+                {
+                for (int i = 0; i < nLength; i++)
+                    {
+                    pBuffer[i] = strValue[i];
+                    }
+                }
+            return nLength;
+            }
 
         private string m_strFile;
 

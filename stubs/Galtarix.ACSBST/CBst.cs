@@ -1,0 +1,33 @@
+// Stand-in for the native security boost COM object: reports the interactive user of this machine.
+using System;
+
+namespace Galtarix.ACSBST
+{
+    public class CBst
+    {
+        bool m_bInitialized;
+
+        /// <summary>The callers pass their own key; the stand-in only marks the object ready.</summary>
+        public void Init(string strKey)
+        {
+            m_bInitialized = true;
+        }
+
+        /// <summary>The user logged on to this machine.</summary>
+        public string GetInteractiveUser()
+        {
+            if (!m_bInitialized)
+                throw new InvalidOperationException("CBst.Init was not called.");
+            return Environment.UserName;
+        }
+
+        public void Cleanup()
+        {
+            m_bInitialized = false;
+        }
+    }
+
+    public class CBstClass : CBst
+    {
+    }
+}
