@@ -63,8 +63,8 @@ Public Class ExportValuesMenu
 
         ' Build Document Index Fields SubMenu
         If (DocumentIndexFieldsMenuItem.DropDownItems.Count = 0) Then
-            Using oIndexFields As Galtarix.Connector.Common.ComDisposer = New Galtarix.Connector.Common.ComDisposer(oSetupData.IndexFields)
-                Using oField As Galtarix.Connector.Common.ComEnumerator = New Galtarix.Connector.Common.ComEnumerator(oSetupData.IndexFields.GetEnumerator())
+            Using oIndexFields As Galtarix.TAPCommon.TAPLib.ComDisposer = New Galtarix.TAPCommon.TAPLib.ComDisposer(oSetupData.IndexFields)
+                Using oField As Galtarix.TAPCommon.TAPLib.ComEnumerator = New Galtarix.TAPCommon.TAPLib.ComEnumerator(oSetupData.IndexFields.GetEnumerator())
                     Dim oSetupField As Galtarix.ReleaseLib.IndexField
                     Do While oField.MoveNext()
                         oSetupField = CType(oField.Current, Galtarix.ReleaseLib.IndexField)
@@ -87,8 +87,8 @@ Public Class ExportValuesMenu
         Dim strFolderClass As String = String.Empty
 
         If (FolderIndexFieldsMenuItem.DropDownItems.Count = 0) Then
-            Using oIndexFields As Galtarix.Connector.Common.ComDisposer = New Galtarix.Connector.Common.ComDisposer(oSetupData.IndexFields)
-                Using oField As Galtarix.Connector.Common.ComEnumerator = New Galtarix.Connector.Common.ComEnumerator(oSetupData.IndexFields.GetEnumerator())
+            Using oIndexFields As Galtarix.TAPCommon.TAPLib.ComDisposer = New Galtarix.TAPCommon.TAPLib.ComDisposer(oSetupData.IndexFields)
+                Using oField As Galtarix.TAPCommon.TAPLib.ComEnumerator = New Galtarix.TAPCommon.TAPLib.ComEnumerator(oSetupData.IndexFields.GetEnumerator())
                     Dim oSetupField As Galtarix.ReleaseLib.IndexField
                     Do While oField.MoveNext()
                         oSetupField = CType(oField.Current, Galtarix.ReleaseLib.IndexField)
@@ -122,14 +122,14 @@ Public Class ExportValuesMenu
 
         ' Build Batch Fields SubMenu
         If (BatchFieldsMenuItem.DropDownItems.Count = 0) Then
-            Using oBatchFields As Galtarix.Connector.Common.ComDisposer = New Galtarix.Connector.Common.ComDisposer(oSetupData.BatchFields)
-                Using oField As Galtarix.Connector.Common.ComEnumerator = New Galtarix.Connector.Common.ComEnumerator(CType(oSetupData.BatchFields, Galtarix.ReleaseLib.IBatchFields).GetEnumerator())
+            Using oBatchFields As Galtarix.TAPCommon.TAPLib.ComDisposer = New Galtarix.TAPCommon.TAPLib.ComDisposer(oSetupData.BatchFields)
+                Using oField As Galtarix.TAPCommon.TAPLib.ComEnumerator = New Galtarix.TAPCommon.TAPLib.ComEnumerator(CType(oSetupData.BatchFields, Galtarix.ReleaseLib.IBatchFields).GetEnumerator())
                     Dim oSetupField As Galtarix.ReleaseLib.BatchField
                     Do While oField.MoveNext()
                         oSetupField = CType(oField.Current, Galtarix.ReleaseLib.BatchField)
                         ' Each batch field is scoped to one loop pass; its Name is copied into the
                         ' caption and Tag before the block ends.
-                        Using New Galtarix.Connector.Common.ComDisposer(oSetupField)
+                        Using New Galtarix.TAPCommon.TAPLib.ComDisposer(oSetupField)
                             BatchFieldsMenuItem.DropDownItems.Add(oSetupField.Name, Nothing, AddressOf BatchFieldsMenuItem_Click).Tag = oSetupField.Name
                         End Using
                     Loop

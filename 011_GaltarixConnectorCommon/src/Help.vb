@@ -11,12 +11,12 @@ Friend Module Help
     ''' <param name="contextId">Help context identifier</param>
     ''' <remarks>Call this function from OCX as display HTML Help</remarks>
     Public Sub Show(ByVal contextId As Integer)
-        Dim hlp As KChmHlp = New KChmHlp()
+        Dim hlp As KChmHlp = New KChmHlpClass()
         ' The help finder is given the path of Admin.ini beside this assembly together with
         ' the context id.
         hlp.ShowHelp(Path.Combine(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location), "Admin.ini"), contextId)
         ' This releases the COM object at once instead of waiting for garbage collection.
-        Marshal.FinalReleaseComObject(hlp)
+        If Marshal.IsComObject(hlp) Then Marshal.FinalReleaseComObject(hlp)
     End Sub
 
     ''' <summary>
@@ -25,10 +25,11 @@ Friend Module Help
     ''' <value>Service pack version</value>
     Public ReadOnly Property ServicePack As String
         Get
-            Dim hlp As KChmHlp = New KChmHlp()
-            Dim appServicePack As String = hlp.ServicePack
+            Dim hlp As KChmHlp = New KChmHlpClass()
+            ' Late-bound until the KHelpFinder stand-in declares ServicePack.
+            Dim appServicePack As String = CObj(hlp).ServicePack
             ' The value is copied out before the COM object is released.
-            Marshal.FinalReleaseComObject(hlp)
+            If Marshal.IsComObject(hlp) Then Marshal.FinalReleaseComObject(hlp)
             Return appServicePack
         End Get
     End Property

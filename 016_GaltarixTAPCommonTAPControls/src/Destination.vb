@@ -36,9 +36,9 @@ Public Class Destination
     End Sub
 
     ''' <summary>
-    ''' This is Friend, so only this assembly can change the prefix.
+    ''' The TAPLinks row sets it to the grid's RequiredAttributePrefix.
     ''' </summary>
-    Friend Property RequiredAttributePrefix() As String
+    Public Property RequiredAttributePrefix() As String Implements TAPControls.IDestination.RequiredAttributePrefix
         Get
             Return _requiredAttributePrefix
         End Get

@@ -30,6 +30,11 @@ Public Interface IDestination
     Property Required() As Boolean
 
     ''' <summary>
+    ''' The text put before the display name of a required destination.
+    ''' </summary>
+    Property RequiredAttributePrefix() As String
+
+    ''' <summary>
     ''' Called to verify assignment of the source to the destination.
     ''' </summary>
     ''' <param name="source">The source to be assigned to the destination.</param>

@@ -50,7 +50,7 @@ Public Class TAPLinksRow
 
         LinkButton.Image = My.Resources.LinksMenuArrow
 
-        Width = _tapLinks(Nothing)
+        Width = _tapLinks.RowWidth(Nothing)
         _source = source
         _destination = destination
         _destination.RequiredAttributePrefix = _tapLinks.RequiredAttributePrefix

@@ -39,7 +39,7 @@ Public Class ComDisposer
         If m_oCOMObject IsNot Nothing Then
             ' FinalReleaseComObject drops the runtime wrapper's reference count to zero, so
             ' every managed reference to the same COM object becomes unusable at once.
-            Marshal.FinalReleaseComObject(m_oCOMObject)
+            If Marshal.IsComObject(m_oCOMObject) Then Marshal.FinalReleaseComObject(m_oCOMObject)
             ' Clearing the field makes a second Dispose call do nothing.
             m_oCOMObject = Nothing
         End If
@@ -95,8 +95,8 @@ Public Class ComEnumerator
     ''' </summary>
     '''  -----------------------------------------------------------------------------
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' The wrapped enumerator must implement ICustomAdapter, otherwise this conversion
-        ' throws.
+        ' Only an enumerator that implements ICustomAdapter has a COM object behind it.
+        If Not TypeOf m_eEnumerator Is ICustomAdapter Then Return
         Dim oICollectionAdapter As ICustomAdapter = m_eEnumerator
         ' GetUnderlyingObject returns the COM object behind the managed view, and that object
         ' is what gets released here, not the view itself.
@@ -142,7 +142,7 @@ Public Class BatchVariableNamesAdapter
             ' ReleaseComObject removes one reference, unlike the final release used by
             ' ComDisposer. After Dispose the field is Nothing, so Count and GetEnumerator must
             ' not be called.
-            Marshal.ReleaseComObject(releaseLibCollection)
+            If Marshal.IsComObject(releaseLibCollection) Then Marshal.ReleaseComObject(releaseLibCollection)
             releaseLibCollection = Nothing
         End If
     End Sub

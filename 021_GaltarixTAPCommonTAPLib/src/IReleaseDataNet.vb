@@ -14,6 +14,7 @@ Public Interface IReleaseDataNet
        ReadOnly Property BatchName As String
        ReadOnly Property ConnectString As String
        ReadOnly Property ContextID As Integer
+       Property DocumentCustomStorageString(name As String) As String
        Sub DoneWithContext()
        ReadOnly Property DocClassID As Integer
        ReadOnly Property DocClassName As String

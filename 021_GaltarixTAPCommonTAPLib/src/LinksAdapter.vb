@@ -25,7 +25,7 @@ Public Class LinksAdapter
         ' Clearing the field before the release makes a second Dispose do nothing and makes
         ' CheckDisposed throw from here on.
         Me._links = Nothing
-        Marshal.FinalReleaseComObject(x)
+        If Marshal.IsComObject(x) Then Marshal.FinalReleaseComObject(x)
     End Sub
 #End Region
 
@@ -63,6 +63,16 @@ Public Class LinksAdapter
             CheckDisposed()
             _links.ReadOnly = value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' Key is the link's destination or its 1-based position.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal key As Object) As ReleaseLib.ILink
+        Get
+            CheckDisposed()
+            Return _links.Item(key)
+        End Get
     End Property
 
     Public Sub Remove(ByVal Key As Object)

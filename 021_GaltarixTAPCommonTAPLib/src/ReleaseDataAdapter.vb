@@ -201,7 +201,7 @@ Public Class ReleaseDataAdapter
         End Get
     End Property
 
-    Public Property DocumentCustomStorageString(ByVal name As String) As String
+    Public Property DocumentCustomStorageString(ByVal name As String) As String Implements IReleaseDataNet.DocumentCustomStorageString
         Get
             CheckDisposed()
             Return _releaseData.DocumentCustomStorageString(name)

@@ -17,7 +17,7 @@ Public Class TextFilesAdapter
         '"Warning	1	Mutable static member in a generic type should not be read-only in VB"
         Dim x As Object = _textFiles
         _textFiles = Nothing
-        Marshal.FinalReleaseComObject(x)
+        If Marshal.IsComObject(x) Then Marshal.FinalReleaseComObject(x)
     End Sub
 
     Protected Sub CheckDisposed()
@@ -68,6 +68,13 @@ Public Class TextFilesAdapter
         CheckDisposed()
         Return _textFiles.GetEnumerator()
     End Function
+
+    Default Public ReadOnly Property Item(ByVal key As Object) As ITextFile
+        Get
+            CheckDisposed()
+            Return _textFiles.Item(key)
+        End Get
+    End Property
 
     Public Sub Remove(ByVal Key As Object)
         CheckDisposed()

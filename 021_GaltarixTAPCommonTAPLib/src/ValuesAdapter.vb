@@ -34,7 +34,7 @@ Public Class ValueAdapter
         End If
         If bDisposing Then
             ' dispose managed resources here.
-            If Not (_value Is Nothing) Then
+            If Not (_value Is Nothing) AndAlso Marshal.IsComObject(_value) Then
                 ' Only one reference count is dropped here, unlike the final release ValuesAdapter
                 ' uses for the collection.
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_value)
@@ -121,7 +121,7 @@ Public Class ValuesAdapter
         '"Warning	1	Mutable static member in a generic type should not be read-only in VB"
         Dim x As Object = _values
         _values = Nothing
-        Marshal.FinalReleaseComObject(x)
+        If Marshal.IsComObject(x) Then Marshal.FinalReleaseComObject(x)
     End Sub
 
     Protected Sub CheckDisposed()
@@ -147,6 +147,16 @@ Public Class ValuesAdapter
         Get
             CheckDisposed()
             Return _values.Count
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Key is the value's destination or its 1-based position.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal key As Object) As IValueNet
+        Get
+            CheckDisposed()
+            Return New ValueAdapter(_values.Item(key), _repositoryDocumentId)
         End Get
     End Property
 

@@ -150,7 +150,14 @@ namespace Galtarix.DBLookup
                 // pattern leave identifiers unquoted, rather than leaving the property null.
                 IdentifierQuote = string.Empty;
 
-                if (_dbConnection != null)
+                if (_dbConnection is OdbcConnection && Type.GetType("Mono.Runtime") != null)
+                {
+                    // Mono's System.Data.Odbc ships without the metadata that GetSchema reads, so the
+                    // driver is asked for its quote directly (an empty result leaves identifiers unquoted).
+                    IdentifierQuote = new OdbcCommandBuilder().QuoteIdentifier(string.Empty, (OdbcConnection)_dbConnection);
+                    IdentifierQuote = IdentifierQuote.Length > 0 ? IdentifierQuote.Substring(0, 1) : string.Empty;
+                }
+                else if (_dbConnection != null)
                 {
                     DataTable schema = _dbConnection.GetSchema(DbMetaDataCollectionNames.DataSourceInformation);
 

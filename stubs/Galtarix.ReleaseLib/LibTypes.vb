@@ -1,3 +1,4 @@
+' Stand-in declarations of the release module's ReleaseLib type library (seeded from 024's fragment).
 Imports Galtarix.SharePoint.Export
 Namespace Global.Galtarix.ReleaseLib
 
@@ -18,6 +19,15 @@ Namespace Global.Galtarix.ReleaseLib
 
         <System.Runtime.InteropServices.DispId(12)> _
         ReadOnly Property FolderIndexFieldName() As String
+
+        ReadOnly Property Type() As KfxIndexFieldType
+        ReadOnly Property FieldID() As Integer
+        ReadOnly Property FieldTypeName() As String
+        ReadOnly Property FieldTypeDescription() As String
+        ReadOnly Property FieldTypeLength() As Short
+        ReadOnly Property FieldTypePrecision() As Short
+        ReadOnly Property FieldTypeScale() As Short
+        ReadOnly Property TableName() As String
     End Interface
 
 
@@ -54,6 +64,8 @@ Namespace Global.Galtarix.ReleaseLib
 
         <System.Runtime.InteropServices.DispId(6)> _
         ReadOnly Property SourceName() As String
+
+        ReadOnly Property SourceType() As KfxLinkSourceType
     End Interface
 
 
@@ -84,6 +96,19 @@ Namespace Global.Galtarix.ReleaseLib
         KFX_REL_TABLE_DELETE = 17
         KFX_REL_TABLE_INSERT = 18
         KFX_REL_TABLE_RENAME = 19
+        ' The names 061 uses for the same actions.
+        kEventUnknown = KFX_REL_UNDEFINED_ACTION
+        kEventDocTypeRename = KFX_REL_DOCCLASS_RENAME
+        kEventFieldDelete = KFX_REL_INDEXFIELD_DELETE
+        kEventFieldRename = KFX_REL_INDEXFIELD_RENAME
+        kEventSetupBeforeDone = KFX_REL_RELEASESETUP_DELETE
+        kEventQueryUpgrade = KFX_REL_UPGRADE
+        kEventSetupBeforeApply = KFX_REL_PUBLISH_CHECK
+        kEventBeforeFirst = KFX_REL_START
+        kEventSetupAfterLast = KFX_REL_END
+        kEventContainerTypeRename = KFX_REL_FOLDERCLASS_RENAME
+        kEventLookupTableDelete = KFX_REL_TABLE_DELETE
+        kEventLookupTableRename = KFX_REL_TABLE_RENAME
 
     End Enum
 
@@ -94,6 +119,7 @@ Namespace Global.Galtarix.ReleaseLib
         KFX_REL_DOC_ERROR = 1
         KFX_REL_DOC_QUEUED = 2
         KFX_REL_DOC_RELEASED = 3
+        kfxINFO_ERROR = KFX_REL_DOC_ERROR
     End Enum
 
     Public Enum KfxLinkSourceType
@@ -103,6 +129,49 @@ Namespace Global.Galtarix.ReleaseLib
         KFX_REL_VARIABLE = 2
         KFX_REL_BATCHFIELD = 3
         KFX_REL_DOCUMENTID = 4
+        ' The names the scripts use for the same sources.
+        KFX_REL_LOOKUPFIELD = KFX_REL_INDEXFIELD
+        KfxDocField = KFX_REL_INDEXFIELD
+        KfxTextConst = KFX_REL_TEXTCONSTANT
+        KfxCaptureValue = KFX_REL_VARIABLE
+        KfxBatchField = KFX_REL_BATCHFIELD
+        KFX_REL_VALUE = KFX_REL_BATCHFIELD
+        KFX_REL_INIFUNCTION = KFX_REL_VARIABLE
+        KfxLinkSourceDocField = KFX_REL_INDEXFIELD
+        KfxLinkSourceIndexField = KFX_REL_INDEXFIELD
+        KFXLINK_SOURCE_INDEX_VALUE = KFX_REL_INDEXFIELD
+        KFXLINK_SOURCE_TYPE_DICTIONARY = KFX_REL_INDEXFIELD
+        KFX_LNSRC_DOC_LEVEL_INDEX_FIELD = KFX_REL_INDEXFIELD
+        KFX_SOURCETYPE_INDEXFIELD = KFX_REL_INDEXFIELD
+        KfxLST_IndexField = KFX_REL_INDEXFIELD
+        SourceDocumentField = KFX_REL_INDEXFIELD
+        KfxLinkSrcDocumentIndexField = KFX_REL_INDEXFIELD
+        KfxLinkSourceConstString = KFX_REL_TEXTCONSTANT
+        KfxLinkSourceStaticValue = KFX_REL_TEXTCONSTANT
+        KfxLinkSourceTextConstant = KFX_REL_TEXTCONSTANT
+        KFXLINK_SOURCE_USER_INPUT = KFX_REL_TEXTCONSTANT
+        KFXLINK_SOURCE_TYPE_CONSTANT = KFX_REL_TEXTCONSTANT
+        SOURCE_TYPE_STRING = KFX_REL_TEXTCONSTANT
+        KFX_LNSRC_CONSTANT = KFX_REL_TEXTCONSTANT
+        KfxLST_Other = KFX_REL_TEXTCONSTANT
+        TYPE_CONSTANT = KFX_REL_TEXTCONSTANT
+        SourceLiteral = KFX_REL_TEXTCONSTANT
+        KfxLinkSourceKFS = KFX_REL_VARIABLE
+        KfxLinkSourceValues = KFX_REL_VARIABLE
+        KfxLinkSourceGaltarixValue = KFX_REL_VARIABLE
+        KFXLINK_SOURCE_GALTARIX_KEY = KFX_REL_VARIABLE
+        KFXLINK_SOURCE_TYPE_SYSTEM = KFX_REL_VARIABLE
+        KFX_LNSRC_BATCHVARIABLE = KFX_REL_VARIABLE
+        kfxLinkSourceValue = KFX_REL_VARIABLE
+        SourceValue = KFX_REL_VARIABLE
+        KfxLinkSourceBatchField = KFX_REL_BATCHFIELD
+        KFXLINK_SOURCE_BATCH_FIELD_VALUE = KFX_REL_BATCHFIELD
+        KFXLINK_SOURCE_TYPE_BATCH = KFX_REL_BATCHFIELD
+        KFX_LNSRC_DOC_BATCHFIELD = KFX_REL_BATCHFIELD
+        KfxLinkSrcBatchField = KFX_REL_BATCHFIELD
+        kfxLinkSourceUnknown = KFX_REL_UNDEFINED_LINK
+        KfxLinkSrcUnknown = KFX_REL_UNDEFINED_LINK
+        TYPE_EMPTY = KFX_REL_UNDEFINED_LINK
     End Enum
 
 
@@ -120,7 +189,11 @@ Namespace Global.Galtarix.ReleaseLib
         KFX_REL_DOCCLASSERROR = -2
         KFX_REL_FATALERROR = -3
         KFX_REL_FATALBATCHERROR = -4
+        Success = KFX_REL_SUCCESS
+        kfxRV_OK = KFX_REL_SUCCESS
+        KFX_ACTION_DONE = KFX_REL_SUCCESS
+        KFX_TRUE = KFX_REL_SUCCESS
+        kfxRV_ERROR = KFX_REL_ERROR
     End Enum
-
 
 End Namespace

@@ -1,0 +1,34 @@
+// Stand-in for the native help finder COM object: opens the program's .chm help file through the shell.
+using System;
+using System.Diagnostics;
+using System.IO;
+
+namespace Galtarix.KHelpFinder
+{
+    public interface KChmHlp
+    {
+        void ShowHelp(string strModulePath, int nTopicID);
+    }
+
+    public class KChmHlpClass : KChmHlp
+    {
+        /// <summary>The help file of a module sits beside it under the same name with the .chm extension.</summary>
+        public void ShowHelp(string strModulePath, int nTopicID)
+        {
+            string strHelpFile = Path.ChangeExtension(strModulePath ?? string.Empty, ".chm");
+            if (!File.Exists(strHelpFile))
+            {
+                Trace.WriteLine(string.Format("Help file not found: {0} (topic {1})", strHelpFile, nTopicID));
+                return;
+            }
+            try
+            {
+                Process.Start(new ProcessStartInfo(strHelpFile) { UseShellExecute = true });
+            }
+            catch (System.ComponentModel.Win32Exception e)
+            {
+                Trace.WriteLine(string.Format("No viewer for {0}: {1}", strHelpFile, e.Message));
+            }
+        }
+    }
+}

@@ -1,0 +1,364 @@
+' Stand-in for the ReleaseLib collection and item objects: plain managed lists that keep what a script writes.
+Imports System.Collections.Generic
+Imports System.IO
+
+Namespace Global.Galtarix.ReleaseLib
+
+    ''' <summary>
+    ''' A 1-based list whose items can also be found by name, as the host's collections are.
+    ''' </summary>
+    Public MustInherit Class KeyedList(Of T)
+        Implements IEnumerable
+
+        Protected ReadOnly _items As New List(Of T)
+
+        Protected MustOverride Function KeyOf(item As T) As String
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return _items.Count
+            End Get
+        End Property
+
+        Public Property [ReadOnly]() As Integer
+
+        Default Public ReadOnly Property Item(key As Object) As T
+            Get
+                Dim index As Integer = IndexOf(key)
+                If index < 0 Then Throw New ArgumentException("Key not found in collection", "key")
+                Return _items(index)
+            End Get
+        End Property
+
+        Protected Function IndexOf(key As Object) As Integer
+            If TypeOf key Is String Then
+                Return _items.FindIndex(Function(i) String.Equals(KeyOf(i), CStr(key), StringComparison.OrdinalIgnoreCase))
+            End If
+            Dim position As Integer = CInt(key) - 1
+            Return If(position >= 0 AndAlso position < _items.Count, position, -1)
+        End Function
+
+        Public Sub Remove(key As Object)
+            Dim index As Integer = IndexOf(key)
+            If index < 0 Then Throw New ArgumentException("Key not found in collection", "key")
+            _items.RemoveAt(index)
+        End Sub
+
+        Public Sub RemoveAll()
+            _items.Clear()
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return New List(Of T)(_items).GetEnumerator()
+        End Function
+
+        Friend Sub AddItem(item As T)
+            _items.Add(item)
+        End Sub
+    End Class
+
+    Public Class CustomProperty
+        Implements ICustomProperty
+
+        Public Sub New(name As String, value As String)
+            Me.Name = name
+            Me.Value = value
+        End Sub
+
+        Public ReadOnly Property Name As String Implements ICustomProperty.Name
+        Public Property Value As String Implements ICustomProperty.Value
+    End Class
+
+    Public Class CustomProperties
+        Inherits KeyedList(Of ICustomProperty)
+
+        Protected Overrides Function KeyOf(item As ICustomProperty) As String
+            Return item.Name
+        End Function
+
+        Public Sub Add(name As String, value As String)
+            If IndexOf(name) >= 0 Then Throw New ArgumentException("Item already in collection.", name)
+            AddItem(New CustomProperty(name, value))
+        End Sub
+    End Class
+
+    Public Class Link
+        Implements ILink
+
+        Public Sub New(source As String, sourceType As KfxLinkSourceType, destination As String)
+            Me.Source = source
+            Me.SourceType = sourceType
+            Me.Destination = destination
+        End Sub
+
+        Public Property Source As String Implements ILink.Source
+        Public Property SourceType As KfxLinkSourceType Implements ILink.SourceType
+        Public ReadOnly Property Destination As String Implements ILink.Destination
+    End Class
+
+    ''' <summary>
+    ''' Links are found by their destination.
+    ''' </summary>
+    Public Class Links
+        Inherits KeyedList(Of ILink)
+
+        Protected Overrides Function KeyOf(item As ILink) As String
+            Return item.Destination
+        End Function
+
+        Public Sub Add(source As String, sourceType As KfxLinkSourceType, destination As String)
+            AddItem(New Link(source, sourceType, destination))
+        End Sub
+    End Class
+
+    Public Class IndexField
+        Implements IIndexField
+
+        Public Property Name As String Implements IIndexField.Name
+        Public Property Type As KfxIndexFieldType Implements IIndexField.Type
+        Public Property FieldID As Integer Implements IIndexField.FieldID
+        Public Property FieldTypeName As String Implements IIndexField.FieldTypeName
+        Public Property FieldTypeDescription As String Implements IIndexField.FieldTypeDescription
+        Public Property FieldTypeLength As Short Implements IIndexField.FieldTypeLength
+        Public Property FieldTypePrecision As Short Implements IIndexField.FieldTypePrecision
+        Public Property FieldTypeScale As Short Implements IIndexField.FieldTypeScale
+        Public Property TableName As String = String.Empty Implements IIndexField.TableName
+        Public Property FolderClassName As String = String.Empty Implements IIndexField.FolderClassName
+        Public Property FolderIndexFieldName As String = String.Empty Implements IIndexField.FolderIndexFieldName
+    End Class
+
+    Public Class IndexFields
+        Inherits KeyedList(Of IIndexField)
+
+        Protected Overrides Function KeyOf(item As IIndexField) As String
+            Return item.Name
+        End Function
+
+        Public Sub Add(field As IIndexField)
+            AddItem(field)
+        End Sub
+    End Class
+
+    Public Class BatchField
+        Implements IBatchField
+
+        Public Property Name As String Implements IBatchField.Name
+        Public Property Type As KfxIndexFieldType Implements IBatchField.Type
+        ''' <summary>The value the batch holds for this field at release time.</summary>
+        Public Property Value As String = String.Empty
+    End Class
+
+    Public Class BatchFields
+        Inherits KeyedList(Of IBatchField)
+        Implements IBatchFields
+
+        Protected Overrides Function KeyOf(item As IBatchField) As String
+            Return item.Name
+        End Function
+
+        Public Sub Add(field As IBatchField)
+            AddItem(field)
+        End Sub
+
+        Private ReadOnly Property IBatchFields_Count As Integer Implements IBatchFields.Count
+            Get
+                Return Count
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' An image type the batch class offers (an item of ImageTypes).
+    ''' </summary>
+    Public Class ImageType
+        Public Property Type As Integer
+        Public Property Description As String
+        Public Property MultiplePage As Integer
+    End Class
+
+    ''' <summary>
+    ''' One page of a document: an image file, or a non-image file (an eDocument) with its extension.
+    ''' </summary>
+    Public Class ImageFile
+        Implements IImageFile
+
+        Public Property FileName As String Implements IImageFile.FileName
+        Public Property ImageType As Integer Implements IImageFile.ImageType
+        Public Property NonImageFileExtension As String = String.Empty Implements IImageFile.NonImageFileExtension
+        Public Property RawOriginalFileName As String = String.Empty Implements IImageFile.RawOriginalFileName
+
+        Public Sub Copy(Optional Directory As String = "") Implements IImageFile.Copy
+            File.Copy(FileName, Path.Combine(Directory, Path.GetFileName(FileName)), True)
+        End Sub
+
+        Public Sub Delete(Optional Directory As String = "") Implements IImageFile.Delete
+            Dim target As String = Path.Combine(Directory, Path.GetFileName(FileName))
+            If File.Exists(target) Then File.Delete(target)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The pages of the current document. Copy writes them to a folder: a single-page image type
+    ''' gives one file per page named by the hex page number, a multi-page type one file named
+    ''' after the document ID; the stand-in copies the page data and converts no image format.
+    ''' </summary>
+    Public Class ImageFiles
+        Inherits KeyedList(Of IImageFile)
+
+        Private ReadOnly _useOriginalFileNames As Boolean
+
+        Public Sub New(useOriginalFileNames As Boolean)
+            _useOriginalFileNames = useOriginalFileNames
+        End Sub
+
+        ''' <summary>The document the pages belong to.</summary>
+        Public Property DocumentID As Integer
+
+        Protected Overrides Function KeyOf(item As IImageFile) As String
+            Return item.FileName
+        End Function
+
+        Public Sub Add(item As IImageFile, Optional key As String = "")
+            AddItem(item)
+        End Sub
+
+        Public ReadOnly Property ReleasedDirectory As String
+        Public ReadOnly Property NonImageFilesReleasedDirectory As String
+        Public ReadOnly Property ReleasedToDirectory As Integer
+
+        Public ReadOnly Property ContainsNonImageFile As Integer
+            Get
+                Return If(_items.Exists(Function(i) i.NonImageFileExtension <> String.Empty), 1, 0)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' imageType is an image type number; a negative one (none) copies the pages unchanged.
+        ''' </summary>
+        Public Sub Copy(Optional Directory As String = "", Optional imageType As Integer = -1)
+            Directory = Directory.TrimEnd("\"c, "/"c)
+            Dim multiPage As Boolean = (imageType >= 0 AndAlso imageType <= 5) OrElse imageType = 16 OrElse imageType >= 200
+            Dim extension As String = ExtensionOf(imageType)
+            Dim firstImage As Boolean = True
+            For index As Integer = 1 To _items.Count
+                Dim page As IImageFile = _items(index - 1)
+                If page.NonImageFileExtension <> String.Empty Then
+                    Dim name As String = If(_useOriginalFileNames, page.RawOriginalFileName, Hex(index))
+                    File.Copy(page.FileName, Path.Combine(Directory, name & "." & page.NonImageFileExtension), True)
+                    _NonImageFilesReleasedDirectory = Directory
+                ElseIf multiPage Then
+                    ' One file per document; the stand-in keeps the first page's data.
+                    Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & "." & extension)
+                    If firstImage Then File.Copy(page.FileName, target, True)
+                    _ReleasedDirectory = target
+                    firstImage = False
+                Else
+                    Dim name As String = If(_useOriginalFileNames AndAlso page.RawOriginalFileName <> String.Empty, page.RawOriginalFileName, Hex(index))
+                    If extension = String.Empty Then extension = Path.GetExtension(page.FileName).TrimStart("."c)
+                    File.Copy(page.FileName, Path.Combine(Directory, name & "." & extension), True)
+                    _ReleasedDirectory = Directory
+                End If
+            Next
+            _ReleasedToDirectory = 1
+        End Sub
+
+        Public Sub Delete(Optional Directory As String = "")
+            For Each page As IImageFile In _items
+                page.Delete(Directory)
+            Next
+        End Sub
+
+        Private Shared Function ExtensionOf(imageType As Integer) As String
+            Select Case imageType
+                Case 0 To 11, 16 : Return "TIF"
+                Case 12 : Return "PCX"
+                Case 13 : Return "BMP"
+                Case 14 : Return "JPG"
+                Case 15 : Return "CAL"
+                Case Is >= 200 : Return "PDF"
+                Case Else : Return String.Empty
+            End Select
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' A text file (OCR output) of the current document.
+    ''' </summary>
+    Public Class TextFile
+        Implements ITextFile
+
+        Public Property FileName As String Implements ITextFile.FileName
+        Public Property DocumentID As Integer
+
+        Public Sub Copy(Optional Directory As String = "")
+            File.Copy(FileName, Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & Path.GetExtension(FileName)), True)
+        End Sub
+
+        Public Sub Delete(Optional Directory As String = "")
+            Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & Path.GetExtension(FileName))
+            If File.Exists(target) Then File.Delete(target)
+        End Sub
+    End Class
+
+    Public Class TextFiles
+        Inherits KeyedList(Of ITextFile)
+
+        Private ReadOnly _defaultDirectory As String
+
+        Public Sub New(defaultDirectory As String)
+            _defaultDirectory = defaultDirectory
+        End Sub
+
+        Protected Overrides Function KeyOf(item As ITextFile) As String
+            Return item.FileName
+        End Function
+
+        Public Sub Add(item As TextFile, Optional key As String = "")
+            AddItem(item)
+        End Sub
+
+        ''' <summary>
+        ''' An empty directory copies to the text file path of the release setup.
+        ''' </summary>
+        Public Sub Copy(Optional Directory As String = "")
+            For Each textFile As TextFile In _items
+                textFile.Copy(If(Directory = String.Empty, _defaultDirectory, Directory))
+            Next
+        End Sub
+
+        Public Sub Delete(Optional Directory As String = "")
+            For Each textFile As TextFile In _items
+                textFile.Delete(If(Directory = String.Empty, _defaultDirectory, Directory))
+            Next
+        End Sub
+    End Class
+
+    Public Class Value
+        Implements IValue
+
+        Public Sub New(sourceName As String, sourceType As KfxLinkSourceType, destination As String, value As String)
+            Me.SourceName = sourceName
+            Me.SourceType = sourceType
+            Me.Destination = destination
+            Me.Value = value
+        End Sub
+
+        Public ReadOnly Property Destination As String Implements IValue.Destination
+        Public ReadOnly Property Value As String Implements IValue.Value
+        Public ReadOnly Property SourceName As String Implements IValue.SourceName
+        Public ReadOnly Property SourceType As KfxLinkSourceType Implements IValue.SourceType
+    End Class
+
+    Public Class Values
+        Inherits KeyedList(Of Value)
+
+        Protected Overrides Function KeyOf(item As Value) As String
+            Return item.Destination
+        End Function
+
+        Public Sub Add(item As Value)
+            AddItem(item)
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,34 @@
+Imports System.IO
+Imports Galtarix.ReleaseLib
+
+''' <summary>
+''' A batch class file in a folder of its own, with one document of two pages, as the host keeps it.
+''' </summary>
+Public Class BatchClassFixture
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tap" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly File As BatchClassFile
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        IO.File.WriteAllText(Path.Combine(Folder, "p1.tif"), "page one")
+        IO.File.WriteAllText(Path.Combine(Folder, "p2.tif"), "page two")
+        IO.File.WriteAllText(Path.Combine(Folder, "bc.xml"),
+            "<BatchClass Name='Invoices' ID='7' Description='Incoming'>" &
+            "<BatchField Name='Region' /><DocumentClass Name='Invoice' ID='3'>" &
+            "<IndexField Name='Number' /><IndexField Name='Customer' FolderClassName='Client' FolderIndexFieldName='Name' />" &
+            "<IndexField Name='Amount' TableName='Lines' /></DocumentClass>" &
+            "<Batch Name='B1'><BatchFieldValue Name='Region' Value='North' /><Document ID='26'>" &
+            "<IndexValue Name='Number' Value='4711' /><Page File='p1.tif' /><Page File='p2.tif' /></Document></Batch></BatchClass>")
+        File = New BatchClassFile(Path.Combine(Folder, "bc.xml"))
+    End Sub
+
+    Public Function Setup() As ReleaseSetupData
+        Return New ReleaseSetupData(File, "Invoice", "Test Export")
+    End Function
+
+    ''' <summary>Release data of the batch's document, over the setup as last applied.</summary>
+    Public Function Release() As ReleaseData
+        Dim batch = File.Root.Element("Batch")
+        Return New ReleaseData(Setup(), batch, batch.Element("Document"))
+    End Function
+End Class
