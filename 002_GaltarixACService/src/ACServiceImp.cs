@@ -337,7 +337,7 @@ namespace Galtarix.ACService
 		{
 			IAscentCaptureService oResult = null;
 			string strCurDir =Assembly.GetExecutingAssembly().Location.ToString();
-			strCurDir = strCurDir.Substring(0, strCurDir.LastIndexOf('\\'));
+			strCurDir = strCurDir.Substring(0, strCurDir.LastIndexOf(Path.DirectorySeparatorChar));
 			Assembly assembly = Assembly.LoadFrom(Path.Combine(strCurDir, strAssemblyName));
 			Object oClass = assembly.CreateInstance(strClass);
 			if(oClass == null)

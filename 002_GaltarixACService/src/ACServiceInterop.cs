@@ -75,11 +75,14 @@ namespace Galtarix.ACService
         /// <param name="hServiceStatus">service handle</param>
         /// <param name="lpServiceStatus">service status structure</param>
         /// <returns>result</returns>
-        [DllImport("ADVAPI32.DLL")]
-        private static extern bool SetServiceStatus(
+        private static bool SetServiceStatus(
             IntPtr hServiceStatus,
             ref SERVICE_STATUS lpServiceStatus
-            );
+            )
+        {
+            // No Service Control Manager here: mono-service tracks the state itself.
+            return true;
+        }
     }
 
     /// <summary>

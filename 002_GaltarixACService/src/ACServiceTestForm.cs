@@ -38,7 +38,7 @@ namespace Galtarix.ACService
 			//
 			// Replace tokens in strings with property values for the parent product
 			//
-			Galtarix.RENLETEC.Forms.DorvolinFormResourceManager.ReplaceProductTokens(this);
+			Galtarix.RENLETEC.Forms.KfxFormResourceManager.ReplaceProductTokens(this);
         }
 
 		/// <summary>

@@ -221,10 +221,10 @@ namespace Galtarix.RENLETEC.ACLicSrv {
                         result = AscentInfo.LocalPath;
                         // Drops the last path segment of LocalPath; if the remaining path then
                         // ends in a ServLib segment, that segment is dropped too.
-                        result = result.Substring(0, result.LastIndexOf('\\'));
+                        result = result.Substring(0, result.LastIndexOf(Path.DirectorySeparatorChar));
                         int slashIndex = result.LastIndexOf("ServLib");
-                        int nextSlash = result.LastIndexOf('\\');
-                        // Matches only when "ServLib" begins right after the last backslash, i.e.
+                        int nextSlash = result.LastIndexOf(Path.DirectorySeparatorChar);
+                        // Matches only when "ServLib" begins right after the last separator, i.e.
                         // it is the final segment.
                         if (slashIndex == nextSlash + 1) {
                             result = result.Substring(0, nextSlash);
