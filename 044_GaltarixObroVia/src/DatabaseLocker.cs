@@ -2,6 +2,7 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Data.OleDb;
+using Galtarix.IObroVia;
 
 namespace Galtarix.ObroVia
 {

@@ -290,12 +290,12 @@ namespace Galtarix.ObroVia
 		}
 		#endregion
 
-		protected DorvolinSQLFormatter SqlFormatter
+		protected KfxSQLFormatter SqlFormatter
 		{
 			get 
 			{
 				if ( m_oDorvolinSQLFormatter == null )
-					m_oDorvolinSQLFormatter = new DorvolinSQLFormatter(
+					m_oDorvolinSQLFormatter = new KfxSQLFormatter(
 						FormatterHelper );
 				return m_oDorvolinSQLFormatter;
 			}
@@ -304,7 +304,7 @@ namespace Galtarix.ObroVia
 		#region Data Members
 		protected ObroViaMultiTransactionCache m_oTransactionCache;
 		private bool m_bExclusive;
-		private DorvolinSQLFormatter m_oDorvolinSQLFormatter;
+		private KfxSQLFormatter m_oDorvolinSQLFormatter;
 
 		/// <summary>
 		/// Built on first use from ConnectionMethods and BatchDelimiter, so those members must be

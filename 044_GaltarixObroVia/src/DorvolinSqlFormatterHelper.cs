@@ -5,7 +5,7 @@ namespace Galtarix.ObroVia
     /// <summary>
     /// Sql formatter helper impl that formats produced for SQL Server.
     /// </summary>
-    internal class DorvolinSqlFormatterHelper : IDorvolinSQLFormatterHelper
+    internal class DorvolinSqlFormatterHelper : IDorvolinSQLFormatterHelper, Galtarix.IKfxDb.IKfxSQLFormatterHelper
     {
         /// <summary>
         /// Formats a date.

@@ -482,7 +482,7 @@ namespace Galtarix.ObroVia
 
       private static KfxParameterList CreateBindParameterList(IKfxConnection oConnection)
       {
-         Boolean bUseBindParameterList = (oConnection is Dbms.Oracle.Connection);
+         Boolean bUseBindParameterList = (oConnection.ConnectionType == KfxConnectionTypeEnum.KfxConnectionOracle);
          if( bUseBindParameterList )
          {
             return new KfxParameterList();

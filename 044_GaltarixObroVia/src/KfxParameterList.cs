@@ -71,7 +71,7 @@ namespace Galtarix.ObroVia
       /// Adds a parameter to the list.
       /// </summary>
       /// <param name="oParameter">The parameter to add.</param>
-      public void Add(KfxParameter oParameter)
+      public void Add(IKfxParameter oParameter)
       {
          if( oParameter.Direction == KfxParameterDirection.Output || oParameter.Direction == KfxParameterDirection.InputOutput )
          {

@@ -13,9 +13,9 @@ namespace Galtarix.ObroVia
    /// </remarks>
    internal class KfxSQLFormatter
    {
-      private IKfxSQLFormatterHelper m_oKfxSQLFormatHelper;
+      private Galtarix.IObroVia.IDorvolinSQLFormatterHelper m_oKfxSQLFormatHelper;
 
-      public KfxSQLFormatter(IKfxSQLFormatterHelper oFormatHelper)
+      public KfxSQLFormatter(Galtarix.IObroVia.IDorvolinSQLFormatterHelper oFormatHelper)
       {
          m_oKfxSQLFormatHelper = oFormatHelper;
       }
@@ -47,11 +47,11 @@ namespace Galtarix.ObroVia
             case KfxDbDataTypeEnum.KfxDataVarcharLarge:
             case KfxDbDataTypeEnum.KfxDataText:
             {
-               IKfxSQLFormatterHelper oFormatterHelper = m_oKfxSQLFormatHelper;
+               Galtarix.IObroVia.IDorvolinSQLFormatterHelper oFormatterHelper = m_oKfxSQLFormatHelper;
                if( oFormatterHelper == null )
                {
                   // assure not null
-                  oFormatterHelper = new KfxSqlFormatterHelper();
+                  oFormatterHelper = new DorvolinSqlFormatterHelper();
                }
                strValue = oFormatterHelper.ReplaceSingleQuotes(strValue);
                strValue = oFormatterHelper.StringFormat(strValue);
@@ -87,7 +87,7 @@ namespace Galtarix.ObroVia
          return strValue;
       }
 
-      public Object FormatParameter(IKfxParameter oParameter)
+      public Object FormatParameter(Galtarix.IObroVia.IDorvolinParameter oParameter)
       {
          Object oValue = oParameter.Value;
 

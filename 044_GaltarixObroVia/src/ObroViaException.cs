@@ -2,6 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 
 using Galtarix.RENLETEC.Error;
+using Galtarix.IObroVia;
 
 namespace Galtarix.ObroVia
 {

@@ -5,8 +5,6 @@ using System.Collections.Generic;
 using System.Text;
 using Galtarix.RENLETEC.Log;
 using Galtarix.IObroVia;
-using Galtarix.IObroVia.Dbms.IbmDb2;
-using Galtarix.IObroVia.Dbms.SqlServer;
 
 namespace Galtarix.ObroVia
 {

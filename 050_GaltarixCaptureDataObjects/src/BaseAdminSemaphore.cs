@@ -46,12 +46,12 @@ namespace Galtarix.CaptureDataObjects
             if (!bDisposed) {
                 if (this.adminSemaphore != null) {
                     Relinquish();
-                    Marshal.ReleaseComObject(adminSemaphore);
+                    if (Marshal.IsComObject(adminSemaphore)) Marshal.ReleaseComObject(adminSemaphore);
                     this.adminSemaphore = null;
                 }
 
                 if (this.systemDatabase != null) {
-                    Marshal.ReleaseComObject(this.systemDatabase);
+                    if (Marshal.IsComObject(this.systemDatabase)) Marshal.ReleaseComObject(this.systemDatabase);
                     this.systemDatabase = null;
                 }
             }

@@ -26,7 +26,7 @@ namespace Galtarix.CaptureDataObjects
         {
         	if ( !m_bDisposed )
             {
-				Marshal.ReleaseComObject( m_oCommand );
+				if (Marshal.IsComObject(m_oCommand)) Marshal.ReleaseComObject(m_oCommand);
 				m_oCommand = null;
 
 				m_bDisposed = true;

@@ -763,6 +763,38 @@ namespace Galtarix.CaptureDataObjects
 			m_oDatabase.SetUtilityMode( bUtilityMode ); 
 		}
 
+		public void BeginTransactionWithoutPartialFlush(
+			bool bWithRetries)
+		{
+			m_oDatabase.BeginTransactionWithoutPartialFlush( bWithRetries ); 
+		}
+
+		public bool USGCBPasswordCompliant
+		{
+			set
+			{
+				m_oDatabase.USGCBPasswordCompliant = value;
+			}
+		}
+
+		public void InsertOmniPageRecogOptDefaults()
+		{
+			m_oDatabase.InsertOmniPageRecogOptDefaults(); 
+		}
+
+		public void InsertPDFTextUnderImageProfile()
+		{
+			m_oDatabase.InsertPDFTextUnderImageProfile(); 
+		}
+
+		public bool IsStatsDatabaseOnly
+		{
+			get
+			{
+				return m_oDatabase.IsStatsDatabaseOnly; 
+			}
+		}
+
 		#endregion
 
         #region IDisposable Members
@@ -782,7 +814,7 @@ namespace Galtarix.CaptureDataObjects
         {
             if (!m_bDisposed)
             {
-                Marshal.ReleaseComObject( m_oDatabase );
+                if (Marshal.IsComObject(m_oDatabase)) Marshal.ReleaseComObject(m_oDatabase);
                 m_oDatabase = null;
             }
 

@@ -107,7 +107,7 @@ namespace Galtarix.CaptureDataObjects
 			{
 				//Disposed all managed resources by calling the
 				//release comobject method that exist in System.Runtime.InteropServices
-				Marshal.ReleaseComObject(this.m_oParam);
+				if (Marshal.IsComObject(this.m_oParam)) Marshal.ReleaseComObject(this.m_oParam);
 
 				//set it to null
 				this.m_oParam = null;

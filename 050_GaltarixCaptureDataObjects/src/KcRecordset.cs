@@ -272,7 +272,7 @@ namespace Galtarix.CaptureDataObjects
 			{
 				//Disposed all managed resources by calling the
 				//release comobject method that exist in System.Runtime.InteropServices
-				Marshal.ReleaseComObject(this.m_oRecordset);
+				if (Marshal.IsComObject(this.m_oRecordset)) Marshal.ReleaseComObject(this.m_oRecordset);
 
 				//set it to null
 				this.m_oRecordset = null;

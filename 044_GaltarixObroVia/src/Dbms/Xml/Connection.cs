@@ -6,8 +6,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
     using Galtarix.RENLETEC;
     using Galtarix.RENLETEC.Log;
-    using Galtarix.RENLETEC.Config;
-    using Galtarix.RENLETEC.DorvolinException;
     using Galtarix.IObroVia;
 
     using System.Collections;
@@ -19,10 +17,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
     // *****************************************************************************
     // class Connection - implements the IDorvolinConnection interface
     // *****************************************************************************
-    public class Connection : IDorvolinConnection
+    public class Connection : IDorvolinConnection, IDorvolinConnectionMethods, Galtarix.IKfxDb.IKfxConnection
     {
         private DataSet m_oDataSet;
         private String m_strXmlFile;
+        // The data as it stood when the current DBMS-level transaction began; null outside one.
+        private DataSet m_oDataSetAtBeginTransaction;
+        private ObroViaMultiTransactionCache m_oTransactionCache;
 
         // **********************************************************************
         // public Connection - constructor
@@ -156,9 +157,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
         {
             get
             {
-                ThrowNotImplemented();
-                // This line is never reached. It is there only to satisfy the compiler.
-                return null;
+                return new FormatterHelper();
             }
         }
 
@@ -243,37 +242,58 @@ namespace Galtarix.ObroVia.Dbms.Xml
         }
 
         /// <summary>
-        /// Transactions are accepted and ignored. Every Execute changes the in-memory data
-        /// immediately, and nothing can be rolled back.
+        /// Transactions go through the multi-transaction cache: statements are held until a
+        /// commit or a read flushes them, and a rollback drops what was not flushed and restores
+        /// the data as it stood at the begin.
         /// </summary>
         public void BeginTransaction()
         {
+            TransactionCache.BeginTransaction();
         }
 
         public void CommitTransaction()
         {
+            TransactionCache.CommitTransaction();
         }
 
         public void RollbackTransaction()
         {
+            TransactionCache.RollbackTransaction();
         }
 
         public Boolean IsInTransaction()
         {
-            return false;
+            return TransactionCache.IsInCachedTransaction;
         }
 
         public void FlushTransactionCache()
         {
-            ThrowNotImplemented();
+            TransactionCache.FlushTransactionCache();
+        }
+
+        public int Execute(String strSQL, Boolean bWantReturn)
+        {
+            return TransactionCache.Execute(strSQL, bWantReturn);
+        }
+
+        private ObroViaMultiTransactionCache TransactionCache
+        {
+            get
+            {
+                if (m_oTransactionCache == null)
+                {
+                    // Each statement is executed on its own, so no batch delimiter is added.
+                    m_oTransactionCache = new ObroViaMultiTransactionCache(this, "");
+                }
+                return m_oTransactionCache;
+            }
         }
 
         /// <summary>
-        /// One UPDATE or DELETE statement is run against the in-memory tables. The return value is
-        /// always 0, whatever the number of rows affected. INSERT never reaches the insert branch
-        /// because the parser rejects it.
+        /// One INSERT, UPDATE or DELETE statement is run against the in-memory tables. The return
+        /// value is always 0, whatever the number of rows affected.
         /// </summary>
-        public int Execute(String strSQL, Boolean bWantReturn)
+        public int ConnectionExecute(String strSQL, Boolean bWantReturn)
         {
             int iReturn = 0;
 
@@ -297,7 +317,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtUpdate ==
                     sqlStmtTranslator.Symbols.StatementType)
                 {
-                    // Changes go to the shared DataSet. They are saved only when Close is called.
+                    // Changes go to the DataSet. They are saved only when Close is called.
                     sqlStmtTranslator.Exec.UpdateDataSet();
                     iReturn = 0;
                 }
@@ -320,12 +340,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // We should never get here, but ...
                     //
                     Exception e = new Exception();
-                    // The parser sets only the Select, Update and Delete types, so a SELECT passed
-                    // to Execute ends here.
+                    // A SELECT passed to Execute ends here.
                     throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                 }
             }
-            // return the number of rows affected from the delete or update
             return iReturn;
         }
 
@@ -336,11 +354,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
             return 0;
         }
 
+        public IDorvolinDataReader GetDataReader(String strSQL)
+        {
+            return TransactionCache.GetDataReader(strSQL);
+        }
+
         /// <summary>
         /// Only SELECT is accepted. The reader gets rows from a separate result copy, so it does
         /// not see later changes to the connection's data.
         /// </summary>
-        public IDorvolinDataReader GetDataReader(String strSQL)
+        public IDorvolinDataReader ConnectionGetDataReader(String strSQL)
         {
             using (KdbLog log = new KdbLog())
             {
@@ -461,13 +484,121 @@ namespace Galtarix.ObroVia.Dbms.Xml
         }
 
         /// <summary>
-        /// Dispose throws, so a using block around this connection ends with an exception, and
-        /// unsaved changes are lost unless Close is called first.
+        /// Unsaved changes are lost unless Close is called first.
         /// </summary>
         public void Dispose()
         {
-            ThrowNotImplemented();
+            if (m_oTransactionCache != null)
+            {
+                m_oTransactionCache.Dispose();
+                m_oTransactionCache = null;
+            }
+            m_oDataSetAtBeginTransaction = null;
         }
+
+        #region IDorvolinConnectionMethods - the DBMS side of the transaction cache
+
+        public void ConnectionBeginTransaction()
+        {
+            m_oDataSetAtBeginTransaction = m_oDataSet.Copy();
+        }
+
+        public void ConnectionCommitTransaction()
+        {
+            m_oDataSetAtBeginTransaction = null;
+        }
+
+        public void ConnectionRollbackTransaction()
+        {
+            if (m_oDataSetAtBeginTransaction != null)
+            {
+                m_oDataSet = m_oDataSetAtBeginTransaction;
+                m_oDataSetAtBeginTransaction = null;
+            }
+        }
+
+        public void ConnectionExecuteRollbackTransaction()
+        {
+        }
+
+        public void DisposeTransaction()
+        {
+            m_oDataSetAtBeginTransaction = null;
+        }
+
+        public String FormatBeginTransaction()
+        {
+            return "";
+        }
+
+        public String FormatCommit()
+        {
+            return "";
+        }
+
+        public String FormatDataReader(String strSql)
+        {
+            return strSql;
+        }
+
+        public Boolean IsTooBigForCache(IDorvolinParameterList oParameterList)
+        {
+            return false;
+        }
+
+        /// <summary>
+        /// A replay runs the held statements again; a read among them is run as a read.
+        /// </summary>
+        void IDorvolinConnectionMethods.ExecuteCachedItem(TransactionCacheItem oItem)
+        {
+            if (oItem.Text.TrimStart().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase))
+                ConnectionGetDataReader(oItem.Text);
+            else
+                ConnectionExecute(oItem.Text, false);
+        }
+
+        public int ConnectionExecuteStoredProcedure(String strStatement, IDorvolinParameterList oParameterList, Boolean bWantReturn)
+        {
+            ThrowNotImplemented(); return 0;
+        }
+
+        public IDorvolinDataReader ConnectionGetDataReaderFromStoredProcedure(String strName, IDorvolinParameterList oParameterList)
+        {
+            ThrowNotImplemented(); return null;
+        }
+
+        public String FormatFunction(String strName, IDorvolinParameterList oParameterList)
+        {
+            ThrowNotImplemented(); return null;
+        }
+
+        public String FormatStoredProcedure(String strName, IDorvolinParameterList oParameterList, Boolean bAsReader)
+        {
+            ThrowNotImplemented(); return null;
+        }
+        #endregion
+
+        #region IKfxConnection - the table import and export
+        Galtarix.IKfxDb.KfxConnectionTypeEnum Galtarix.IKfxDb.IKfxConnection.ConnectionType
+        {
+            get { return Galtarix.IKfxDb.KfxConnectionTypeEnum.KfxConnectionXml; }
+        }
+
+        Galtarix.IKfxDb.IKfxSQLFormatterHelper Galtarix.IKfxDb.IKfxConnection.FormatterHelper
+        {
+            get { return new FormatterHelper(); }
+        }
+
+        Galtarix.IKfxDb.IKfxDataReader Galtarix.IKfxDb.IKfxConnection.GetDataReader(String strSQL)
+        {
+            return (Galtarix.IKfxDb.IKfxDataReader)GetDataReader(strSQL);
+        }
+
+        Galtarix.IKfxDb.IKfxDataReader Galtarix.IKfxDb.IKfxConnection.GetDataReaderFromStoredPro(String strName, IDorvolinParameterList oParameterList, Boolean bExplicitLocking)
+        {
+            return (Galtarix.IKfxDb.IKfxDataReader)GetDataReaderFromStoredPro(strName, oParameterList, bExplicitLocking);
+        }
+        #endregion
 
         /// <summary>
         /// A new Exception is created only to pass its Source and StackTrace. Both are empty
@@ -1387,6 +1518,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 bDone = true;
                             }
                             //
+                            // Scan Parentheses (INSERT column and value lists)
+                            //
+                            else if ('(' == chLeastRecentChar || ')' == chLeastRecentChar)
+                            {
+                                token.Lexeme = chLeastRecentChar.ToString();
+                                token.TokenID = ('(' == chLeastRecentChar) ?
+                                    Token.TokenEnum.TLeftParen : Token.TokenEnum.TRightParen;
+                                m_oInput.GetChar();
+                                bDone = true;
+                            }
+                            //
                             // Scan Period
                             //
                             else if ('.' == chLeastRecentChar)
@@ -1880,6 +2022,18 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Match(Token.TokenEnum.TNumericLiteral);
                             break;
 
+                        case Token.TokenEnum.TIdentifier:
+                            // NULL is scanned as an identifier; it is accepted as a SET or INSERT
+                            // value and stored as DBNull.
+                            if (!bAttrPriKeyValue &&
+                                String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                m_oSymbolTable.Values.Add(tokenValue.Lexeme);
+                                Match(Token.TokenEnum.TIdentifier);
+                                break;
+                            }
+                            goto default;
+
                         case Token.TokenEnum.TTrue:
                             // Boolean literals are never key values.
                             m_oSymbolTable.Values.Add(tokenValue.Lexeme);
@@ -2101,21 +2255,48 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
                 /// <summary>
-                /// Every INSERT is rejected with a syntax error. ParseSqlStmt also rejects TInsert
-                /// before this point.
+                /// The column list is optional; without it the values are taken in the order of the
+                /// table's columns. Column names go to ColumnNames and literals to Values, paired by
+                /// index.
                 /// </summary>
                 private void ParseInsertStmt()
                 {
                     //
                     // Syntax is:
                     //
-                    //      INSERT INTO tableName VALUES ( value1, value2, ... )
+                    //      INSERT INTO tableName [ ( column1, column2, ... ) ] VALUES ( value1, value2, ... )
                     //
-                    int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
-                    Exception e = new Exception();
-                    // Every INSERT statement throws here.
-                    throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                        new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                    Match(Token.TokenEnum.TInto);
+
+                    Token tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+
+                    if (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TLeftParen);
+                        do
+                        {
+                            m_oSymbolTable.ColumnNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
+                        }
+                        while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                               Match(Token.TokenEnum.TComma) != null);
+                        Match(Token.TokenEnum.TRightParen);
+                    }
+
+                    Match(Token.TokenEnum.TValues);
+                    Match(Token.TokenEnum.TLeftParen);
+                    do
+                    {
+                        ParseValueLiteral(false);
+                    }
+                    while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                           Match(Token.TokenEnum.TComma) != null);
+                    Match(Token.TokenEnum.TRightParen);
+
+                    if (Token.TokenEnum.TSemicolon == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TSemicolon);
+                    }
                 }
                 /// <summary>
                 /// The pattern is escaped so that characters such as '.' in "t." match literally
@@ -2166,14 +2347,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Match(Token.TokenEnum.TEOS);
                             break;
 
-                        // INSERT is recognized as a keyword but reported as not supported. As a
-                        // result the StmtInsert type is never set by this parser.
                         case Token.TokenEnum.TInsert:
-                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
-                            Exception e = new Exception();
-                            // INSERT is reported as not supported, not as a syntax error.
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_NOT_SUPPORTED,
-                                new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtInsert;
+                            Match(Token.TokenEnum.TInsert);
+                            ParseInsertStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
 
                         default:
                             int id = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
@@ -2263,6 +2442,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     DataColumnCollection oDataColumns =
                         m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Columns;
 
+                    // The result is a copy: its keys and relations are dropped so that any
+                    // column, a key column too, can be left out of it.
+                    m_oDataSetSelectResults.Relations.Clear();
+                    m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Constraints.Clear();
+                    m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].PrimaryKey = null;
+
                     // Names are collected first and removed afterwards, because removing a column
                     // while enumerating the collection would invalidate the enumerator.
                     ArrayList arrColumnsToRemove = new ArrayList();
@@ -2312,17 +2497,19 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
 
                 /// <summary>
-                /// This converts a SQL literal to the text stored in a DataRow. The value is
-                /// lower-cased, then any surrounding quotes are stripped and doubled quotes
-                /// collapsed. For a Boolean column, "0" and "false" become "False" and anything
-                /// else becomes "True". For example, 'ABC' becomes "abc" and 1 becomes "True".
-                /// Because of the lower-casing, string values are written in lower case.
+                /// This converts a SQL literal to the value stored in a DataRow. Surrounding quotes
+                /// are stripped and doubled quotes collapsed; an unquoted NULL gives DBNull. For a
+                /// Boolean column, "0" and "false" (in any case) become "False" and anything else
+                /// becomes "True". For example, 'ABC' becomes "ABC" and 1 becomes "True".
                 /// </summary>
-                private String FormatValue(Type oType, String strValue)
+                private object FormatValue(Type oType, String strValue)
                 {
-                    // The value is lower-cased before quotes are stripped, so the stored text is
-                    // lower case.
-                    String strReturn = strValue.ToLowerInvariant();
+                    if (String.Compare(strValue, "NULL", StringComparison.OrdinalIgnoreCase) == 0)
+                    {
+                        return DBNull.Value;
+                    }
+
+                    String strReturn = strValue;
 
                     //
                     // Sql-based database query filter expressions
@@ -2331,7 +2518,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     if (strReturn.StartsWith("'"))
                     {
-                        // The quotes are removed after lower-casing.
                         strReturn = ElideSingleQuotes(strReturn);
                     }
 
@@ -2346,7 +2532,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             // doesn't recognize the TRUE or FALSE literals, so we
                             // must coerce them "true" and "false" to strings here...
                             //
-                            Boolean bValue = (!strReturn.Equals("0") && !strReturn.Equals("false"));
+                            Boolean bValue = (!strReturn.Equals("0") &&
+                                !strReturn.Equals("false", StringComparison.OrdinalIgnoreCase));
                             // Boolean.ToString gives "True" or "False", which the DataRow converts
                             // back to a Boolean.
                             strReturn = bValue.ToString();
@@ -2797,6 +2984,14 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         Exception e = new Exception();
                         // An insert without a table name is rejected.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                    }
+                    // Without a column list the values follow the order of the table's columns.
+                    if (m_oSymbolTable.ColumnNames.Count == 0 && null != m_oDataSet.Tables[m_oSymbolTable.TableName])
+                    {
+                        foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
+                        {
+                            m_oSymbolTable.ColumnNames.Add(dataTableColumn.ColumnName);
+                        }
                     }
                     if (m_oSymbolTable.ColumnNames.Count != m_oSymbolTable.Values.Count)
                     {

@@ -121,13 +121,32 @@ namespace Galtarix.ObroVia.Dbms.Xml
 		{			
 		}
 
+		/// <summary>
+		/// The type of the column, mapped as KfxDataReader maps provider types; any other column
+		/// type raises CannotRetrieveColumnDefinition.
+		/// </summary>
 		public Galtarix.IKfxDb.KfxDbDataTypeEnum GetFieldDataType(int nField)
 		{
-            // This reader cannot report column types; every call raises a KfxDbException and never
-            // returns.
-            Exception exc = new Exception();
-            throw new KfxDbException(Galtarix.IKfxDb.KfxDbErrorEnum.SyntaxErrorInSqlStatement, "", exc.Source, exc.StackTrace);
-        }
+			Type oType = m_oColumns[nField].DataType;
+			if (oType == typeof(System.String))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeString;
+			if (oType == typeof(System.Boolean))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeBoolean;
+			if (oType == typeof(System.Byte))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeTinyInt;
+			if (oType == typeof(System.Int16))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeSignedSmallInt;
+			if (oType == typeof(System.Int32) || oType == typeof(System.Int64) || oType == typeof(System.Decimal))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeSignedInt;
+			if (oType == typeof(System.DateTime))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeDateTime;
+			if (oType == typeof(System.Single))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeSingle;
+			if (oType == typeof(System.Double))
+				return Galtarix.IKfxDb.KfxDbDataTypeEnum._kfxTypeDouble;
+			Exception exc = new Exception();
+			throw new KfxDbException(Galtarix.IKfxDb.KfxDbErrorEnum.CannotRetrieveColumnDefinition, oType.ToString(), exc.Source, exc.StackTrace);
+		}
 
 		#endregion
 	}

@@ -46,20 +46,20 @@ namespace Galtarix.RENLETEC.Interop
 					oDB.Close();
 				}
 
-				Marshal.ReleaseComObject(oDB);
+				if (Marshal.IsComObject(oDB)) Marshal.ReleaseComObject(oDB);
 			}
 			else if (oRS != null)
 			{
 				oRS.Close();
-				Marshal.ReleaseComObject(oRS);
+				if (Marshal.IsComObject(oRS)) Marshal.ReleaseComObject(oRS);
 			}
 			else if (oCM != null)
 			{
-				Marshal.ReleaseComObject(oCM);
+				if (Marshal.IsComObject(oCM)) Marshal.ReleaseComObject(oCM);
 			}
 			else if (oParam != null)
 			{
-				Marshal.ReleaseComObject(oParam);
+				if (Marshal.IsComObject(oParam)) Marshal.ReleaseComObject(oParam);
 			}
 		} //Dispose
 	}

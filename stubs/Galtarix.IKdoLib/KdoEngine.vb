@@ -1,0 +1,104 @@
+' Stand-in for the native IKdoLib engine: one connection of the data layer's XML engine per database file, shared by the process.
+Imports System.Collections.Generic
+Imports System.Data
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports Galtarix.IObroVia
+Imports XmlConnection = Galtarix.ObroVia.Dbms.Xml.Connection
+
+Friend NotInheritable Class KdoEngine
+
+    Private Class OpenFile
+        Public Connection As XmlConnection
+        Public Users As Integer
+    End Class
+
+    Private Shared ReadOnly sm_oFiles As New Dictionary(Of String, OpenFile)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>HRESULT of the engine's errors: facility control, the error number in the low word.</summary>
+    Friend Const KDB_E_BASE As Integer = &H800A0000
+
+    Private Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' A user joins a database file, which is opened once per process. A missing file is first
+    ''' made from the schema data file when bCreate is set.
+    ''' </summary>
+    Friend Shared Sub Connect(ByVal strFile As String, ByVal bCreate As Boolean)
+        SyncLock sm_oFiles
+            Dim oFile As OpenFile = Nothing
+            If Not sm_oFiles.TryGetValue(strFile, oFile) Then
+                If Not File.Exists(strFile) Then
+                    If Not bCreate Then Throw New FileNotFoundException("The database does not exist.", strFile)
+                    CreateFile(strFile)
+                End If
+                oFile = New OpenFile()
+                oFile.Connection = New XmlConnection(strFile, Nothing)
+                sm_oFiles.Add(strFile, oFile)
+            End If
+            oFile.Users += 1
+        End SyncLock
+    End Sub
+
+    ''' <summary>The connection of a database file that users have joined.</summary>
+    Friend Shared Function Connection(ByVal strFile As String) As XmlConnection
+        SyncLock sm_oFiles
+            Return sm_oFiles(strFile).Connection
+        End SyncLock
+    End Function
+
+    ''' <summary>A user leaves the database; the last one writes its changes to the file.</summary>
+    Friend Shared Sub Disconnect(ByVal strFile As String)
+        SyncLock sm_oFiles
+            Dim oFile As OpenFile = Nothing
+            If sm_oFiles.TryGetValue(strFile, oFile) Then
+                oFile.Users -= 1
+                If oFile.Users <= 0 Then
+                    oFile.Connection.Close()
+                    oFile.Connection.Dispose()
+                    sm_oFiles.Remove(strFile)
+                End If
+            End If
+        End SyncLock
+    End Sub
+
+    ''' <summary>Writes a new database file from the schema; users of an older file of that name see the new one.</summary>
+    Friend Shared Sub CreateFile(ByVal strFile As String)
+        SyncLock sm_oFiles
+            Dim strFolder As String = Path.GetDirectoryName(strFile)
+            If strFolder.Length > 0 Then Directory.CreateDirectory(strFolder)
+            Using oDataSet As DataSet = KfxSchemaClass.Default.CreateDataSet()
+                oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema)
+            End Using
+            Dim oFile As OpenFile = Nothing
+            If sm_oFiles.TryGetValue(strFile, oFile) Then
+                oFile.Connection.Dispose()
+                oFile.Connection = New XmlConnection(strFile, Nothing)
+            End If
+        End SyncLock
+    End Sub
+
+    ''' <summary>The system database of the installation: Database\ACSystem.xml in the server folder.</summary>
+    Friend Shared ReadOnly Property SystemDatabaseFile As String
+        Get
+            Return Path.Combine(Path.Combine(Galtarix.RENLETEC.Configuration.AscentInfo.ServerPath, "Database"), "ACSystem.xml")
+        End Get
+    End Property
+
+    ''' <summary>A SQL literal of a value, as the data layer formats it for its XML engine.</summary>
+    Friend Shared Function FormatLiteral(ByVal oConnection As XmlConnection, ByVal oValue As Object) As String
+        If oValue Is Nothing Then oValue = DBNull.Value
+        Dim oHelper As Galtarix.IKfxDb.IKfxSQLFormatterHelper = DirectCast(oConnection, Galtarix.IKfxDb.IKfxConnection).FormatterHelper
+        Return New Galtarix.ObroVia.KfxColumnValues().Format(Nothing, Nothing, oValue, oHelper)
+    End Function
+
+    ''' <summary>An error of the engine, numbered as the IKfxDb errors are.</summary>
+    Friend Shared Function EngineError(ByVal eError As Galtarix.IKfxDb.KfxDbErrorEnum, ByVal strMessage As String) As COMException
+        Return New COMException(strMessage, KDB_E_BASE Or CInt(eError))
+    End Function
+
+    Friend Shared Function NotInStandIn(ByVal strMember As String) As NotSupportedException
+        Return New NotSupportedException(strMember & " is not part of the IKdoLib stand-in.")
+    End Function
+End Class

@@ -1,0 +1,115 @@
+using System;
+using System.Data;
+using System.IO;
+using Galtarix.IKfxDb;
+using Galtarix.IObroVia;
+using Galtarix.ObroVia;
+using Galtarix.ObroVia.Dbms.Xml;
+using Xunit;
+
+public class XmlConnectionTests : IDisposable
+{
+    readonly string m_strFolder = Path.Combine(Path.GetTempPath(), "obrovia-" + Guid.NewGuid().ToString("N"));
+
+    public XmlConnectionTests() { Directory.CreateDirectory(m_strFolder); }
+    public void Dispose() { Directory.Delete(m_strFolder, true); }
+
+    // A database file: DataSet XML with its schema, one table keyed on ID.
+    string CreateDatabase(string strName, params object[][] rows)
+    {
+        var oDataSet = new DataSet("BatchRuntime");
+        var oTable = oDataSet.Tables.Add("Users");
+        oTable.Columns.Add("ID", typeof(int));
+        oTable.Columns.Add("Name", typeof(string));
+        oTable.Columns.Add("Active", typeof(bool));
+        oTable.PrimaryKey = new[] { oTable.Columns["ID"] };
+        foreach (var row in rows) oTable.Rows.Add(row);
+        string strFile = Path.Combine(m_strFolder, strName);
+        oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema);
+        return strFile;
+    }
+
+    static string Names(IDorvolinDataReader oReader)
+    {
+        string s = "";
+        for (; !oReader.IsEOF(); oReader.MoveNextRow()) s += oReader.GetFieldValue(0) + ";";
+        oReader.CloseReader();
+        return s;
+    }
+
+    [Fact]
+    public void InsertUpdateDeleteSelect_AreSavedByCloseAndKeepTheirCase()
+    {
+        string strFile = CreateDatabase("db.xml", new object[] { 1, "Admin", true });
+        var oConnection = new Connection(strFile, null);
+        oConnection.Execute("INSERT INTO Users (ID, Name, Active) VALUES (2, 'O''Neil', 0)", false);
+        oConnection.Execute("INSERT INTO Users VALUES (3, 'Zoe', TRUE);", false);
+        oConnection.Execute("UPDATE Users SET Name = 'Root', Active = 0 WHERE ID = 1", false);
+        oConnection.Execute("DELETE FROM Users WHERE ID = 3", false);
+        Assert.Equal("Root;O'Neil;", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE Active = false ORDER BY ID")));
+        Assert.Equal("O'Neil;", Names(oConnection.GetDataReader("SELECT TOP 1 Name FROM Users ORDER BY Name")));
+        oConnection.Close();
+
+        var oReopened = new Connection(strFile, null);
+        var oReader = oReopened.GetDataReader("SELECT * FROM Users WHERE ID = 2");
+        Assert.Equal(3, oReader.GetFieldCount());
+        Assert.Equal("O'Neil", oReader.GetFieldValue(1));
+        Assert.Equal(KfxDbDataTypeEnum.KfxDataBit, oReader.GetFieldDataType(2));
+    }
+
+    [Fact]
+    public void StatementsOutsideTheEngineGrammarAreRefused()
+    {
+        var oConnection = new Connection(CreateDatabase("db.xml", new object[] { 1, "Admin", true }), null);
+        var oSyntax = Assert.Throws<ObroViaException>(() => oConnection.Execute("UPDATE Users Name = 'x'", false));
+        Assert.Equal((int)ObroViaErrorEnum.ERR_KDB_PARSE_ERROR, oSyntax.ErrorCode & 0xffff);
+        // every column of the table must be given, one value each
+        var oCount = Assert.Throws<ObroViaException>(() => oConnection.Execute("INSERT INTO Users (ID, Name) VALUES (2, 'x', 1)", false));
+        Assert.Equal((int)ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, oCount.ErrorCode & 0xffff);
+        Assert.Throws<ObroViaException>(() => oConnection.Execute("INSERT INTO Users (ID, Name) VALUES (2, 'x')", false));
+        Assert.Throws<ObroViaException>(() => oConnection.GetDataReader("DELETE FROM Users"));
+        Assert.Throws<ObroViaException>(() => oConnection.Execute("SELECT * FROM Users", false));
+    }
+
+    [Fact]
+    public void Rollback_UndoesHeldAndFlushedStatements_CommitKeepsThem()
+    {
+        var oConnection = new Connection(CreateDatabase("db.xml", new object[] { 1, "Admin", true }), null);
+
+        oConnection.BeginTransaction();
+        Assert.True(oConnection.IsInTransaction());
+        oConnection.Execute("INSERT INTO Users VALUES (2, 'Held', 1)", false);
+        // a read flushes what is held, so it sees the insert
+        Assert.Equal("Admin;Held;", Names(oConnection.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
+        oConnection.Execute("UPDATE Users SET Name = 'Changed' WHERE ID = 1", false);
+        oConnection.RollbackTransaction();
+        Assert.False(oConnection.IsInTransaction());
+        Assert.Equal("Admin;", Names(oConnection.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
+
+        oConnection.BeginTransaction();
+        oConnection.Execute("INSERT INTO Users VALUES (2, 'Kept', 1)", false);
+        oConnection.CommitTransaction();
+        Assert.Equal("Admin;Kept;", Names(oConnection.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
+        Assert.Throws<ObroViaException>(() => oConnection.CommitTransaction());
+    }
+
+    [Fact]
+    public void ExportXml_ThenImportXml_CopiesTheSelectedRowsIntoAnotherDatabase()
+    {
+        var oSource = new Connection(CreateDatabase("source.xml", new object[] { 1, "Admin", true }, new object[] { 2, "Op", false }), null);
+        var oTables = new KfxExportTables();
+        oTables.AddTable("Users", "ID,Name,Active");
+        oTables.AddWhereCondition("ID = 2");
+        string strExport = Path.Combine(m_strFolder, "export.xml");
+        KfxImportExportXml.ExportXml(oSource, strExport, "Export", oTables, null);
+
+        var oTarget = new Connection(CreateDatabase("target.xml", new object[] { 1, "Other", true }), null);
+        KfxImportExportXml.ImportXml(oTarget, strExport, false, null, null);
+        Assert.Equal("Other;Op;", Names(oTarget.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
+
+        // a failing statement is raised as the import error, and the import is rolled back
+        var oFailure = Assert.Throws<KfxDbException>(() => KfxImportExportXml.ImportXml(oTarget, strExport, false, null, null));
+        Assert.Equal((int)KfxDbErrors.KFXDB_E_CANNOT_IMPORT_XML, oFailure.ErrorCode & 0xffff);
+        Assert.False(oTarget.IsInTransaction());
+    }
+}
