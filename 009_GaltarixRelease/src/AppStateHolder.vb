@@ -24,7 +24,13 @@ Public Class AppStateHolder
     Private Shared m_strCmdLine As String
     Private Shared m_oService As ReleaseService
     Private Shared m_oSplashForm As SplashForm
-    Private Declare Unicode Function LoadLibraryEx Lib "kernel32" (ByVal lpLibFileName As String, ByVal hFile As Integer, ByVal dwFlags As Integer) As Integer
+    ''' <summary>
+    ''' ScannerConfig.dll is a native Windows library that no process here can load, so this returns 0, as
+    ''' LoadLibraryEx does for a module it cannot load.
+    ''' </summary>
+    Private Shared Function LoadLibraryEx(ByVal lpLibFileName As String, ByVal hFile As Integer, ByVal dwFlags As Integer) As Integer
+        Return 0
+    End Function
 
     ''' <summary>
     ''' This runs when the class is first used, which is before Init.

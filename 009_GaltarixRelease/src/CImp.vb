@@ -109,7 +109,7 @@ Friend Class CImp
         Finally
             ' Runs even if a property read above throws, so the COM reference to the batch is
             ' always released.
-            If batch IsNot Nothing Then
+            If batch IsNot Nothing AndAlso Marshal.IsComObject(batch) Then
                 Marshal.FinalReleaseComObject(batch)
                 batch = Nothing
             End If
@@ -157,7 +157,7 @@ Friend Class CImp
             End If
             CheckEvents(suspend)
         Finally
-            If document IsNot Nothing Then
+            If document IsNot Nothing AndAlso Marshal.IsComObject(document) Then
                 Marshal.FinalReleaseComObject(document)
                 document = Nothing
             End If
@@ -170,7 +170,7 @@ Friend Class CImp
             My.Application.Log.WriteEntry(String.Format("{0} #{1}, {2}", My.Resources.strDocumentQueued, CType(document, IKCDocument).Index, message))
             CheckEvents(suspend)
         Finally
-            If document IsNot Nothing Then
+            If document IsNot Nothing AndAlso Marshal.IsComObject(document) Then
                 Marshal.FinalReleaseComObject(document)
                 document = Nothing
             End If
@@ -183,7 +183,7 @@ Friend Class CImp
             My.Application.Log.WriteEntry(String.Format("{0} #{1}, {2}", My.Resources.strDocumentReleased, CType(document, IKCDocument).Index, message))
             CheckEvents(suspend)
         Finally
-            If document IsNot Nothing Then
+            If document IsNot Nothing AndAlso Marshal.IsComObject(document) Then
                 Marshal.FinalReleaseComObject(document)
                 document = Nothing
             End If
@@ -201,7 +201,7 @@ Friend Class CImp
             SetBatch(Nothing)
             CheckEvents(suspend)
         Finally
-            If batch IsNot Nothing Then
+            If batch IsNot Nothing AndAlso Marshal.IsComObject(batch) Then
                 Marshal.FinalReleaseComObject(batch)
                 batch = Nothing
             End If
@@ -214,7 +214,7 @@ Friend Class CImp
             ApplicationState.Instance.Status = My.Resources.strStatSearching
             CheckEvents(suspend)
         Finally
-            If document IsNot Nothing Then
+            If document IsNot Nothing AndAlso Marshal.IsComObject(document) Then
                 Marshal.FinalReleaseComObject(document)
                 document = Nothing
             End If
@@ -258,8 +258,9 @@ Friend Class CImp
         ' calls.
         If Not Me.disposedValue Then
             If disposing Then
-                Marshal.FinalReleaseComObject(releaseProcessor)
-                Marshal.FinalReleaseComObject(aSession)
+                ' The processor and the session are .NET objects here, not COM objects.
+                If Marshal.IsComObject(releaseProcessor) Then Marshal.FinalReleaseComObject(releaseProcessor)
+                If Marshal.IsComObject(aSession) Then Marshal.FinalReleaseComObject(aSession)
             End If
         End If
         Me.disposedValue = True

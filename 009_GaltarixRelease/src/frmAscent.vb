@@ -361,13 +361,24 @@ Partial Public Class frmAscent
 #Region "Windows API"
 
     ' Windows API function used to post messages...
-    <DllImport("user32")> Private Shared Sub PostMessage(ByVal hWnd As Integer, _
+    ' There are no window messages on this platform, so nothing is posted.
+    Private Shared Sub PostMessage(ByVal hWnd As Integer, _
                                         ByVal msg As Integer, _
                                         ByVal wp As Integer, _
                                         ByVal lp As Integer)
     End Sub
 
-    Private Declare Ansi Function RegisterWindowMessage Lib "user32" Alias "RegisterWindowMessageA" (ByVal lpString As String) As Integer
+    ''' <summary>
+    ''' Gives every process the same message number for the same name (case ignored), in the range
+    ''' &HC000 to &HFFFF that registered window messages use.
+    ''' </summary>
+    Private Shared Function RegisterWindowMessage(ByVal lpString As String) As Integer
+        Dim hash As Integer = 0
+        For Each c As Char In lpString.ToUpperInvariant()
+            hash = (hash * 31 + AscW(c)) And &H3FFF
+        Next
+        Return &HC000 Or hash
+    End Function
 
 #End Region
 

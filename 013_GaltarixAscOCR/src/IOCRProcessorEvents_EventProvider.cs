@@ -9,7 +9,7 @@ namespace Galtarix.AscOCR
   /// each remove unadvises one. All add and remove methods lock on this, so subscriptions made from
   /// several threads are serialized.
   /// </summary>
-  internal sealed class IOCRProcessorEvents_EventProvider : IOCRProcessorEvents_Event, IDisposable
+  internal sealed partial class IOCRProcessorEvents_EventProvider : IOCRProcessorEvents_Event, IDisposable
   {
     /// <summary>
     /// Held weakly so the provider does not keep the COM source alive by itself.

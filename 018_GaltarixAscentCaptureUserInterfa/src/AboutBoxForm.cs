@@ -31,6 +31,19 @@ namespace Galtarix.AscentCapture.UserInterface
         /// </summary>
         private System.ComponentModel.Container components = null;
 
+        /// <summary>
+        /// The links a caller asks the dialog to show. This dialog shows no links (the tech support
+        /// button stays hidden), so every value gives the same dialog.
+        /// </summary>
+        public enum DisplayLinks
+        {
+            DeviceVersion
+        }
+
+        public AboutBoxForm(DisplayLinks eDisplayLinks) : this(0)
+        {
+        }
+
         public AboutBoxForm(int nHelpID) : base(159490)
         {
             //
@@ -85,7 +98,10 @@ namespace Galtarix.AscentCapture.UserInterface
             finally
             {
                 // This releases the underlying COM object, not the .NET-Wrapper
-                Marshal.ReleaseComObject(HTMLHelp);       
+                if (Marshal.IsComObject(HTMLHelp))
+                {
+                    Marshal.ReleaseComObject(HTMLHelp);
+                }
             }
         }
 

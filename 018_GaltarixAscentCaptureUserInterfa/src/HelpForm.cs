@@ -71,7 +71,10 @@ namespace Galtarix.AscentCapture.UserInterface
             finally
             {
                 // The COM object is released in finally so it is freed even when ShowHelp throws.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oHelp);
+                if (System.Runtime.InteropServices.Marshal.IsComObject(oHelp))
+                {
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oHelp);
+                }
             }
         }
 

@@ -13,8 +13,18 @@ namespace Galtarix.AscentCapture.UserInterface
 	public class InsertInstallMediaForm : System.Windows.Forms.Form
 	{
 		#region Overriden Method
-		[System.Runtime.InteropServices.DllImportAttribute("kernel32.dll", EntryPoint = "GetDriveTypeA", SetLastError = true)]
-		static extern int GetDriveTypeA([InAttribute()][MarshalAs(UnmanagedType.LPStr)]string nDrive);
+		// kernel32's GetDriveTypeA done with .NET: the DriveType values are the DRIVE_* codes.
+		static int GetDriveTypeA(string nDrive)
+		{
+			try
+			{
+				return (int)new System.IO.DriveInfo(nDrive).DriveType;
+			}
+			catch (ArgumentException)
+			{
+				return 1; // DRIVE_NO_ROOT_DIR
+			}
+		}
 
 		/// <summary>
 		/// Listens for device-arrival broadcasts, so inserting a disc in any drive closes the

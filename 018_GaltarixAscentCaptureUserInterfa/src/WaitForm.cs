@@ -216,6 +216,20 @@ namespace Galtarix.AscentCapture.UserInterface
             return base.ShowDialog(frmOwner);
         }
 
+        /// <summary>
+        /// Shows the form without a worker thread while the caller loads its settings; the caller
+        /// hides or closes it when done. The progress bar and cancel button stay cut off.
+        /// </summary>
+        public void LoadSettings(IWin32Window frmOwner = null)
+        {
+            m_dtmStart = DateTime.Now;
+            this.Height = prgWaitProgress.Top;
+            lblCancelInProgress.Visible = false;
+            lblMayTakeMinutes.Visible = true;
+            Show(frmOwner);
+            Application.DoEvents();
+        }
+
         public void OnUpdateProgress(int nNewValue)
         {
             CurrentValue = nNewValue;

@@ -11,7 +11,13 @@ Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 
 Public Class AppStateHolder
-    Private Declare Unicode Function LoadLibraryEx Lib "kernel32" (ByVal lpLibFileName As String, ByVal hFile As Integer, ByVal dwFlags As Integer) As Integer
+    ''' <summary>
+    ''' ScannerConfig.dll is a native Windows library that no process here can load, so this returns 0, as
+    ''' LoadLibraryEx does for a module it cannot load.
+    ''' </summary>
+    Private Shared Function LoadLibraryEx(ByVal lpLibFileName As String, ByVal hFile As Integer, ByVal dwFlags As Integer) As Integer
+        Return 0
+    End Function
     'workaround to hook ScannerConfig.dll into process
     'loading the module so can we overload methods
     Shared scannerConfig As Integer = LoadLibraryEx("ScannerConfig.dll", 0, 0)

@@ -235,7 +235,7 @@ Friend Class CImp
         If Not Me.disposedValue Then
             If disposing Then
                 ' This fully releases the COM processor, so it must not be used after Dispose.
-                Runtime.InteropServices.Marshal.FinalReleaseComObject(ocrProcessor)
+                If Runtime.InteropServices.Marshal.IsComObject(ocrProcessor) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(ocrProcessor)
             End If
         End If
         ' The object is marked disposed on either path, so repeated calls do nothing.

@@ -13,7 +13,7 @@ Public Class frmAscent
 
   'Post message is used to send a Windows message back to Ascent TCAgent to indicate that processing of a Ascent batch
   'has completed.
-  <DllImport("user32", EntryPoint:="PostMessage")> _
+  ' There are no window messages on this platform, so nothing is posted.
   Private Shared Sub PostMessage(ByVal hWnd As Integer, ByVal msg As Integer,
       ByVal wp As Integer, ByVal lp As Integer)
   End Sub
@@ -26,7 +26,17 @@ Public Class frmAscent
   Private WM_THEME_CHANGED As Integer
   Private m_oImp As New CImp
   Private WithEvents m_oBatchNotifier As BatchNotifier
-  Private Declare Ansi Function RegisterWindowMessage Lib "user32" Alias "RegisterWindowMessageA" (ByVal lpString As String) As Integer
+  ''' <summary>
+  ''' Gives every process the same message number for the same name (case ignored), in the range
+  ''' &HC000 to &HFFFF that registered window messages use.
+  ''' </summary>
+  Private Shared Function RegisterWindowMessage(ByVal lpString As String) As Integer
+      Dim hash As Integer = 0
+      For Each c As Char In lpString.ToUpperInvariant()
+          hash = (hash * 31 + AscW(c)) And &H3FFF
+      Next
+      Return &HC000 Or hash
+  End Function
 
   Public Sub New()
     RENLETEC.Configuration.AscentInfo.SetThreadUILanguage(Threading.Thread.CurrentThread)

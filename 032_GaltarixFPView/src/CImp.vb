@@ -255,10 +255,10 @@ Friend Class CImp
 		' these wrappers, so any other holder of the same session wrapper loses it too.
 		If Not Me.disposedValue Then
 			If disposing Then
-                If Not formsProcessor Is Nothing Then
+                If Not formsProcessor Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(formsProcessor) Then
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(formsProcessor)
                 End If
-                If Not aSession Is Nothing Then
+                If Not aSession Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(aSession) Then
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(aSession)
                 End If
             End If
