@@ -66,9 +66,9 @@ Public Class DirectoryUtil : Implements IDirectoryUtil
             Dim strT As String
 
             For jj As Integer = 0 To listAll.Length - 1
-                ' A first segment of the form "X:" is left as it is so the drive colon is not
-                ' treated as an invalid character.
-                If jj = 0 AndAlso listAll(0).Length = 2 AndAlso CStr(listAll(0)(1)) = ":" Then
+                ' A first segment of the form "X:", or a root folder written with "/", is left as
+                ' it is so the drive colon or the slashes are not treated as invalid characters.
+                If jj = 0 AndAlso (listAll(0).Length = 2 AndAlso CStr(listAll(0)(1)) = ":" OrElse listAll(0).StartsWith("/")) Then
                 Else
                     If FileUtil.FileNameHasIgnoreChar(listAll(jj)) Then
                         listAll(jj) = GeneralUtil.ReplaceFileFolderNameInvalidCharacters(listAll(jj))

@@ -12,7 +12,6 @@ using System.Reflection;
 
 using Galtarix.RENLETEC.Configuration;
 using Galtarix.RENLETEC.Interop;
-using Galtarix.RENLETEC.Schema;
 using Galtarix.RENLETEC.ScanSourceXml;
 using Galtarix.KfxFileSys;
 using Galtarix.VrsInfo;
@@ -24,6 +23,7 @@ using Galtarix.RENLETEC.Xml;
 namespace Galtarix.AscentCapture.ScanSource
 {
     [GuidAttribute("4E16FA6D-1C34-4ba3-A739-1A8E32BBC578")]
+    [ProgId("Galtarix.AscentCapture.ScanSource.ScanSource")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComVisible(true)]
     public partial class ScanSource : IScanSource, IDisposable
@@ -83,8 +83,16 @@ namespace Galtarix.AscentCapture.ScanSource
         private bool m_bAlreadyDisposed = false;
         #endregion //Member Variables
 
-        [DllImport("kernel32.dll", EntryPoint = "GetShortPathName", CharSet = CharSet.Auto)]
-        public static extern int GetShortPathName([MarshalAs(UnmanagedType.LPTStr)] string path, [MarshalAs(UnmanagedType.LPTStr)] StringBuilder shortPath, int shortPathLength);
+        /// <summary>
+        /// There are no short (8.3) names here: the short path is the path itself. Returns its
+        /// length.
+        /// </summary>
+        public static int GetShortPathName(string path, StringBuilder shortPath, int shortPathLength)
+        {
+            shortPath.Length = 0;
+            shortPath.Append(path);
+            return path.Length;
+        }
                 
         #region Constructors/Destructors
         /// <summary>

@@ -68,7 +68,7 @@ Friend Class clsAbsSession
         If Not Me.disposedValue Then
             ' The session is released only on an explicit Dispose, not when disposing is False.
             If disposing Then
-                If Not m_oAbsOpsSession Is Nothing Then
+                If Not m_oAbsOpsSession Is Nothing AndAlso Marshal.IsComObject(m_oAbsOpsSession) Then
                     Marshal.ReleaseComObject(m_oAbsOpsSession)
                 End If
             End If

@@ -463,7 +463,9 @@ Partial Friend Class frmMain
       oHelp.ShowHelp(System.Reflection.Assembly.GetExecutingAssembly().Location, lContextID)
     Finally
       ' The COM object is released even when ShowHelp throws.
-      System.Runtime.InteropServices.Marshal.ReleaseComObject(oHelp)
+      If System.Runtime.InteropServices.Marshal.IsComObject(oHelp) Then
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(oHelp)
+      End If
     End Try
   End Sub
 
@@ -589,6 +591,87 @@ Partial Friend Class frmMain
   End Sub
 
   ''' <summary>
+  ''' Draws the sheet for one feed direction in its half of the page: portrait in the top half,
+  ''' landscape in the bottom half turned a quarter, so that a document separator sheet carries both.
+  ''' The patch code's four bars run along the feed; beside them stand the text and, when the sheet
+  ''' names a form type, the form type's Code 128 barcode. Units are hundredths of an inch.
+  ''' </summary>
+  Private Sub PrintPatchCode(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal eOrientation As Orientation)
+    Const c_fMargin As Single = 50.0F
+    Const c_fWideBar As Single = 20.0F
+    Const c_fNarrowBar As Single = 8.0F
+    Const c_fBarSpace As Single = 8.0F
+    Const c_fTextLeft As Single = 150.0F
+    Const c_fBarcodeHeight As Single = 60.0F
+
+    ' On a printer, Display units are hundredths of an inch.
+    Dim g As Graphics = e.Graphics
+    g.PageUnit = GraphicsUnit.Display
+    g.PageScale = 1.0F
+    Dim oState As Drawing2D.GraphicsState = g.Save()
+    Try
+      Dim fWidth As Single = e.PageBounds.Width
+      Dim fHeight As Single = e.PageBounds.Height / 2.0F
+      If eOrientation = Orientation.Landscape Then
+        g.TranslateTransform(0, e.PageBounds.Height)
+        g.RotateTransform(-90)
+        fWidth = fHeight
+        fHeight = e.PageBounds.Width
+      End If
+
+      ' "Print all forms" prints the form of the current page while printing, and no form in the preview.
+      Dim oForm As FormClassComboBoxItem = Nothing
+      If IsDocumentSeparatorSheet() AndAlso cboForm.SelectedIndex > 0 Then
+        If cboForm.SelectedIndex <> 1 Then
+          oForm = CType(cboForm.SelectedItem, FormClassComboBoxItem)
+        ElseIf m_printing Then
+          oForm = CType(cboForm.Items(m_nCurrentPage + 1), FormClassComboBoxItem)
+        End If
+      End If
+
+      Dim strTitle As String = My.Resources.strNewBatchFollows
+      If IsDocumentSeparatorSheet() Then
+        strTitle = If(oForm Is Nothing, My.Resources.strNewDocumentFollows, My.Resources.strNewFormFollows)
+      End If
+      Dim oItem As BatchClassComboBoxItem = CType(cboBatch.SelectedItem, BatchClassComboBoxItem)
+      Dim oPrinter As New Printer(g, (c_fTextLeft + fWidth) / 2)
+      Dim y As Single = c_fMargin
+      oPrinter.PrintCenter(strTitle, m_font16BoldItalic, y)
+      oPrinter.PrintCenter(String.Format("{0}: {1}", My.Resources.strBatchClass, TruncateCaption(oItem.BatchClass)), m_font12, y)
+      If oForm IsNot Nothing Then
+        oPrinter.PrintCenter(String.Format("{0}: {1}", My.Resources.strFormType, TruncateCaption(oForm.FormClass)), m_font12, y)
+      ElseIf IsDocumentSeparatorSheet() AndAlso cboForm.SelectedIndex = 1 Then
+        oPrinter.PrintCenter(My.Resources.strReadyToPrintAllForms, m_font12, y)
+      End If
+      oPrinter.PrintCenter(String.Format("{0} {1}", My.Resources.strLastPublishedOn, oItem.LastPublished), m_font10, y)
+      oPrinter.PrintCenter(My.Resources.strPrintedOn.Replace("<Date>", DateTime.Now.ToString()), m_font10, y)
+      oPrinter.PrintCenter(cboPatch.Text, m_font12, y)
+      oPrinter.PrintCenter(If(eOrientation = Orientation.Portrait, My.Resources.strPortraitFeed, My.Resources.strLandscapeFeed), m_font12, y)
+
+      If oForm IsNot Nothing Then
+        SetBarcodeCaption(oForm.FormClass)
+        barcode.PrintBarcode(g, InchesToTwips(c_fTextLeft), InchesToTwips(y), InchesToTwips(fWidth - c_fMargin - c_fTextLeft), InchesToTwips(c_fBarcodeHeight))
+      End If
+
+      ' The patch code's value holds its bars, the first in bit 3: a set bit is a wide bar.
+      Dim ePatch As Galtarix.SeparatorSheet.Forms.PatchCode = Galtarix.SeparatorSheet.Forms.PatchCode.None
+      If cboPatch.SelectedIndex <> -1 Then
+        ePatch = CType(New PatchCodeConverter().ConvertFrom(cboPatch.Text), Galtarix.SeparatorSheet.Forms.PatchCode)
+      End If
+      If ePatch <> Galtarix.SeparatorSheet.Forms.PatchCode.None Then
+        Dim x As Single = c_fMargin
+        For nBit As Integer = 3 To 0 Step -1
+          Dim fBar As Single = If((ePatch And (1 << nBit)) <> 0, c_fWideBar, c_fNarrowBar)
+          g.FillRectangle(Brushes.Black, x, c_fMargin, fBar, fHeight - 2 * c_fMargin)
+          x += fBar + c_fBarSpace
+        Next
+      End If
+    Finally
+      g.Restore(oState)
+    End Try
+  End Sub
+
+  ''' <summary>
   ''' The result is in hundredths of an inch, the unit PrintPage uses. For example, 1440 twips give
   ''' 100.
   ''' </summary>
@@ -705,11 +788,15 @@ Partial Friend Class frmMain
         End If
 
         Try
+          ' The preview control leaves its own controller on the document; the job goes to the printer.
+          printDocument.PrintController = New PrintControllerWithStatusDialog(New StandardPrintController())
           printDocument.Print()
         Finally
           ' This is reset in Finally so later preview renders never paginate, even if Print
           ' throws.
           m_printing = False
+          ' The file name is asked for this job only, not again by the preview.
+          printDocument.PrinterSettings.PrintToFile = False
 
           printPreviewControl.InvalidatePreview()
         End Try

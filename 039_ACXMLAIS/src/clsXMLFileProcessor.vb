@@ -110,7 +110,15 @@ Public Class clsXMLFileProcessor
     '          C R E A T E F I L E
     '**************************************************************************************************
 
-    <DllImport("kernel32", EntryPoint:="CreateFile", CharSet:=CharSet.Unicode, SetLastError:=True)> _
+    ''' <summary>
+    ''' The open files behind the handles that CreateFile gave out, until the handles are gone.
+    ''' </summary>
+    Private Shared ReadOnly s_oOpenFiles As New System.Runtime.CompilerServices.ConditionalWeakTable(Of SafeFileHandle, FileStream)
+
+    ''' <summary>
+    ''' Opens the file as the Windows call would, with .NET: the access, share mode and creation
+    ''' disposition map onto a FileStream. A file that cannot be opened gives an invalid handle.
+    ''' </summary>
     Private Shared Function CreateFile( _
                             ByVal lpFileName As String, _
                             ByVal dwDesiredAccess As Integer, _
@@ -119,18 +127,49 @@ Public Class clsXMLFileProcessor
                             ByVal dwCreationDisposition As Integer, _
                             ByVal dwFlagsAndAttributes As Integer, _
                             ByVal hTemplateFile As Integer) As SafeFileHandle
+        Dim eAccess As FileAccess = If((dwDesiredAccess And GENERIC_WRITE) = 0, FileAccess.Read, If((dwDesiredAccess And GENERIC_READ) = 0, FileAccess.Write, FileAccess.ReadWrite))
+        Dim eShare As FileShare = CType(dwShareMode And (FILE_SHARE_READ Or FILE_SHARE_WRITE), FileShare)
+        Dim eMode As FileMode
+        Select Case dwCreationDisposition
+            Case CREATE_ALWAYS : eMode = FileMode.Create
+            Case OPEN_ALWAYS : eMode = FileMode.OpenOrCreate
+            Case Else : eMode = FileMode.Open
+        End Select
+        Try
+            Dim oOpened As New FileStream(lpFileName, eMode, eAccess, eShare, 4096, FileOptions.SequentialScan)
+            ' The caller owns the handle, so closing it ends the share lock: the opening stream lets
+            ' go of it, and reads and writes go through a stream on the caller's handle.
+            Dim hFile As New SafeFileHandle(oOpened.SafeFileHandle.DangerousGetHandle(), True)
+            oOpened.SafeFileHandle.SetHandleAsInvalid()
+            GC.SuppressFinalize(oOpened)
+            s_oOpenFiles.Add(hFile, New FileStream(hFile, eAccess, 1))
+            Return hFile
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            Return New SafeFileHandle(New IntPtr(INVALID_HANDLE_VALUE), True)
+        End Try
+    End Function
+
+    Private Shared Function OpenFile(ByVal hFile As SafeFileHandle) As FileStream
+        Dim oStream As FileStream = Nothing
+        s_oOpenFiles.TryGetValue(hFile, oStream)
+        Return oStream
     End Function
 
     '          W R I T E F I L E
     '**************************************************************************************************
 
-    <DllImport("kernel32", EntryPoint:="WriteFile", SetLastError:=True)> _
     Private Shared Function WriteFile( _
                        ByVal hFile As SafeFileHandle, _
                        ByVal lpBuffer() As Byte, _
                        ByVal nNumberOfBytesToWrite As Integer, _
                        ByRef lpNumberOfBytesWritten As Integer, _
                        ByVal lpOverlapped As Integer) As Boolean
+        Dim oStream As FileStream = OpenFile(hFile)
+        If oStream Is Nothing Then Return False
+        oStream.Write(lpBuffer, 0, nNumberOfBytesToWrite)
+        oStream.Flush()
+        lpNumberOfBytesWritten = nNumberOfBytesToWrite
+        Return True
     End Function
 
     '          S E T F I L E P O I N T E R
@@ -161,40 +200,53 @@ Public Class clsXMLFileProcessor
     ' lMoveMethod
 
 
-    <DllImport("kernel32", EntryPoint:="SetFilePointer", SetLastError:=True)> _
     Private Shared Function SetFilePointer( _
                        ByVal hFile As SafeFileHandle, _
                        ByVal lDistanceToMove As Integer, _
                        ByVal lpDistanceToMoveHigh As IntPtr, _
                        ByVal dwMoveMethod As Integer) As Int64
+        Dim oStream As FileStream = OpenFile(hFile)
+        If oStream Is Nothing Then Return INVALID_HANDLE_VALUE
+        Return oStream.Seek(lDistanceToMove, CType(dwMoveMethod, SeekOrigin))
     End Function
 
-    <DllImport("kernel32", EntryPoint:="GetFileAttributes", CharSet:=CharSet.Unicode, SetLastError:=True)> _
     Private Shared Function GetFileAttributes( _
                                   ByVal lpFileName As String) As Integer
+        If Not File.Exists(lpFileName) AndAlso Not Directory.Exists(lpFileName) Then Return INVALID_HANDLE_VALUE
+        Return CInt(File.GetAttributes(lpFileName))
     End Function
 
     ''' <summary>
-    ''' The marshaller takes the array length from nNumberOfBytesToRead, which is parameter index 2.
+    ''' Reads up to nNumberOfBytesToRead bytes into the buffer.
     ''' </summary>
-    <DllImport("kernel32", EntryPoint:="ReadFile", SetLastError:=True)> _
     Private Shared Function ReadFile( _
                        ByVal hFile As SafeFileHandle, _
-                       <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.I1, SizeParamIndex:=2)> _
                        ByVal lpBuffer As Byte(), _
                        ByVal nNumberOfBytesToRead As Integer, _
                        ByRef lpNumberOfBytesRead As Integer, _
                        ByVal lpOverlapped As Integer) As Boolean
+        Dim oStream As FileStream = OpenFile(hFile)
+        If oStream Is Nothing Then Return False
+        lpNumberOfBytesRead = 0
+        Do While lpNumberOfBytesRead < nNumberOfBytesToRead
+            Dim nRead As Integer = oStream.Read(lpBuffer, lpNumberOfBytesRead, nNumberOfBytesToRead - lpNumberOfBytesRead)
+            If nRead = 0 Then Exit Do
+            lpNumberOfBytesRead += nRead
+        Loop
+        Return True
     End Function
 
     ''' <summary>
     ''' SetEndOfFile cuts the file at the current pointer. It is always called right after moving
     ''' the pointer to offset 0.
     ''' </summary>
-    <DllImport("kernel32", EntryPoint:="SetEndOfFile", SetLastError:=True)> _
     Private Shared Function SetEndOfFile( _
                        ByVal hFile As SafeFileHandle) _
         As Boolean
+        Dim oStream As FileStream = OpenFile(hFile)
+        If oStream Is Nothing Then Return False
+        oStream.SetLength(oStream.Position)
+        Return True
     End Function
 
 #End Region

@@ -5,6 +5,35 @@ Module modMain
 	' modMain
 	'---------------------------------------------------------------------------
 
+    ''' <summary>
+    ''' The host of the import engine: runs the import as the command line asks, on one file, or
+    ''' with /poll or /polldir on the polling folder once a second until the engine gives its
+    ''' final message. A missing licence (hardware key) ends the program with its message.
+    ''' </summary>
+    Public Sub Main()
+        Dim bPoll As Boolean = System.Text.RegularExpressions.Regex.IsMatch(Command, "[/-](gui\b|poll\b|polldir\b)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Dim bFinished As Boolean = False
+        Using oProcessor As New clsXMLFileProcessor
+            AddHandler oProcessor.DisplayMessage, Sub(strMsg As String, ByRef bCancel As Boolean) Console.WriteLine(strMsg)
+            AddHandler oProcessor.DisplayFinalMessage, Sub(strMsg As String)
+                                                           Console.WriteLine(strMsg)
+                                                           bFinished = True
+                                                       End Sub
+            AddHandler oProcessor.ProcessingBatch, Sub(strBatchName As String, strBatchClassName As String, ByRef bCancel As Boolean) Console.WriteLine("{0} ({1})", strBatchName, strBatchClassName)
+            oProcessor.LicInstanceID = Process.GetCurrentProcess().Id
+            Try
+                oProcessor.PreProcessCommandLine()
+            Catch ex As NoHardwareKeyException
+                Console.Error.WriteLine(ex.Message)
+                Environment.ExitCode = 1
+                Return
+            End Try
+            Do
+                If Not oProcessor.DoProcessFiles() AndAlso bPoll AndAlso Not bFinished Then System.Threading.Thread.Sleep(1000)
+            Loop While bPoll AndAlso Not bFinished
+        End Using
+    End Sub
+
     Public Function RemoveLastPathSegment(ByVal DirName As String) As String
         Dim i As Integer
         Dim iOld As Integer

@@ -62,11 +62,11 @@ Public Class AsnReleaseScripts
         ThrowErrorIfDisposed()
 
         Dim lIndex As Integer
-        Dim oNewColl As Collection
+        Dim oNewColl As Microsoft.VisualBasic.Collection
         Dim oItem As AsnReleaseScript
         Dim lItemCount As Integer
 
-        oNewColl = New Collection
+        oNewColl = New Microsoft.VisualBasic.Collection
         lItemCount = Me.Count
         For lIndex = 1 To lItemCount
             oItem = Me.Item(lIndex)

@@ -94,7 +94,7 @@ Public Class AvailableBatches
            ' The batches are copied into a Visual Basic Collection first, so the enumerator is a
            ' snapshot. Batches added or removed later are not seen, and a Count of 0 gives an
            ' empty enumeration.
-           Dim oVBCollection As New Collection
+           Dim oVBCollection As New Microsoft.VisualBasic.Collection
            Dim lCount As Integer
 
            'add all elements from the list to the Visual Basic Collection object

@@ -43,7 +43,7 @@ Public Class IndexFields
     ''' whatever Implementation.Item accepts. Each call builds a new IndexField that the
     ''' caller owns.
     ''' </summary>
-    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IIndexField
+    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IIndexField Implements IIndexFields.Item
         Get
             ThrowErrorIfDisposed()
             Dim Result As IndexField = Nothing
@@ -81,7 +81,7 @@ Public Class IndexFields
         ThrowErrorIfDisposed()
         Dim i As Integer                                            ' Counter for count of objects
         Dim iItemCount As Integer                                   ' Count of objects
-        Dim oCollection As New Collection                           ' VB generic collection
+        Dim oCollection As New Microsoft.VisualBasic.Collection                           ' VB generic collection
 
         ' Create structure to hold objects form the NewEnum property
         iItemCount = Count
@@ -220,32 +220,32 @@ Public Class IndexField : Implements IIndexField, IDisposable
             ' Every property in this class forwards to the host through a numeric code
             ' passed to Item. A read-write property has to use the same code in its getter
             ' and its setter, as 526, 514, 513, 533, 522, 523 and 532 do.
-            Return Me.m_oImplementation.Item(501)
+            Return Me.m_oImplementation(501)
         End Get
     End Property
     ''' - strDisplayLabel - 
     Public Property DisplayLabel() As String Implements IIndexField.DisplayLabel
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(526)
+            Return Me.m_oImplementation(526)
         End Get
         Set(ByVal value As String)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(526) = value
+            Me.m_oImplementation(526) = value
         End Set
     End Property
     ''' - lOrderNumber - 
     Public ReadOnly Property OrderNumber() As Integer Implements IIndexField.OrderNumber
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(502)
+            Return Me.m_oImplementation(502)
         End Get
     End Property
     ''' - strTypeName - 
     Public ReadOnly Property TypeName() As String Implements IIndexField.TypeName
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(503)
+            Return Me.m_oImplementation(503)
         End Get
     End Property
     ''' <summary>
@@ -264,127 +264,127 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public ReadOnly Property Description() As String Implements IIndexField.Description
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(504)
+            Return Me.m_oImplementation(504)
         End Get
     End Property
     ''' - lLength - 
     Public ReadOnly Property Length() As Integer Implements IIndexField.Length
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(505)
+            Return Me.m_oImplementation(505)
         End Get
     End Property
     ''' - bNumeric
     Public ReadOnly Property Numeric() As Boolean Implements IIndexField.Numeric
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(515)
+            Return Me.m_oImplementation(515)
         End Get
     End Property
     ''' - lNumericPrecision
     Public ReadOnly Property NumericPrecision() As Integer Implements IIndexField.NumericPrecision
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(506)
+            Return Me.m_oImplementation(506)
         End Get
     End Property
     ''' - lNumericScale
     Public ReadOnly Property NumericScale() As Integer Implements IIndexField.NumericScale
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(507)
+            Return Me.m_oImplementation(507)
         End Get
     End Property
     ''' - lSqlType
     Public ReadOnly Property SqlType() As Integer Implements IIndexField.SqlType
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(508)
+            Return Me.m_oImplementation(508)
         End Get
     End Property
     ''' - bHidden
     Public ReadOnly Property Hidden() As Boolean Implements IIndexField.Hidden
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(509)
+            Return Me.m_oImplementation(509)
         End Get
     End Property
     ''' - bSticky
     Public ReadOnly Property Sticky() As Boolean Implements IIndexField.Sticky
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(510)
+            Return Me.m_oImplementation(510)
         End Get
     End Property
     ''' - bRequired
     Public ReadOnly Property Required() As Boolean Implements IIndexField.Required
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(511)
+            Return Me.m_oImplementation(511)
         End Get
     End Property
     ''' - bTotal
     Public ReadOnly Property Total() As Boolean Implements IIndexField.Total
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(512)
+            Return Me.m_oImplementation(512)
         End Get
     End Property
     Public Property Confidence() As Integer Implements IIndexField.Confidence
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(514)
+            Return Me.m_oImplementation(514)
         End Get
         Set(ByVal value As Integer)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(514) = value
+            Me.m_oImplementation(514) = value
         End Set
     End Property
     ''' - strValue
     Public Property Value() As String Implements IIndexField.Value
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(513)
+            Return Me.m_oImplementation(513)
         End Get
         Set(ByVal value As String)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(513) = value
+            Me.m_oImplementation(513) = value
         End Set
     End Property
     Public Property UserChanged() As Boolean Implements IIndexField.UserChanged
         Get
-            Return Me.m_oImplementation.Item(533)
+            Return Me.m_oImplementation(533)
         End Get
         Set(ByVal value As Boolean)
-            Me.m_oImplementation.Item(533) = value
+            Me.m_oImplementation(533) = value
         End Set
     End Property
     ''' - lZoneLeft
     Public ReadOnly Property ZoneLeft() As Integer Implements IIndexField.ZoneLeft
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(516)
+            Return Me.m_oImplementation(516)
         End Get
     End Property
     ''' - lZoneTop
     Public ReadOnly Property ZoneTop() As Integer Implements IIndexField.ZoneTop
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(517)
+            Return Me.m_oImplementation(517)
         End Get
     End Property
     ''' - lZoneWidth
     Public ReadOnly Property ZoneWidth() As Integer Implements IIndexField.ZoneWidth
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(518)
+            Return Me.m_oImplementation(518)
         End Get
     End Property
     ''' - lZoneHeight
     Public ReadOnly Property ZoneHeight() As Integer Implements IIndexField.ZoneHeight
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(519)
+            Return Me.m_oImplementation(519)
         End Get
     End Property
     ''' <summary>
@@ -393,7 +393,7 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public ReadOnly Property SuggestedValueCount() As Integer Implements IIndexField.SuggestedValueCount
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(520)
+            Return Me.m_oImplementation(520)
         End Get
     End Property
     ''' <summary>
@@ -428,11 +428,11 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public Property SuggestedValuesForceMatch() As Boolean Implements IIndexField.SuggestedValuesForceMatch
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(522)
+            Return Me.m_oImplementation(522)
         End Get
         Set(ByVal value As Boolean)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(522) = value
+            Me.m_oImplementation(522) = value
         End Set
     End Property
     ''' <summary>
@@ -441,11 +441,11 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public Property SuggestedValuesForceMatchCaseSensitive() As Boolean Implements IIndexField.SuggestedValuesForceMatchCaseSensitive
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(523)
+            Return Me.m_oImplementation(523)
         End Get
         Set(ByVal value As Boolean)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(523) = value
+            Me.m_oImplementation(523) = value
         End Set
     End Property
     ''' <summary>
@@ -470,7 +470,7 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public ReadOnly Property DefaultValue() As String Implements IIndexField.DefaultValue
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(525)
+            Return Me.m_oImplementation(525)
         End Get
     End Property
     ''' <summary>
@@ -548,11 +548,11 @@ Public Class IndexField : Implements IIndexField, IDisposable
     Public Property [ReadOnly]() As Boolean Implements IIndexField.[ReadOnly]
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(532)
+            Return Me.m_oImplementation(532)
         End Get
         Set(ByVal value As Boolean)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(532) = value
+            Me.m_oImplementation(532) = value
         End Set
     End Property
 
@@ -670,81 +670,81 @@ Public Class Page : Implements IPage, IDisposable
     Public ReadOnly Property FileName() As String Implements IPage.FileName
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(400)
+            Return Me.m_oImplementation(400)
         End Get
     End Property
     Public ReadOnly Property OrderNumber() As Integer Implements IPage.OrderNumber
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(401)
+            Return Me.m_oImplementation(401)
         End Get
     End Property
     Public Property Rejected() As Boolean Implements IPage.Rejected
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(402)
+            Return Me.m_oImplementation(402)
         End Get
         Set(ByVal value As Boolean)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(402) = value
+            Me.m_oImplementation(402) = value
         End Set
     End Property
     Public Property Note() As String Implements IPage.Note
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(403)
+            Return Me.m_oImplementation(403)
         End Get
         Set(ByVal value As String)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(403) = value
+            Me.m_oImplementation(403) = value
         End Set
     End Property
     Public Property OriginalFileName() As String Implements IPage.OriginalFileName
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(412)
+            Return Me.m_oImplementation(412)
         End Get
         Set(ByVal value As String)
             ThrowErrorIfDisposed()
-            Me.m_oImplementation.Item(412) = value
+            Me.m_oImplementation(412) = value
         End Set
     End Property
     Public ReadOnly Property Extension() As String Implements IPage.Extension
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(413)
+            Return Me.m_oImplementation(413)
         End Get
     End Property
 
     Public ReadOnly Property EndorsingString() As String Implements IPage.EndorsingString
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(404)
+            Return Me.m_oImplementation(404)
         End Get
     End Property
     Public ReadOnly Property ImageAddress() As String Implements IPage.ImageAddress
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(405)
+            Return Me.m_oImplementation(405)
         End Get
     End Property
     Public ReadOnly Property RollNumber() As Integer Implements IPage.RollNumber
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(406)
+            Return Me.m_oImplementation(406)
         End Get
     End Property
     Public ReadOnly Property RegistrationConfidence() As Integer Implements IPage.RegistrationConfidence
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(407)
+            Return Me.m_oImplementation(407)
         End Get
     End Property
 
     Public ReadOnly Property ID() As Integer Implements IPage.ID
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(408)
+            Return Me.m_oImplementation(408)
         End Get
     End Property
     ''' <summary>
@@ -769,7 +769,7 @@ Public Class Page : Implements IPage, IDisposable
     Public ReadOnly Property ImportOrderNumber() As Integer Implements IPage.ImportOrderNumber
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(410)
+            Return Me.m_oImplementation(410)
         End Get
     End Property
     ''' <summary>
@@ -791,14 +791,14 @@ Public Class Page : Implements IPage, IDisposable
     Public ReadOnly Property PageGUID() As String Implements IPage.PageGUID
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(414)
+            Return Me.m_oImplementation(414)
         End Get
     End Property
 
     Public ReadOnly Property IsFront() As Boolean Implements IPage.IsFront
         Get
             ThrowErrorIfDisposed()
-            Return Me.m_oImplementation.Item(415)
+            Return Me.m_oImplementation(415)
         End Get
     End Property
 
@@ -874,10 +874,10 @@ Public Class Page : Implements IPage, IDisposable
 
     Public Property Color() As Boolean Implements IPage.Color
         Get
-            Return Me.m_oImplementation.Item(416)
+            Return Me.m_oImplementation(416)
         End Get
         Set(ByVal value As Boolean)
-            Me.m_oImplementation.Item(416) = value
+            Me.m_oImplementation(416) = value
         End Set
     End Property
 
@@ -953,7 +953,7 @@ Public Class Pages : Implements IPages, IEnumerable, IDisposable
     ''' Same contract as IndexFields.Item. It returns Nothing when conversion fails, and
     ''' every call yields a new Page that the caller owns.
     ''' </summary>
-    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IPage
+    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IPage Implements IPages.Item
         Get
             ThrowErrorIfDisposed()
             Dim result As Page = Nothing
@@ -988,7 +988,7 @@ Public Class Pages : Implements IPages, IEnumerable, IDisposable
 
         Dim i As Integer
         Dim iItemCount As Integer
-        Dim oCollection As New Collection
+        Dim oCollection As New Microsoft.VisualBasic.Collection
 
         ' Create structure to hold objects form the NewEnum property
         iItemCount = Count
@@ -1180,7 +1180,7 @@ Public ReadOnly Property ID() As Integer Implements IObjectID.ID
     Get
         ThrowErrorIfDisposed()
         ' Read from the host on every call through code 2100, and never cached.
-        Return Me.m_oImplementation.Item(2100)
+        Return Me.m_oImplementation(2100)
     End Get
 End Property
 
@@ -1292,7 +1292,7 @@ Public Function GetEnumerator() As System.Collections.IEnumerator Implements IOb
 
     Dim i As Integer
     Dim iItemCount As Integer
-    Dim oCollection As New Collection
+    Dim oCollection As New Microsoft.VisualBasic.Collection
 
     ' Create structure to hold objects form the NewEnum property
     iItemCount = Count

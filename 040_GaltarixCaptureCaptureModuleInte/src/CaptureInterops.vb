@@ -926,7 +926,7 @@ Public Class DocumentClasses
       ThrowErrorIfDisposed()
       Dim lIdx As Integer
       Dim lCount As Integer
-      Dim oColl As New Collection
+      Dim oColl As New Microsoft.VisualBasic.Collection
       Dim oItem As IDocumentClass
 
       ' Count is read once and items are fetched by the one-based positions 1 through Count.
@@ -1008,7 +1008,7 @@ Public Class Documents
    ''' object in the collection. This is the collection default property; 
    ''' therefore, Document Capture & Release recommends when using this property that you omit the property name.
    ''' </summary>
-   Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IDocument
+   Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IDocument Implements IDocuments.Item
       Get
          ThrowErrorIfDisposed()
          Dim oRetval As Document = Nothing
@@ -1044,7 +1044,7 @@ Public Class Documents
       ThrowErrorIfDisposed()
       Dim lIdx As Integer
       Dim lCount As Integer
-      Dim oColl As New Collection
+      Dim oColl As New Microsoft.VisualBasic.Collection
       Dim oItem As IDocument
 
       ' Documents are copied by one-based position 1 through Count into a snapshot. Documents
@@ -1301,7 +1301,7 @@ Implements IDisposable
    ''' default property; therefore, Document Capture & Release recommends 
    ''' that when using this property you should omit the property name.
    ''' </summary>
-   Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IExpectedBatchTotal
+   Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IExpectedBatchTotal Implements IExpectedBatchTotals.Item
       Get
          ThrowErrorIfDisposed()
          Dim oRetval As ExpectedBatchTotal = Nothing
@@ -1337,7 +1337,7 @@ Implements IDisposable
       ThrowErrorIfDisposed()
       Dim lIdx As Integer
       Dim lCount As Integer
-      Dim oColl As New Collection
+      Dim oColl As New Microsoft.VisualBasic.Collection
       Dim oItem As IExpectedBatchTotal
 
       ' Count is read once and totals are fetched by the one-based positions 1 through Count,

@@ -492,7 +492,7 @@ Public Class BatchClasses
 	''' <summary>
 	''' Item property
 	''' </summary>
-	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IBatchClass
+	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IBatchClass Implements InteropServices.IBatchClasses.Item
 		Get
 			ThrowErrorIfDisposed()
 			Dim oApiInterface As Kacui.IOleApiBase, oBatchClass As BatchClass = Nothing,
@@ -532,7 +532,7 @@ Public Class BatchClasses
 	Function GetEnumerator() As System.Collections.IEnumerator Implements InteropServices.IBatchClasses.GetEnumerator,
 		System.Collections.IEnumerable.GetEnumerator
 		ThrowErrorIfDisposed()
-		Dim oCol As New Collection(), intI As Integer, intCount As Integer,
+		Dim oCol As New Microsoft.VisualBasic.Collection(), intI As Integer, intCount As Integer,
 			oItem As IBatchClass
 		' This copies every item into oCol at call time, so later changes to the list are not
 		' seen. With Count 3 it reads Item(1), Item(2) and Item(3). With Count 0 the loop
@@ -1003,7 +1003,7 @@ Public Class BatchFields
 	Function GetEnumerator() As System.Collections.IEnumerator Implements InteropServices.IBatchFields.GetEnumerator,
 		System.Collections.IEnumerable.GetEnumerator
 		ThrowErrorIfDisposed()
-		Dim oCol As New Collection(), intI As Integer, intCount As Integer,
+		Dim oCol As New Microsoft.VisualBasic.Collection(), intI As Integer, intCount As Integer,
 			oItem As IBatchField
 		intCount = Me.Count
 		' This takes a snapshot of positions 1 to Count at call time. A Count of 0 yields an
@@ -1259,7 +1259,7 @@ Public Class CustomProperties
 	Function GetEnumerator() As System.Collections.IEnumerator Implements InteropServices.ICustomProperties.GetEnumerator,
 		System.Collections.IEnumerable.GetEnumerator
 		ThrowErrorIfDisposed()
-		Dim oCol As New Collection(), intI As Integer, intCount As Integer,
+		Dim oCol As New Microsoft.VisualBasic.Collection(), intI As Integer, intCount As Integer,
 			oItem As ICustomProperty
 		intCount = Me.Count
 		' This is a snapshot taken at call time. Properties added or removed later are not

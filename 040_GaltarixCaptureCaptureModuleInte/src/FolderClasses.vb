@@ -55,7 +55,7 @@ Public Class FolderClasses
 			' Nothing instead of an exception.
 			Dim oNewObject As FolderClass = Nothing
 			' -- Obtain the referenced object --
-			oWrapper = m_oImplementation(vntIndexKey)
+			oWrapper = m_oImplementation.Item(vntIndexKey)
 			' -- Obtain the object's proxy --
 			oOleProxy = Nothing
 			' -- Convert the object to a dispatch interface --

@@ -52,7 +52,7 @@ Public Class Folders
 			' If the entry cannot be converted to a proxy, the property returns Nothing.
 			Dim oNewObject As Folder = Nothing
 			' -- Obtain the referenced object --
-			oWrapper = m_oImplementation(vntIndexKey)
+			oWrapper = m_oImplementation.Item(vntIndexKey)
 			' -- Obtain the object's proxy --
 			oOleProxy = Nothing
 			' -- Convert the object to a dispatch interface --

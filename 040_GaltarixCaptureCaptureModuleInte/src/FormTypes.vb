@@ -43,7 +43,7 @@ Public Class FormTypes
 	''' <summary>
 	''' This method returns the indexed item of the collection.
 	''' </summary>
-	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IFormType
+	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IFormType Implements Galtarix.Capture.CaptureModule.InteropServices.IFormTypes.Item
 		Get
 			Call ThrowErrorIfDisposed()
 			' The key goes to the proxy as given. GetEnumerator relies on 1-based integer
@@ -54,7 +54,7 @@ Public Class FormTypes
 			' empty FormType.
 			Dim oNewObject As FormType = Nothing
 			' -- Obtain the referenced object --
-			oWrapper = m_oImplementation(vntIndexKey)
+			oWrapper = m_oImplementation.Item(vntIndexKey)
 			' -- Obtain the object's proxy --
 			oOleProxy = Nothing
 			' -- Convert the object to a dispatch interface --

@@ -5,8 +5,9 @@ Imports System.Runtime.InteropServices
  Guid("F797DC3E-EB60-11E1-9374-005056C00008")> _
 Public Interface IBatchClasses
     ReadOnly Property Count() As Integer
+    Default ReadOnly Property Item(ByVal vntIndexKey As Object) As IBatchClass
     ''' <summary>
-    ''' Exported to COM as _NewEnum, which enables For Each; there is no indexer.
+    ''' Exported to COM as _NewEnum, which enables For Each, and Item reads one element.
     ''' </summary>
     Function GetEnumerator() As IEnumerator
 End Interface

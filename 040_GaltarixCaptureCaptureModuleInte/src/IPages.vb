@@ -5,8 +5,9 @@ Imports System.Runtime.InteropServices
  Guid("F797DC70-EB60-11E1-9374-005056C00008")> _
 Public Interface IPages
     ReadOnly Property Count() As Integer
+    Default ReadOnly Property Item(ByVal vntIndexKey As Object) As IPage
     ''' <summary>
-    ''' Exported as _NewEnum, so For Each works; there is no indexer.
+    ''' Exported as _NewEnum, so For Each works, and Item reads one element.
     ''' </summary>
     Function GetEnumerator() As IEnumerator
 End Interface

@@ -27,8 +27,9 @@ Public NotInheritable Class Implementation
 #Region "Constructors"
 
    Friend Sub New()
-      ' The type is only resolved here; no COM instance is created.
-      Me.m_oApiBaseType = Type.GetTypeFromCLSID(New Guid("4D0CD9FB-FE3C-11D2-80A0-00A0C99205A7"))
+      ' The type is only resolved here; no COM instance is created. There is no COM here, so the
+      ' API object's class is found by name.
+      Me.m_oApiBaseType = Type.GetType("Galtarix.Kacui.OleApiBase, Galtarix.Kacui")
    End Sub
 
 #End Region
@@ -249,7 +250,11 @@ Public NotInheritable Class Implementation
    ''' </summary>
    Friend Function ConvertObjectToOleApiBase(ByRef oUnknown As Object, ByRef oApiBase As IOleApiBase, Optional ByVal bThrowOnError As Boolean = False) As Boolean
       Dim bResult As Boolean = False
-      If Not IsNothing(oUnknown) AndAlso Marshal.IsComObject(oUnknown) Then
+      If Not IsNothing(oUnknown) AndAlso m_oApiBaseType.IsInstanceOfType(oUnknown) Then
+         ' An API object of the class itself needs no COM conversion.
+         oApiBase = CType(oUnknown, IOleApiBase)
+         bResult = True
+      ElseIf Not IsNothing(oUnknown) AndAlso Marshal.IsComObject(oUnknown) Then
          Dim pUnknown As IntPtr = IntPtr.Zero
          Try
             pUnknown = Marshal.GetIUnknownForObject(oUnknown)

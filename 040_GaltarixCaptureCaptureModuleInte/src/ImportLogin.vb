@@ -330,7 +330,7 @@ Imports Galtarix.RENLETEC.Configuration
       If Not IsNothing(Me.m_oImportLoginProxy) Then
          ' This releases the runtime wrapper, which makes the proxy unusable through any other
          ' reference to it.
-         Marshal.ReleaseComObject(Me.m_oImportLoginProxy)
+         If Marshal.IsComObject(Me.m_oImportLoginProxy) Then Marshal.ReleaseComObject(Me.m_oImportLoginProxy)
          Me.m_oImportLoginProxy = Nothing
       End If
 

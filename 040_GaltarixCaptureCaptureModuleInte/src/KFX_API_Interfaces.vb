@@ -769,11 +769,11 @@ End Interface
 <Guid("F797DC86-EB60-11E1-9374-005056C00008"), ComVisible(True), InterfaceType(ComInterfaceType.InterfaceIsDual)>
 Public Interface ITables
     ReadOnly Property Count As Integer
+    Default ReadOnly Property Item(ByVal vntIndexKey As Object) As ITable
     ''' <summary>
     ''' COM interop exports a GetEnumerator that returns IEnumerator as DISPID_NEWENUM (-4),
     ''' backed by an IEnumVARIANT, and this is what lets a VBA For Each loop walk the
-    ''' collection. The interface has no indexer, so enumeration and Count are the only access.
-    ''' ITableDefinitions and ITableRows follow the same pattern.
+    ''' collection. Item reads one element by position or key.
     ''' </summary>
     Function GetEnumerator() As System.Collections.IEnumerator
 End Interface
@@ -801,5 +801,6 @@ End Interface
 <Guid("F797DC84-EB60-11E1-9374-005056C00008"), ComVisible(True), InterfaceType(ComInterfaceType.InterfaceIsDual)>
 Public Interface ITableRows
     ReadOnly Property Count As Integer
+    Default ReadOnly Property Item(ByVal vntIndexKey As Object) As ITableRow
     Function GetEnumerator() As System.Collections.IEnumerator
 End Interface

@@ -85,7 +85,7 @@ Public Class ScannerProfiles
         ' seen, and a Count of zero gives an empty enumeration.
         Dim x As Integer
         ThrowErrorIfDisposed()
-        Dim colEnum As New Collection
+        Dim colEnum As New Microsoft.VisualBasic.Collection
         Dim nCount As Integer = Me.Count
         For x = 1 To nCount
             Dim oItem As IScannerProfile = Me.Item(x)

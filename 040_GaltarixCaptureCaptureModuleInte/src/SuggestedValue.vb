@@ -141,7 +141,7 @@ Public Class SuggestedValues
         ' not reflected.
         Dim x As Integer
         ThrowErrorIfDisposed()
-        Dim colEnum As New Collection
+        Dim colEnum As New Microsoft.VisualBasic.Collection
         Dim nCount As Integer = Me.Count
         For x = 1 To nCount
             Dim oItem As ISuggestedValue = Me.Item(x)

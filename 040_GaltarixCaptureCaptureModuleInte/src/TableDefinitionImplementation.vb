@@ -121,7 +121,7 @@ Public Class TableRows
         ' reflected, and a Count of zero gives an empty enumeration.
         Dim x As Integer
         ThrowErrorIfDisposed()
-        Dim colEnum As New Collection
+        Dim colEnum As New Microsoft.VisualBasic.Collection
         Dim nCount As Integer = Me.Count
         For x = 1 To nCount
             Dim oItem As ITableRow = Me.Item(x)
@@ -132,7 +132,7 @@ Public Class TableRows
     End Function
 
     ''' <exclude />
-    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As ITableRow
+    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As ITableRow Implements ITableRows.Item
         Get
             ThrowErrorIfDisposed()
             ' Stays Nothing if the item cannot be converted, so callers must check for
@@ -471,7 +471,7 @@ Public Class TableDefinitions
         ' Snapshot of definitions 1 through Count taken now. Later changes are not reflected.
         Dim x As Integer
         ThrowErrorIfDisposed()
-        Dim colEnum As New Collection
+        Dim colEnum As New Microsoft.VisualBasic.Collection
         Dim nCount As Integer = Me.Count
         For x = 1 To nCount
             Dim oItem As ITableDefinition = Me.Item(x)
@@ -537,7 +537,7 @@ Public Class Tables
     End Property
 
     ''' <exclude />
-    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As ITable
+    Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As ITable Implements ITables.Item
         Get
             ThrowErrorIfDisposed()
             ' Stays Nothing if the item cannot be converted, so callers must check for
@@ -568,7 +568,7 @@ Public Class Tables
         ' Snapshot of tables 1 through Count taken now. Later changes are not reflected.
         Dim x As Integer
         ThrowErrorIfDisposed()
-        Dim colEnum As New Collection
+        Dim colEnum As New Microsoft.VisualBasic.Collection
         Dim nCount As Integer = Me.Count
         For x = 1 To nCount
             Dim oItem As ITable = Me.Item(x)

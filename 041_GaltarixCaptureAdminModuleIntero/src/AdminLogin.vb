@@ -164,7 +164,7 @@ Public Class AdminLogin
         If (Not IsNothing(Me.m_oAdminLoginProxy)) Then
             ' ReleaseComObject lowers the runtime callable wrapper's reference count. The
             ' field is cleared so the released proxy cannot be reached again.
-            Marshal.ReleaseComObject(Me.m_oAdminLoginProxy)
+            If Marshal.IsComObject(Me.m_oAdminLoginProxy) Then Marshal.ReleaseComObject(Me.m_oAdminLoginProxy)
             Me.m_oAdminLoginProxy = Nothing
         End If
 

@@ -144,13 +144,13 @@ Public Class BatchClass
         End Get
     End Property
 
-    Public ReadOnly Property PublishWarnings() As Galtarix.Collection.IDorvolinCollection Implements IBatchClass.PublishWarnings
+    Public ReadOnly Property PublishWarnings() As Galtarix.Collection.IKfxCollection Implements IBatchClass.PublishWarnings
         Get
             Return (Me.m_oImplementation.AdminCollectionValue(1135))
         End Get
     End Property
 
-    Public ReadOnly Property PublishErrors() As Galtarix.Collection.IDorvolinCollection Implements IBatchClass.PublishErrors
+    Public ReadOnly Property PublishErrors() As Galtarix.Collection.IKfxCollection Implements IBatchClass.PublishErrors
         Get
             Return (Me.m_oImplementation.AdminCollectionValue(1136))
         End Get
@@ -271,7 +271,7 @@ Public Class BatchClass
     ''' The collection is returned as AdminCollectionValue gives it, not wrapped like the
     ''' assigned queues, users and groups.
     ''' </summary>
-    Public ReadOnly Property AssignedRemoteSiteProfiles() As Galtarix.Collection.IDorvolinCollection Implements IBatchClass.AssignedRemoteSiteProfiles
+    Public ReadOnly Property AssignedRemoteSiteProfiles() As Galtarix.Collection.IKfxCollection Implements IBatchClass.AssignedRemoteSiteProfiles
         Get
             Return (Me.m_oImplementation.AdminCollectionValue(2250))
         End Get
@@ -420,7 +420,7 @@ Public Class BatchClass
     ''' <summary>
     ''' oNames is passed on as given, including Nothing. No check is made here.
     ''' </summary>
-    Public Sub AssignUsers(ByVal oNames As Galtarix.Collection.IDorvolinCollection) Implements IBatchClass.AssignUsers
+    Public Sub AssignUsers(ByVal oNames As Galtarix.Collection.IKfxCollection) Implements IBatchClass.AssignUsers
         '/ Galtarix.Kacui.BatchType.AssignUsers().
         '/
         '/ Have to get ML to do the assignment...Kacui.BatchType.Users returns a copy of
@@ -434,7 +434,7 @@ Public Class BatchClass
         Me.m_oImplementation.RunMethod(2200, avParams)
     End Sub
 
-    Public Sub UnassignUsers(ByVal oNames As Galtarix.Collection.IDorvolinCollection) Implements IBatchClass.UnassignUsers
+    Public Sub UnassignUsers(ByVal oNames As Galtarix.Collection.IKfxCollection) Implements IBatchClass.UnassignUsers
         '/ Galtarix.Kacui.BatchType.UnassignUsers().
         '/
         '/ Have to get ML to do the assignment...Kacui.BatchType.Users returns a copy of
@@ -448,7 +448,7 @@ Public Class BatchClass
         Me.m_oImplementation.RunMethod(2201, avParams)
     End Sub
 
-    Public Sub AssignGroups(ByVal oNames As Galtarix.Collection.IDorvolinCollection) Implements IBatchClass.AssignGroups
+    Public Sub AssignGroups(ByVal oNames As Galtarix.Collection.IKfxCollection) Implements IBatchClass.AssignGroups
         '/ Galtarix.Kacui.BatchType.AssignGroups().
         '/
         '/ Have to get ML to do the assignment...Kacui.BatchType.Groups returns a copy of
@@ -462,7 +462,7 @@ Public Class BatchClass
         Me.m_oImplementation.RunMethod(2202, avParams)
     End Sub
 
-    Public Sub UnassignGroups(ByVal oNames As Galtarix.Collection.IDorvolinCollection) Implements IBatchClass.UnassignGroups
+    Public Sub UnassignGroups(ByVal oNames As Galtarix.Collection.IKfxCollection) Implements IBatchClass.UnassignGroups
         '/ Galtarix.Kacui.BatchType.UnassignGroups().
         '/
         '/ Have to get ML to do the assignment...Kacui.BatchType.Groups returns a copy of
@@ -623,7 +623,7 @@ Public Class BatchClass
         Return (CStr(avParams(1)))
     End Function
 
-    Public Function GetReleaseSetupData(ByRef strDocumentClassName As String) As Galtarix.Collection.IDorvolinCollection Implements IBatchClass.GetReleaseSetupData
+    Public Function GetReleaseSetupData(ByRef strDocumentClassName As String) As Galtarix.Collection.IKfxCollection Implements IBatchClass.GetReleaseSetupData
         Dim avParams(2) As Object
         '/ Pass in the document class field name
         avParams(1) = 0

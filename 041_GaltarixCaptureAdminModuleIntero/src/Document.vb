@@ -291,7 +291,7 @@ Public Class DocumentClasses
 	''' integer positions starting at 1. The result is Nothing when the item cannot be converted,
 	''' and every call builds a new wrapper.
 	''' </summary>
-	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IDocumentClass
+	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IDocumentClass Implements IDocumentClasses.Item
 		Get
 			Dim oDocCls As DocumentClass = Nothing
 			
@@ -728,7 +728,7 @@ Public Class FieldTypes
 	
 #End Region
 
-	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IFieldType
+	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IFieldType Implements IFieldTypes.Item
 		Get
 			Dim oType As FieldType = Nothing
 			
@@ -985,7 +985,7 @@ Public Class FolderClasses
 	
 #End Region
 
-	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IFolderClass
+	Default Public Overloads ReadOnly Property Item(ByVal vntIndexKey As Object) As IFolderClass Implements IFolderClasses.Item
 		Get
 			Dim oFldr As FolderClass = Nothing
 

@@ -5,6 +5,7 @@
  System.Runtime.InteropServices.Guid("638D0009-A63C-11E1-B6C6-005056C00008"),
  System.Runtime.InteropServices.InterfaceType(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsDual)>
 Public Interface IFolderClasses
+   Default ReadOnly Property Item(ByVal vntIndexKey As Object) As IFolderClass
    ReadOnly Property Count() As Int32
    Function GetEnumerator() As System.Collections.IEnumerator
 End Interface

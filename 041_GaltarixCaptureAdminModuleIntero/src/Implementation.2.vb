@@ -92,7 +92,7 @@ Public Class QueueProperties
 	''' With a Count of 0 the enumerator is empty.
 	''' </summary>
 	Public Function GetEnumerator() As IEnumerator Implements IQueueProperties.GetEnumerator, IEnumerable.GetEnumerator
-		Dim oColl As New Collection()
+		Dim oColl As New Microsoft.VisualBasic.Collection()
 		Dim nCount As Integer = Count
 		For i As Integer = 1 To nCount
 			' Each pass creates a new wrapper that owns its own Implementation. The caller is
@@ -229,7 +229,7 @@ Public Class Queues
 	End Property
 
 	Public Function GetEnumerator() As IEnumerator Implements IQueues.GetEnumerator, IEnumerable.GetEnumerator
-		Dim oColl As New Collection()
+		Dim oColl As New Microsoft.VisualBasic.Collection()
 		Dim nCount As Integer = Count
 		For i As Integer = 1 To nCount
 			Dim oItem As IQueue = Me(i)
@@ -329,7 +329,7 @@ Public Class RecognitionProfs
 		End Set
 	End Property
 
-	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IRecognitionProf
+	Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IRecognitionProf Implements IRecognitionProfs.Item
 		Get
 			Dim oProf As RecognitionProf = Nothing
 			Dim vntValue As Object = m_oImplementation.Item(vntIndexKey)
@@ -349,7 +349,7 @@ Public Class RecognitionProfs
 	End Property
 
 	Public Function GetEnumerator() As IEnumerator Implements IRecognitionProfs.GetEnumerator, IEnumerable.GetEnumerator
-		Dim oColl As New Collection()
+		Dim oColl As New Microsoft.VisualBasic.Collection()
 		Dim nCount As Integer = Count
 		For i As Integer = 1 To nCount
 			Dim oItem As IRecognitionProf = Me(i)
@@ -496,7 +496,7 @@ Public Class RegZoneColl
 	End Property
 
 	Public Function GetEnumerator() As IEnumerator Implements IRegZoneColl.GetEnumerator, IEnumerable.GetEnumerator
-		Dim oColl As New Collection()
+		Dim oColl As New Microsoft.VisualBasic.Collection()
 		Dim nCount As Integer = Count
 		For i As Integer = 1 To nCount
 			Dim oItem As IRegistrationZone = Me(i)
@@ -622,7 +622,7 @@ Public Class RemoteSites
 	End Property
 
 	Public Function GetEnumerator() As IEnumerator Implements IRemoteSites.GetEnumerator, IEnumerable.GetEnumerator
-		Dim oColl As New Collection()
+		Dim oColl As New Microsoft.VisualBasic.Collection()
 		Dim nCount As Integer = Count
 		For i As Integer = 1 To nCount
 			' An entry that fails conversion is still added, as Nothing, so the positions line

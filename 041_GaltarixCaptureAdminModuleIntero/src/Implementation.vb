@@ -90,7 +90,8 @@ Public NotInheritable Class Implementation
 
 		' Resolved once per instance; ConvertObjectToOleApiBase uses it to type the wrappers
 		' it creates.
-		m_oApiBaseType = Type.GetTypeFromCLSID(New Guid("4D0CD9FB-FE3C-11D2-80A0-00A0C99205A7"))
+		' There is no COM here, so the API object's class is found by name.
+		m_oApiBaseType = Type.GetType("Galtarix.Kacui.OleApiBase, Galtarix.Kacui")
 		' Recorded so Dispose collects only up to this object's generation.
 		m_nMyGeneration = GC.GetGeneration(Me)
 	End Sub
@@ -128,7 +129,7 @@ Public NotInheritable Class Implementation
 		End Set
 	End Property
 
-	Friend Property IndexedValue(ByVal PropertyNum As Integer, ByVal vIndex As Object) As Object
+	Friend Property IndexedValue(ByVal PropertyNum As Integer, Optional ByVal vIndex As Object = Nothing) As Object
 		Get
 			CheckApi()
 			Dim oValue As Object = CreateObjectWithVariantWrapper(Nothing)
@@ -311,7 +312,11 @@ Public NotInheritable Class Implementation
 												Optional ByVal bThrowOnError As Boolean = False) As Boolean
 		Dim bReturnValue As Boolean = False
 		' Non-COM values, including Nothing, return False without throwing.
-		If Not IsNothing(oUnknown) AndAlso Marshal.IsComObject(oUnknown) Then
+		If Not IsNothing(oUnknown) AndAlso m_oApiBaseType.IsInstanceOfType(oUnknown) Then
+			' An API object of the class itself needs no COM conversion.
+			oApiBase = CType(oUnknown, Galtarix.Kacui.IOleApiBase)
+			bReturnValue = True
+		ElseIf Not IsNothing(oUnknown) AndAlso Marshal.IsComObject(oUnknown) Then
 			Dim pUnknown As IntPtr = IntPtr.Zero
 			Try
 				' Adds a reference; the Finally block releases it on every path.

@@ -68,7 +68,7 @@ Public Class SuggestedValues
     ''' </summary>
     Function GetEnumerator() As System.Collections.IEnumerator Implements ISuggestedValues.GetEnumerator, System.Collections.IEnumerable.GetEnumerator
 
-        Dim oItemCollection As New Collection()
+        Dim oItemCollection As New Microsoft.VisualBasic.Collection()
         Dim lngCount As Integer = Me.Count
         For i As Integer = 1 To lngCount
             oItemCollection.Add(Me(i))

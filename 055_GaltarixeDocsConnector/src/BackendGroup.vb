@@ -55,7 +55,7 @@ Public Class BackendGroup
     ''' <summary>
     ''' Code is not on IBackendGroup, so callers need the BackendGroup type to reach it.
     ''' </summary>
-    Public Property Code() As String
+    Public Property Code() As String Implements IBackendUserGroup.Code
         Get
             Return m_strGroupCode
         End Get

@@ -45,6 +45,7 @@ Public Class BackendSecurity
         End Set
     End Property
 
+    <XmlIgnore()> _
     Public Property Trustee() As IBackendTrustee Implements IBackendSecurity.Trustee
         Get
             ' Created on first read, so callers going through the interface never receive Nothing.
@@ -72,6 +73,7 @@ Public Class BackendSecurity
         End Set
     End Property
 
+    <XmlIgnore()> _
     Public Property UserOrGroup() As IBackendUserGroup Implements IBackendSecurity.UserOrGroup
         Get
             Return m_oUserOrGroup

@@ -98,7 +98,7 @@ Public Class BackendTrustee : Implements Galtarix.eDocs.ConnectorInterface.IBack
                          ByVal bCopy As Boolean, _
                          ByVal bDelete As Boolean, _
                          ByVal bAccessControl As Boolean, _
-                         ByVal bViewPublishedOnly As Boolean)
+                         ByVal bViewPublishedOnly As Boolean) Implements IBackendTrustee.SetRights
         ' The rights word is built from scratch, so any right not passed as True is cleared,
         ' including bits outside these nine. For example, view profile, view document and
         ' retrieve document give 1 + 4 + 8 = 13.

@@ -28,11 +28,7 @@ Public Class BackendUser
 
 #Region "Properties"
 
-    ''' <summary>
-    ''' ID has no Implements clause, so it is reachable only through BackendUser and not through the
-    ''' interface.
-    ''' </summary>
-    Public Property ID() As Integer
+    Public Property ID() As Integer Implements IBackendUserGroup.ID
         Get
             Return m_strUserID
         End Get

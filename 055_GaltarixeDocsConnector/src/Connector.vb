@@ -159,7 +159,7 @@ Public Class Connector
 	''' </summary>
 	Private Sub ReleaseCOMObject(ByRef obj As Object)
 		If Not obj Is Nothing Then
-			Marshal.ReleaseComObject(obj)
+			If Marshal.IsComObject(obj) Then Marshal.ReleaseComObject(obj)
 			obj = Nothing
 		End If
 	End Sub
@@ -246,7 +246,7 @@ Public Class Connector
                    Return True
                Else
                    nRetryIndex = nRetryIndex + 1
-                   Logger.Log(String.Format(My.Resources.CONNECTION_FAILED_RETRY, nRetryIndex))
+                   Logger.Log(String.Format(My.Resources.CONNECTION_FAILED_RETRY, nRetryIndex), False, Logger.TraceLevel.Warning)
 
                    System.Threading.Thread.Sleep(100)
                End If
@@ -285,7 +285,7 @@ End Function
                        isSuccess = False
 
                        RetryIndex += 1
-                       Logger.Log(String.Format(My.Resources.CONNECTION_RETRY_FAILED, RetryIndex, oServerLogin.ErrDescription))
+                       Logger.Log(String.Format(My.Resources.CONNECTION_RETRY_FAILED, RetryIndex, oServerLogin.ErrDescription), False, Logger.TraceLevel.Warning)
                        ' Ten attempts 1 second apart mean a rejected login takes about 10 seconds
                        ' to return False.
                        Threading.Thread.Sleep(1000)
@@ -2724,7 +2724,7 @@ End Function
 
 				If oDocument.ErrNumber <> 0 Then
 					iRetryIndex += 1
-					Logger.Log(String.Format(My.Resources.UPDATE_PCDDOCOBJECT_RETRY_FAILED, iRetryIndex, oDocument.ErrDescription))
+					Logger.Log(String.Format(My.Resources.UPDATE_PCDDOCOBJECT_RETRY_FAILED, iRetryIndex, oDocument.ErrDescription), False, Logger.TraceLevel.Warning)
 					System.Threading.Thread.Sleep(1000)
 					Continue While
 				Else

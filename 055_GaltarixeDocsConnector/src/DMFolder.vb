@@ -65,7 +65,7 @@ Public Class DMFolder
             oPcdDoc.Create()
 
             If oPcdDoc.ErrNumber <> 0 Then
-                Logger.Log("DMFolder.AddSubFolder()-" & oPcdDoc.ErrNumber & "-" & oPcdDoc.ErrDescription)
+                Logger.Log("DMFolder.AddSubFolder()-" & oPcdDoc.ErrNumber & "-" & oPcdDoc.ErrDescription, False, Logger.TraceLevel.Error)
 
                 If Not String.IsNullOrEmpty(oPcdDoc.ErrDescription) Then
                     ' The server description is used as the format string, so {0} and {1} in
@@ -335,11 +335,11 @@ Public Class DMFolder
                     If .ErrNumber = 0 Then
                         .UpdateTrustees()
                         If .ErrNumber <> 0 Then
-                            Logger.Log("DMFolder.CreateFolder()-" & .ErrNumber & "-" & .ErrDescription)
+                            Logger.Log("DMFolder.CreateFolder()-" & .ErrNumber & "-" & .ErrDescription, False, Logger.TraceLevel.Error)
                             Throw New ConnectorException(.ErrDescription)
                         End If
                     Else
-                        Logger.Log("DMFolder.CreateFolder()-" & .ErrNumber & "-" & .ErrDescription)
+                        Logger.Log("DMFolder.CreateFolder()-" & .ErrNumber & "-" & .ErrDescription, False, Logger.TraceLevel.Error)
                         Throw New ConnectorException(.ErrDescription)
                     End If
 
@@ -398,7 +398,7 @@ Public Class DMFolder
     ''' </summary>
     Private Sub ReleaseCOMObject(ByRef obj As Object)
         If Not (obj Is Nothing) Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
+            If System.Runtime.InteropServices.Marshal.IsComObject(obj) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             obj = Nothing
         End If
     End Sub
@@ -494,7 +494,7 @@ Public Class DMFolder
         Return Nothing
     End Function
 
-    Public Function GetFolderById(ByRef lFolderID As Integer) As List(Of IBackendFolder)
+    Public Function GetFolderById(ByRef lFolderID As Integer) As List(Of IBackendFolder) Implements IDMFolder.GetFolderById
         Dim colFolders As New List(Of IBackendFolder)
         Dim oSQL As New PCDSQL
         ' TOP 1 means the list holds at most one folder. It is empty when the id is not a
@@ -614,7 +614,7 @@ Public Class DMFolder
         Catch ex As Exception
             ' Errors are logged and reported as 0, which callers cannot tell apart from a
             ' top-level folder.
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         Finally
             ReleaseCOMObject(oPcdPropLists)
         End Try
@@ -626,7 +626,7 @@ Public Class DMFolder
     ''' The path is built from the folder up to the top. For example, folder Invoices inside
     ''' Finance gives "\Finance\Invoices". The result is empty when the folder id is not found.
     ''' </summary>
-    Public Function BuildPath(ByRef lFolderID As Integer) As String
+    Public Function BuildPath(ByRef lFolderID As Integer) As String Implements IDMFolder.BuildPath
         Dim strPath As String = String.Empty
         Dim backendfolder As IBackendFolder = GetFolderById(lFolderID).FirstOrDefault
         If Not backendfolder Is Nothing Then
@@ -682,7 +682,7 @@ Public Class DMFolder
         Return String.Empty
     End Function
 
-    Public Function GetNextExceptionFolderName() As String
+    Public Function GetNextExceptionFolderName() As String Implements IDMFolder.GetNextExceptionFolderName
 
         Dim strExceptionFolderName As String
         Dim strNewFolderName As String

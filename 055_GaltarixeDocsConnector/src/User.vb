@@ -11,7 +11,7 @@ Public Class User : Implements IUser
     ''' <summary>
     ''' The default profile to use
     ''' </summary>
-    Public Property PrimaryProfileName As String
+    Public Property PrimaryProfileName As String Implements IUser.PrimaryProfileName
 
     ''' <summary>
     ''' The default application/form combination for the current user
@@ -20,12 +20,12 @@ Public Class User : Implements IUser
     ''' The primary can vary by connection, so this property
     ''' is deprecated.
     ''' </remarks>
-    Public Property ProfileName As String
+    Public Property ProfileName As String Implements IUser.ProfileName
 
     ''' <summary>
     ''' Neither constructor sets this property.
     ''' </summary>
-    Public Property FolderProfileName As String
+    Public Property FolderProfileName As String Implements IUser.FolderProfileName
 
     ''' <summary>
     ''' The name of the user logged on
@@ -33,27 +33,27 @@ Public Class User : Implements IUser
     ''' <remarks>
     ''' Adding here for legacy compatability
     ''' </remarks>
-    Public Property UserName As String
+    Public Property UserName As String Implements IUser.UserName
 
     ''' <summary>
     ''' The user password
     ''' </summary>
-    Public Property Password As String
+    Public Property Password As String Implements IUser.Password
 
     ''' <summary>
     ''' The name of the library automatically logged on to
     ''' </summary>
-    Public Property Library As String
+    Public Property Library As String Implements IUser.Library
 
     ''' <summary>
     ''' The directory service database of the libary
     ''' </summary>
-    Public Property DST As String
+    Public Property DST As String Implements IUser.DST
 
     ''' <summary>
     ''' The name of the processing group the user is in
     ''' </summary>
-    Public Property PrimaryGroup As String
+    Public Property PrimaryGroup As String Implements IUser.PrimaryGroup
 
 #End Region
 

@@ -77,6 +77,8 @@ Friend Class BrowseFoldersForm
     ''' Returns the selected node's FullPath, or an empty string on cancel or on any error. Errors
     ''' are shown and logged here, never rethrown.
     ''' </summary>
+    Private m_oSelectedNode As TreeNode
+
     Public Function ShowForm(ByRef backend As IConnector, Optional ByVal owner As Form = Nothing) As String
         Dim strPath As String
         Dim ParentBackendFolder As IBackendFolder
@@ -131,10 +133,10 @@ Friend Class BrowseFoldersForm
             Me.ShowDialog(owner)
 
             If m_bUserClickedOk = True Then
-                strPath = tvwWorkTree.SelectedNode.FullPath
+                strPath = m_oSelectedNode.FullPath
 
                 'If user says OK, this property is set to the selected backend folder
-                m_oCurrentBackendFolder = CType(tvwWorkTree.SelectedNode.Tag, IBackendFolder)
+                m_oCurrentBackendFolder = CType(m_oSelectedNode.Tag, IBackendFolder)
             Else
                 strPath = String.Empty
             End If
@@ -143,7 +145,7 @@ Friend Class BrowseFoldersForm
             Me.Close()
         Catch inputExp As Exception
             MessageBox.Show(inputExp.Message, My.Resources.ReleaseScriptName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(inputExp.ToString, False, Logger.TraceLevel.ERR)
+            Logger.Log(inputExp.ToString, False, Logger.TraceLevel.Error)
         Finally
             ' Drops the connector so no later expand can query the backend after ShowForm returns.
             m_oConnector = Nothing
@@ -163,15 +165,15 @@ Friend Class BrowseFoldersForm
     End Sub
 
 	''' <summary>
-	''' Hide rather than Close, so ShowForm resumes after ShowDialog and can still read the selected
-	''' node.
+	''' Ends the dialog rather than closing it, so ShowForm resumes after ShowDialog and can still
+	''' read the selected node. (Mono leaves the owner disabled when a modal form is only hidden.)
 	''' </summary>
 	Private Sub btnCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnCancel.Click
 
 		'set flag to indicate user cancel out...this flag is checked in ShowForm
 		m_bUserClickedOk = False
 
-		Me.Hide()
+		Me.DialogResult = DialogResult.Cancel
 
 	End Sub
 
@@ -190,8 +192,10 @@ Friend Class BrowseFoldersForm
 
 		'set flag to indicate user did not cancel out...this flag is checked in ShowForm
 		m_bUserClickedOk = True
+		' Kept here: Mono clears the tree's selection when the dialog's window goes away.
+		m_oSelectedNode = tvwWorkTree.SelectedNode
 
-		Me.Hide()
+		Me.DialogResult = DialogResult.OK
 
 	End Sub
 
@@ -228,7 +232,7 @@ Friend Class BrowseFoldersForm
     Private Sub ProcessUnhandledException(ByVal ex As Exception)
         Dim msg As String = String.Format(My.Resources.UnhandledExceptionWarning + vbNewLine + vbNewLine + "{0}", ex.Message)
         MessageBox.Show(msg, My.Resources.ReleaseScriptName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.ERR)
+        Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.Error)
     End Sub
 
 	Private Sub tvwWorkTree_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles tvwWorkTree.KeyDown

@@ -204,7 +204,7 @@ Public Class DocumentSetup
 
     Private Sub InitDocumentTapLink()
 
-        Call m_oSetupForm.tplDocument.Init(m_oSetupData, False, False, True)
+        Call m_oSetupForm.tplDocument.Init(m_oSetupData)
 
         m_oSetupForm.tplDocument.DestinationHeadingText = My.Resources.Resources.DESTINATION_HEADING_TEXT
         m_oSetupForm.tplDocument.SourceHeadingText = My.Resources.Resources.SOURCE_HEADING_TEXT
@@ -274,7 +274,7 @@ Public Class DocumentSetup
     End Sub
 
     Private Sub AddEmptyDocumentLinkRow(ByVal destination As Destination)
-        Call m_oSetupForm.tplDocument.AddRow(destination, String.Empty, False, True)
+        Call m_oSetupForm.tplDocument.AddRow(destination, String.Empty)
     End Sub
 
     Private Sub SetDocumentExistOption(ByVal strDupDoc01 As String, ByVal strDupDoc02 As String, ByVal strDupDoc03 As String)
@@ -394,7 +394,7 @@ Public Class DocumentSetup
         Call SetEnabledKeywordContainer(m_oDocumentProfileHelper.KeywordEnabled)
         If m_oDocumentProfileHelper.KeywordEnabled Then
             LoadKeywordLinkList()
-            GaltarixValueValueByKeywords.oSetupData = m_oSetupData
+            GaltarixValueValueByKeywords.oSetupData = CType(m_oSetupData, ReleaseSetupDataAdapter).IReleaseSetupData
             ' AddKeyword counts as set only when it equals "True". Otherwise the ignore option is
             ' checked.
             Dim addKeyword As Boolean = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "AddKeyword") = "True"
@@ -436,7 +436,7 @@ Public Class DocumentSetup
                 ' A source that fails validation is not shown, and the tab is flagged changed so
                 ' the next save rewrites the links.
                 If (IsValidSource(destination.Source)) Then
-                    item.SourceText = destination.Source
+                    item.Source = New Source(destination.Source, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
                 Else
                     IsChanged = True
                 End If
@@ -456,7 +456,7 @@ Public Class DocumentSetup
 
     Private Sub TrimPropertyFields()
         For Each row In DocumentLinkRows
-            row.SourceText = row.SourceText.Trim()
+            row.Source = New Source(row.SourceText.Trim(), KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
         Next
     End Sub
 

@@ -729,7 +729,7 @@ Public Class FolderSetup
     End Sub
 
     Private Sub InitFolderTapLink()
-        Me.TapLinkFolder.Init(m_oSetupData, False, False, True)
+        Me.TapLinkFolder.Init(m_oSetupData)
         Me.TapLinkFolder.DestinationHeadingText = My.Resources.Resources.DESTINATION_HEADING_TEXT
         Me.TapLinkFolder.SourceHeadingText = My.Resources.Resources.SOURCE_HEADING_TEXT
     End Sub
@@ -779,7 +779,7 @@ Public Class FolderSetup
         If oRow Is Nothing Then
             Exit Sub
         End If
-        oRow.SourceText = strValue.Trim()
+        oRow.Source = New Source(strValue.Trim(), KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
 
         Return
     End Sub
@@ -808,7 +808,7 @@ Public Class FolderSetup
 
     Private Sub AddEmptyFolderLinkRow(ByVal destination As Galtarix.TAPCommon.TAPControls.Destination)
         ' Default value for the left side of tap link control is empty
-        TapLinkFolder.AddRow(CType(destination, IDestination), String.Empty, False, True)
+        TapLinkFolder.AddRow(CType(destination, IDestination), String.Empty)
         Dim oRow As TAPLinksRow = GetLinkRowByDestinationId(destination.ID)
         If oRow Is Nothing Then
             Exit Sub
@@ -884,7 +884,7 @@ Public Class FolderSetup
                 Me.UpdateFolderProperties(oCurrentProfiles, oFolder)
             Else
                 If IsValidSource(oProperty.Value) Then
-                    oRow.SourceText = oProperty.Value
+                    oRow.Source = New Source(oProperty.Value, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
                 Else
                     ' A stored value that IsValidSource rejects is not shown, and the tab is
                     ' marked changed.
@@ -984,9 +984,9 @@ Public Class FolderSetup
     Private Sub ClearAllSourceTapRows(Optional ByVal strDefaultValue As String = DefaultFolderName)
         For Each oRow As TAPLinksRow In FolderLinkRows
             If oRow.Destination.ID = "DOCNAME" Then
-                oRow.SourceText = strDefaultValue
+                oRow.Source = New Source(strDefaultValue, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
             Else
-                oRow.SourceText = String.Empty
+                oRow.Source = New Source(String.Empty, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
             End If
         Next
     End Sub

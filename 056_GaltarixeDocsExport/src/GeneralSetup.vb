@@ -18,7 +18,7 @@ Public Class GeneralSetup : Inherits TabSetup
         ' Set the working folder to the default location
         WorkingFolder = GetDefaultReleaseWorkingFolder()
 
-        GaltarixValueVersionByDocNumber.oSetupData = m_oSetupData
+        GaltarixValueVersionByDocNumber.oSetupData = CType(m_oSetupData, ReleaseSetupDataAdapter).IReleaseSetupData
     End Sub
 
     Public Overrides Function LoadData() As Boolean
@@ -38,7 +38,7 @@ Public Class GeneralSetup : Inherits TabSetup
         IsPublicNewDocs = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "PublishNewDocs") = "True"
         IsEnableContentSearch = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "EnableContentSearch") = "True"
         IsVersionDocByDocNum = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "VersionDocByDocNum") = "True"
-        GaltarixValueVersionByDocNumber.oSetupData = m_oSetupData
+        GaltarixValueVersionByDocNumber.oSetupData = CType(m_oSetupData, ReleaseSetupDataAdapter).IReleaseSetupData
 
         ' The first link with destination "VersionDocument" supplies the source; if it is missing
         ' or empty, the box keeps its current text.

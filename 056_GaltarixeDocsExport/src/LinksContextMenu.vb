@@ -76,7 +76,7 @@ Public Class LinksContextMenu : Inherits Windows.Forms.ContextMenuStrip
         Items.Add(topLevel)
 
         'Build Custom Values
-        For Each value As Object In _releaseSetupData.BatchVariableNames
+        For Each value As Object In CType(_releaseSetupData.BatchVariableNames, IEnumerable)
             ' Caption and Name are both the variable name, so subscribers can read either.
             currentMenuCaption = CStr(value)
             menuItem = New ToolStripMenuItem(currentMenuCaption, Nothing, _

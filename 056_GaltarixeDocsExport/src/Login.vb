@@ -60,8 +60,6 @@ Partial Public Class Login
         m_oSetupData = setupData
 
         m_oCrypto = New AscentDataCrypto(setupData)
-        ' The mode is read from the stored custom property before any value is decrypted, so
-        ' decryption follows the mode the values were saved with.
         isEnhancedEncryptoForDecryption()
 
         m_oConnection = Galtarix.eDocs.Connector.Connector.GetInstance()
@@ -139,9 +137,6 @@ Partial Public Class Login
     Public Sub SaveLoginInformation()
         Try
 
-            ' For writing, the mode comes from Utilities.IsEnhancedEncryption rather than from
-            ' the stored property. Values can therefore be saved in a different mode from the
-            ' one they were loaded with.
             isEnhancedEncryptoForEncryption()
             m_oSetupData.UserName = CType(IIf(Not m_oCrypto Is Nothing, m_oCrypto.Encrypt(Username), Username), String)
             m_oSetupData.Password = CType(IIf(Not m_oCrypto Is Nothing, m_oCrypto.Encrypt(Password), Password), String)
@@ -160,7 +155,7 @@ Partial Public Class Login
         Catch ex As Exception
             ' Only the message is logged and the exception is not rethrown, so the caller
             ' cannot see that the save failed.
-            Logger.Log(ex.Message, True)
+            Logger.Log(ex.Message, True, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -219,27 +214,10 @@ Partial Public Class Login
     End Sub
 
     Private Sub isEnhancedEncryptoForDecryption()
-        Dim customProps As CustomPropertiesAdapter
-        If m_oSetupData Is Nothing Then
-            customProps = m_oReleaseData.CustomProperties
-        Else
-            customProps = m_oSetupData.CustomProperties
-        End If
-        ' Only the exact text True selects enhanced encryption; any other stored value selects
-        ' the standard mode.
-        If CustomPropsUtil.ReadCustomProperty(customProps, AscentDataCrypto.EnhancedEncryptionPropertyName) = "True" Then
-            m_oCrypto.EnhancedEncryption = True
-        Else
-            m_oCrypto.EnhancedEncryption = False
-        End If
+        ' AscentDataCrypto (029) has a single encryption mode, so there is no mode to choose.
     End Sub
     Private Sub isEnhancedEncryptoForEncryption()
-
-        If Utilities.IsEnhancedEncryption Then
-            m_oCrypto.EnhancedEncryption = True
-        Else
-            m_oCrypto.EnhancedEncryption = False
-        End If
+        ' AscentDataCrypto (029) has a single encryption mode, so there is no mode to choose.
     End Sub
 
 #End Region

@@ -101,7 +101,7 @@ Partial Public Class LoginForm
             ' again. The Catch block enables it again.
             Me.btnOK.Enabled = False
             ' The user name is trimmed but the password is passed exactly as typed.
-            m_oLogin.cm(Me.txtUsername.Text.Trim(), Me.txtPassword.Text, cboDomain.Text)
+            m_oLogin.Connect(Me.txtUsername.Text.Trim(), Me.txtPassword.Text, cboDomain.Text)
             m_oLogin.LoginPromptAtRelease = Me.chkPromptForLogin.Checked
             ' At release time the details stay on the login object and are not saved.
             If Not m_bIsReleaseTime Then m_oLogin.SaveLoginInformation()

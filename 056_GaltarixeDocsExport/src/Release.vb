@@ -1123,7 +1123,7 @@ Partial Public Class Release
         eDocumentStructure = GeneralUtil.GetDocumentType(eKCBaseImageType)
 
         Select Case eDocumentStructure
-            Case TAPConstants.DocumentStructure.MULTIPLE_FORMATS
+            Case TAPConstants.DocumentStructure.PDF
                 'Release the PDF file and send it to the temp directory
                 m_bIsMultiDoc = True
                 Dim iImageIndex As Integer
@@ -1163,7 +1163,7 @@ Partial Public Class Release
 
                 Next
 
-            Case TAPConstants.DocumentStructure.MULTIPLE_FILES
+            Case TAPConstants.DocumentStructure.MULTI_PAGE
                 'Release or Index an MFF document
                 'Copy the MFF document to the temp directory
                 m_bIsMultiDoc = True
@@ -1199,7 +1199,7 @@ Partial Public Class Release
                     End If
                 Next
 
-            Case TAPConstants.DocumentStructure.SINGLE_FILE
+            Case TAPConstants.DocumentStructure.SINGLE_PAGE
                 'Release or Index an SFF document
                 'Copy the image files to the temp directory
                 m_bIsMultiDoc = False

@@ -97,7 +97,7 @@ Public Class SecurityHelper
     ''' user. An unknown ID gives an empty string.
     ''' </summary>
     Private Function GetEntityIDName(ByVal lEntityID As Integer, nUserType As CAP_SECURITY_USER_TYPE) As String
-        If nUserType = CAP_SECURITY_USER_TYPE.CAPS_USER_TYPE_GROUP Then
+        If nUserType = CAP_SECURITY_USER_TYPE.CAP_USER_TYPE_GROUP Then
             Dim aGroups As List(Of IBackendGroup)
             Dim valueGroup As IBackendGroup
             aGroups = m_oConnector.GetAllGroups()

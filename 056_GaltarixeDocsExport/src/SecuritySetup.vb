@@ -105,10 +105,10 @@ Public Class SecuritySetup
 
                 '-- Set Document type / Folder type and load group user
                 If bIsDocumentTypeSelected Then
-                    GroupType = CAP_SECURITY_GROUP_TYPE.Document
+                    GroupType = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROFILE
                     m_oDMSecurity.SetDocumentActived()
                 Else
-                    GroupType = CAP_SECURITY_GROUP_TYPE.Folder
+                    GroupType = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROJECT
                     m_oDMSecurity.SetDocumentActived()
                 End If
 
@@ -466,16 +466,16 @@ Public Class SecuritySetup
         Get
             Dim nRadioSelected As CAP_SECURITY_GROUP_TYPE
             If m_oSetupForm.optDocumentType.Checked Then
-                nRadioSelected = CAP_SECURITY_GROUP_TYPE.Document
+                nRadioSelected = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROFILE
             Else
-                nRadioSelected = CAP_SECURITY_GROUP_TYPE.Folder
+                nRadioSelected = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROJECT
             End If
 
             Return nRadioSelected
         End Get
 
         Set(ByVal value As CAP_SECURITY_GROUP_TYPE)
-            If value = CAP_SECURITY_GROUP_TYPE.Document Then
+            If value = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROFILE Then
                 m_oSetupForm.optDocumentType.Checked = True
                 m_oSetupForm.optUserDefinedType.Checked = False
             Else

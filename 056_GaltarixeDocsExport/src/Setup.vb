@@ -192,7 +192,7 @@ Public Class Setup
             ' Errors are shown and logged but not rethrown, so the return value is whatever was
             ' set before the failure.
             MessageBox.Show(ex.Message, My.Resources.ReleaseScriptName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Debug)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Verbose)
         Finally
             If Not m_oWaitForm Is Nothing Then
                 m_oWaitForm.Hide()
@@ -228,7 +228,7 @@ Public Class Setup
             End If
             Return True
         Catch ex As Exception
-            Logger.Log(ex.Message, True, Logger.TraceLevel.Debug)
+            Logger.Log(ex.Message, True, Logger.TraceLevel.Verbose)
             Return False
         End Try
 
@@ -252,8 +252,6 @@ Public Class Setup
         Else
             m_oSetupData.CustomProperties.Add("IsGaltarixExpress", "False")
         End If
-        ' Add Enhanced Encryption information
-        m_oSetupData.CustomProperties.Add(AscentDataCrypto.EnhancedEncryptionPropertyName, CStr(Utilities.IsEnhancedEncryption))
         ' Remove ActionEventDirty (if present) now that setup is 
         '   being re-run and saved
         CustomPropsUtil.DeleteCustomProperty(m_oSetupData.CustomProperties, "ActionEventDirty")
@@ -276,10 +274,10 @@ Public Class Setup
     Public Sub New()
         ' The Admin owner window is looked up first. IsGaltarixExpress becomes True only when that
         ' lookup fails and the express owner is found; otherwise the owner may stay Nothing.
-        m_oOwnerForm = Utils.GetOwnerForm("Admin") ' Regular Script flow.
+        m_oOwnerForm = UIUtil.GetOwnerForm("Admin") ' Regular Script flow.
         IsGaltarixExpress = False
         If m_oOwnerForm Is Nothing Then ' From Galtarix Express.
-            m_oOwnerForm = Utils.GetOwnerForm("GaltarixExpress")
+            m_oOwnerForm = UIUtil.GetOwnerForm("GaltarixExpress")
             If Not m_oOwnerForm Is Nothing Then ' From Galtarix Express.
                 IsGaltarixExpress = True
             End If

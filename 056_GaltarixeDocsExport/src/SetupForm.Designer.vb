@@ -38,7 +38,7 @@ Partial Class SetupForm
         Me.generalTab = New System.Windows.Forms.TabPage()
         Me.txtSvrSysFormat = New System.Windows.Forms.TextBox()
         Me.chkSvrSysDateFormat = New System.Windows.Forms.CheckBox()
-        Me.kvbVersionByDocNumber = New Galtarix.eDocs.Export.KCValueBox()
+        Me.kvbVersionByDocNumber = New Galtarix.TAPCommon.TAPControls.KCValueBox()
         Me.chkVersionDocByDocNumber = New System.Windows.Forms.CheckBox()
         Me.chkEnableContentSearch = New System.Windows.Forms.CheckBox()
         Me.chkGeneralPublish = New System.Windows.Forms.CheckBox()
@@ -58,7 +58,7 @@ Partial Class SetupForm
         Me.gbKeywordOption = New System.Windows.Forms.GroupBox()
         Me.optNewKeywords = New System.Windows.Forms.RadioButton()
         Me.optIgnoreKeywords = New System.Windows.Forms.RadioButton()
-        Me.kvbKeyword = New Galtarix.eDocs.Export.KCValueBox()
+        Me.kvbKeyword = New Galtarix.TAPCommon.TAPControls.KCValueBox()
         Me.gbDocumentExistOption = New System.Windows.Forms.GroupBox()
         Me.optExceptionDocument = New System.Windows.Forms.RadioButton()
         Me.optNewDocument = New System.Windows.Forms.RadioButton()
@@ -316,13 +316,9 @@ Partial Class SetupForm
         Me.tplDocument.CustomMenuCaption = "Custom Constants"
         Me.tplDocument.CustomMenuItems = Nothing
         Me.tplDocument.DestinationHeadingText = ""
-        Me.tplDocument.DisplayContextMenu = True
-        Me.tplDocument.IsVisibledSearchCheckBox = False
-        Me.tplDocument.MaxCustomMenuItem = 20
         Me.tplDocument.MaxEditTextLength = 254
         Me.tplDocument.Name = "tplDocument"
         Me.tplDocument.RequiredAttributePrefix = "*"
-        Me.tplDocument.SearchHeadingText = "Destination"
         Me.tplDocument.SourceHeadingText = ""
         Me.tplDocument.TabStop = False
         '
@@ -583,13 +579,9 @@ Partial Class SetupForm
         Me.tplFolder.CustomMenuCaption = "Custom Constants"
         Me.tplFolder.CustomMenuItems = Nothing
         Me.tplFolder.DestinationHeadingText = ""
-        Me.tplFolder.DisplayContextMenu = True
-        Me.tplFolder.IsVisibledSearchCheckBox = False
-        Me.tplFolder.MaxCustomMenuItem = 20
         Me.tplFolder.MaxEditTextLength = 254
         Me.tplFolder.Name = "tplFolder"
         Me.tplFolder.RequiredAttributePrefix = "*"
-        Me.tplFolder.SearchHeadingText = "Destination"
         Me.tplFolder.SourceHeadingText = ""
         Me.tplFolder.TabStop = False
         '
@@ -645,7 +637,6 @@ Partial Class SetupForm
         '
         resources.ApplyResources(Me.folderTreeView, "folderTreeView")
         Me.folderTreeView.Name = "folderTreeView"
-        Me.folderTreeView.UnRemoveFirstNode = False
         '
         'securityTab
         '
@@ -1059,7 +1050,7 @@ Partial Class SetupForm
     Public WithEvents optExceptionDocument As System.Windows.Forms.RadioButton
     Public WithEvents optNewDocument As System.Windows.Forms.RadioButton
     Public WithEvents optVesionDocument As System.Windows.Forms.RadioButton
-    Friend WithEvents kvbKeyword As KCValueBox
+    Friend WithEvents kvbKeyword As Galtarix.TAPCommon.TAPControls.KCValueBox
     Public WithEvents txtRetention As System.Windows.Forms.TextBox
     Public WithEvents lblRetentionDays As System.Windows.Forms.Label
     Public WithEvents optNewKeywords As System.Windows.Forms.RadioButton
@@ -1068,7 +1059,7 @@ Partial Class SetupForm
     Public WithEvents chkEnableContentSearch As System.Windows.Forms.CheckBox
     Public WithEvents chkGeneralPublish As System.Windows.Forms.CheckBox
     Public WithEvents chkSendToRM As System.Windows.Forms.CheckBox
-    Friend WithEvents kvbVersionByDocNumber As KCValueBox
+    Friend WithEvents kvbVersionByDocNumber As Galtarix.TAPCommon.TAPControls.KCValueBox
     Friend WithEvents gbExportImage As System.Windows.Forms.GroupBox
     Friend WithEvents gbExportAttachments As System.Windows.Forms.GroupBox
     Friend WithEvents lblExportAttachmentsImageType As System.Windows.Forms.Label

@@ -38,6 +38,8 @@ Public Class SetupForm
     Public Sub New(ByVal setup As Setup)
 
         InitializeComponent()
+        ' Mono binds the data-bound lists only once the form's BindingContext has been made.
+        Me.BindingContext = New BindingContext()
         m_oSetup = setup
         Me.IsGaltarixExpress = setup.IsGaltarixExpress
         Me.bindingSource.DataSource = m_oSetup.SetupData

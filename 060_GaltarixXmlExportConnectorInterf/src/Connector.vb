@@ -427,6 +427,7 @@ Public Class Connector
     m_oDirectoryUtil.CreateDirectory(strFolderPath)
     ' Move the image to appropriate folder
     Me.m_oFileUtil.Move(strSourcePath, strFullPath, True)
+    oListExported.Add(strFullPath)
   End Sub
 
   ''' <summary>
@@ -472,6 +473,7 @@ Public Class Connector
 
       ' Part 1: The each Xml doc will be saved to each xml file.
       m_oDoc.Add(m_oRoot)
+      oListExported.Add(strFilePath)
       ' The encoding is passed as the enum name, for example "UTF8".
       m_oXmlUtil.Save(m_oDoc, strFilePath, oDocument.Indent, oDocument.ProduceByteOrderMark, oDocument.Encoding.ToString())
     Else
@@ -632,6 +634,7 @@ Public Class Connector
     If String.IsNullOrEmpty(oDocument.XsltContent) Then
       ' Ignore transforming if xslt file isn't specified
       m_oDoc.Add(m_oRoot)
+      oListExported.Add(strFileName)
       m_oXmlUtil.Save(m_oDoc, strFileName, oDocument.Indent, oDocument.ProduceByteOrderMark, oDocument.Encoding.ToString())
       Exit Sub
     End If
@@ -753,6 +756,7 @@ Public Class Connector
       End If
       ' Save Xml's file
       m_oFileUtil.Encoding = xws.Encoding
+      oListExported.Add(strFileName)
       m_oFileUtil.SaveStream(strFileName, fileContent)
     End If
   End Sub
@@ -1233,12 +1237,12 @@ Public Class Connector
   End Function
 
   ''' <summary>
-  ''' In case we don't want to produce single xml for all documents, we can delete their Xml files.
+  ''' Deletes the images and the per-document Xml file this connector has written; a merged single xml file is kept.
   ''' </summary>
   ''' <remarks></remarks>
   Public Sub RollbackExported() Implements IConnector.RollbackExported
     For Each strPath As String In Me.oListExported
-      ' Delete all exported xml files
+      ' Delete all exported files
       Me.m_oFileUtil.Delete(strPath)
     Next
   End Sub

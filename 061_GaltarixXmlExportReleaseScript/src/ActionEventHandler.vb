@@ -97,10 +97,10 @@ Public Class ActionEventHandler
             Case KfxActionValue.kEventUnknown
 
 
-            Case KfxActionValue.kEventActionNone
+            Case KfxActionValue.KFX_REL_UNDEFINED_ACTION
 
 
-            Case KfxActionValue.kEventDocTypeDelete
+            Case KfxActionValue.KFX_REL_RELEASESETUP_DELETE
 
 
         End Select

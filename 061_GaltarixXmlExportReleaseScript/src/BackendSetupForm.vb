@@ -571,27 +571,27 @@ Public Class BackendSetupForm
     ' Items are appended, never cleared, so this must run once per form or entries repeat. Which
     ' items are present depends on Express and on LZW support, so index positions shift. TiffG4
     ' lands at index 2, 3 or 4.
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.AC_IMAGE_MTIFF))
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_UNCOMPRESSED))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.MTIFF_G4))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.MTIFF_RAW))
     If Not m_oSetupForm.IsGaltarixExpress Then
-      m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.AC_IMAGE_JPEG))
+      m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.MTIFF_JPEG))
     End If
     ' LZW is offered only if the setup data lists it, and only the first match counts. The flag
     ' is remembered for the secondary list, so this method must run before
     ' InitSecondImageTypeCombobox.
     For Each oImagetype As Object In m_oSetupData.ImageTypes
-      If GetImageType(oImagetype) = AC_IMAGE_TYPE.AC_IMAGE_MTIFF_LZW Then
-        m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_LZW))
+      If GetImageType(oImagetype) = AC_IMAGE_TYPE.MTIFF_LZW Then
+        m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.MTIFF_LZW))
         isMTIFF_LZWEnable = True
         Exit For
       End If
     Next
 
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.AC_IMAGE_TIFF_G4))
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_TIFF_UNCOMPRESSED))
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_TIFF_JPEG))
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_JPEG_NEW))
-    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.TIFF_G4))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.TIFF_RAW))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.TIFF_JPEG))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.JPG_JPEG))
+    m_oSetupForm.cbxPrimaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.GALTARIX_PDF))
 
 
   End Sub
@@ -619,41 +619,41 @@ Public Class BackendSetupForm
     ' types and PDF. PDF gets multipage and single-page types. Single-page primaries get
     ' multipage types and PDF.
     Select Case oImageTypeDef.Type
-      Case AC_IMAGE_TYPE.AC_IMAGE_MTIFF, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_UNCOMPRESSED, AC_IMAGE_TYPE.AC_IMAGE_JPEG, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_LZW
+      Case AC_IMAGE_TYPE.MTIFF_G4, AC_IMAGE_TYPE.MTIFF_RAW, AC_IMAGE_TYPE.MTIFF_JPEG, AC_IMAGE_TYPE.MTIFF_LZW
 
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.AC_IMAGE_TIFF_G4))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_TIFF_UNCOMPRESSED))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_TIFF_JPEG))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_JPEG_NEW))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.TIFF_G4))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.TIFF_RAW))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.TIFF_JPEG))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.JPG_JPEG))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.GALTARIX_PDF))
 
-      Case AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF
+      Case AC_IMAGE_TYPE.GALTARIX_PDF
 
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.AC_IMAGE_MTIFF))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_UNCOMPRESSED))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.MTIFF_G4))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.MTIFF_RAW))
         If Not m_oSetupForm.IsGaltarixExpress Then
-          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.AC_IMAGE_JPEG))
+          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.MTIFF_JPEG))
         End If
         If isMTIFF_LZWEnable Then
-          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_LZW))
+          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.MTIFF_LZW))
         End If
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.AC_IMAGE_TIFF_G4))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_TIFF_UNCOMPRESSED))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_TIFF_JPEG))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.AC_IMAGE_JPEG_NEW))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffG4, AC_IMAGE_TYPE.TIFF_G4))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffUncompressed, AC_IMAGE_TYPE.TIFF_RAW))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.TiffJPEGCompression, AC_IMAGE_TYPE.TIFF_JPEG))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.JPGJPEGCompression, AC_IMAGE_TYPE.JPG_JPEG))
 
       Case Else
 
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.AC_IMAGE_MTIFF))
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_UNCOMPRESSED))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffG4, AC_IMAGE_TYPE.MTIFF_G4))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.MTIFF_RAW))
         If Not m_oSetupForm.IsGaltarixExpress Then
-          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.AC_IMAGE_JPEG))
+          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffJPEG, AC_IMAGE_TYPE.MTIFF_JPEG))
         End If
         If isMTIFF_LZWEnable Then
-          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.AC_IMAGE_MTIFF_LZW))
+          m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.MTIFF_LZW))
         End If
 
-        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF))
+        m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.GaltarixPDF, AC_IMAGE_TYPE.GALTARIX_PDF))
 
     End Select
     ' None, with type -1, is always last and is selected by default. This discards any earlier
@@ -808,7 +808,7 @@ Public Class BackendSetupForm
   ''' <param name="tab">This tab will be selected</param>
   ''' <param name="ctl">This ctrl will be set focus</param>
   ''' <param name="destinationID">Destination ID for tap Link</param>
-  Public Sub SetControlFocus(ByVal tab As TabPage, ByVal ctl As Control, ByVal destinationID As String)
+  Public Sub SetControlFocus(ByVal tab As TabPage, ByVal ctl As Control, Optional ByVal destinationID As String = Nothing)
     If tab IsNot Nothing Then
       ' The tab is selected before Focus, because a control on a hidden tab page cannot take
       ' focus.

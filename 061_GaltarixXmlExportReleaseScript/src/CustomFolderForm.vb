@@ -100,11 +100,11 @@ Partial Public Class CustomFolderForm
             Dim strDisplayName As String = String.Empty
             ' Generate the Link for different cases
             Select Case CType(menuItem.Tag, KfxLinkSourceType)
-                Case KfxLinkSourceType.KfxLinkSrcFolderName ' Folder name
+                Case KfxLinkSourceType.KFX_REL_VARIABLE ' Folder name
                     ' Placeholder forms are "{$name}" for a folder value, "{@name}" for a batch
                     ' field and "{name}" for a document index field.
                     strDisplayName = "{$" & menuItem.Name & "}"
-                    dataType = CInt(KfxLinkSourceType.KfxLinkSrcFolderName)
+                    dataType = CInt(KfxLinkSourceType.KFX_REL_VARIABLE)
                 Case KfxLinkSourceType.KfxLinkSrcBatchField ' Batch fields
                     strDisplayName = "{@" & menuItem.Name & "}"
                     dataType = CInt(KfxLinkSourceType.KfxLinkSrcBatchField)
@@ -431,9 +431,9 @@ Partial Public Class CustomFolderForm
             ' Unlike the add menu, a choice here replaces the selected node's text instead of
             ' adding a child.
             Select Case CType(menuItem.Tag, KfxLinkSourceType)
-                Case KfxLinkSourceType.KfxLinkSrcFolderName
+                Case KfxLinkSourceType.KFX_REL_VARIABLE
                     strDisplayName = "{$" & menuItem.Name & "}"
-                    dataType = KfxLinkSourceType.KfxLinkSrcFolderName
+                    dataType = KfxLinkSourceType.KFX_REL_VARIABLE
                 Case KfxLinkSourceType.KfxLinkSrcBatchField
                     strDisplayName = "{@" & menuItem.Name & "}"
                     dataType = KfxLinkSourceType.KfxLinkSrcBatchField
@@ -442,7 +442,7 @@ Partial Public Class CustomFolderForm
                     dataType = KfxLinkSourceType.KfxLinkSrcDocumentIndexField
                 Case KfxLinkSourceType.KfxLinkSrcUnknown
                     beginEditLabel = True
-                Case CInt(-1)   'Delete option
+                Case CType(-1, KfxLinkSourceType)   'Delete option
                     ' Delete the folder
                     If menuItem.Text = My.Resources.TitleDelete Then
                         btnDeleteFolder_Click(btnDeleteFolder, New System.EventArgs())

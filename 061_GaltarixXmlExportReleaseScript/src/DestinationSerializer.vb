@@ -144,7 +144,19 @@ End Class
 ''' <summary>
 ''' Base for folder destinations. Only SPath and DPath are stored; Path is computed from them.
 ''' </summary>
+''' <summary>
+''' Which parts of a storage path a destination holds: the fixed root, the part built from values, or both.
+''' </summary>
+Public Enum StaticDynamic
+	[Static]
+	Dynamic
+	Both
+End Enum
+
 Public MustInherit Class StorageDestination
+	<XmlIgnore()>
+	Public Property PathType As StaticDynamic
+
 	<XmlIgnore()>
 	Public ReadOnly Property Path As String
 		Get

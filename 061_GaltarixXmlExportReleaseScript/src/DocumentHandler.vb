@@ -52,12 +52,12 @@ Public Class DocumentHandler
 			oDirectoryUtil.CreateDirectory(strTempWorkingDirectory)
 
 			Dim bErrMess As Boolean = False
-			CopyImages(releaseDataNet, backendDocument, strTempWorkingDirectory, imageType, DocumentType.Image, oSingleType, bErrMess)
+			CopyImages(releaseDataNet, backendDocument, strTempWorkingDirectory, imageType, DocumentType.PRIMARY, oSingleType, bErrMess)
 			' With no image files the document has nothing to release. Otherwise the pending error
 			' moves to bNoImageFileFlag, which CopyEdocs can clear by finding electronic files.
 			If bErrMess Then
 				If bNoImageFileFlag Then
-					If imageType.Equals(AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF) Then
+					If imageType.Equals(AC_IMAGE_TYPE.GALTARIX_PDF) Then
 						Throw New NothingToReleaseException(My.Resources.Resources.GaltarixPdfFileNotExist)
 					Else
 						Throw New NothingToReleaseException(My.Resources.Resources.NoPagesToRelease)
@@ -73,7 +73,7 @@ Public Class DocumentHandler
 
 			If oEDocImageType <> -1 Then
 				Dim oTempEdocImageType As AC_IMAGE_TYPE = -1
-				CopyImages(releaseDataNet, backendDocument, strTempWorkingDirectory, oEDocImageType, DocumentType.SavedEDoc, oTempEdocImageType, bErrMess)
+				CopyImages(releaseDataNet, backendDocument, strTempWorkingDirectory, oEDocImageType, DocumentType.SECONDARY, oTempEdocImageType, bErrMess)
 				' The secondary pass fills oSingleType only when the primary type did not set it.
 				If oSingleType = -1 Then
 					oSingleType = oTempEdocImageType
@@ -111,7 +111,7 @@ Public Class DocumentHandler
 				txtDocumentPart.SourcePath = strTempWorkingDirectory & "\"
 				txtDocumentPart.SourceFileName = PadFileName(Hex(releaseDataNet.UniqueDocumentID))
 				txtDocumentPart.Extension = "txt"
-				txtDocumentPart.Type = DocumentType.Text
+				txtDocumentPart.Type = DocumentType.OCR
 				backendDocument.DocumentParts.Add(txtDocumentPart)
 			Else
 				Throw New Exception(My.Resources.Resources.MissingOcrFile)
@@ -160,7 +160,7 @@ Public Class DocumentHandler
 			' The PDF is named from the padded hex document ID. It counts as missing only in
 			' error: if the document has real image pages, this throws; otherwise the flag is set
 			' so electronic files can stand in.
-			Case AC_IMAGE_TYPE.AC_IMAGE_GALTARIX_PDF
+			Case AC_IMAGE_TYPE.GALTARIX_PDF
 				CopyGaltarixPDF(releaseDataNet, strTempWorkingDirectory)
 				Dim bdp As New BackendDocumentPart
 				bdp.SourcePath = strTempWorkingDirectory & "\"
@@ -258,8 +258,8 @@ Public Class DocumentHandler
 		' non-image file is taken. With a single type, files having its extension are skipped
 		' because they were already registered as image parts.
 		If oSingleType = -1 Then
-			CopyImages2(releaseDataNet, strTempWorkingDirectory, AC_IMAGE_TYPE.AC_IMAGE_TIFF)
-			oSingleType = AC_IMAGE_TYPE.AC_IMAGE_TIFF
+			CopyImages2(releaseDataNet, strTempWorkingDirectory, AC_IMAGE_TYPE.TIFF_G4)
+			oSingleType = AC_IMAGE_TYPE.TIFF_G4
 		Else
 			strExtension = GeneralUtil.GetImageExtension(oSingleType)
 		End If

@@ -156,7 +156,7 @@ Public Class Release
 
             ' Exported output is rolled back before the error is logged and shown to the user.
             m_oConnector.RollbackExported()
-            Logger.Log(exb.ToString, False, Logger.TraceLevel.TraceError)
+            Logger.Log(exb.ToString, False, Logger.TraceLevel.Error)
             m_oReleaseData.SendMessage(exb.Message, MsgBoxStyle.OkOnly, KfxInfoReturnValue.kfxINFO_ERROR)
 
             kfxResult = KfxReturnValue.KFX_REL_ERROR
@@ -169,7 +169,7 @@ Public Class Release
             ' never changes the result.
             oReserveName.CleanupReserved().ForEach(
             Sub(item)
-                Logger.Log(String.Format("Cannot remove the file or folder {0}", item), False, Logger.TraceLevel.TraceError)
+                Logger.Log(String.Format("Cannot remove the file or folder {0}", item), False, Logger.TraceLevel.Error)
             End Sub)
         End Try
         Return kfxResult
@@ -376,7 +376,7 @@ Public Class Release
                 End If
                 ' A failed removal is only logged, so cleanup never fails the release.
                 If Directory.Exists(strPath) AndAlso Not m_oDirectoryUtil.RemoveDirectory(strPath, True, True) Then
-                    Logger.Log(String.Format("Cannot remove the folder {0}", strPath), False, Logger.TraceLevel.TraceError)
+                    Logger.Log(String.Format("Cannot remove the folder {0}", strPath), False, Logger.TraceLevel.Error)
                 End If
 
                 If Not String.IsNullOrEmpty(oBackendDocument.OcrPath) Then
@@ -385,7 +385,7 @@ Public Class Release
                         pathOcr = Path.Combine(Path.GetTempPath(), folderToRemove)
                     End If
                     If Directory.Exists(pathOcr) AndAlso Not m_oDirectoryUtil.RemoveDirectory(pathOcr, True, True) Then
-                        Logger.Log(String.Format("Cannot remove the folder {0}", pathOcr), False, Logger.TraceLevel.TraceError)
+                        Logger.Log(String.Format("Cannot remove the folder {0}", pathOcr), False, Logger.TraceLevel.Error)
                     End If
                 End If
 
@@ -393,7 +393,7 @@ Public Class Release
             Catch ex As FileNotFoundException
 
             Catch ex As Exception
-                Logger.Log(ex.Message, False, Logger.TraceLevel.TraceWarning)
+                Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
             End Try
         End If
     End Sub

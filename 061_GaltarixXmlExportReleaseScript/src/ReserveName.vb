@@ -114,7 +114,7 @@ Public Class ReserveName
         ' re-reads that document's parts, not the current one's.
         If m_bMultipleImages Is Nothing Then
             m_bMultipleImages = From part In oBackendDocument.DocumentParts _
-                Where Not part.IsSingleImageOrEDoc AndAlso part.DocType <> DocumentType.DOC_OCR_DOCUMENT _
+                Where Not part.IsSingleImageOrEDoc AndAlso part.DocType <> DocumentType.OCR _
                 Select part
         End If
 
@@ -136,7 +136,7 @@ Public Class ReserveName
         End If
 
         If Not m_bIsOcrChecked Then
-            m_oOcrInfo = oBackendDocument.DocumentParts.FirstOrDefault(Function(x As IBackendDocumentPart) x.DocType = DocumentType.DOC_OCR_DOCUMENT)
+            m_oOcrInfo = oBackendDocument.DocumentParts.FirstOrDefault(Function(x As IBackendDocumentPart) x.DocType = DocumentType.OCR)
             m_bIsOcrChecked = True
         End If
 
@@ -181,7 +181,7 @@ Public Class ReserveName
         If m_bIsFolderChecked Then
             Return m_bIsFolder
         End If
-        Dim oProductionImageEDoc = oBackendDocument.DocumentParts.FirstOrDefault(Function(x As IBackendDocumentPart) x.IsSingleImageOrEDoc AndAlso x.DocType <> DocumentType.DOC_OCR_DOCUMENT)
+        Dim oProductionImageEDoc = oBackendDocument.DocumentParts.FirstOrDefault(Function(x As IBackendDocumentPart) x.IsSingleImageOrEDoc AndAlso x.DocType <> DocumentType.OCR)
         If oProductionImageEDoc IsNot Nothing Then
             m_bIsFolder = True
         End If

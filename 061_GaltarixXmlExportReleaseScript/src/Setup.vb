@@ -214,6 +214,8 @@ Public Class Setup
             Me.m_oDocumentSetup.Init()
             Me.m_oImageSetup.Init()
             Me.m_oGeneralSetup.Init()
+            ' The name box starts from the name the host gave the new setup.
+            Me.m_oBackendForm.LoadOveral()
 
             Return True
 

@@ -176,7 +176,7 @@ Public Class TabDocument
         For nIdx = 1 To oIDxFields.Count
             'add table field
             If GeneralUtil.IsTableIndexField(oIDxFields(nIdx)) = True Then
-                AddRowHelper(oIDxFields(nIdx).Name, oIDxFields(nIdx).TableName, ContainerType.Table, KfxLinkSourceType.KFX_REL_INDEXFIELD)
+                AddRowHelper(oIDxFields(nIdx).Name, oIDxFields(nIdx).TableName, FieldContainerType.KfxFCTTable, KfxLinkSourceType.KFX_REL_INDEXFIELD)
             End If
         Next
     End Sub
@@ -186,7 +186,7 @@ Public Class TabDocument
         For nIdx = 1 To oIDxFields.Count
             'add folder field
             If GeneralUtil.IsFolderIndexField(oIDxFields(nIdx)) = True Then
-                AddRowHelper(oIDxFields(nIdx).Name, oIDxFields(nIdx).FolderClassName, ContainerType.Folder, KfxLinkSourceType.KFX_REL_INDEXFIELD)
+                AddRowHelper(oIDxFields(nIdx).Name, oIDxFields(nIdx).FolderClassName, FieldContainerType.KfxFCTFolder, KfxLinkSourceType.KFX_REL_INDEXFIELD)
             End If
         Next
     End Sub

@@ -125,7 +125,7 @@ Public Class TabImage
 
             ' The link source is the path in its stored "fake" form. LoadData turns it back with
             ' GetRealPath.
-            m_oSetupData.Links.Add(DirectoryUtil.FixLinksPath.GetFakePath(sdImg.Path), KfxLinkSourceType.KfxLinkSourceTypeFolder, DestinationSerializer.Serialize(sdImg))
+            m_oSetupData.Links.Add(DirectoryUtil.FixLinksPath.GetFakePath(sdImg.Path), KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(sdImg))
 
             ' When no primary type is chosen, the stored image types and the PDF flag are left as
             ' they were.
@@ -135,7 +135,7 @@ Public Class TabImage
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Secondary Image Type", m_oBackend.SecondImageType.Type.ToString())
                 ' PDF population is skipped unless the primary or the secondary type is the PDF
                 ' type.
-                If m_oBackend.ImageType.Type = AC_IMAGE_TYPE.AC_IMAGE_TYPE_GALTARIX_PDF Or m_oBackend.SecondImageType.Type = AC_IMAGE_TYPE.AC_IMAGE_TYPE_GALTARIX_PDF Then
+                If m_oBackend.ImageType.Type = AC_IMAGE_TYPE.GALTARIX_PDF Or m_oBackend.SecondImageType.Type = AC_IMAGE_TYPE.GALTARIX_PDF Then
                     CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Galtarix.TA.Export.SkipPDFPopulation", "False")
                 Else
                     CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Galtarix.TA.Export.SkipPDFPopulation", "True")
@@ -147,8 +147,8 @@ Public Class TabImage
             m_oSetupData.ImageType = m_oBackend.ImageType.Type
             ' With storage off, the stored types are reset to no image and unknown, whatever the
             ' combo boxes show.
-            CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "ImageType", AC_IMAGE_TYPE.AC_IMAGE_TYPE_NOIMAGE.ToString())
-            CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Secondary Image Type", AC_IMAGE_TYPE.AC_IMAGE_TYPE_UNKNOWN.ToString())
+            CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "ImageType", AC_IMAGE_TYPE.NONE.ToString())
+            CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Secondary Image Type", AC_IMAGE_TYPE.NONE.ToString())
             CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Enable Image Storage", "False")
             CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Galtarix.TA.Export.SkipPDFPopulation", "True")
         End If
@@ -171,7 +171,7 @@ Public Class TabImage
 
             ' Uses the same link form as the image folder. LoadData tells the two apart by
             ' destination type.
-            m_oSetupData.Links.Add(DirectoryUtil.FixLinksPath.GetFakePath(sdOcr.Path), KfxLinkSourceType.KfxLinkSourceTypeFolder, DestinationSerializer.Serialize(sdOcr))
+            m_oSetupData.Links.Add(DirectoryUtil.FixLinksPath.GetFakePath(sdOcr.Path), KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(sdOcr))
         Else
             CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Enable OCR Storage", "False")
         End If

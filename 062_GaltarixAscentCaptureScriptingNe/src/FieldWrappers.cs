@@ -84,13 +84,14 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 			}
 		}
 
-		/// <summary>
-		/// Value is only readable here; unlike the managed field wrappers, this class defines no
-		/// set_Value.
-		/// </summary>
 		string IFieldWrapper.get_Value()
 		{
 			return ((Galtarix.AscentCaptureModule._BatchField)m_oBatchField).Value;
+		}
+
+		void IFieldWrapper.set_Value(ref string strValue)
+		{
+			((Galtarix.AscentCaptureModule._BatchField)m_oBatchField).Value = strValue;
 		}
 		
 		public System.Type Type
@@ -220,6 +221,11 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 		string IFieldWrapper.get_Value()
 		{
 			return ((Galtarix.AscentCaptureModule._IndexField)m_oIndexField).Value;
+		}
+
+		void IFieldWrapper.set_Value(ref string strValue)
+		{
+			((Galtarix.AscentCaptureModule._IndexField)m_oIndexField).Value = strValue;
 		}
 
 		public System.Type Type

@@ -28,8 +28,16 @@ namespace Galtarix.AbsDB
     {
     }
 
-    public class AbsOpsSession : AbsSession
+    public partial class AbsOpsSession : AbsSession
     {
+        /// <summary>The patch codes (KIPATCH* bits) of the batch separator sheet.</summary>
+        public short BatchSepCode { get; set; }
+
+        public AbsPublishedBatchDefs GetPublishedBatchDefs(bool bRefresh)
+        {
+            return AbsPublishedBatchDefs.Load();
+        }
+
         readonly AbsProcessColl m_oProcesses = new AbsProcessColl();
         int m_nSequenceNumber;
         int m_nTransactionDepth;
@@ -81,6 +89,10 @@ namespace Galtarix.AbsDB
 
     public class AbsUserFldDef
     {
+        public bool Required { get; set; }
+        public string DefaultValMacro { get; set; } = string.Empty;
+        public AbsFieldDef FieldDef { get; set; } = new AbsFieldDef();
+
         public string Name { get; set; }
         public short Type { get; set; }
     }
@@ -89,11 +101,26 @@ namespace Galtarix.AbsDB
     {
     }
 
-    public class AbsBatchDef
+    public partial class AbsBatchDef
     {
         readonly AbsUserFldDefColl m_oUserFldDefs = new AbsUserFldDefColl();
+        readonly AbsIndexFieldColl m_oIndexFields = new AbsIndexFieldColl();
+        readonly AbsDocumentDefColl m_oDocumentDefs = new AbsDocumentDefColl();
 
         public string Name { get; set; }
+        public int BatchDefID { get; set; }
+        public DateTime LastPublished { get; set; }
+        public AbsAutoDocSep_IDOpt AutoDocSep_IDOpt { get; } = new AbsAutoDocSep_IDOpt();
+
+        public AbsIndexFieldColl GetIndexFieldColl(int nSearchType, AbsCollType eCollType)
+        {
+            return m_oIndexFields;
+        }
+
+        public AbsDocumentDefColl GetDocumentDefColl(int nSearchType, AbsCollType eCollType)
+        {
+            return m_oDocumentDefs;
+        }
 
         public AbsUserFldDefColl GetUserFldDefColl(int nSearchType, AbsCollType eCollType)
         {
@@ -124,7 +151,7 @@ namespace Galtarix.AbsDB
     {
     }
 
-    public class AbsBatch
+    public partial class AbsBatch
     {
         readonly AbsUserFieldColl m_oUserFields = new AbsUserFieldColl();
         readonly AbsStatisticsColl m_oStatistics = new AbsStatisticsColl();
@@ -152,10 +179,17 @@ namespace Galtarix.AbsDB
 
     public class AbsDocumentDef
     {
+        readonly AbsFormDefColl m_oFormDefs = new AbsFormDefColl();
+
         public string Name { get; set; }
+
+        public AbsFormDefColl GetFormDefColl(int nSearchType, AbsCollType eCollType)
+        {
+            return m_oFormDefs;
+        }
     }
 
-    public class AbsFormDef
+    public partial class AbsFormDef
     {
         public string Name { get; set; }
         public AbsDocumentDef DocumentDef { get; set; }
@@ -203,7 +237,7 @@ namespace Galtarix.AbsDB
         public string Value { get; set; }
     }
 
-    public class AbsDocument
+    public partial class AbsDocument
     {
         readonly AbsFieldColl m_oFields = new AbsFieldColl();
         readonly AbsPageColl m_oPages = new AbsPageColl();

@@ -8,10 +8,23 @@ namespace Galtarix.KHelpFinder
     public interface KChmHlp
     {
         void ShowHelp(string strModulePath, int nTopicID);
+        string ServicePack { get; }
     }
 
     public class KChmHlpClass : KChmHlp
     {
+        /// <summary>The installed service pack, as the installer records it; empty when none is recorded.</summary>
+        public string ServicePack
+        {
+            get
+            {
+                using (Microsoft.Win32.RegistryKey oKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"Software\Galtarix Image Products\Ascent Capture\3.0"))
+                {
+                    return oKey == null ? string.Empty : Convert.ToString(oKey.GetValue("ServicePack", string.Empty));
+                }
+            }
+        }
+
         /// <summary>The help file of a module sits beside it under the same name with the .chm extension.</summary>
         public void ShowHelp(string strModulePath, int nTopicID)
         {

@@ -6,7 +6,7 @@ namespace Galtarix.RENLETEC.ACLicClnt
     /// <summary>
     /// Connection of a named client to the licence server.
     /// </summary>
-    public class LicClientConnection
+    public partial class LicClientConnection : IDisposable
     {
         private string m_strName;
 
@@ -40,6 +40,19 @@ namespace Galtarix.RENLETEC.ACLicClnt
         /// </summary>
         public void ClientDispose()
         {
+        }
+
+        /// <summary>
+        /// Whether the licence file in the configuration holds the feature; refused: none is found.
+        /// </summary>
+        public bool HasLicenseInACConfig(int nFeatureID)
+        {
+            return false;
+        }
+
+        public void Dispose()
+        {
+            ClientDispose();
         }
     }
 

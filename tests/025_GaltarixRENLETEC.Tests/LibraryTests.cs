@@ -72,7 +72,8 @@ public class DataElementTests
         Assert.True(oBatch.GetBooleanAttribute("Done"));
         Assert.Equal(7, oBatch.GetIntAttribute("Missing", 7));
         Assert.Equal("", oBatch.GetStringAttribute("Missing"));
-        Assert.Throws<FormatException>(() => oBatch.GetIntAttribute("Missing"));
+        Assert.Equal(0, oBatch.GetIntAttribute("Missing"));
+        Assert.False(oBatch.GetBooleanAttribute("Missing"));
 
         DataElement oNew = oBatch.CreateChildElement("Extra");
         oNew.SetBooleanAttribute("On", false);

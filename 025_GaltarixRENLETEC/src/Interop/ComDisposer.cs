@@ -24,7 +24,7 @@ namespace Galtarix.RENLETEC.Interop
         /// </summary>
         public void Dispose()
         {
-            if (comObject != null)
+            if (comObject != null && System.Runtime.InteropServices.Marshal.IsComObject(comObject))
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(comObject);
         }
     }

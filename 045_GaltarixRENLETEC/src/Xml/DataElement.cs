@@ -276,9 +276,13 @@ namespace Galtarix.RENLETEC.Xml
             return AttributeExists(strName) ? GetStringAttribute(strName) : strDefault;
             }
 
+        /// <summary>
+        /// 0 when the attribute is missing or empty.
+        /// </summary>
         public int GetIntAttribute(string strName)
             {
-            return int.Parse(GetStringAttribute(strName), CultureInfo.InvariantCulture);
+            string strValue = GetStringAttribute(strName);
+            return strValue.Length == 0 ? 0 : int.Parse(strValue, CultureInfo.InvariantCulture);
             }
 
         public int GetIntAttribute(string strName, int nDefault)
@@ -288,7 +292,8 @@ namespace Galtarix.RENLETEC.Xml
 
         public long GetLongAttribute(string strName)
             {
-            return long.Parse(GetStringAttribute(strName), CultureInfo.InvariantCulture);
+            string strValue = GetStringAttribute(strName);
+            return strValue.Length == 0 ? 0 : long.Parse(strValue, CultureInfo.InvariantCulture);
             }
 
         public long GetLongAttribute(string strName, long nDefault)
@@ -297,11 +302,15 @@ namespace Galtarix.RENLETEC.Xml
             }
 
         /// <summary>
-        /// "1"/"0" (any number, non-zero is true) or "true"/"false".
+        /// "1"/"0" (any number, non-zero is true) or "true"/"false"; false when missing or empty.
         /// </summary>
         public bool GetBooleanAttribute(string strName)
             {
             string strValue = GetStringAttribute(strName).Trim();
+            if (strValue.Length == 0)
+                {
+                return false;
+                }
             long nValue;
             if (long.TryParse(strValue, NumberStyles.Integer, CultureInfo.InvariantCulture, out nValue))
                 {

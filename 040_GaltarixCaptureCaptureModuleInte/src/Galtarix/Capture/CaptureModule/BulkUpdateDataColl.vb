@@ -13,19 +13,19 @@ Namespace Global.Galtarix.Capture.CaptureModule
 			m_oAttrColl = New List(Of Capture.SDK.Data.IAttributeValueColl)
 		End Sub
 		
-		Public Sub Add(ByVal oItem As Capture.SDK.Data.IAttributeValueColl)
+		Public Sub Add(ByVal oItem As Capture.SDK.Data.IAttributeValueColl) Implements Capture.SDK.Data.IBulkUpdateDataColl.Add
 			m_oAttrColl.Add(oItem)
 		End Sub
 		
-		Public Function Count() As Integer
+		Public Function Count() As Integer Implements Capture.SDK.Data.IBulkUpdateDataColl.Count
 			Return m_oAttrColl.Count
 		End Function
 		
-		Public Function Item(ByRef nIndex As Integer) As Capture.SDK.Data.IAttributeValueColl
+		Public Function Item(ByRef nIndex As Integer) As Capture.SDK.Data.IAttributeValueColl Implements Capture.SDK.Data.IBulkUpdateDataColl.Item
 			Return m_oAttrColl.Item(nIndex)
 		End Function
 		
-        Public Function GetEnumerator() As IEnumerator
+        Public Function GetEnumerator() As IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
             Return m_oAttrColl.GetEnumerator
         End function
 		
@@ -33,7 +33,7 @@ Namespace Global.Galtarix.Capture.CaptureModule
 		''' Later entries shift down by one, so removing while counting upward skips the entry after
 		''' each removed one.
 		''' </summary>
-		Public Sub Remove(ByRef nIndex As Integer)
+		Public Sub Remove(ByRef nIndex As Integer) Implements Capture.SDK.Data.IBulkUpdateDataColl.Remove
 			m_oAttrColl.RemoveAt (nIndex)
 		End Sub
 	End Class

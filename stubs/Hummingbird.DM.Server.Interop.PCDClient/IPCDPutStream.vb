@@ -1,4 +1,4 @@
-Imports Galtarix.eDocs.Connector
+' Stand-in declaration of PCDClient's content upload stream interface (moved here from 055, which casts to it).
 Imports System.Runtime.InteropServices
 
 Namespace Global.Hummingbird.DM.Server.Interop.PCDClient

@@ -1,0 +1,9 @@
+Imports System.Runtime.InteropServices
+
+<ComVisible(True), _
+ InterfaceType(ComInterfaceType.InterfaceIsDual), _
+ Guid("F797DCA3-EB60-11E1-9374-005056C00008")> _
+Public Interface IScannerProfiles
+    ReadOnly Property Count() As Integer
+    Function GetEnumerator() As IEnumerator
+End Interface
