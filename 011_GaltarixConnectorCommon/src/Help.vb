@@ -26,8 +26,7 @@ Friend Module Help
     Public ReadOnly Property ServicePack As String
         Get
             Dim hlp As KChmHlp = New KChmHlpClass()
-            ' Late-bound until the KHelpFinder stand-in declares ServicePack.
-            Dim appServicePack As String = CObj(hlp).ServicePack
+            Dim appServicePack As String = hlp.ServicePack
             ' The value is copied out before the COM object is released.
             If Marshal.IsComObject(hlp) Then Marshal.FinalReleaseComObject(hlp)
             Return appServicePack

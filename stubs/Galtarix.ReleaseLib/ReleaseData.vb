@@ -394,6 +394,17 @@ Namespace Global.Galtarix.ReleaseLib
                         Case 7 : Return Date.Now.ToLongTimeString()
                     End Select
                     Return String.Empty
+                Case KfxLinkSourceType.KFX_REL_TEXTCONSTANT
+                    ' The host fills {@index field}, {$batch field} and {capture value} in a text constant; other text stays.
+                    Return Text.RegularExpressions.Regex.Replace(source, "\{([@$]?)([^{}]+)\}",
+                        Function(m)
+                            Select Case m.Groups(1).Value
+                                Case "@" : Return ValueOf(m.Groups(2).Value, KfxLinkSourceType.KFX_REL_INDEXFIELD)
+                                Case "$" : Return ValueOf(m.Groups(2).Value, KfxLinkSourceType.KFX_REL_BATCHFIELD)
+                            End Select
+                            If Array.IndexOf(ReleaseSetupData.CaptureValueNames, m.Groups(2).Value) < 0 Then Return m.Value
+                            Return ValueOf(m.Groups(2).Value, KfxLinkSourceType.KFX_REL_VARIABLE)
+                        End Function)
                 Case Else
                     Return source
             End Select
