@@ -1,5 +1,7 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
 using System.Text;
-using System.Runtime.InteropServices;
 
 namespace KCWebDeploy
 {
@@ -20,14 +22,35 @@ namespace KCWebDeploy
             this.m_strIniPath = strIniPath;
         }
 
-        [DllImport("kernel32.dll")]
-        private static extern uint GetPrivateProfileString(
+        // Managed in place of kernel32: the file is read as lines of [section] and key=value,
+        // names compared without case.
+        private static uint GetPrivateProfileString(
             string lpAppName, 
             string lpKeyName,
             string lpDefault, 
             StringBuilder lpReturnedString, 
             uint nSize,
-            string lpFileName);
+            string lpFileName)
+        {
+            string value = lpDefault ?? string.Empty;
+            if (File.Exists(lpFileName))
+            {
+                List<string> lines = new List<string>(File.ReadAllLines(lpFileName));
+                int nEnd;
+                int nKey = FindKey(lines, FindSection(lines, lpAppName, out nEnd), nEnd, lpKeyName);
+                if (nKey >= 0)
+                {
+                    value = lines[nKey].Substring(lines[nKey].IndexOf('=') + 1).Trim();
+                }
+            }
+            if (value.Length >= nSize)
+            {
+                value = value.Substring(0, (int)Math.Max(nSize, 1) - 1);
+            }
+            lpReturnedString.Length = 0;
+            lpReturnedString.Append(value);
+            return (uint)value.Length;
+        }
 
         /// <summary>
         /// Gets data from INI
@@ -63,12 +86,78 @@ namespace KCWebDeploy
         /// Passing a null value through this call deletes the key rather than writing an empty
         /// string.
         /// </summary>
-        [DllImport("kernel32.dll")]
-        private static extern bool WritePrivateProfileString(
+        private static bool WritePrivateProfileString(
             string lpAppName, 
             string lpKeyName,
             string lpString, 
-            string lpFileName);
+            string lpFileName)
+        {
+            List<string> lines = File.Exists(lpFileName) ? new List<string>(File.ReadAllLines(lpFileName)) : new List<string>();
+            int nEnd;
+            int nSection = FindSection(lines, lpAppName, out nEnd);
+            if (nSection < 0)
+            {
+                if (lpKeyName == null || lpString == null)
+                {
+                    return true;
+                }
+                lines.Add("[" + lpAppName + "]");
+                lines.Add(lpKeyName + "=" + lpString);
+            }
+            else if (lpKeyName == null)
+            {
+                lines.RemoveRange(nSection, nEnd - nSection);
+            }
+            else
+            {
+                int nKey = FindKey(lines, nSection, nEnd, lpKeyName);
+                if (nKey < 0)
+                {
+                    if (lpString != null)
+                    {
+                        lines.Insert(nEnd, lpKeyName + "=" + lpString);
+                    }
+                }
+                else if (lpString == null)
+                {
+                    lines.RemoveAt(nKey);
+                }
+                else
+                {
+                    lines[nKey] = lpKeyName + "=" + lpString;
+                }
+            }
+            File.WriteAllLines(lpFileName, lines);
+            return true;
+        }
+
+        /// <summary>
+        /// Index of the [section] line, with nEnd set to the index after its last line; -1 when
+        /// absent.
+        /// </summary>
+        private static int FindSection(List<string> lines, string strSection, out int nEnd)
+        {
+            int nSection = lines.FindIndex(l => string.Equals(l.Trim(), "[" + strSection + "]", StringComparison.OrdinalIgnoreCase));
+            nEnd = nSection < 0 ? -1 : lines.FindIndex(nSection + 1, l => l.TrimStart().StartsWith("["));
+            if (nSection >= 0 && nEnd < 0)
+            {
+                nEnd = lines.Count;
+            }
+            return nSection;
+        }
+
+        private static int FindKey(List<string> lines, int nSection, int nEnd, string strKey)
+        {
+            for (int i = nSection + 1; nSection >= 0 && i < nEnd; i++)
+            {
+                int n = lines[i].IndexOf('=');
+                if (n > 0 && string.Equals(lines[i].Substring(0, n).Trim(), strKey, StringComparison.OrdinalIgnoreCase))
+                {
+                    return i;
+                }
+            }
+            return -1;
+        }
 
         /// <summary>
         /// Writes data to the INI File

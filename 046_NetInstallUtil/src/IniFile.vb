@@ -10,11 +10,33 @@ Friend Class IniFile
     End Sub
 
 #Region "Interop"
-    <DllImport("kernel32")> _
+    ' Managed in place of the kernel32 private-profile functions: the file is read and written as
+    ' lines of [section] and key=value, names compared without case.
     Private Shared Function WritePrivateProfileString(ByVal section As String, ByVal key As String, ByVal val As String, ByVal filePath As String) As Long
+        Dim lines As New List(Of String)
+        If File.Exists(filePath) Then lines.AddRange(File.ReadAllLines(filePath))
+        Dim nEnd As Integer
+        Dim nSection As Integer = FindSection(lines, section, nEnd)
+        If nSection < 0 Then
+            If key Is Nothing OrElse val Is Nothing Then Return 1
+            lines.Add(String.Format("[{0}]", section))
+            lines.Add(String.Format("{0}={1}", key, val))
+        ElseIf key Is Nothing Then
+            lines.RemoveRange(nSection, nEnd - nSection)
+        Else
+            Dim nKey As Integer = FindKey(lines, nSection, nEnd, key)
+            If nKey < 0 Then
+                If val IsNot Nothing Then lines.Insert(nEnd, String.Format("{0}={1}", key, val))
+            ElseIf val Is Nothing Then
+                lines.RemoveAt(nKey)
+            Else
+                lines(nKey) = String.Format("{0}={1}", key, val)
+            End If
+        End If
+        File.WriteAllLines(filePath, lines)
+        Return 1
     End Function
 
-    <DllImport("kernel32")> _
     Private Shared Function GetPrivateProfileString( _
                     ByVal section As String, _
                     ByVal key As String, _
@@ -22,13 +44,55 @@ Friend Class IniFile
                     ByVal retVal As StringBuilder, _
                     ByVal size As Integer, _
                     ByVal filePath As String) As Integer
+        Dim value As String = defaultValue
+        If File.Exists(filePath) Then
+            Dim lines As New List(Of String)(File.ReadAllLines(filePath))
+            Dim nEnd As Integer
+            Dim nSection As Integer = FindSection(lines, section, nEnd)
+            Dim nKey As Integer = If(nSection < 0, -1, FindKey(lines, nSection, nEnd, key))
+            If nKey >= 0 Then value = lines(nKey).Substring(lines(nKey).IndexOf("="c) + 1).Trim()
+        End If
+        If value Is Nothing Then value = String.Empty
+        If value.Length >= size Then value = value.Substring(0, Math.Max(size - 1, 0))
+        retVal.Length = 0
+        retVal.Append(value)
+        Return value.Length
     End Function
 
-    <DllImport("kernel32")> _
     Public Shared Function GetPrivateProfileSectionNames( _
                     ByVal lpszReturnBuffer As IntPtr, _
                     ByVal nSize As Integer, _
                     ByVal lpFileName As String) As Integer
+        Dim names As New StringBuilder()
+        If File.Exists(lpFileName) Then
+            For Each line As String In File.ReadAllLines(lpFileName)
+                line = line.Trim()
+                If line.StartsWith("[") AndAlso line.EndsWith("]") Then names.Append(line.Substring(1, line.Length - 2)).Append(Chr(0))
+            Next
+        End If
+        Dim bytes() As Byte = Encoding.Default.GetBytes(names.ToString())
+        Dim nLength As Integer = Math.Min(bytes.Length, Math.Max(nSize - 2, 0))
+        Marshal.Copy(bytes, 0, lpszReturnBuffer, nLength)
+        Marshal.Copy(New Byte() {0, 0}, 0, lpszReturnBuffer + nLength, Math.Min(2, nSize - nLength))
+        Return nLength
+    End Function
+
+    ' Index of the [section] line, with nEnd set to the index after its last line; -1 when absent.
+    Private Shared Function FindSection(ByVal lines As List(Of String), ByVal section As String, ByRef nEnd As Integer) As Integer
+        Dim nSection As Integer = lines.FindIndex(Function(l) String.Equals(l.Trim(), "[" & section & "]", StringComparison.OrdinalIgnoreCase))
+        If nSection >= 0 Then
+            nEnd = lines.FindIndex(nSection + 1, Function(l) l.TrimStart().StartsWith("["))
+            If nEnd < 0 Then nEnd = lines.Count
+        End If
+        Return nSection
+    End Function
+
+    Private Shared Function FindKey(ByVal lines As List(Of String), ByVal nSection As Integer, ByVal nEnd As Integer, ByVal key As String) As Integer
+        For i As Integer = nSection + 1 To nEnd - 1
+            Dim n As Integer = lines(i).IndexOf("="c)
+            If n > 0 AndAlso String.Equals(lines(i).Substring(0, n).Trim(), key, StringComparison.OrdinalIgnoreCase) Then Return i
+        Next
+        Return -1
     End Function
 #End Region
 

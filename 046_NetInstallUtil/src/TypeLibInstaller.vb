@@ -15,23 +15,26 @@ Public Class TypeLibInstaller
     Private m_oTlbAttr As ComTypes.TYPELIBATTR
     Private m_bDisposed As Boolean = False
 
-    <DllImport("oleaut32.dll", CharSet:=CharSet.Unicode, SetLastError:=True)> _
     Private Shared Function LoadTypeLib(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef pszModule As String, _
                                         ByRef TPpTypeLib As ITypeLib2) As Integer
+        ' Managed in place of oleaut32: there are no COM type libraries here, so none loads
+        ' (TYPE_E_CANTLOADLIBRARY); registering and unregistering succeed doing nothing.
+        TPpTypeLib = Nothing
+        Return &H80029C4A
     End Function
 
-    <DllImport("oleaut32.dll", CharSet:=CharSet.Unicode, SetLastError:=True)> _
     Private Shared Function RegisterTypeLib(ByVal ptlib As ITypeLib2, _
                                             <MarshalAs(UnmanagedType.VBByRefStr)> ByRef szFullPath As String, _
                                             <MarshalAs(UnmanagedType.VBByRefStr)> ByRef szHelpDir As String) As Integer
+        Return 0
     End Function
 
-    <DllImport("oleaut32.dll", CharSet:=CharSet.Unicode, SetLastError:=True)> _
     Private Shared Function UnRegisterTypeLib(ByRef oLibID As Guid, _
                                               ByVal nVerMajor As Short, _
                                               ByVal nVerMinor As Short, _
                                               ByVal lCID As Integer, _
                                               ByVal tSysKind As ComTypes.SYSKIND) As Integer
+        Return 0
     End Function
 
     ''' <summary>

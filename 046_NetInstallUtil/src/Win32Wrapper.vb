@@ -7,10 +7,18 @@ Friend Class Win32Wrapper
     ''' A nonzero bFailIfExists makes the copy fail when the target exists. Auto selects the ANSI or
     ''' Unicode entry point for the platform.
     ''' </summary>
-    Public Declare Auto Function CopyFile Lib "kernel32.dll" Alias "CopyFile" _
+    Public Shared Function CopyFile _
        (ByVal lpExistingFileName As String, _
         ByVal lpNewFileName As String, _
         ByVal bFailIfExists As Int64) As Int64
+        ' Managed in place of kernel32: nonzero on success, 0 on failure.
+        Try
+            System.IO.File.Copy(lpExistingFileName, lpNewFileName, bFailIfExists = 0)
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
 
     ''' <summary>
     ''' These flags can be combined with Or and passed as dwFlags to MoveFileEx.
@@ -20,18 +28,44 @@ Friend Class Win32Wrapper
     Public Const MOVEFILE_REPLACE_EXISTING As Int64 = &H1 '0x00000001 
     Public Const MOVEFILE_WRITE_THROUGH As Int64 = &H8 '0x00000008 
 
-    Public Declare Auto Function MoveFile Lib "kernel32.dll" Alias "MoveFile" _
+    Public Shared Function MoveFile _
      (ByVal lpExistingFileName As String, _
       ByVal lpNewFileName As String) As Long
+        Return MoveFileEx(lpExistingFileName, lpNewFileName, 0)
+    End Function
 
-    Public Declare Auto Function MoveFileEx Lib "kernel32.dll" Alias "MoveFileEx" _
+    Public Shared Function MoveFileEx _
      (ByVal lpExistingFileName As String, _
       ByVal lpNewFileName As String, _
       ByVal dwFlags As Long) As Long
+        Try
+            If (dwFlags And MOVEFILE_REPLACE_EXISTING) <> 0 AndAlso System.IO.File.Exists(lpNewFileName) Then
+                System.IO.File.Delete(lpNewFileName)
+            End If
+            System.IO.File.Move(lpExistingFileName, lpNewFileName)
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
 
-    Public Declare Auto Function GetShortPathName Lib "kernel32.dll" Alias "GetShortPathName" _
+    ''' <summary>
+    ''' There are no 8.3 names here: the short path is the path itself. Returns its length, the
+    ''' size needed when the buffer is too small, or 0 when the path does not exist.
+    ''' </summary>
+    Public Shared Function GetShortPathName _
         (ByVal lpszLongPath As String, _
          ByRef sShortPath As System.Text.StringBuilder, _
          ByVal cchBuffer As Long) As Long
+        If Not System.IO.File.Exists(lpszLongPath) AndAlso Not System.IO.Directory.Exists(lpszLongPath) Then
+            Return 0
+        End If
+        If lpszLongPath.Length >= cchBuffer Then
+            Return lpszLongPath.Length + 1
+        End If
+        sShortPath.Length = 0
+        sShortPath.Append(lpszLongPath)
+        Return lpszLongPath.Length
+    End Function
 
 End Class
