@@ -50,6 +50,7 @@ Public Class KdoDatabaseClass
     End Sub
 
     Public Sub OpenExclusive() Implements IKdoDatabase.OpenExclusive
+        KdoEngine.CheckNotInUseElsewhere(KdoEngine.SystemDatabaseFile)
         Open()
     End Sub
 
@@ -177,7 +178,7 @@ Public Class KdoDatabaseClass
 
     ''' <summary>The rows of a SELECT of the engine.</summary>
     Public Function OpenRecordset(ByVal bstrSQL As String) As KdoRecordset Implements IKdoDatabase.OpenRecordset
-        Return New KdoRecordsetClass(Me, Connection.GetDataReader(bstrSQL), KdoRecordsetClass.TableOf(bstrSQL))
+        Return New KdoRecordsetClass(Me, Connection.GetDataReader(bstrSQL), KdoRecordsetClass.TableOf(bstrSQL), bstrSQL)
     End Function
 
     Public Function OpenTable(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenTable

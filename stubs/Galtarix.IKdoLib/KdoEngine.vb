@@ -36,6 +36,7 @@ Friend NotInheritable Class KdoEngine
                 oFile = New OpenFile()
                 oFile.Connection = New XmlConnection(strFile, Nothing)
                 sm_oFiles.Add(strFile, oFile)
+                MarkProcess(strFile, True)
             End If
             oFile.Users += 1
         End SyncLock
@@ -58,9 +59,48 @@ Friend NotInheritable Class KdoEngine
                     oFile.Connection.Close()
                     oFile.Connection.Dispose()
                     sm_oFiles.Remove(strFile)
+                    MarkProcess(strFile, False)
                 End If
             End If
         End SyncLock
+    End Sub
+
+    ''' <summary>The engine's error number for a database that another process has open.</summary>
+    Friend Const KDB_E_DATABASE_IN_USE As Integer = 4058
+
+    ''' <summary>The processes that have a database open, one ID a line in a file beside it, so that others can tell.</summary>
+    Private Shared Function ProcessesOf(ByVal strFile As String) As List(Of Integer)
+        Dim oIDs As New List(Of Integer)
+        If File.Exists(strFile & ".users") Then
+            For Each strLine As String In File.ReadAllLines(strFile & ".users")
+                Dim nID As Integer
+                If Integer.TryParse(strLine, nID) AndAlso IsRunning(nID) Then oIDs.Add(nID)
+            Next
+        End If
+        Return oIDs
+    End Function
+
+    Private Shared Function IsRunning(ByVal nID As Integer) As Boolean
+        Try
+            Return Not Process.GetProcessById(nID).HasExited
+        Catch ex As ArgumentException
+            Return False
+        End Try
+    End Function
+
+    Private Shared Sub MarkProcess(ByVal strFile As String, ByVal bOpen As Boolean)
+        Dim nOwn As Integer = Process.GetCurrentProcess().Id
+        Dim oIDs As List(Of Integer) = ProcessesOf(strFile)
+        oIDs.Remove(nOwn)
+        If bOpen Then oIDs.Add(nOwn)
+        File.WriteAllLines(strFile & ".users", oIDs.ConvertAll(Function(n) n.ToString()).ToArray())
+    End Sub
+
+    ''' <summary>Raises the engine's in-use error when another process has the database open.</summary>
+    Friend Shared Sub CheckNotInUseElsewhere(ByVal strFile As String)
+        If ProcessesOf(strFile).Exists(Function(n) n <> Process.GetCurrentProcess().Id) Then
+            Throw New COMException("The database is in use by another process.", KDB_E_BASE Or KDB_E_DATABASE_IN_USE)
+        End If
     End Sub
 
     ''' <summary>Writes a new database file from the schema; users of an older file of that name see the new one.</summary>

@@ -63,12 +63,26 @@ Public Class NetInstUtilTests
     End Function
 
     <Fact>
-    Public Sub TryExclusive_ZeroWhenNobodyElseHasTheDatabaseOpen()
-        SetKCValue("ServerPath", Path.Combine(m_root, "server"))
-
+    Public Sub TryExclusive_OneWhileAnotherProcessHasTheDatabaseOpen_ElseZero()
+        Dim server As String = Path.Combine(m_root, "server")
+        SetKCValue("ServerPath", server)
         Assert.Equal(0, Run("-TryExclusive"))
-
         Assert.DoesNotContain("TryExclusiveDatabaseConnection", File.ReadAllText(LogFile))
+
+        ' This process opens the same database (its own HKCU would otherwise name another server folder).
+        Const userKey As String = "Software\Galtarix Image Products\Ascent Capture"
+        Dim previous As Object = Registry.CurrentUser.CreateSubKey(userKey).GetValue("ServerPath")
+        Registry.CurrentUser.CreateSubKey(userKey).SetValue("ServerPath", server)
+        Dim database As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+        Try
+            database.Open()
+            Assert.Equal(1, Run("-TryExclusive"))
+            Assert.Contains("TryExclusiveDatabaseConnection Error", File.ReadAllText(LogFile))
+        Finally
+            database.Close()
+            If previous Is Nothing Then Registry.CurrentUser.CreateSubKey(userKey).DeleteValue("ServerPath", False) Else Registry.CurrentUser.CreateSubKey(userKey).SetValue("ServerPath", previous)
+        End Try
+        Assert.Equal(0, Run("-TryExclusive"))
     End Sub
 
     <Fact>
