@@ -59,7 +59,7 @@ Friend Class FolderAttributesController
             For i As Integer = 0 To contentTypeFields.Count - 1
                 ' Links are paired with fields by position, which depends on the equal counts
                 ' checked on assignment.
-                _linksControl.AddRow(contentTypeFields(i), New Source() With {.Text = _folderDefinitionData.Links(i)})
+                _linksControl.AddRow(contentTypeFields(i), New Source() With {.SourceName = _folderDefinitionData.Links(i)})
             Next
         Else
             _contentTypeComboBox.Enabled = False

@@ -219,9 +219,9 @@ Public Class FolderSetup
     Dim [ctype] As Integer
     ' Document set folders get ESEDBAutoSetFolder; all others get ESEDBNone.
     If defaultContentType.IsDocumentSet() = True Then
-      [ctype] = SetupForm.ESEDBFolderDocImageLevel.ESEDBAutoSetFolder
+      [ctype] = Global.Galtarix.SharePoint.Export.SetupForm.ESEDBFolderDocImageLevel.ESEDBAutoSetFolder
     Else
-      [ctype] = SetupForm.ESEDBFolderDocImageLevel.ESEDBNone
+      [ctype] = Global.Galtarix.SharePoint.Export.SetupForm.ESEDBFolderDocImageLevel.ESEDBNone
     End If
     _setupForm.folderTreeView.AddNewNode(names(0), data, [ctype], -1)
   End Sub
@@ -520,9 +520,9 @@ Public Class FolderSetup
 
         Dim ctype2 As Integer
         If [ctype].IsDocumentSet() = True Then
-          ctype2 = SetupForm.ESEDBFolderDocImageLevel.ESEDBAutoSetFolder
+          ctype2 = Global.Galtarix.SharePoint.Export.SetupForm.ESEDBFolderDocImageLevel.ESEDBAutoSetFolder
         Else
-          ctype2 = SetupForm.ESEDBFolderDocImageLevel.ESEDBNone
+          ctype2 = Global.Galtarix.SharePoint.Export.SetupForm.ESEDBFolderDocImageLevel.ESEDBNone
         End If
 
         _setupForm.folderTreeView.AddNewNode(dynamicDestFromCustomProperties, data, ctype2, -1)

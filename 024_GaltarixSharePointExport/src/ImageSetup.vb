@@ -47,7 +47,7 @@ Public Class ImageSetup
 
         'Find proper item with setting image type to LZW
         For Each image As ImageTypeDef In _imageTypeComboBox.Items
-            If image.ACValue = AC_IMAGE_TYPE.AC_IMAGE_TYPE_LZW Then
+            If image.ACValue = AC_IMAGE_TYPE.MTIFF_LZW Then
                 _imageTypeComboBox.SelectedIndex = image.Index
                 Exit For
             End If
@@ -75,19 +75,19 @@ Public Class ImageSetup
 
         'Add always supported types
 
-        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffG4, AC_IMAGE_TYPE.AC_IMAGE_TYPE_G4, _imageTypeComboBox.Items.Count))
+        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffG4, AC_IMAGE_TYPE.MTIFF_G4, _imageTypeComboBox.Items.Count))
 
-        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.AC_IMAGE_TYPE_NONE, _imageTypeComboBox.Items.Count))
+        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffUncompressed, AC_IMAGE_TYPE.MTIFF_RAW, _imageTypeComboBox.Items.Count))
 
-        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffJpeg, AC_IMAGE_TYPE.AC_IMAGE_TYPE_JPEG, _imageTypeComboBox.Items.Count))
+        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffJpeg, AC_IMAGE_TYPE.MTIFF_JPEG, _imageTypeComboBox.Items.Count))
 
         'Add LZW if enabled in Capture Options
         For Each acImageType As Object In _setupData.ImageTypes
 
             Dim imageType As AC_IMAGE_TYPE = GetImageType(acImageType)
 
-            If imageType = AC_IMAGE_TYPE.AC_IMAGE_TYPE_LZW Then
-                _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.AC_IMAGE_TYPE_LZW, _imageTypeComboBox.Items.Count))
+            If imageType = AC_IMAGE_TYPE.MTIFF_LZW Then
+                _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.MultipageTiffLZWCompression, AC_IMAGE_TYPE.MTIFF_LZW, _imageTypeComboBox.Items.Count))
 
                 ' Stops at the first LZW entry, so at most one LZW item is added.
                 Exit For
@@ -97,7 +97,7 @@ Public Class ImageSetup
 
         'Add PDF always 
 
-        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.GaltarixPdf, AC_IMAGE_TYPE.AC_IMAGE_TYPE_GALTARIX_PDF, _imageTypeComboBox.Items.Count))
+        _imageTypeComboBox.Items.Add(New ImageTypeDef(My.Resources.GaltarixPdf, AC_IMAGE_TYPE.GALTARIX_PDF, _imageTypeComboBox.Items.Count))
 
     End Sub
 

@@ -385,7 +385,7 @@ Public Class LoginForm
     ''' <summary>
     ''' This method returns the help topic of this form
     ''' </summary>
-    Protected Friend Overrides Function GetHelpId() As String
+    Protected Overrides Function GetHelpId() As String
         Return "c_sharepointlogininformationwindow.html"
     End Function
 

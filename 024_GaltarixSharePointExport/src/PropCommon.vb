@@ -121,7 +121,7 @@ Public Class DocumentSetup
             ' the setup data. One with a source is reported after the loop, so every matching row
             ' is filled before the exception.
             If OTAPLinksRow IsNot Nothing Then
-                OTAPLinksRow.SourceText = OLinkDat.Item3
+                OTAPLinksRow.Source = New TAPControls.Source() With {.SourceName = OLinkDat.Item3}
             ElseIf String.Compare(OLinkDat.Item3, String.Empty) = 0 Then
                 _setupData.Links.Remove(OLinkDat.Item4)
             Else

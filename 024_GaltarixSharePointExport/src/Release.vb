@@ -66,14 +66,14 @@ Partial Public Class Release
       ' reports a document error.
       _documentImageType = CType([Enum].Parse(GetType(TAPLib.AC_IMAGE_TYPE), documentImageType), TAPLib.AC_IMAGE_TYPE)
       ' PDF-image documents may carry zero page files. Every other type needs at least one page.
-      If _releaseData.ImageFiles.Count = 0 And _documentImageType <> TAPLib.AC_IMAGE_TYPE.AC_IT_PDFIMAGE Then
+      If _releaseData.ImageFiles.Count = 0 And _documentImageType <> TAPLib.AC_IMAGE_TYPE.GALTARIX_PDF Then
         Throw New NothingToReleaseException(My.Resources.NoPagesToRelease)
       End If
       Try
         _releaseWorkingFolder = CreateReleaseWorkingFolder()
       Catch ex As UnauthorizedAccessException
         Dim reason As String = String.Format(My.Resources.CannotCreateWorkingSubfolder, _releaseData.ImageFilePath)
-        TAPLib.Logger.Log(reason, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+        TAPLib.Logger.Log(reason, False, TAPLib.Logger.TraceLevel.Error)
         _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
         ' A working folder that cannot be created under the image path fails the whole batch, not
         ' just this document.
@@ -107,7 +107,7 @@ Partial Public Class Release
               End Using
             End If
             Dim reason As String = String.Format(My.Resources.Unauthorized, _login.SiteUrl)
-            Logger.Log(reason, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(reason, 0, False, Logger.TraceLevel.Error)
             _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Return KfxReturnValue.KFX_REL_ERROR
           End Try
@@ -116,7 +116,7 @@ Partial Public Class Release
         Return KfxReturnValue.KFX_REL_ERROR
       End If
     Catch ex As Exception
-      Logger.Log(ex.ToString(), False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
       _releaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Finally
@@ -151,7 +151,7 @@ Partial Public Class Release
         ' Each level must have exactly one folder content type destination. Otherwise Single
         ' throws, and this is not caught here, so the document fails in ReleaseDoc.
         contentTypeName = _
-          (From v As IValue In _releaseData.Values
+          (From v As IValueNet In _releaseData.Values
           Let o As Object = DestinationSerializer.Deserialize(v.Destination)
           Where TypeOf o Is FolderContentTypeDestination
           Let ct As FolderContentTypeDestination = CType(o, FolderContentTypeDestination)
@@ -159,7 +159,7 @@ Partial Public Class Release
           Select ct.Name).Single()
 
         contentTypeId = _
-          (From v As IValue In _releaseData.Values
+          (From v As IValueNet In _releaseData.Values
           Let o As Object = DestinationSerializer.Deserialize(v.Destination)
           Where TypeOf o Is FolderContentTypeDestination
           Let ct As FolderContentTypeDestination = CType(o, FolderContentTypeDestination)
@@ -199,36 +199,36 @@ Partial Public Class Release
 
     Catch ex As FormatException
       Dim reason As String = String.Format("{0}  {1}", My.Resources.InvalidDataAttribute, ex.Message)
-      Logger.Log(reason, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(reason, 0, False, Logger.TraceLevel.Error)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As ContainerNotFoundException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.RootDestNotFound, ex.OffendingItemName)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As UnauthorizedException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.PermissionDenied, _crypto.Decrypt(_login.Username), _destinationData.LibraryUrl)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As AccessDeniedException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.NoCreateFoldersPermissions, _crypto.Decrypt(_login.Username), _destinationData.LibraryUrl)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As InvalidFolderNameException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.InvalidFolderName, ex.OffendingItemName)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As FolderNameOrPathTooLongException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.FolderNameTooLong, ex.OffendingItemName)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     Catch ex As CreateFolderException
-      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.TRACE_ERROR)
+      Logger.Log(ex.Details, 0, False, Logger.TraceLevel.Error)
       _releaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
     End Try
@@ -241,7 +241,7 @@ Partial Public Class Release
 
     ' V1 columns are kept in their configured Order, and empty values are included. V2 columns
     ' skip empty values.
-    Return From v As IValue In _releaseData.Values
+    Return From v As IValueNet In _releaseData.Values
            Let o As Object = DestinationSerializer.Deserialize(v.Destination)
            Where TypeOf o Is FolderDestination
            Let f As FolderDestination = CType(o, FolderDestination)
@@ -255,7 +255,7 @@ Partial Public Class Release
     Dim serializer As New DataContractSerializer(GetType(BackendField))
     Dim metaData As New List(Of IBackendField)
 
-    For Each v As IValue In _releaseData.Values
+    For Each v As IValueNet In _releaseData.Values
       Dim destinationObject As Object = DestinationSerializer.Deserialize(v.Destination)
       Dim f As FolderDestination2 = TryCast(destinationObject, FolderDestination2)
 
@@ -310,7 +310,7 @@ Partial Public Class Release
     Try
       ' An index value overrides the custom property only when exactly one matching value exists.
       ' None, or more than one, falls back to the property.
-      _destinationData.LibraryDisplayName = (From v As IValue In _releaseData.Values
+      _destinationData.LibraryDisplayName = (From v As IValueNet In _releaseData.Values
                                              Where v.Destination = "RootLibraryLink"
                                              Select v.Value).Single()
     Catch ex As Exception
@@ -318,7 +318,7 @@ Partial Public Class Release
     End Try
 
     Try
-      _destinationData.Subsite = (From v As IValue In _releaseData.Values
+      _destinationData.Subsite = (From v As IValueNet In _releaseData.Values
                                   Where v.Destination = "RootSubsiteLink"
                                   Select v.Value).Single()
     Catch ex As Exception
@@ -328,7 +328,7 @@ Partial Public Class Release
     Try
       ' Folder is reset here on every release. Without this reset, the levels CreateFolders
       ' appends would carry over into the next document handled by the same instance.
-      _destinationData.Folder = (From v As IValue In _releaseData.Values
+      _destinationData.Folder = (From v As IValueNet In _releaseData.Values
                                  Where v.Destination = "RootFolderLink"
                                  Select v.Value).Single()
     Catch ex As Exception
@@ -351,7 +351,7 @@ Partial Public Class Release
 
       ' Without exactly one locale value, the connector's locale is left unchanged. A non-numeric
       ' value makes Integer.Parse throw, which fails the document.
-      localeId = (From v As IValue In _releaseData.Values
+      localeId = (From v As IValueNet In _releaseData.Values
                   Where v.Destination = "Local_Id_For_Managed_Meta_Data_Lookup"
                   Select v.Value).Single()
 
@@ -424,7 +424,7 @@ Partial Public Class Release
         System.IO.Directory.Delete(folderToRemove, True)
       End If
     Catch ex As Exception
-      Logger.Log(ex.Message, False, Logger.TraceLevel.TRACE_WARNING)
+      Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
     End Try
   End Sub
 
@@ -436,7 +436,7 @@ Partial Public Class Release
       ' Nothing.
       If imageFileIndex = -1 Then
 
-        If _documentImageType = TAPLib.AC_IMAGE_TYPE.AC_IT_PDFIMAGE Then
+        If _documentImageType = TAPLib.AC_IMAGE_TYPE.GALTARIX_PDF Then
 
           Dim extension As String = TAPLib.GeneralUtil.GetImageExtension(_documentImageType)
           ' This is the working-folder PDF name. For example, UniqueDocumentID 26 gives Hex "1A",
@@ -449,7 +449,7 @@ Partial Public Class Release
 
         If .ImageFiles(imageFileIndex).NonImageFileExtension = String.Empty Then
 
-          If _documentImageType = TAPLib.AC_IMAGE_TYPE.AC_IT_PDFIMAGE Then
+          If _documentImageType = TAPLib.AC_IMAGE_TYPE.GALTARIX_PDF Then
 
             Dim imageExtension As String = TAPLib.GeneralUtil.GetImageExtension(_documentImageType)
             Return _releaseWorkingFolder & "\" & PadFileName(Hex(.UniqueDocumentID)) & "." & imageExtension
@@ -509,7 +509,7 @@ Partial Public Class Release
 
   Private Function GetDocumentName() As String
 
-    For Each v As Galtarix.ReleaseLib.Value In _releaseData.Values
+    For Each v As IValueNet In _releaseData.Values
       Dim destinationObject As Object = DestinationSerializer.Deserialize(v.Destination)
       Dim documentDestination As DocumentDestination2 = TryCast(destinationObject, DocumentDestination2)
 
@@ -530,7 +530,7 @@ Partial Public Class Release
 
   Private Function GetMetadata() As Boolean
 
-    For Each v As IValue In _releaseData.Values
+    For Each v As IValueNet In _releaseData.Values
       Dim destObject As Object = DestinationSerializer.Deserialize(v.Destination)
 
       Dim documentDestination As DocumentDestination = TryCast(destObject, DocumentDestination)
@@ -553,7 +553,7 @@ Partial Public Class Release
 
   End Function
 
-  Private Function ProcessDestV1(ByVal valueNet As IValue, ByVal documentDestination As DocumentDestination) As Boolean
+  Private Function ProcessDestV1(ByVal valueNet As IValueNet, ByVal documentDestination As DocumentDestination) As Boolean
 
     Dim fieldValue As String = valueNet.Value
 
@@ -583,7 +583,7 @@ Partial Public Class Release
 
   End Function
 
-  Private Function ProcessDestV2(ByVal valueNet As IValue, ByVal documentDestination As DocumentDestination2) As Boolean
+  Private Function ProcessDestV2(ByVal valueNet As IValueNet, ByVal documentDestination As DocumentDestination2) As Boolean
 
     Dim documentField As BackendField
     Dim fieldXML As String
@@ -692,7 +692,7 @@ Partial Public Class Release
     ' copied into the working folder. That part is named from the V2 FileLeafRef value.
     If Not createdMasterFile Then
 
-      If _documentImageType = TAPLib.AC_IMAGE_TYPE.AC_IT_PDFIMAGE Then
+      If _documentImageType = TAPLib.AC_IMAGE_TYPE.GALTARIX_PDF Then
 
         documentPath = GetSourcePath()
 
@@ -766,7 +766,7 @@ Partial Public Class Release
 
     With _releaseData
 
-      If (TAPLib.GeneralUtil.GetDocumentType(_documentImageType) = TAPLib.TAPConstants.DocumentStructure.DC_PDF) Then
+      If (TAPLib.GeneralUtil.GetDocumentType(_documentImageType) = TAPLib.TAPConstants.DocumentStructure.PDF) Then
 
         .CopyGaltarixPDFFileToPath(_releaseWorkingFolder)
         documentPath = GetSourcePath()
@@ -774,7 +774,7 @@ Partial Public Class Release
         ' A PDF document fails if it has no pages at all. It also fails if it has image pages but
         ' no PDF was produced in the working folder.
         If .ImageFiles.Count = 0 Or (Not File.Exists(documentPath) And DocumentContainsImages()) Then
-          TAPLib.Logger.Log(My.Resources.GaltarixPdfFileNotFound, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+          TAPLib.Logger.Log(My.Resources.GaltarixPdfFileNotFound, False, TAPLib.Logger.TraceLevel.Error)
           _releaseData.SendMessage(My.Resources.GaltarixPdfFileNotFound, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
           Return False
         End If
@@ -782,13 +782,13 @@ Partial Public Class Release
         If .ImageFiles.Count > 0 Then
           ' AC_IT_NA is passed so the pages are copied alongside the PDF without an image-type
           ' conversion.
-          .ImageFiles.Copy(_releaseWorkingFolder, TAPLib.AC_IMAGE_TYPE.AC_IT_NA)
+          .ImageFiles.Copy(_releaseWorkingFolder, TAPLib.AC_IMAGE_TYPE.NONE)
         End If
 
       Else
 
         If .ImageFiles.Count = 0 Then
-          TAPLib.Logger.Log(My.Resources.NoPagesToRelease, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+          TAPLib.Logger.Log(My.Resources.NoPagesToRelease, 0, False, TAPLib.Logger.TraceLevel.Error)
           _releaseData.SendMessage(My.Resources.NoPagesToRelease, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
           Return False
         Else
@@ -807,7 +807,7 @@ Partial Public Class Release
 
         Else
 
-          TAPLib.Logger.Log(My.Resources.MissingOcrFile, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+          TAPLib.Logger.Log(My.Resources.MissingOcrFile, 0, False, TAPLib.Logger.TraceLevel.Error)
           _releaseData.SendMessage(My.Resources.MissingOcrFile, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
           Return False
 
@@ -834,77 +834,77 @@ Partial Public Class Release
       End If
       Return KfxReturnValue.KFX_REL_SUCCESS
     Catch ex As MetadataFormatException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim failureReason As String = My.Resources.InvalidDataAttribute
       _releaseData.SendMessage(failureReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As InvalidFilenameException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       ' DocumentPartIndex refers to parts in the order SetDocumentParts added them.
       Dim failureReason As String = String.Format(My.Resources.InvalidFilename, _document.DocumentParts(ex.DocumentPartIndex).Name)
       failureReason &= My.Resources.InvalidCharactersForDocName
       _releaseData.SendMessage(failureReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As InvalidFolderNameException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim failureReason As String = String.Format(My.Resources.FolderNameNotFound, ex.OffendingItemName)
       _releaseData.SendMessage(failureReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As FilenameTooLongException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim failureReason As String = String.Format(My.Resources.FilenameTooLong, _document.DocumentParts(ex.DocumentPartIndex).Name)
       _releaseData.SendMessage(failureReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As FieldTypeNotSupportedException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.LinkedUnsupportedType, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As UnauthorizedException
       Dim reason As String = String.Format(My.Resources.Unauthorized, _connector.SiteUrl)
-      TAPLib.Logger.Log(reason, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
-      TAPLib.Logger.Log(ex, False, Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(reason, 0, False, TAPLib.Logger.TraceLevel.Error)
+      TAPLib.Logger.Log(ex, False, Logger.TraceLevel.Error)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       ' A rejected login during upload is fatal for the whole batch. A MessageSecurityException,
       ' by contrast, may re-prompt in ReleaseDoc.
       Return KfxReturnValue.KFX_REL_FATALBATCHERROR
     Catch ex As ConnectionLostExcepton
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.UnableToConnect, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As DestinationException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.RootDestNotFound, _destinationData.FolderIdUrl)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As DocumentLockedException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim failReason As String = String.Format(My.Resources.DupDocumentCheckedOut, _document.DocumentParts(ex.DocumentPartIndex).Name)
       _releaseData.SendMessage(failReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As AccessDeniedException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim reason As String = String.Format(My.Resources.PermissionDenied, _crypto.Decrypt(_login.Username), _destinationData.FolderIdUrl)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As RequiredMetadataMissingException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.ReqAttrMissing, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As FileBlockedException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim failReason As String = String.Format(My.Resources.DocumentBlocked, _document.DocumentParts(ex.DocumentPartIndex).Name)
       _releaseData.SendMessage(failReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As CheckinFailedException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.DocCheckinFailed, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As DocumentPartException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.UploadFailure, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     Catch ex As UploadException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(My.Resources.UploadFailure, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return KfxReturnValue.KFX_REL_ERROR
     End Try
@@ -933,7 +933,7 @@ Partial Public Class Release
             Return True
           Else
             Dim failureReason As String = String.Format(My.Resources.Unauthorized, _login.SiteUrl)
-            TAPLib.Logger.Log(failureReason, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+            TAPLib.Logger.Log(failureReason, 0, False, TAPLib.Logger.TraceLevel.Error)
             _releaseData.SendMessage(failureReason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Return False
           End If
@@ -941,17 +941,17 @@ Partial Public Class Release
       End If
 
       Dim reason As String = String.Format(My.Resources.Unauthorized, _login.SiteUrl)
-      TAPLib.Logger.Log(reason, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(reason, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
       Return False
 
     Catch ex As ConnectionTargetException
-      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Details, 0, False, TAPLib.Logger.TraceLevel.Error)
       Dim reason As String = If(ex.InnerException Is Nothing, ex.Message, ex.InnerException.Message)
       _releaseData.SendMessage(reason, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
 
     Catch ex As Exception
-      TAPLib.Logger.Log(ex.Message, 0, False, TAPLib.Logger.TraceLevel.TRACE_ERROR)
+      TAPLib.Logger.Log(ex.Message, 0, False, TAPLib.Logger.TraceLevel.Error)
       _releaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
     End Try
 

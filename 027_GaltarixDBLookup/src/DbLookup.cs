@@ -34,11 +34,9 @@ namespace Galtarix.DBLookup
         {
             switch (eDbType)
             {
-#if SHAREPOINT_CONNECTOR
                 case KfxDbType.KfxDbTypeSharePoint:
                     _lookup = new SharePointLookup(SharePointLookup.GetConnectionIdentifier(strDataSource));
                     break;
-#endif
                 default:
                     _lookup = new OdbcDbLookup(eDbType, OdbcDbLookup.GetConnectionIdentifier(eDbType, strDataSource, strWorkgroup, strUsername, strPassword));
                     break;
