@@ -617,6 +617,30 @@ Friend Class FormProfilesSetup : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
+    Private Sub LVUsers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LVUsers.KeyPress, LVGroups.KeyPress
+        ' UserGroupListView hands the Delete key on as a key press. LVUsers_KeyUp deletes the row,
+        ' so the key press is only marked handled, and the list does not search for an item by it.
+        If e.KeyChar = Keys.Delete.ToString Then
+            e.Handled = True
+        End If
+    End Sub
+
+    ' Links a Windows account to a new profile: a user when the users list is active, else a group.
+    Private Sub cmdLink_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim strADsPath As String = InputBox("ADs path of the account to link (WinNT://domain/name):", m_sParentAppTitle)
+        If String.IsNullOrEmpty(strADsPath) Then Return
+        Try
+            If LVUsers.HideSelection = False Then
+                m_oPFData.LinkUserFromADsPath(strADsPath)
+            Else
+                m_oPFData.LinkGroupFromADsPath(strADsPath)
+            End If
+            RefreshForm()
+        Catch ex As COMException
+            HandleCOMError(ex)
+        End Try
+    End Sub
+
     Private Sub LVUsers_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LVUsers.ColumnClick
         ' Determine if clicked column is already the column that is being sorted.
         If e.Column = m_oLVUsersColumnSorter.SortColumn Then

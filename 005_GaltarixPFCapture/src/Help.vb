@@ -6,7 +6,7 @@ Friend Module Help
         ' The help path resolves beside the executing assembly, not the working directory.
         htmlHelp.ShowHelp(IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "Admin.ini"), contextId)
         ' The COM object is released at once instead of waiting for garbage collection.
-        Marshal.FinalReleaseComObject(htmlHelp)
+        If Marshal.IsComObject(htmlHelp) Then Marshal.FinalReleaseComObject(htmlHelp)
     End Sub
 
     ReadOnly Property ServicePack() As String
@@ -14,7 +14,7 @@ Friend Module Help
             Dim htmlHelp As KHelpFinder.KChmHlp = New KHelpFinder.KChmHlpClass()
             ' The value is read before release, since the object is unusable afterwards.
             Dim servicePackString = htmlHelp.ServicePack
-            Marshal.FinalReleaseComObject(htmlHelp)
+            If Marshal.IsComObject(htmlHelp) Then Marshal.FinalReleaseComObject(htmlHelp)
             Return servicePackString
         End Get
     End Property

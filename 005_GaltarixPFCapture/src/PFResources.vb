@@ -3,6 +3,7 @@
 ''' </summary>
 Public Enum TableType
     RightsTable = 1
+    ProfileTable = RightsTable
     ProcessTable = 2
     BatchDefIDTable = 3
 End Enum

@@ -228,10 +228,10 @@ Public Class ProfileCapture
 
     ''' <summary>
     ''' Returns True without a dialog when profiles are disabled or a user is already logged in.
-    ''' A shared login is copied into ProfileData before returning. With bShowDlg False, the
+    ''' A shared login is copied into ProfileData before returning. With bShowUI False, the
     ''' credentials are checked silently and no message is shown.
     ''' </summary>
-    Public Function ValidateUser(ByVal bShowDlg As Boolean, ByVal sUserID As String, ByVal sPwd As String) As Boolean
+    Public Function ValidateUser(ByVal bShowUI As Boolean, Optional ByVal sUserID As String = "", Optional ByVal sPwd As String = "") As Boolean
         If (Not m_oCurrentPFData.EnableUserProfiles) Or (m_oCurrentPFData.IsCurrentlyLoggedin) Then
             Return True
         End If
@@ -244,7 +244,7 @@ Public Class ProfileCapture
             Return True
         End If
 
-        If bShowDlg Then
+        If bShowUI Then
             Dim sMessage As String
 
             Dim strHideLastLogonUserID As String
@@ -615,14 +615,14 @@ Public Class ProfileCapture
                 .ActivatePassword = "YOUR_ACTIVATE_PASSWORD"
                 .OpenWithName("AdminSession InitLoginInfo")
 
-                Using oKCDBcmd As KCDBLib.KcCommand = .GetNewCommand("procGetSiteInfo", KDOLib.CommandType.kdoCmdProc)
-                    Using oKCDBrs As KCDBLib.KcRecordset = oKCDBcmd.OpenRecordset
+                Using oKCDBcmd As New KCDBLib.KcCommand(.GetNewCommand("procGetSiteInfo", KDOLib.CommandType.kdoCmdProc))
+                    Using oKCDBrs As New KCDBLib.KcRecordset(oKCDBcmd.OpenRecordset)
                         If oKCDBrs.EOF = False Then
                             Dim oIAscentInfo As Galtarix.RENLETEC.Configuration.IAscentInfo = New Galtarix.RENLETEC.Configuration.AscentInfo()
 
                             m_oLoginInfo = New LoginInfo
-                            m_oLoginInfo.SiteName = oKCDBrs.FieldValueString("SiteName")
-                            m_oLoginInfo.SiteID = oKCDBrs.FieldValueLong("SiteID")
+                            m_oLoginInfo.SiteName = oKCDBrs.get_FieldValueString("SiteName")
+                            m_oLoginInfo.SiteID = oKCDBrs.get_FieldValueLong("SiteID")
                             m_oLoginInfo.Station = oIAscentInfo.StationID
                         End If
                     End Using
@@ -704,7 +704,8 @@ Public Class ProfileCapture
                 If m_oSharedProfile IsNot Nothing Then
                     ' FinalReleaseComObject drops every runtime-callable-wrapper reference, so
                     ' this object must not be used after this.
-                    Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oSharedProfile)
+                    ' The shared profile is a .NET object here, not a COM object.
+                    If Runtime.InteropServices.Marshal.IsComObject(m_oSharedProfile) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oSharedProfile)
                     m_oSharedProfile = Nothing
                 End If
                 If Not m_oTempReportingSession Is Nothing Then

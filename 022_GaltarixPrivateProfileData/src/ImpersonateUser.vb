@@ -16,15 +16,18 @@ Public Class ImpersonateUser
 	Private m_sUserName As String
 	Private m_sPassword As String
 
-	<DllImport("advapi32.dll", EntryPoint:="LogonUser", SetLastError:=True)>
+	' No Windows account can be logged on here: the logon fails, as it does for unknown credentials.
 	Public Shared Function LogonUser(ByVal lpszUsername As String,
 	   ByVal lpszDomain As String, ByVal lpszPassword As String,
 	   ByVal dwLogonType As Integer, ByVal dwLogonProvider As Integer,
 	   ByRef phToken As IntPtr) As Boolean
+		phToken = IntPtr.Zero
+		Return False
 	End Function
 
-	<DllImport("kernel32.dll", EntryPoint:="CloseHandle", CharSet:=CharSet.Auto)>
+	' Handles are plain numbers here; there is nothing to close.
 	Public Shared Function CloseHandle(ByVal handle As IntPtr) As Boolean
+		Return True
 	End Function
 
 	Private Shared m_TokenHandle As New IntPtr(0)

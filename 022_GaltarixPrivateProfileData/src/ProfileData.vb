@@ -15,16 +15,53 @@ Public Class ProfileData
 
     Private Const cm_strAdminId As String = "Admin"
 
-    <DllImport("advapi32.dll", SetLastError:=True)>
+    ' The token of this process is the identity it runs as.
     Private Shared Function OpenProcessToken(ByVal ProcessHandle As IntPtr, ByVal DesiredAccess As Integer, ByRef TokenHandle As IntPtr) As Boolean
-
+        TokenHandle = WindowsIdentity.GetCurrent().Token
+        Return True
     End Function
-    Public Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As UInteger, ByVal InheritHandle As Boolean, ByVal processId As UInteger) As IntPtr
 
-    <DllImport("advapi32.dll", SetLastError:=True)>
+    ' A process is named by its ID here.
+    Public Shared Function OpenProcess(ByVal dwDesiredAccess As UInteger, ByVal InheritHandle As Boolean, ByVal processId As UInteger) As IntPtr
+        Return New IntPtr(CLng(processId))
+    End Function
+
+    ' The SID of a group of this machine (/etc/group): its group ID under the local machine authority.
+    ' Without a buffer it returns False with the sizes needed, as the API does.
     Private Shared Function LookupAccountName(ByVal lpSystemName As String, ByVal lpAccountName As String, ByVal Sid As IntPtr, ByRef cbSid As UInteger, ByVal ReferencedDomainName As System.Text.StringBuilder, ByRef cchReferencedDomainName As UInteger, ByRef peUse As SID_NAME_USE) As Boolean
+        Dim astrGroup() As String = LocalGroups().Find(Function(g) g(0) = lpAccountName)
+        If astrGroup Is Nothing Then Return False
+        Dim oSID As New SecurityIdentifier("S-1-5-21-0-0-0-" & astrGroup(2))
+        If Sid = IntPtr.Zero OrElse cbSid < oSID.BinaryLength Then
+            cbSid = CUInt(oSID.BinaryLength)
+            cchReferencedDomainName = CUInt(Environment.MachineName.Length + 1)
+            Return False
+        End If
+        Dim abSID(oSID.BinaryLength - 1) As Byte
+        oSID.GetBinaryForm(abSID, 0)
+        Marshal.Copy(abSID, 0, Sid, abSID.Length)
+        ReferencedDomainName.Append(Environment.MachineName)
+        peUse = SID_NAME_USE.SidTypeAlias
+        Return True
     End Function
-    Public Declare Function CheckTokenMembership Lib "advapi32.dll" (ByVal TokenHandle As IntPtr, ByVal SidToCheck As IntPtr, ByRef IsMember As Boolean) As Boolean
+
+    ' True when the user this process runs as is listed in the local group of that SID.
+    Public Shared Function CheckTokenMembership(ByVal TokenHandle As IntPtr, ByVal SidToCheck As IntPtr, ByRef IsMember As Boolean) As Boolean
+        Dim strSID As String = New SecurityIdentifier(SidToCheck).Value
+        Dim astrGroup() As String = LocalGroups().Find(Function(g) "S-1-5-21-0-0-0-" & g(2) = strSID)
+        IsMember = astrGroup IsNot Nothing AndAlso Array.IndexOf(astrGroup(3).Split(","c), Environment.UserName) >= 0
+        Return True
+    End Function
+
+    Private Shared Function LocalGroups() As List(Of String())
+        Dim oGroups As New List(Of String())
+        If File.Exists("/etc/group") Then
+            For Each strLine As String In File.ReadAllLines("/etc/group")
+                If strLine.Split(":"c).Length > 3 Then oGroups.Add(strLine.Split(":"c))
+            Next
+        End If
+        Return oGroups
+    End Function
 
     Public Shared Function IsMemberOf(ByVal strGroupName As String) As Boolean
         Dim bOK As Boolean
@@ -173,13 +210,16 @@ Public Class ProfileData
     Public Const LOGON32_PROVIDER_WINNT50 As Integer = 3
     Public Const LOGON32_PROVIDER_WINNT40 As Integer = 2
     Public Const LOGON32_PROVIDER_WINNT35 As Integer = 1
-    <DllImport("advapi32.dll", SetLastError:=True)>
+    ' No Windows account can be logged on here: the logon fails, as it does for unknown credentials.
     Private Shared Function LogonUser(ByVal lpszUsername As String, ByVal lpszDomain As String, ByVal lpszPassword As String, ByVal dwLogonType As Integer,
     ByVal dwLogonProvider As Integer, ByRef phToken As IntPtr) As Boolean
+        phToken = IntPtr.Zero
+        Return False
     End Function
 
-    <DllImport("kernel32.dll", SetLastError:=True)>
+    ' Handles are plain numbers here; there is nothing to close.
     Private Shared Function CloseHandle(ByVal hToken As IntPtr) As Boolean
+        Return True
     End Function
 
     ' Constants for the encryption routine.
@@ -220,9 +260,11 @@ Public Class ProfileData
 
             bRet = True
 
+#If DBCOPY Then
             Using xmlConv As New Galtarix.DBCopy.AcisDbXmlConverter
                 xmlConv.SimpleExportCatalogToXml()
             End Using
+#End If
 
         End If
 
@@ -1016,7 +1058,8 @@ Public Class ProfileData
         Dim oADUserEntry As DirectoryEntry
         Dim bLinkedUserOrGroup As Boolean = False
         Dim bIsBoost As Boolean = False
-        Dim oWinboost As CBst = New CBst
+        ' Late bound: the boost calls (IsBoostActive, Boost, Revert) are not in the CBst stand-in yet.
+        Dim oWinboost As Object = New CBst
 
         Try
             Call oWinboost.Init(cm_singlekey)

@@ -15,7 +15,10 @@ Imports Galtarix.RENLETEC.Configuration
 ''' </summary>
 Friend Module SharedMethods
 
+    ' CEncryption and the catalog export are 052's (Galtarix.DBCopy); DBCOPY is defined where it is in the build.
+#If DBCOPY Then
     Public m_Encryption As New CEncryption
+#End If
     Public m_oProfileDataLog As New ProfileDataLog
     ''' <summary>
     ''' Caches IsUsingWinNTProvider. It is Nothing until the first call and then fixed for the rest
@@ -396,9 +399,16 @@ Friend Module SharedMethods
     ''' On Windows 8.1 and later this reports 6.2 unless the process manifest declares support for
     ''' those versions.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImportAttribute("kernel32.dll", EntryPoint:="GetVersionEx")> _
     Private Function GetVersionEx(ByRef osVersionInfo As OSVERSIONINFOEX) As Boolean
-
+        ' The version of the system this runs on; it is a workstation (product type 1).
+        Dim oVersion As Version = Environment.OSVersion.Version
+        osVersionInfo.dwMajorVersion = oVersion.Major
+        osVersionInfo.dwMinorVersion = oVersion.Minor
+        osVersionInfo.dwBuildNumber = oVersion.Build
+        osVersionInfo.dwPlatformId = CInt(Environment.OSVersion.Platform)
+        osVersionInfo.szCSDVersion = Environment.OSVersion.ServicePack
+        osVersionInfo.wProductType = 1
+        Return True
     End Function
 
     ''' <summary>

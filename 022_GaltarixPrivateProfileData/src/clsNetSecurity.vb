@@ -70,7 +70,7 @@ Friend Class clsNetSecurity
         Finally
             ' Runs on every path, including failures, so the COM object is released exactly
             ' once; it must not be used after this.
-            Marshal.ReleaseComObject(oNetSecurity)
+            If Marshal.IsComObject(oNetSecurity) Then Marshal.ReleaseComObject(oNetSecurity)
         End Try
         m_oProfileDataLog.Log(-1, "GetNetDomains", "<--")
         Return oNetDomains
@@ -295,7 +295,7 @@ Friend Class clsNetSecurity
             Return New Global.Galtarix.PlatSDK.NetUserCollClass
         Finally
             ' Also runs when the Catch returns early.
-            Marshal.ReleaseComObject(oNetSecurity)
+            If Marshal.IsComObject(oNetSecurity) Then Marshal.ReleaseComObject(oNetSecurity)
         End Try
         m_oProfileDataLog.Log(-1, "GetNetLocalUsers", "<--")
         Return oNetUsers
@@ -313,7 +313,7 @@ Friend Class clsNetSecurity
             m_oProfileDataLog.Log(String.Format("GetNetLocalGroups: Error{0}", ex.Message))
             Return New Global.Galtarix.PlatSDK.NetGroupCollClass
         Finally
-            Marshal.ReleaseComObject(oNetSecurity)
+            If Marshal.IsComObject(oNetSecurity) Then Marshal.ReleaseComObject(oNetSecurity)
         End Try
         m_oProfileDataLog.Log(-1, "GetNetLocalGroups", "<--")
         Return oNetGroups
@@ -332,7 +332,7 @@ Friend Class clsNetSecurity
             m_oProfileDataLog.Log(String.Format("GetNetLocalGroupMembers: Error{0}", ex.Message))
             Return New Global.Galtarix.PlatSDK.NetUserCollClass
         Finally
-            Marshal.ReleaseComObject(oNetSecurity)
+            If Marshal.IsComObject(oNetSecurity) Then Marshal.ReleaseComObject(oNetSecurity)
         End Try
         m_oProfileDataLog.Log(-1, "GetNetLocalGroupMembers", "<--")
         Return oNetUsers
@@ -360,7 +360,7 @@ Friend Class clsNetSecurity
         Catch ex As Exception
             oNetGroups = Nothing
         Finally
-            Marshal.ReleaseComObject(oNetSecurity)
+            If Marshal.IsComObject(oNetSecurity) Then Marshal.ReleaseComObject(oNetSecurity)
         End Try
         Return oNetGroups
     End Function

@@ -66,7 +66,7 @@ Partial Public Class BatchCatDBClient
 
         Using oCommand As New KcCommand(InitCommand("procIsUserTrackingEnabled"))
             Using oRs As New KcRecordset(oCommand.OpenRecordset())
-                bEnableUserTracking = CBool(oRs.FieldValueString("EnableUserTracking"))
+                bEnableUserTracking = CBool(oRs.get_FieldValueString("EnableUserTracking"))
             End Using
         End Using
 
@@ -90,7 +90,7 @@ Partial Public Class BatchCatDBClient
         CheckDatabaseOpen()
         Using oCommand As New KcCommand(InitCommand("procIsUserProfilesEnabled"))
             Using oRs As New KcRecordset(oCommand.OpenRecordset())
-                Return CBool(oRs.FieldValue("EnableUserProfiles"))
+                Return CBool(oRs.get_FieldValue("EnableUserProfiles"))
             End Using
         End Using
 
@@ -113,7 +113,7 @@ Partial Public Class BatchCatDBClient
         Using oCommand As New KcCommand(InitCommand("procGetBatchSepCode"))
             Using oRs As New KcRecordset(oCommand.OpenRecordset)
                 If Not oRs.EOF Then
-                    Return oRs.FieldValueLong("BatchSepCode")
+                    Return oRs.get_FieldValueLong("BatchSepCode")
                 End If
             End Using
         End Using
@@ -132,7 +132,7 @@ Partial Public Class BatchCatDBClient
                 Using oIncrement As New KcParameter(AddBooleanParameter(oCommand, "Increment", bIncrement))
 
                     oCommand.Execute(True)
-                    Return CInt(oCommand.ParameterValue(0))
+                    Return CInt(oCommand.get_ParameterValue(0))
 
                 End Using
             End Using
@@ -143,7 +143,7 @@ Partial Public Class BatchCatDBClient
 
         Using oCommand As New KcCommand(InitCommand("procGetVersion"))
             Using oRs As New KcRecordset(oCommand.OpenRecordset)
-                Return oRs.FieldValueLong("Version")
+                Return oRs.get_FieldValueLong("Version")
             End Using
         End Using
 
@@ -158,7 +158,7 @@ Partial Public Class BatchCatDBClient
             Using oNextExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lNextExternalBatchID", 0, ParameterType.kCdoParamTypeReturnValue))
 
                 oCommand.Execute(True)
-                Return CInt(oCommand.ParameterValue(0))
+                Return CInt(oCommand.get_ParameterValue(0))
 
             End Using
         End Using
@@ -173,7 +173,7 @@ Partial Public Class BatchCatDBClient
 
         Using oRs As New KcRecordset(m_oConnection.OpenRecordset("SELECT NextExternalBatchID FROM KGlobal"))
             If Not oRs.EOF Then
-                lNextExternalBatchID = oRs.FieldValueLong(0)
+                lNextExternalBatchID = oRs.get_FieldValueLong(0)
             End If
         End Using
 
@@ -220,7 +220,7 @@ Partial Public Class BatchCatDBClient
                                             Using otimeout As New KcParameter(AddIntegerParameter(oCommand, "lTimeOut", lTimeOut))
                                                 Using oPrimaryKey As New KcParameter(AddIntegerParameter(oCommand, "lUserID", 0, ParameterType.kCdoParamTypeReturnValue))
                                                     oCommand.Execute(True)
-                                                    lProfilePrimaryKey = CInt(oCommand.ParameterValue(9))
+                                                    lProfilePrimaryKey = CInt(oCommand.get_ParameterValue(9))
                                                 End Using
                                             End Using
                                         End Using
@@ -336,7 +336,7 @@ Partial Public Class BatchCatDBClient
                 Using oUserPassword As New KcParameter(AddStringParameter(oCommand, "strUserPassword", strPassword, 80))
                     Using oRs As New KcRecordset(oCommand.OpenRecordset())
                         If Not oRs.EOF Then
-                            strPwd = oRs.FieldValueString("UserPwd")
+                            strPwd = oRs.get_FieldValueString("UserPwd")
 
                             If StrComp(strPassword, strPwd, CompareMethod.Binary) = 0 Then
                                 fCorrectPwd = True

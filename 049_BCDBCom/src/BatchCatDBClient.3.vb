@@ -228,7 +228,7 @@ Partial Public Class BatchCatDBClient
 #End Region
 
 #Region "Methods - Domain Support"
-    Public Sub DeleteDomainUser(ByVal strUserID As String, ByVal lDomainID As Integer)
+    Public Sub DeleteDomainUser(ByVal strUserID As String, ByVal lDomainID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteDomainUser
         Dim KfxCommand As KI.IKdoCommand
 
         KfxCommand = InitCommand("procDeleteDomainUser")
@@ -300,7 +300,7 @@ Partial Public Class BatchCatDBClient
                                         ' seventh parameter added (lGroupID, the output). Adding,
                                         ' removing or reordering any parameter above shifts this
                                         ' index and returns the wrong value.
-                                        lProfilePrimaryKey = CInt(kcCommand.ParameterValue(6))
+                                        lProfilePrimaryKey = CInt(kcCommand.get_ParameterValue(6))
 
                                     End Using
                                 End Using
@@ -350,7 +350,7 @@ Partial Public Class BatchCatDBClient
     ''' This changes only the time-out. Name and description stay as they are, unlike UpdateGroup,
     ''' which rewrites all three.
     ''' </summary>
-    Public Sub UpdateGroupTimeOut(ByVal lProfilePrimaryKey As Integer, ByVal lTimeOut As Integer)
+    Public Sub UpdateGroupTimeOut(ByVal lProfilePrimaryKey As Integer, ByVal lTimeOut As Integer) Implements BCDBCom.IBatchCatDBClient.UpdateGroupTimeOut
         Dim KfxCommand As KI.IKdoCommand
 
         KfxCommand = InitCommand("procUpdateGroupTimeOut")

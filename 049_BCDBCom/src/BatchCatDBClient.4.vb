@@ -155,7 +155,7 @@ Partial Public Class BatchCatDBClient
 
             ' Only the first row is read. Any further rows returned by the procedure are ignored.
             If Not oRS.EOF Then
-                strName = oRS.FieldValueString("Name")
+                strName = oRS.get_FieldValueString("Name")
             End If
 
         End Using
@@ -181,7 +181,7 @@ Partial Public Class BatchCatDBClient
 
             ' The primary key is read as a string so that this method can return a String.
             If Not oRS.EOF Then
-                lID = oRS.FieldValueString("GroupProfilePrimaryKey")
+                lID = oRS.get_FieldValueString("GroupProfilePrimaryKey")
             End If
 
         End Using
@@ -196,7 +196,7 @@ Partial Public Class BatchCatDBClient
     '*******************************************************************************************
     Public Sub SetDefaultGroupName( _
                     ByVal lTableType As Integer, _
-                    ByVal strDefaultGroupName As String) Implements IBatchCatDBClient.SetDefaultGroupName
+                    ByVal strDefaultGroupName As Object) Implements IBatchCatDBClient.SetDefaultGroupName
 
         ' The default group name parameter is sized at 256 characters. That is longer than the 32
         ' used for batch definition names.
@@ -216,7 +216,7 @@ Partial Public Class BatchCatDBClient
     '*******************************************************************************************
     Public Sub SetDefaultGroupID( _
                     ByVal lTableType As Integer, _
-                    ByVal lProfilePrimaryKey As Integer) Implements IBatchCatDBClient.SetDefaultGroupID
+                    ByVal lProfilePrimaryKey As Object) Implements IBatchCatDBClient.SetDefaultGroupID
 
         Using oCmd As New KcCommand(InitCommand("procSetDefaultGroupID")), _
                 oParam1 As New KcParameter(Me.AddIntegerParameter(oCmd, "lTableType", lTableType, ParameterType.kdoParameterTypeInput)), _

@@ -28,7 +28,7 @@ Partial Public Class BatchCatDBClient
                     If rsGetBatchDefID.EOF Then
                         RaiseError(ERR_BATCH_TYPE_NOT_DEFINED)
                     End If
-                    GetBatchDefID = rsGetBatchDefID.FieldValueLong("PublishedBatchDefID")
+                    GetBatchDefID = rsGetBatchDefID.get_FieldValueLong("PublishedBatchDefID")
                 End Using
             End Using
         End Using
@@ -56,7 +56,7 @@ Partial Public Class BatchCatDBClient
                         End If
                         ' The published definition ID is read from the same column as in
                         ' GetBatchDefID, so callers can treat both results alike.
-                        GetUserBatchDefID = rsGetUserBatchDefID.FieldValueLong("PublishedBatchDefID")
+                        GetUserBatchDefID = rsGetUserBatchDefID.get_FieldValueLong("PublishedBatchDefID")
                     End Using
                 End Using
             End Using
@@ -255,7 +255,7 @@ Partial Public Class BatchCatDBClient
                                                                                                     Using prmUsesExtRecogInfo As New KcParameter(AddBooleanParameter(cmdAddProcess, "bUsesExtRecogInfo", bUsesExtRecogInfo))
                                                                                                         ' All parameters are bound at this point, and the
                                                                                                         ' command runs once. No result set is read.
-                                                                                                        cmdAddProcess.Execute()
+                                                                                                        cmdAddProcess.Execute(True)
                                                                                                     End Using
                                                                                                 End Using
                                                                                             End Using

@@ -35,7 +35,7 @@ Partial Public Class BatchCatDBClient
         ByVal lSuppressPanels As Integer, _
         ByVal bUsesExtRecogInfo As Boolean, _
         ByVal bAutoSignOut As Boolean, _
-        ByVal bManaged As Boolean)
+        ByVal bManaged As Boolean) Implements BCDBCom.IBatchCatDBClient.UpdateProcess3
         ' Parameters are added in this order, and lBefore is added before lAfter even though the
         ' signature lists lAfter first. Keep the order in step with procUpdateProcess when
         ' editing. Each nested Using disposes its parameter wrapper after Execute, innermost
@@ -91,7 +91,7 @@ Partial Public Class BatchCatDBClient
                                                                                                         Using paramAutoSignOut As KcParameter = New KcParameter(AddBooleanParameter(Command, "bAutoSignOut", bAutoSignOut, ParameterType.Input))
                                                                                                             ' Managed:
                                                                                                             Using paramManaged As KcParameter = New KcParameter(AddBooleanParameter(Command, "bManaged", bManaged, ParameterType.Input))
-                                                                                                                Command.Execute()
+                                                                                                                Command.Execute(True)
                                                                                                             End Using
                                                                                                         End Using
                                                                                                     End Using
@@ -124,11 +124,11 @@ Partial Public Class BatchCatDBClient
     ''' Deletes one process row by ID through procDeleteProcess. No result is read back, so a
     ''' missing ID is not reported here.
     ''' </summary>
-    Public Sub DeleteProcess(ByVal lProcessID As Integer)
+    Public Sub DeleteProcess(ByVal lProcessID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteProcess
         Using Command As KcCommand = New KcCommand(InitCommand("procDeleteProcess"))
             ' ProcessID:
             Using paramProcessID As KcParameter = New KcParameter(AddIntegerParameter(Command, "lProcessID", lProcessID, ParameterType.Input))
-                Command.Execute()
+                Command.Execute(True)
             End Using
         End Using
     End Sub
@@ -137,7 +137,7 @@ Partial Public Class BatchCatDBClient
     ''' Looks up a process name by ID. The String.Empty initial value is what the function returns
     ''' if the field read leaves it unchanged.
     ''' </summary>
-    Public Function GetProcessName(ByVal lProcessID As Integer) As String
+    Public Function GetProcessName(ByVal lProcessID As Integer) As String Implements BCDBCom.IBatchCatDBClient.GetProcessName
         Dim ProcessName As String = String.Empty
         Using Command As KcCommand = New KcCommand(InitCommand("procGetProcessName"))
             ' ProcessID:
@@ -145,7 +145,7 @@ Partial Public Class BatchCatDBClient
                 Using Rs As KcRecordset = New KcRecordset(Command.OpenRecordset())
                     ' Only Name from the recordset's current row is read, and any further rows are
                     ' ignored. If the call throws, String.Empty is never returned.
-                    ProcessName = Rs.FieldValueString("Name")
+                    ProcessName = Rs.get_FieldValueString("Name")
                 End Using
             End Using
         End Using
@@ -156,7 +156,7 @@ Partial Public Class BatchCatDBClient
     ''' Finds a process ID by its unique ID string, which is sent with size 250 to match the
     ''' strUniqueID column width used in UpdateProcess3. ProcessID starts at 0.
     ''' </summary>
-    Public Function GetProcessID(ByVal strUniqueID As String) As Integer
+    Public Function GetProcessID(ByVal strUniqueID As String) As Integer Implements BCDBCom.IBatchCatDBClient.GetProcessID
         Dim ProcessID As Integer
         Using Command As KcCommand = New KcCommand(InitCommand("procGetProcessID"))
             ' strUniqueID:
@@ -164,7 +164,7 @@ Partial Public Class BatchCatDBClient
                 Using Rs As KcRecordset = New KcRecordset(Command.OpenRecordset())
                     ' Only ProcessID from the current row is read. Under Option Strict Off, the
                     ' assignment to Integer is an implicit conversion.
-                    ProcessID = Rs.FieldValueLong("ProcessID")
+                    ProcessID = Rs.get_FieldValueLong("ProcessID")
                 End Using
             End Using
         End Using
@@ -175,13 +175,13 @@ Partial Public Class BatchCatDBClient
     ''' Records that process lProcessID replaces function lFunctionID. Whether a duplicate pair is
     ''' rejected or ignored is left to procAddProcessReplaces.
     ''' </summary>
-    Public Sub AddProcessReplaces(ByVal lProcessID As Integer, ByVal lFunctionID As Integer)
+    Public Sub AddProcessReplaces(ByVal lProcessID As Integer, ByVal lFunctionID As Integer) Implements BCDBCom.IBatchCatDBClient.AddProcessReplaces
         Using Command As KcCommand = New KcCommand(InitCommand("procAddProcessReplaces"))
             ' ProcessID:
             Using paramProcessID As KcParameter = New KcParameter(AddIntegerParameter(Command, "lProcessID", lProcessID, ParameterType.Input))
                 ' FunctionID:
                 Using paramFunctionID As KcParameter = New KcParameter(AddIntegerParameter(Command, "lFunctionID", lFunctionID, ParameterType.Input))
-                    Command.Execute()
+                    Command.Execute(True)
                 End Using
             End Using
         End Using
@@ -190,13 +190,13 @@ Partial Public Class BatchCatDBClient
     ''' <summary>
     ''' Removes one process/function replacement pair; the pair is identified by both IDs together.
     ''' </summary>
-    Public Sub DeleteProcessReplaces(ByVal lProcessID As Integer, ByVal lFunctionID As Integer)
+    Public Sub DeleteProcessReplaces(ByVal lProcessID As Integer, ByVal lFunctionID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteProcessReplaces
         Using Command As KcCommand = New KcCommand(InitCommand("procDeleteProcessReplaces"))
             ' ProcessID:
             Using paramProcessID As KcParameter = New KcParameter(AddIntegerParameter(Command, "lProcessID", lProcessID, ParameterType.Input))
                 ' FunctionID:
                 Using paramFunctionID As KcParameter = New KcParameter(AddIntegerParameter(Command, "lFunctionID", lFunctionID, ParameterType.Input))
-                    Command.Execute()
+                    Command.Execute(True)
                 End Using
             End Using
         End Using
@@ -207,7 +207,7 @@ Partial Public Class BatchCatDBClient
     ''' local wrapper is called paramUserType. strRightID is sized 32 here and in every
     ''' right-related call below.
     ''' </summary>
-    Public Sub AddProfileRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String)
+    Public Sub AddProfileRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String) Implements BCDBCom.IBatchCatDBClient.AddProfileRight
         Using Command As KcCommand = New KcCommand(InitCommand("procAddProfileRight"))
             ' lProfilePrimaryKey:
             Using paramProfilePrimaryKey As KcParameter = New KcParameter(AddIntegerParameter(Command, "lProfilePrimaryKey", lProfilePrimaryKey, ParameterType.Input))
@@ -215,7 +215,7 @@ Partial Public Class BatchCatDBClient
                 Using paramUserType As KcParameter = New KcParameter(AddIntegerParameter(Command, "lTableType", lTableType, ParameterType.Input))
                     ' strRightID:
                     Using paramRightID As KcParameter = New KcParameter(AddStringParameter(Command, "strRightID", strRightID, 32, ParameterType.Input))
-                        Command.Execute()
+                        Command.Execute(True)
                     End Using
                 End Using
             End Using
@@ -225,7 +225,7 @@ Partial Public Class BatchCatDBClient
     ''' <summary>
     ''' Revokes one right from a profile, using the same three-part key as AddProfileRight.
     ''' </summary>
-    Public Sub RemoveProfileRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String)
+    Public Sub RemoveProfileRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String) Implements BCDBCom.IBatchCatDBClient.RemoveProfileRight
         Using Command As KcCommand = New KcCommand(InitCommand("procRemoveProfileRight"))
             ' lProfilePrimaryKey:
             Using paramProfilePrimaryKey As KcParameter = New KcParameter(AddIntegerParameter(Command, "lProfilePrimaryKey", lProfilePrimaryKey, ParameterType.Input))
@@ -233,7 +233,7 @@ Partial Public Class BatchCatDBClient
                 Using paramUserType As KcParameter = New KcParameter(AddIntegerParameter(Command, "lTableType", lTableType, ParameterType.Input))
                     ' strRightID:
                     Using paramRightID As KcParameter = New KcParameter(AddStringParameter(Command, "strRightID", strRightID, 32, ParameterType.Input))
-                        Command.Execute()
+                        Command.Execute(True)
                     End Using
                 End Using
             End Using
@@ -244,7 +244,7 @@ Partial Public Class BatchCatDBClient
     ''' Checks one right for a profile through procDoesProfileHaveRight_V10. It returns False both
     ''' when no match exists and when the procedure yields an empty recordset.
     ''' </summary>
-    Public Function DoesProfileHaveRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String) As Boolean
+    Public Function DoesProfileHaveRight(ByVal lProfilePrimaryKey As Integer, ByVal lTableType As Integer, ByVal strRightID As String) As Boolean Implements BCDBCom.IBatchCatDBClient.DoesProfileHaveRight
         Dim bRET As Boolean = False
         Using Command As KcCommand = New KcCommand(InitCommand("procDoesProfileHaveRight_V10"))
             ' lProfilePrimaryKey:
@@ -265,7 +265,7 @@ Partial Public Class BatchCatDBClient
         Return bRET
     End Function
 
-    Public Function DoesProfileHaveBatchDefRight(ByVal lProfilePrimaryKey As Integer, ByVal lPublishedBatchDefID As Integer) As Boolean
+    Public Function DoesProfileHaveBatchDefRight(ByVal lProfilePrimaryKey As Integer, ByVal lPublishedBatchDefID As Integer) As Boolean Implements BCDBCom.IBatchCatDBClient.DoesProfileHaveBatchDefRight
         ' This function always throws a plain Exception. Its arguments are never read, so no
         ' caller can get a Boolean from it.
         Throw New Exception("DoesProfileHaveBatchDefRight is obsolet as of version 8.0")
@@ -275,7 +275,7 @@ Partial Public Class BatchCatDBClient
     ''' Links a right of the given table type to the default group via procLinkToDefaultGroup,
     ''' always with the relationship-deletion flag set.
     ''' </summary>
-    Public Sub LinkToDefaultGroup(ByVal lTableType As Integer, ByVal strRightID As String)
+    Public Sub LinkToDefaultGroup(ByVal lTableType As Integer, ByVal strRightID As String) Implements BCDBCom.IBatchCatDBClient.LinkToDefaultGroup
         Using Command As KcCommand = New KcCommand(InitCommand("procLinkToDefaultGroup"))
             ' lTableType:
             Using paramUserType As KcParameter = New KcParameter(AddIntegerParameter(Command, "lTableType", lTableType, ParameterType.Input))
@@ -283,7 +283,7 @@ Partial Public Class BatchCatDBClient
                 Using paramRightID As KcParameter = New KcParameter(AddStringParameter(Command, "strRightID", strRightID, 32, ParameterType.Input))
                     ' bDeleteRelationships:
                     Using paramDeleteRelationships As KcParameter = New KcParameter(AddStringParameter(Command, "bDeleteRelationships", CStr(1), 16, ParameterType.Input))
-                        Command.Execute()
+                        Command.Execute(True)
                     End Using
                 End Using
             End Using
@@ -294,7 +294,7 @@ Partial Public Class BatchCatDBClient
     ''' Registers a domain by name and SID and returns the new lDomainID reported by procAddDomain.
     ''' The function returns 0 only if the output parameter itself converts to 0.
     ''' </summary>
-    Public Function AddDomain(ByVal strName As String, ByVal strSID As String, ByVal bLocal As Boolean) As Integer
+    Public Function AddDomain(ByVal strName As String, ByVal strSID As String, ByVal bLocal As Boolean) As Integer Implements BCDBCom.IBatchCatDBClient.AddDomain
         Dim lDomainID As Integer = 0
         Using Command As KcCommand = New KcCommand(InitCommand("procAddDomain"))
             ' strName:
@@ -311,7 +311,7 @@ Partial Public Class BatchCatDBClient
                             ' removing or reordering any parameter above it makes this read
                             ' another parameter's value. If the procedure leaves the output null,
                             ' CInt throws rather than returning 0.
-                            lDomainID = CInt(Command.ParameterValue(3))
+                            lDomainID = CInt(Command.get_ParameterValue(3))
                         End Using
                     End Using
                 End Using

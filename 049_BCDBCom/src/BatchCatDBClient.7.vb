@@ -174,7 +174,7 @@ Partial Public Class BatchCatDBClient
                         If Not oRS.EOF Then
                             ' Returns an empty string when the name has no row, so a missing entry
                             ' and an empty stored value look the same to the caller.
-                            strString = CStr(oRS.FieldValueString("Value"))
+                            strString = CStr(oRS.get_FieldValueString("Value"))
                         End If
                     End Using
                 End Using
@@ -241,7 +241,7 @@ Partial Public Class BatchCatDBClient
                     If Not oRS.EOF Then
                         ' CInt throws OverflowException if the stored ID is outside the Integer
                         ' range.
-                        lExternalBatchID = CInt(oRS.FieldValueLong("ExternalBatchID"))
+                        lExternalBatchID = CInt(oRS.get_FieldValueLong("ExternalBatchID"))
                     End If
                 End Using
             End Using

@@ -175,7 +175,7 @@ Partial Public Class BatchCatDBClient
 
                     ' BatchCount is read from the row the recordset is on right after
                     ' OpenRecordset.
-                    lBatchCount = oRecordset.FieldValueLong("BatchCount")
+                    lBatchCount = oRecordset.get_FieldValueLong("BatchCount")
 
                 End Using
 

@@ -169,7 +169,7 @@ Partial Public Class BatchCatDBClient
                oParam As New KcParameter(AddIntegerParameter(oCommand, "lProcessID", lProcessID, ParameterType.cmdInput)), _
                oRecordSet As New KcRecordset(oCommand.OpenRecordset)
             If Not oRecordSet.EOF Then
-                lCount = oRecordSet.FieldValueLong("BatchCount")
+                lCount = oRecordSet.get_FieldValueLong("BatchCount")
             End If
         End Using
 
@@ -202,7 +202,7 @@ Partial Public Class BatchCatDBClient
         Using oCommand As New KcCommand(InitCommand("procGetNextSequenceNumber")), oParam As New KcParameter(AddIntegerParameter(oCommand, "lNextSequenceNumber", 0, ParameterType.cmdOutput))
             oCommand.Execute(True)
             ' Index 0 is the output parameter added above; it is only filled after Execute.
-            lValue = oCommand.ParameterValue(0)
+            lValue = oCommand.get_ParameterValue(0)
 
             ' The limit itself is still returned to this caller, and the count starts over on
             ' the next call.
@@ -230,7 +230,7 @@ Partial Public Class BatchCatDBClient
     Public Function RetrieveNextSequencenumber() As Integer Implements IBatchCatDBClient.RetrieveNextSequencenumber
         Dim lNextSequenceNumber As Integer = 0
         Using oRecordSet As New KcRecordset(m_oConnection.OpenRecordset("SELECT NextSequencenumber FROM KGlobal"))
-            If Not oRecordSet.EOF Then lNextSequenceNumber = oRecordSet.FieldValueLong(0)
+            If Not oRecordSet.EOF Then lNextSequenceNumber = oRecordSet.get_FieldValueLong(0)
         End Using
         Return lNextSequenceNumber
     End Function

@@ -85,7 +85,7 @@ Partial Public Class BatchCatDBClient
 
 #Region "Object Properties"
 
-    Public WriteOnly Property Path() As String
+    Public WriteOnly Property Path() As String Implements BCDBCom.IBatchCatDBClient.Path
         Set(ByVal Value As String)
             m_strCapturePath = Value
         End Set
@@ -94,7 +94,7 @@ Partial Public Class BatchCatDBClient
 #End Region
 
 #Region "Database Methods"
-    Public Sub OpenDatabase()
+    Public Sub OpenDatabase() Implements BCDBCom.IBatchCatDBClient.OpenDatabase
         Try
 
             ' Closing first lets this method be called again without keeping the previous
@@ -171,7 +171,7 @@ Partial Public Class BatchCatDBClient
 
     End Sub
 
-    Public Sub CloseDatabase()
+    Public Sub CloseDatabase() Implements BCDBCom.IBatchCatDBClient.CloseDatabase
         Try
 
             If m_oConnection Is Nothing = False Then
@@ -186,7 +186,7 @@ Partial Public Class BatchCatDBClient
         End Try
     End Sub
 
-    Public Function IsDatabaseOpen() As Boolean
+    Public Function IsDatabaseOpen() As Boolean Implements BCDBCom.IBatchCatDBClient.IsDatabaseOpen
         Dim fIsOpen As Boolean
 
         fIsOpen = False
@@ -207,25 +207,25 @@ Partial Public Class BatchCatDBClient
     ''' The transaction methods call the connection directly, so one must be opened or set first.
     ''' With none, they throw NullReferenceException.
     ''' </summary>
-    Public Sub BeginTransaction()
+    Public Sub BeginTransaction() Implements BCDBCom.IBatchCatDBClient.BeginTransaction
 
         m_oConnection.BeginTransaction()
 
     End Sub
 
-    Public Sub BeginTransactionWithoutRetries()
+    Public Sub BeginTransactionWithoutRetries() Implements BCDBCom.IBatchCatDBClient.BeginTransactionWithoutRetries
 
         m_oConnection.BeginTransactionWithoutRetries()
 
     End Sub
 
-    Public Sub CommitTransaction()
+    Public Sub CommitTransaction() Implements BCDBCom.IBatchCatDBClient.CommitTransaction
 
         m_oConnection.CommitTransaction()
 
     End Sub
 
-    Public Sub RollbackTransaction()
+    Public Sub RollbackTransaction() Implements BCDBCom.IBatchCatDBClient.RollbackTransaction
 
         m_oConnection.RollbackTransaction()
 
@@ -237,7 +237,7 @@ Partial Public Class BatchCatDBClient
 
         ' Using disposes the command even when Execute throws.
         Using oCommand As New KcCommand(InitCommand("procReset"))
-            oCommand.Execute()
+            oCommand.Execute(True)
         End Using
 
     End Sub
@@ -333,25 +333,25 @@ Partial Public Class BatchCatDBClient
         Using oCommand As New KcCommand(InitCommand("procGetBatchCount"))
             Using oRecordset As KcRecordset = oCommand.OpenRecordset()
                 ' The count is read from the BatchCount field of the recordset's current row.
-                lCount = oRecordset.FieldValueLong("BatchCount")
+                lCount = oRecordset.get_FieldValueLong("BatchCount")
             End Using
         End Using
 
         Return lCount
     End Function
 
-    Public Sub DeleteBatchExported(ByVal lExternalBatchID As Integer)
+    Public Sub DeleteBatchExported(ByVal lExternalBatchID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteBatchExported
         Using oCommand As New KcCommand(InitCommand("procDeleteBatchExported2"))
             Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
-                oCommand.Execute()
+                oCommand.Execute(True)
             End Using
         End Using
     End Sub
 
-    Public Sub DeleteBatch(ByVal lExternalBatchID As Integer)
+    Public Sub DeleteBatch(ByVal lExternalBatchID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteBatch
         Using oCommand As New KcCommand(InitCommand("procDeleteBatch"))
             Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
-                oCommand.Execute()
+                oCommand.Execute(True)
             End Using
         End Using
     End Sub
@@ -374,7 +374,7 @@ Partial Public Class BatchCatDBClient
                 Using oRecordset As KcRecordset = oCommand.OpenRecordset()
                     ' Returning inside the Using blocks still disposes the recordset, the
                     ' parameter and the command.
-                    Return oRecordset.FieldValueString("BatchName")
+                    Return oRecordset.get_FieldValueString("BatchName")
                 End Using
             End Using
         End Using

@@ -35,6 +35,7 @@ Friend Module GlobalsModule
     Public Const g_strSqlServerKey = "SOFTWARE\Microsoft\MSSQLServer\Client\SuperSocketNetLib\LastConnect"
     Public Const g_strBatchCat = "BatchCat"
     Public Const gc_strDatabasePassword As String = "<database-password>"
+    Public Const ERR_BATCH_TYPE_NOT_DEFINED As Integer = Errors.ErrorValue.ErrBatchClassNotFound
 
     Public Sub RaiseError(ByVal lErrorNumber As Integer)
         ' The COM HRESULT is lErrorNumber itself, so COM callers see the same code that was
