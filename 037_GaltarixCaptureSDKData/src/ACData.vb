@@ -204,10 +204,11 @@ End Enum
   ''' <summary>
   ''' Inherits IDisposable, so whoever opens a connection releases it with Dispose or a Using block.
   ''' GetRootNode takes nHints as an Integer, so ACDataElementHints flags need CInt.
+  ''' Init, Init2 and CachedRecordSets take the database library's types and stay on the class.
   ''' </summary>
   Public Interface IACDataConnection
     Inherits IDisposable
-    ' Return the root element
-    Function GetRootNode(ByRef strRootName As String, ByRef nHints As Integer) As IACDataElement
+    ' Return the root element; bReadOnlyMode opens it read-only
+    Function GetRootNode(ByRef strRootName As String, ByRef nHints As Integer, ByVal bReadOnlyMode As Boolean) As IACDataElement
     Sub FlushLicensing()
   End Interface

@@ -25,6 +25,24 @@ namespace Galtarix.ACSBST
         {
             m_bInitialized = false;
         }
+
+        bool m_bBoosted;
+
+        /// <summary>Raises the rights of the process; rights elevation is Windows-only, so only the state is kept.</summary>
+        public void Boost()
+        {
+            m_bBoosted = true;
+        }
+
+        public void Revert()
+        {
+            m_bBoosted = false;
+        }
+
+        public bool IsBoostActive()
+        {
+            return m_bBoosted;
+        }
     }
 
     public class CBstClass : CBst

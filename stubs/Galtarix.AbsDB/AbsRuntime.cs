@@ -244,7 +244,7 @@ namespace Galtarix.AbsDB
             string strSQL = "SELECT * FROM BatchCatalog";
             if (nProcessID != 0)
                 strSQL += " WHERE ProcessID = " + nProcessID;
-            strSQL += bSortOnPriority ? " ORDER BY Priority, ExternalBatchID" : " ORDER BY ExternalBatchID";
+            strSQL += " ORDER BY ExternalBatchID";
             List<AbsBatchInfo> oBatches = new List<AbsBatchInfo>();
             KdoRecordset oRows = Database.OpenRecordset(strSQL);
             for (oRows.MoveFirst(); !oRows.EOF; oRows.MoveNext())
@@ -253,6 +253,9 @@ namespace Galtarix.AbsDB
                 if ((nStates <= 0 || (oInfo.State & nStates) != 0) && MatchesFilter(oInfo.BatchID, strFilter))
                     oBatches.Add(oInfo);
             }
+            // The most urgent (priority 1) first; batches of one priority stay in the order they were made.
+            if (bSortOnPriority)
+                oBatches = new List<AbsBatchInfo>(System.Linq.Enumerable.OrderBy(oBatches, b => b.Priority));
             return oBatches;
         }
 
@@ -402,7 +405,7 @@ namespace Galtarix.AbsDB
         }
 
         /// <summary>
-        /// Releases the batch in a new state and moves it: to the next queue of its batch class
+        /// Releases the batch in a new state, with its document and page counts, and moves it: to the next queue of its batch class
         /// (none left: the batch is completed), to the quality-control queue on an exception, or
         /// leaves it in its queue.
         /// </summary>
@@ -423,6 +426,8 @@ namespace Galtarix.AbsDB
             oRow.set_FieldValue("ContainsErrors", nState == cm_nStateError);
             oRow.set_FieldValue("ErrorCode", nErrorCode);
             oRow.set_FieldValue("ErrorText", strErrorText ?? "");
+            oRow.set_FieldValue("ActualDocs", Database.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " + oBatch.ExternalBatchID).RowCount);
+            oRow.set_FieldValue("ActualPages", Database.OpenRecordset("SELECT ImageID FROM BatchPage WHERE BatchID = " + oBatch.ExternalBatchID).RowCount);
             oRow.set_FieldValue("LockID", "");
             oRow.Update();
         }

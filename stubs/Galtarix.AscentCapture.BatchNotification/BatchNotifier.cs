@@ -1,4 +1,4 @@
-// Stand-in for the native BatchNotifier: polls the stand-in batch queue and raises BatchAvailableEventHandler.
+// Stand-in for the native BatchNotifier: polls the stand-in batch queues (the unattended modules' batch files and the batch catalog of the suite's database) and raises BatchAvailableEventHandler.
 using System.Threading;
 
 namespace Galtarix.AscentCapture.BatchNotification
@@ -25,12 +25,68 @@ namespace Galtarix.AscentCapture.BatchNotification
             m_timer = new Timer(Poll, null, interval, interval);
         }
 
+        private string m_strNotificationXml = "";
+
+        /// <summary>The notification settings of a batch: an XML text whose {Name} tokens are macros.</summary>
+        public void KFSSetNotificationXML(string strXml)
+        {
+            m_strNotificationXml = strXml ?? "";
+        }
+
+        /// <summary>The macros of the notification settings and their names (the token without braces).</summary>
+        public void KFSGetMacros(ref string[] astrMacros, ref string[] astrNames)
+        {
+            var oMacros = new System.Collections.Generic.List<string>();
+            foreach (System.Text.RegularExpressions.Match oMatch in System.Text.RegularExpressions.Regex.Matches(m_strNotificationXml, @"\{[^{}]+\}"))
+                if (!oMacros.Contains(oMatch.Value))
+                    oMacros.Add(oMatch.Value);
+            astrMacros = oMacros.ToArray();
+            astrNames = oMacros.ConvertAll(m => m.Substring(1, m.Length - 2)).ToArray();
+        }
+
+        /// <summary>The notification settings with each macro replaced by its value.</summary>
+        public string KFSSetMacroValues(string[] astrMacros, string[] astrNames, string[] astrValues)
+        {
+            string strXml = m_strNotificationXml;
+            for (int n = 0; n < astrMacros.Length; n++)
+                strXml = strXml.Replace(astrMacros[n], System.Security.SecurityElement.Escape(astrValues[n]));
+            m_strNotificationXml = strXml;
+            return strXml;
+        }
+
         public void DisableBatchNotificationEvents()
         {
             Timer timer = m_timer;
             m_timer = null;
             if (timer != null)
                 timer.Dispose();
+        }
+
+        /// <summary>Whether a batch of the suite's database is ready and free in the queue of the process.</summary>
+        private static bool CatalogHasBatchFor(int pid)
+        {
+            string strFile = System.IO.Path.Combine(Galtarix.RENLETEC.Configuration.AscentInfo.ServerPath, "Database", "ACSystem.xml");
+            if (!System.IO.File.Exists(strFile))
+                return false;
+            Galtarix.IKdoLib.KdoDatabase oDatabase = new Galtarix.IKdoLib.KdoDatabaseClass();
+            oDatabase.Open();
+            try
+            {
+                Galtarix.IKdoLib.KdoRecordset oRows = oDatabase.OpenRecordset("SELECT * FROM BatchCatalog WHERE ProcessID = " + pid);
+                for (oRows.MoveFirst(); !oRows.EOF; oRows.MoveNext())
+                    if (oRows.get_FieldValueLong("State") == 2 && oRows.get_FieldValueString("LockID") == "")
+                        return true;
+                return false;
+            }
+            catch (System.Exception)
+            {
+                // The catalog was being written by another session of the process; the next poll looks again.
+                return false;
+            }
+            finally
+            {
+                oDatabase.Close();
+            }
         }
 
         private void Poll(object state)
@@ -40,7 +96,7 @@ namespace Galtarix.AscentCapture.BatchNotification
                 return;
             try
             {
-                if (m_timer != null && Galtarix.Ascent.Session.HasBatchFor(m_pid))
+                if (m_timer != null && (Galtarix.Ascent.Session.HasBatchFor(m_pid) || CatalogHasBatchFor(m_pid)))
                     BatchAvailableEventHandler?.Invoke();
             }
             finally

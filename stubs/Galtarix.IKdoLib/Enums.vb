@@ -114,6 +114,11 @@ Public Enum CommandType
     ProcedureTable = StoredProcedure
     TableDirect = 2
     kCMDTypeTable = TableDirect
+    ' 042 names these by number: a named query (5), a named procedure whose rows come indexed (9),
+    ' and SQL text that is set after the command is made (10).
+    NamedQuery = 5
+    NamedProcedure = 9
+    SqlText = 10
 End Enum
 
 ''' <summary>Direction of a command parameter.</summary>

@@ -168,7 +168,7 @@ End Interface
 
 ''' <summary>A SQL statement or named procedure with its parameters.</summary>
 Public Interface IKdoCommand
-    Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, ByVal lLength As Integer, ByVal eType As ParameterType) As KdoParameter
+    Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, Optional ByVal lLength As Integer = 0, Optional ByVal eType As ParameterType = ParameterType.Input) As KdoParameter
     Function Execute(Optional ByVal bWantReturn As Boolean = True) As Integer
     Function OpenRecordset() As KdoRecordset
     Property Database As KdoDatabase

@@ -47,7 +47,7 @@ Public Class KdoCommandClass
         End Set
     End Property
 
-    Public Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, ByVal lLength As Integer, ByVal eType As ParameterType) As KdoParameter Implements IKdoCommand.AddParameter
+    Public Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, Optional ByVal lLength As Integer = 0, Optional ByVal eType As ParameterType = ParameterType.Input) As KdoParameter Implements IKdoCommand.AddParameter
         Dim oParameter As New KdoParameterClass()
         oParameter.Name = bstrName
         oParameter.Value = varValue
@@ -71,7 +71,7 @@ Public Class KdoCommandClass
 
     ''' <summary>The statements to run: the command text, or the statements of the named procedure.</summary>
     Private Function Statements() As List(Of String)
-        If m_eType <> CommandType.StoredProcedure Then Return New List(Of String)(New String() {m_strCommand})
+        If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure Then Return New List(Of String)(New String() {m_strCommand})
         Dim oProcedure As KfxProcedureClass = DirectCast(KfxSchemaClass.Default.Procedure(m_strCommand), KfxProcedureClass)
         If oProcedure Is Nothing Then Throw New ArgumentException("The schema has no procedure " & m_strCommand & ".")
         Return oProcedure.Statements
@@ -96,7 +96,9 @@ Public Class KdoCommandClass
         For Each strStatement As String In Statements()
             Dim strSQL As String = Bind(strStatement)
             If strSQL.TrimStart().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then
-                oResult = New KdoRecordsetClass(m_oDatabase, m_oDatabase.Connection.GetDataReader(strSQL), KdoRecordsetClass.TableOf(strSQL))
+                oResult = New KdoRecordsetClass(m_oDatabase, m_oDatabase.Connection.GetDataReader(strSQL), KdoRecordsetClass.TableOf(strSQL), strSQL)
+                ' The engine hands out the rows of a named procedure indexed on the table's indexed parent key.
+                If m_eType = CommandType.NamedProcedure Then oResult.IndexBySchema()
                 For Each oParameter As KdoParameterClass In m_oParameters
                     If oParameter.Direction <> ParameterType.Input AndAlso Not oResult.EOF Then
                         For nField As Integer = 0 To oResult.FieldCount - 1

@@ -8,6 +8,7 @@ Namespace Global.Galtarix.AscentCapture.CaptureDataObjectsCom
         Inherits IDisposable
         ReadOnly Property Count As Integer
         Function GetItem(ByVal nIndex As Integer) As Galtarix.IKdoLib.KdoRecordset
+        Sub Add(ByVal oRecordset As Galtarix.IKdoLib.KdoRecordset)
     End Interface
 
     Public Class KdoRecordsetArray
@@ -24,6 +25,10 @@ Namespace Global.Galtarix.AscentCapture.CaptureDataObjectsCom
         Public Function GetItem(ByVal nIndex As Integer) As Galtarix.IKdoLib.KdoRecordset Implements IKdoRecordsetArray.GetItem
             Return m_oRecordsets(nIndex)
         End Function
+
+        Public Sub Add(ByVal oRecordset As Galtarix.IKdoLib.KdoRecordset) Implements IKdoRecordsetArray.Add
+            m_oRecordsets.Add(oRecordset)
+        End Sub
 
         ''' <summary>Closes the recordsets and forgets them.</summary>
         Public Sub Dispose() Implements IDisposable.Dispose

@@ -22,14 +22,44 @@ Public Class KdoRecordsetClass
     Private m_nPosition As Integer
     Private m_eMode As EditMode = EditMode.None
     Private m_oBuffer As Object()
+    ' An indexed recordset: the row ID, the parent ID and the order columns; a recordset opened
+    ' from it (its children, or one ID) shares its rows and keeps it in m_oIndexed.
+    Private m_strIDField As String
+    Private m_strPIDField As String
+    Private m_strOrderField As String = ""
+    Private m_oIndexed As KdoRecordsetClass
+    ' The values a new row takes: the "column = value" terms of the SELECT, or the parent of a child recordset.
+    Private ReadOnly m_oNewRowValues As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
     Public Sub New()
     End Sub
 
-    Friend Sub New(ByVal oDatabase As KdoDatabaseClass, ByVal oReader As IDorvolinDataReader, ByVal strTable As String)
+    Friend Sub New(ByVal oDatabase As KdoDatabaseClass, ByVal oReader As IDorvolinDataReader, ByVal strTable As String, Optional ByVal strSQL As String = "")
         m_oDatabase = oDatabase
         m_strTable = strTable
         Load(oReader)
+        Dim oWhere As Match = Regex.Match(strSQL, "\bWHERE\s+(.*?)(\s+ORDER\s+BY\b.*)?$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        If oWhere.Success Then
+            For Each oTerm As Match In Regex.Matches(oWhere.Groups(1).Value, "(\w+)\s*=\s*('(?:[^']|'')*'|-?\d+)")
+                Dim strValue As String = oTerm.Groups(2).Value
+                m_oNewRowValues(oTerm.Groups(1).Value) = If(strValue.StartsWith("'"), CObj(strValue.Substring(1, strValue.Length - 2).Replace("''", "'")), CObj(CInt(strValue)))
+            Next
+        End If
+    End Sub
+
+    ''' <summary>A recordset over some rows of an indexed recordset, sharing them.</summary>
+    Private Sub New(ByVal oIndexed As KdoRecordsetClass, ByVal oRows As IEnumerable(Of Object()))
+        m_oDatabase = oIndexed.m_oDatabase
+        m_strTable = oIndexed.m_strTable
+        m_oColumns.AddRange(oIndexed.m_oColumns)
+        m_oRows.AddRange(oRows)
+        m_strIDField = oIndexed.m_strIDField
+        m_strPIDField = oIndexed.m_strPIDField
+        m_strOrderField = oIndexed.m_strOrderField
+        m_oIndexed = oIndexed
+        For Each oTerm As KeyValuePair(Of String, Object) In oIndexed.m_oNewRowValues
+            m_oNewRowValues(oTerm.Key) = oTerm.Value
+        Next
     End Sub
 
     ''' <summary>The table a single-table SELECT reads.</summary>
@@ -151,7 +181,8 @@ Public Class KdoRecordsetClass
             Return CurrentRow(ColumnIndex(varField))
         End Get
         Set(ByVal value As Object)
-            If m_eMode = EditMode.None Then Throw New InvalidOperationException("Call Edit or AddNew before setting a field value.")
+            ' Setting a field of the current row starts its edit, as the engine's recordset does.
+            If m_eMode = EditMode.None Then Edit()
             m_oBuffer(ColumnIndex(varField)) = If(value, DBNull.Value)
         End Set
     End Property
@@ -192,7 +223,12 @@ Public Class KdoRecordsetClass
             Dim oField As KfxFieldClass = DirectCast(oTable.Field(m_oColumns(nIndex)), KfxFieldClass)
             m_oBuffer(nIndex) = If(oField Is Nothing, DBNull.Value, oField.DefaultValue)
             If oField IsNot Nothing AndAlso oField.IsAutoNumber Then m_oBuffer(nIndex) = NextKey(oField.Name)
+            If m_oNewRowValues.ContainsKey(m_oColumns(nIndex)) Then m_oBuffer(nIndex) = m_oNewRowValues(m_oColumns(nIndex))
         Next
+        ' A new row of an indexed recordset comes last among the children of its parent.
+        If m_strPIDField IsNot Nothing AndAlso m_strOrderField <> "" Then
+            m_oBuffer(ColumnIndex(m_strOrderField)) = ChildRows(ParentOf(m_oBuffer)).Count + 1
+        End If
         m_eMode = EditMode.AddNew
     End Sub
 
@@ -227,6 +263,7 @@ Public Class KdoRecordsetClass
             oSQL.AppendFormat("INSERT INTO {0} ({1}) VALUES ({2})", m_strTable, String.Join(", ", oNames.ToArray()), String.Join(", ", oValues.ToArray()))
             m_oDatabase.Execute(oSQL.ToString(), False)
             m_oRows.Add(m_oBuffer)
+            If m_oIndexed IsNot Nothing Then m_oIndexed.m_oRows.Add(m_oBuffer)
             m_nPosition = m_oRows.Count - 1
         ElseIf m_eMode = EditMode.Edit Then
             Dim oSet As New List(Of String)
@@ -239,9 +276,11 @@ Public Class KdoRecordsetClass
                 oSQL.AppendFormat("UPDATE {0} SET {1}{2}", m_strTable, String.Join(", ", oSet.ToArray()), KeyWhere(oTable, m_oRows(m_nPosition)))
                 m_oDatabase.Execute(oSQL.ToString(), False)
             End If
-            m_oRows(m_nPosition) = m_oBuffer
+            ' The row is changed in place, so the recordsets that share it see the change.
+            Array.Copy(m_oBuffer, m_oRows(m_nPosition), m_oBuffer.Length)
         Else
-            Throw New InvalidOperationException("Call Edit or AddNew before Update.")
+            ' Nothing is pending: a Delete is written at once.
+            Return
         End If
         m_eMode = EditMode.None
         m_oBuffer = Nothing
@@ -252,6 +291,7 @@ Public Class KdoRecordsetClass
         Dim oRow As Object() = CurrentRow
         m_oDatabase.Execute("DELETE FROM " & m_strTable & KeyWhere(SchemaTable, oRow), False)
         m_oRows.RemoveAt(m_nPosition)
+        If m_oIndexed IsNot Nothing Then m_oIndexed.m_oRows.Remove(oRow)
     End Sub
 
     Private Function KeyWhere(ByVal oTable As KfxTableClass, ByVal oRow As Object()) As String
@@ -270,12 +310,49 @@ Public Class KdoRecordsetClass
 #End Region
 
 #Region "Engine jobs the stand-in does not do"
+    ''' <summary>Indexes the rows by their parent ID column; a Nothing parent counts as -1.</summary>
     Public Sub Index(ByVal bstrIDFieldName As String, ByVal bstrPIDFieldName As String, ByVal bstrOrderNumFieldName As String) Implements IKdoRecordset.Index
-        Throw KdoEngine.NotInStandIn("Index")
+        m_strIDField = bstrIDFieldName
+        m_strPIDField = bstrPIDFieldName
+        m_strOrderField = If(bstrOrderNumFieldName, "")
     End Sub
 
+    ''' <summary>Indexes a recordset of a table whose schema marks an indexed parent key.</summary>
+    Friend Sub IndexBySchema()
+        Dim oTable As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table(m_strTable), KfxTableClass)
+        If oTable Is Nothing Then Return
+        Dim oParent As KfxFieldClass = oTable.Fields.Find(Function(f) f.Flag(KfxFieldFlag.kfieldIndexedParentKey))
+        If oParent Is Nothing OrElse oTable.KeyFields.Count <> 1 Then Return
+        Dim oOrder As KfxFieldClass = oTable.Fields.Find(Function(f) f.Flag(KfxFieldFlag.kfieldOrderBy))
+        Index(oTable.KeyFields(0).Name, oParent.Name, If(oOrder Is Nothing, "", oOrder.Name))
+    End Sub
+
+    Private ReadOnly Property IndexedRows As KdoRecordsetClass
+        Get
+            If m_strPIDField Is Nothing Then Throw New InvalidOperationException("The recordset is not indexed.")
+            Return If(m_oIndexed, Me)
+        End Get
+    End Property
+
+    Private Function ParentOf(ByVal oRow As Object()) As Integer
+        Dim oValue As Object = oRow(ColumnIndex(m_strPIDField))
+        Return If(oValue Is Nothing OrElse IsDBNull(oValue), -1, CInt(oValue))
+    End Function
+
+    ''' <summary>The rows of the indexed recordset under a parent, in order.</summary>
+    Private Function ChildRows(ByVal lParentID As Integer) As List(Of Object())
+        Dim oRows As List(Of Object()) = IndexedRows.m_oRows.FindAll(Function(r) ParentOf(r) = lParentID)
+        If m_strOrderField <> "" Then
+            Dim nOrder As Integer = ColumnIndex(m_strOrderField)
+            oRows.Sort(Function(a, b) If(IsDBNull(a(nOrder)), 0, CInt(a(nOrder))).CompareTo(If(IsDBNull(b(nOrder)), 0, CInt(b(nOrder)))))
+        End If
+        Return oRows
+    End Function
+
     Public Function IndexedOpenChildRecordset(ByVal lParentID As Integer) As KdoRecordset Implements IKdoRecordset.IndexedOpenChildRecordset
-        Throw KdoEngine.NotInStandIn("IndexedOpenChildRecordset")
+        Dim oChildren As New KdoRecordsetClass(IndexedRows, ChildRows(lParentID))
+        oChildren.m_oNewRowValues(m_strPIDField) = If(lParentID = -1, CObj(DBNull.Value), lParentID)
+        Return oChildren
     End Function
 
     Public Function IndexedOpenRecursiveRecordset(ByVal lParentID As Integer) As KdoRecordset Implements IKdoRecordset.IndexedOpenRecursiveRecordset
@@ -283,19 +360,50 @@ Public Class KdoRecordsetClass
     End Function
 
     Public Function IndexedGetChildCount(ByVal lParentID As Integer) As Integer Implements IKdoRecordset.IndexedGetChildCount
-        Throw KdoEngine.NotInStandIn("IndexedGetChildCount")
+        Return ChildRows(lParentID).Count
     End Function
 
+    ''' <summary>
+    ''' Makes the current row the child of lParentID at lOrderNumber (1 = first; 0 or past the end =
+    ''' last) and renumbers the other children; the row's own change is written by Update.
+    ''' </summary>
     Public Sub IndexedMoveChildTo(ByVal lParentID As Integer, ByVal lOrderNumber As Integer) Implements IKdoRecordset.IndexedMoveChildTo
-        Throw KdoEngine.NotInStandIn("IndexedMoveChildTo")
+        Dim oRow As Object() = If(m_eMode = EditMode.AddNew, Nothing, m_oRows(m_nPosition))
+        Dim oSiblings As List(Of Object()) = ChildRows(lParentID)
+        oSiblings.Remove(oRow)
+        If lOrderNumber < 1 OrElse lOrderNumber > oSiblings.Count Then lOrderNumber = oSiblings.Count + 1
+        oSiblings.Insert(lOrderNumber - 1, oRow)
+        If oRow IsNot Nothing AndAlso ParentOf(oRow) <> lParentID Then Renumber(ChildRows(ParentOf(oRow)).FindAll(Function(r) r IsNot oRow))
+        Renumber(oSiblings)
+        If m_eMode = EditMode.None Then Edit()
+        m_oBuffer(ColumnIndex(m_strPIDField)) = If(lParentID = -1, CObj(DBNull.Value), lParentID)
+        If m_strOrderField <> "" Then m_oBuffer(ColumnIndex(m_strOrderField)) = lOrderNumber
+    End Sub
+
+    ' Writes 1, 2, ... into the order column of the rows; Nothing stands for the row being moved.
+    Private Sub Renumber(ByVal oRows As List(Of Object()))
+        If m_strOrderField = "" Then Return
+        Dim nOrder As Integer = ColumnIndex(m_strOrderField)
+        For n As Integer = 0 To oRows.Count - 1
+            If oRows(n) Is Nothing OrElse Object.Equals(oRows(n)(nOrder), n + 1) Then Continue For
+            oRows(n)(nOrder) = n + 1
+            m_oDatabase.Execute("UPDATE " & m_strTable & " SET " & m_strOrderField & " = " & (n + 1) & KeyWhere(SchemaTable, oRows(n)), False)
+        Next
     End Sub
 
     Public Function IndexedDeleteChildren(ByVal lParentID As Integer) As Integer Implements IKdoRecordset.IndexedDeleteChildren
-        Throw KdoEngine.NotInStandIn("IndexedDeleteChildren")
+        Dim oChildren As List(Of Object()) = ChildRows(lParentID)
+        For Each oRow As Object() In oChildren
+            m_oDatabase.Execute("DELETE FROM " & m_strTable & KeyWhere(SchemaTable, oRow), False)
+            IndexedRows.m_oRows.Remove(oRow)
+            m_oRows.Remove(oRow)
+        Next
+        Return oChildren.Count
     End Function
 
     Public Function IndexedOpenIDRecordset(ByVal lID As Integer) As KdoRecordset Implements IKdoRecordset.IndexedOpenIDRecordset
-        Throw KdoEngine.NotInStandIn("IndexedOpenIDRecordset")
+        Dim nID As Integer = ColumnIndex(m_strIDField)
+        Return New KdoRecordsetClass(IndexedRows, IndexedRows.m_oRows.FindAll(Function(r) Not IsDBNull(r(nID)) AndAlso CInt(r(nID)) = lID))
     End Function
 
     Public Sub Paste(ByVal pRecordsetSource As KdoRecordset) Implements IKdoRecordset.Paste
@@ -321,7 +429,7 @@ Public Class KdoRecordsetClass
 
     Public ReadOnly Property ParentIDFieldName As String Implements IKdoRecordset.ParentIDFieldName
         Get
-            Throw KdoEngine.NotInStandIn("ParentIDFieldName")
+            Return m_strPIDField
         End Get
     End Property
 #End Region
