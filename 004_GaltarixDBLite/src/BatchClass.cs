@@ -11,7 +11,7 @@ namespace Galtarix.DBLite
     [ClassInterface(ClassInterfaceType.None)]
     [Guid("C49DF78B-F12D-11D3-A41D-009027253C28")]
     [ComImport]
-    public class BatchClass : _Batch, Batch
+    public partial class BatchClass : _Batch, Batch
     {
         /// <summary>
         /// DispIds must match the type library exactly; renumbering or reordering these members
@@ -128,12 +128,12 @@ namespace Galtarix.DBLite
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809415)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern Galtarix.DBLiteOpt.ACDataElement ExtractSetupACDataElement([In][Out] ref int lHints);
+        public virtual extern Galtarix.Capture.DBLiteOptCom.IACDataElement ExtractSetupACDataElement([In][Out] ref int lHints);
 
         [DispId(1610809416)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Interface)]
-        public virtual extern Galtarix.DBLiteOpt.ACDataElement ExtractRuntimeACDataElement([In][Out] ref int lHints);
+        public virtual extern Galtarix.Capture.DBLiteOptCom.IACDataElement ExtractRuntimeACDataElement([In][Out] ref int lHints);
 
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809425)]

@@ -120,7 +120,7 @@ namespace Galtarix.DBLite
     /// terminates the list of interface names.
     /// </summary>
     [Guid("C49DF786-F12D-11D3-A41D-009027253C28"), ComConversionLoss, ComSourceInterfaces("Galtarix.DBLite.__RuntimeSession\0\0"), ClassInterface(ClassInterfaceType.None), ComImport]
-    public class RuntimeSessionClass : _RuntimeSession, RuntimeSession, __RuntimeSession_Event
+    public partial class RuntimeSessionClass : _RuntimeSession, RuntimeSession, __RuntimeSession_Event
     {
         /// <summary>
         /// Every argument is optional. The filter and state default to the zero value of their

@@ -11,7 +11,7 @@ namespace Galtarix.DBLite
 	[TypeLibType((TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FHidden))]
 	[Guid("2999C544-B4AC-491B-B2E5-20ED5E601501")]
 	[ComImport()]
-	public interface _Batch
+	public partial interface _Batch
 	{
 		[DispId(0X60030012)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -86,11 +86,11 @@ namespace Galtarix.DBLite
 		[DispId(0X60030047)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		global::Galtarix.DBLiteOpt.ACDataElement ExtractSetupACDataElement([In][Out] ref int lHints);
+		global::Galtarix.Capture.DBLiteOptCom.IACDataElement ExtractSetupACDataElement([In][Out] ref int lHints);
 		[DispId(0X60030048)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[return: MarshalAs(UnmanagedType.Interface)]
-		global::Galtarix.DBLiteOpt.ACDataElement ExtractRuntimeACDataElement([In][Out] ref int lHints);
+		global::Galtarix.Capture.DBLiteOptCom.IACDataElement ExtractRuntimeACDataElement([In][Out] ref int lHints);
 		[DispId(0X60030051)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[return: MarshalAs(UnmanagedType.BStr)]

@@ -4,7 +4,7 @@ namespace Galtarix.DBLite {
     using System.Runtime.InteropServices;
 
     [ComImport, ComConversionLoss, Guid("12B03468-AD0F-423A-AA7B-59C7D7A13D46"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
-    public interface _RuntimeSession {
+    public partial interface _RuntimeSession {
         /// <summary>
         /// Zero filter and state values with a zero process id are the defaults; bUserFilter
         /// defaults to true.

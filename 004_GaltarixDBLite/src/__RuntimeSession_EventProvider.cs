@@ -110,7 +110,7 @@ namespace Galtarix.DBLite {
     // that we're holding inside our event source helper
     // delegate chains.
     public void Dispose() {
-      this.Finalize();
+      // The provider has no finalizer of its own, so there is nothing to run before suppressing it.
       System.GC.SuppressFinalize(this);
     }
   }

@@ -230,7 +230,7 @@ Partial Public Class Batch
             ' Zero means no batch has been opened, created or locked yet, because batchOpenHelper
             ' is the only place that sets this value.
             If m_nPubBatchDefID = 0 Then
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_CREF_GENBATCHDEF)), KfxDbError.KFX_DBCOM_E_CREF_GENBATCHDEF)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbInvalidPubBatchDefID)), KfxDbError.KfxDbInvalidPubBatchDefID)
             End If
             Return m_nPubBatchDefID
         End Get
@@ -270,7 +270,7 @@ Partial Public Class Batch
     End Property
 
     ' Return count for Pages
-    Public ReadOnly Property PageCount() As Integer Implements IBatch.PageCount
+    Public ReadOnly Property PageCount() As Integer
         Get
             If m_oBatchInfo Is Nothing Then
                 Return m_nActualPages
@@ -285,7 +285,7 @@ Partial Public Class Batch
     Friend Property RuntimeSession() As RuntimeSession
         Get
             If m_oRuntimeSession Is Nothing Then
-                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_CREF_SESSIONCLOSED)), KfxDbError.KFX_DBCOM_E_CREF_SESSIONCLOSED)
+                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbAlreadyLoggedOut)), KfxDbError.KfxDbAlreadyLoggedOut)
             End If
             Return m_oRuntimeSession
         End Get
@@ -439,7 +439,7 @@ Partial Public Class Batch
             ' Names longer than m_nMaxCSSName (255) are rejected in both the getter and the
             ' setter.
             If Len(strName) > m_nMaxCSSName Then
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
             End If
 
             ' The open batch is used when there is one, otherwise the BatchInfo, so this also
@@ -452,7 +452,7 @@ Partial Public Class Batch
         End Get
         Set(ByVal Value As String)
             If Len(strName) > m_nMaxCSSName Then
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
             End If
 
             ' Set CSS only if there is a value to set.  If not, just remove string from list.
@@ -493,7 +493,7 @@ Partial Public Class Batch
 
 
     ' Return the path to the specified image
-    Public ReadOnly Property ImageFile(ByVal nImageID As Integer) As String Implements IBatch.ImageFile
+    Public ReadOnly Property ImageFile(ByVal nImageID As Integer) As String
         Get
             ' Example: image 450 in folder 600 gives ImageDir\600\450.tif.
             Return getImageFile(nImageID) & ".tif"
@@ -502,7 +502,7 @@ Partial Public Class Batch
 
 
     ' Return the path to the specified binary image file
-    Public ReadOnly Property BitonalImageFile(ByVal nImageID As Integer) As String Implements IBatch.BitonalImageFile
+    Public ReadOnly Property BitonalImageFile(ByVal nImageID As Integer) As String
         Get
             ' Example: image 450 gives ImageDir\600\450t.tif.
             Return getImageFile(nImageID) & "t.tif"
@@ -511,7 +511,7 @@ Partial Public Class Batch
 
 
     ' Retrieve the path to the specified image file with the specified extension
-    Public ReadOnly Property ImageFileWithExt(ByVal nImageID As Integer, ByVal strExt As String) As String Implements IBatch.ImageFileWithExt
+    Public ReadOnly Property ImageFileWithExt(ByVal nImageID As Integer, ByVal strExt As String) As String
         Get
             ' strExt is appended after a dot, so it must not include the dot itself.
             Return getImageFile(nImageID) & "." & strExt
@@ -731,7 +731,7 @@ Partial Public Class Batch
                                     m_oVariables.Document = oDoc
                                     Exit For
                                 End If
-                                Marshal.ReleaseComObject(oDoc)
+                                If Marshal.IsComObject(oDoc) Then Marshal.ReleaseComObject(oDoc)
                             Next
                         End Using
                         Dim strMarcos() As String
@@ -760,7 +760,7 @@ Partial Public Class Batch
         ' An empty file name is rejected before the open check, so this argument error shows up
         ' even when no batch is open.
         If strXMLRuntimeFileName = "" Then
-            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End If
 
         '  Check that a batch is open
@@ -793,12 +793,12 @@ Partial Public Class Batch
         ' DocumentCount only when nFirstDoc > 0. With 5 documents, (2, 7) is rejected, while (-1,
         ' 7) and (2, -1) pass. DocumentCount can come from values cached at open.
         If strXMLRuntimeFileName = "" Then
-            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End If
 
         '     Return to client with error if nfirstdoc > document count
         If nFirstDoc < -1 Or (nFirstDoc > DocumentCount) OrElse (nFirstDoc > 0 And nLastDoc > DocumentCount) Then
-            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End If
 
         '  Check that a batch is open
@@ -821,7 +821,7 @@ Partial Public Class Batch
     ' Method to export the in-memory batch to an xml file (batch only)
     Public Sub XMLExportBatchOnly(ByVal strXMLRuntimeFileName As String, Optional ByVal strXMLSetupFileName As String = "") Implements IBatch.XMLExportBatchOnly
         If strXMLRuntimeFileName = "" Then
-            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End If
 
         ' Check that a batch is open
@@ -901,8 +901,8 @@ Partial Public Class Batch
             ' A single insert recordset receives the missing rows for both documents and folders.
             ' A document row gets only DocID set, a folder row only FolderID.
             oBatchField = m_dbDatabase.OpenTableForInsert("BatchField")
-            Using (New KcRecordset(oBatchField))
-                Using (New KcRecordset(oDocids))
+            Using (New CaptureDataObjects.KcRecordset(oBatchField))
+                Using (New CaptureDataObjects.KcRecordset(oDocids))
                     ' Add the missing fields for each document
                     While Not oDocids.EOF
                         strDocids = oDocids.FieldValueString("DocID")
@@ -925,7 +925,7 @@ Partial Public Class Batch
                     ' Same as above, for folder index fields that have no BatchField row for this
                     ' batch.
                     oDocids = m_dbDatabase.OpenCommandRecordset(oConvertCommand)
-                    Using (New KcRecordset(oDocids))
+                    Using (New CaptureDataObjects.KcRecordset(oDocids))
                         While Not oDocids.EOF
                             strFolderIds = oDocids.FieldValueString("FolderID")
                             strIndexFieldId = oDocids.FieldValueString("IndexFieldID")
@@ -961,7 +961,7 @@ Partial Public Class Batch
         Try
             ' Same range rules as XMLExportDocuments, checked before the open check.
             If nFirstDoc < -1 Or (nFirstDoc > DocumentCount) OrElse (nFirstDoc > 0 And nLastDoc > DocumentCount) Then
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_1)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
             End If
 
             checkBatchIsOpen()
@@ -1032,7 +1032,7 @@ Partial Public Class Batch
     ' Generate document unique identifier
     Public Function GenerateDocumentUniqueID() As Short Implements IBatch.GenerateDocumentUniqueID
         ' Always throws. Callers get IDs from GenerateDocumentUniqueID2.
-        Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_NOT_OPEN_IN_READONLY_MODE)), KfxDbError.KFX_DBCOM_E_NOT_OPEN_IN_READONLY_MODE)
+        Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbNotSupported)), KfxDbError.KfxDbNotSupported)
     End Function
 
     ' Generate document unique identifier
@@ -1130,7 +1130,7 @@ Partial Public Class Batch
         ' open.
         If m_oBatch Is Nothing Then
             If bThrowException Then
-                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_CREF_SESSIONCLOSED)), KfxDbError.KFX_DBCOM_E_CREF_SESSIONCLOSED)
+                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbAlreadyLoggedOut)), KfxDbError.KfxDbAlreadyLoggedOut)
             Else
                 Return False
             End If
@@ -1202,11 +1202,11 @@ Partial Public Class Batch
         ' This call should only occur after the document class has been resolved.
         ' Since all batches are B-type batches, we must assume this happened in
         ' the BatchOpen function.
-        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.CHARS_ADDED)
-        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.CHARS_DELETED)
-        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.MOUSE_MAP)
-        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.ZONAL_OCR_CHARS)
-        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.DISPATCH_TO_CV_CHARS)
+        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.KeystrokeTypes.lektMANUAL)
+        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.KeystrokeTypes.lektOCR_REPAIR)
+        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.KeystrokeTypes.lektICR_REPAIR)
+        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.KeystrokeTypes.lektBC_REPAIR)
+        AddLoosePageKeystrokes(m_oStats, FormTypeStatCache.KeystrokeTypes.lektOMR_REPAIR)
 
         '.   write form level statistics
         For Each oFormDef In m_oBatch.BatchDef.GetFormDefColl(SEARCHTYPE.SearchTypeFromClass, TYPECOLLECT.TypeCollectAll)
@@ -1220,11 +1220,11 @@ Partial Public Class Batch
                     m_oBatch.AddCompletedPages(nFormTypeID, m_oStats.GetCompletedPages(nFormTypeID))
                 End If
 
-                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.CHARS_ADDED)
-                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.CHARS_DELETED)
-                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.MOUSE_MAP)
-                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.ZONAL_OCR_CHARS)
-                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.DISPATCH_TO_CV_CHARS)
+                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.KeystrokeTypes.lektMANUAL)
+                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.KeystrokeTypes.lektOCR_REPAIR)
+                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.KeystrokeTypes.lektICR_REPAIR)
+                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.KeystrokeTypes.lektBC_REPAIR)
+                AddFormTypeKeystrokes(m_oStats, nFormTypeID, FormTypeStatCache.KeystrokeTypes.lektOMR_REPAIR)
             End Using
         Next
 
@@ -1355,7 +1355,7 @@ Partial Public Class Batch
         ' If there are new pages check to see if there is an available license
         If (nImageDiff > 0 And nImageVolumeLicenseAvail <= 0) Or _
                 (nEDocDiff > 0 And nImageVolumeLicenseAvail + nEDocVolumeLicenseAvail <= 0) Then
-            Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)), KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)
+            Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbNoVolume)), KfxDbError.KfxDbNoVolume)
         End If
         ' If we need more licensing AND the license value "nVolumeLicenseAvail"
         ' that was returned on our latest request is way less than
@@ -1366,7 +1366,7 @@ Partial Public Class Batch
         ' to eight hours.
         If (nImageVolumeLicenseAvail + m_nMaxVolumeSlop < nImageDiff) Or _
                 ((nImageVolumeLicenseAvail + nEDocVolumeLicenseAvail + m_nMaxVolumeSlop) < nImageDiff + nEDocDiff) Then
-            Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)), KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)
+            Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbNoVolume)), KfxDbError.KfxDbNoVolume)
         End If
         ' If we need an eDoc license wait until the right
         ' time to request the right amount
@@ -1374,7 +1374,7 @@ Partial Public Class Batch
             ' The eDoc pages are consumed before the image pages below.
             m_oLicenseConnection.UseVolumeLicenseWithRollover(ACLicClnt.LogicalLicTypes.LIC_PRODUCT_EDOC_VOLUME, nEDocDiff, nEDocPoolAvail, nEdocPagesRollOver, Nothing)
             If nEDocPoolAvail <> -1 And nEDocPoolAvail <> 100 Then  ' 100= Use product.  -1=unable to access license pool.
-                Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)), KfxDbError.KFX_DBCOM_E_INSUFFICIENT_PAGE_LICENSE)
+                Throw New LicensingException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbNoVolume)), KfxDbError.KfxDbNoVolume)
             Else
                 If nEdocPagesRollOver >= 0 Then
                     nImageVolumeLicenseAvail = nEdocPagesRollOver
@@ -1413,7 +1413,7 @@ Partial Public Class Batch
             Case KfxPageType.KfxPageTypeEDoc
                 strFilterCondition = " AND LEN(Extension)>0"
             Case Else
-                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_2)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_2)
+                Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End Select
 
         nCount = 0
@@ -1425,7 +1425,7 @@ Partial Public Class Batch
                 strFilterCondition
             Dim oResultSet As KdoRecordset = m_dbDatabase.OpenCommandRecordset(oCommand)
             '  Set the output parameters accordingly
-            Using (New KcRecordset(oResultSet))
+            Using (New CaptureDataObjects.KcRecordset(oResultSet))
                 ' COUNT(*) returns exactly one row, so the first field of the current row is read.
                 nCount = CInt(oResultSet.FieldValue(0))
             End Using
@@ -1445,7 +1445,7 @@ Partial Public Class Batch
         'Only top batches.
         If IsSpawnedChildBatch Then
             ' Children may only be spawned from a top-level batch.
-            Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_CHILD_FROM_CHILD)), KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_CHILD_FROM_CHILD)
+            Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbCannotCreateChildFromChildBatch)), KfxDbError.KfxDbCannotCreateChildFromChildBatch)
         End If
 
         ' Is there a batch open?
@@ -1454,7 +1454,7 @@ Partial Public Class Batch
         ' A batch with any batch totals, or with any document that has partial releases, cannot
         ' spawn a child.
         If 0 < m_oBatch.GetBatchTotalColl(SEARCHTYPE.SearchTypeFromClass, TYPECOLLECT.TypeCollectAll).Count Then
-            Throw New CannotCreateChildFromCurrentBatchException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_FILED_BATCH)), KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_FILED_BATCH)
+            Throw New CannotCreateChildFromCurrentBatchException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbCannotCreateChildWhenThereIsBatchTotal)), KfxDbError.KfxDbCannotCreateChildWhenThereIsBatchTotal)
         End If
 
         oDocColl = m_oBatch.GetDocumentColl(SEARCHTYPE.SearchTypeFromClass, TYPECOLLECT.TypeCollectAll)
@@ -1462,7 +1462,7 @@ Partial Public Class Batch
             For Each oDocument In oDocColl
                 Using New ComDisposer(oDocument)
                     If 0 < oDocument.GetPartialReleaseColl(SEARCHTYPE.SearchTypeFromClass, TYPECOLLECT.TypeCollectAll).Count Then
-                        Throw New CannotCreateChildFromCurrentBatchException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_SAVED_BATCH)), KfxDbError.KFX_DBCOM_E_CANNOT_SPAWN_SAVED_BATCH)
+                        Throw New CannotCreateChildFromCurrentBatchException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbCannotCreateChildFromPartialReleasedBatch)), KfxDbError.KfxDbCannotCreateChildFromPartialReleasedBatch)
                     End If
                 End Using
             Next
@@ -1488,11 +1488,11 @@ Partial Public Class Batch
         oBatchClass = oPublishedBatchDefs.GetPublishedBatchDef(strBatchClassName)
         ChildBatchCreateWithBatchClass = ChildBatchCreateWithBatchClassInternal(oBatchClass, strBatchName)
         If Not oBatchClass Is Nothing Then
-            Marshal.ReleaseComObject(oBatchClass)
+            If Marshal.IsComObject(oBatchClass) Then Marshal.ReleaseComObject(oBatchClass)
             oBatchClass = Nothing
         End If
         If Not oPublishedBatchDefs Is Nothing Then
-            Marshal.ReleaseComObject(oPublishedBatchDefs)
+            If Marshal.IsComObject(oPublishedBatchDefs) Then Marshal.ReleaseComObject(oPublishedBatchDefs)
             oPublishedBatchDefs = Nothing
         End If
     End Function
@@ -1505,11 +1505,11 @@ Partial Public Class Batch
         oBatchClass = oPublishedBatchDefs.GetPublishedBatchDef(strBatchClassName)
         ChildBatchCreateWithBatchClass2 = ChildBatchCreateWithBatchClassInternal(oBatchClass, strBatchName, strGUID)
         If Not oBatchClass Is Nothing Then
-            Marshal.ReleaseComObject(oBatchClass)
+            If Marshal.IsComObject(oBatchClass) Then Marshal.ReleaseComObject(oBatchClass)
             oBatchClass = Nothing
         End If
         If Not oPublishedBatchDefs Is Nothing Then
-            Marshal.ReleaseComObject(oPublishedBatchDefs)
+            If Marshal.IsComObject(oPublishedBatchDefs) Then Marshal.ReleaseComObject(oPublishedBatchDefs)
             oPublishedBatchDefs = Nothing
         End If
     End Function
@@ -1536,7 +1536,7 @@ Partial Public Class Batch
             Return oChildBatch
         Else
             ' If you get here then the small amount of book keeping has not been done as expected. Therefore something has gone wrong
-            Throw New FailedToCreateChildBatchException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_CREATE_CHILD_BATCH_FAILED)), KfxDbError.KFX_DBCOM_E_CREATE_CHILD_BATCH_FAILED)
+            Throw New FailedToCreateChildBatchException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbFailedToCreateChildBatch)), KfxDbError.KfxDbFailedToCreateChildBatch)
         End If
     End Function
 
@@ -1569,15 +1569,15 @@ Partial Public Class Batch
                 Dim oComm As KdoCommand
 
                 oDbConnection = New KdoDatabaseClass
-                Using New KcDatabase(oDbConnection)
+                Using New CaptureDataObjects.KcDatabase(oDbConnection)
                     oDbConnection.ActivatePassword = absKdoDatabasePassword
                     oDbConnection.Open()
                     ' Assign the command object a recordset using this connection object
                     oComm = oDbConnection.GetNewCommand("procSetReserved01", CommandType.cmdTypeSP)
-                    Using New DBCopy.KcCommand(oComm)
+                    Using New CaptureDataObjects.KcCommand(oComm)
                         ' Add the parameters to the command
-                        Using (New DBCopy.KcParameter(oComm.AddParameter("lExternalBatchID", m_oBatch.ExternalBatchID, 0, ParameterType.kParameterInput)))
-                            Using (New DBCopy.KcParameter(oComm.AddParameter("lReserved01", value, 0, ParameterType.kParameterInput)))
+                        Using (New CaptureDataObjects.KcParameter(oComm.AddParameter("lExternalBatchID", m_oBatch.ExternalBatchID, 0, ParameterType.kParameterInput)))
+                            Using (New CaptureDataObjects.KcParameter(oComm.AddParameter("lReserved01", value, 0, ParameterType.kParameterInput)))
                                 ' This is where the stored procedure is actually executed
                                 oComm.Execute(False)
                             End Using
@@ -1605,23 +1605,23 @@ Partial Public Class Batch
 
         ' Check that the state is a valid KFX_STATE bitmask
         Select Case eNewState
-            Case KfxDbState.KFX_DBSTATE_PENDING_APROVAL, _
-                KfxDbState.KFX_DBSTATE_PENDING_VALIDATION, _
-                KfxDbState.KFX_DBSTATE_PENDING_EXPORT, _
-                KfxDbState.KFX_DBSTATE_EXPORT_COMPLETE, _
-                KfxDbState.KFX_DBSTATE_ERROR, _
-                KfxDbState.KFX_DBSTATE_DELETED
+            Case KfxDbState.KfxDbBatchSuspended, _
+                KfxDbState.KfxDbBatchReady, _
+                KfxDbState.KfxDbBatchReserved, _
+                KfxDbState.KfxDbBatchCompleted, _
+                KfxDbState.KfxDbBatchError, _
+                KfxDbState.KfxDbBatchInProgress2
             Case Else
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_4)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_4)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End Select
 
         ' Check that the queue is a valid KFX_QUEUE constant
         Select Case eQueue
-            Case KfxDbQueue.KFX_DBQUEUE_VALIDATION, KfxDbQueue.KFX_DBQUEUE_RELEASE, _
-            KfxDbQueue.KFX_DBQUEUE_EXPORT, KfxDbQueue.KFX_DBQUEUE_GENERAL_PURPOSE, _
-            KfxDbQueue.KFX_DBQUEUE_ERROR
+            Case KfxDbQueue.KfxDbQueueSame, KfxDbQueue.KfxDbQueueNext, _
+            KfxDbQueue.KfxDbQueueForcedException, KfxDbQueue.KfxDbQueueRollback, _
+            KfxDbQueue.KfxDbQueueException
             Case Else
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFX_DBCOM_E_INVALID_ARG_6)), KfxDbError.KFX_DBCOM_E_INVALID_ARG_6)
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End Select
 
         '  Check that a batch is open
@@ -1709,9 +1709,9 @@ Partial Public Class Batch
                 ' 2. force the children to be closed all the parent is forced to be ok with this.
                 If Not Me.RuntimeSession.ChildBatchLocked Is Nothing Then
                     If bForceClose Then
-                        Me.RuntimeSession.ChildBatchLocked.BatchClose(KfxDbState.KFX_DBSTATE_ERROR, KfxDbQueue.KFX_DBQUEUE_GENERAL_PURPOSE, 0, "")
+                        Me.RuntimeSession.ChildBatchLocked.BatchClose(KfxDbState.KfxDbBatchError, KfxDbQueue.KfxDbQueueRollback, 0, "")
                     Else
-                        Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KFX_DBCOM_E_UNCLOSED_CHILD)), KfxDbError.KFX_DBCOM_E_UNCLOSED_CHILD)
+                        Throw New SDK.CustomModule.InvalidOperationException(My.Resources.ResourceManager.GetString("str" + CStr(KfxDbError.KfxDbChildBatchStillOpen)), KfxDbError.KfxDbChildBatchStillOpen)
                     End If
                 End If
             End If
@@ -1748,7 +1748,7 @@ Partial Public Class Batch
         bBatchExists = False
         ' Opens a separate database connection on every call. It is disposed when the Using ends.
         oDbConnection = New KdoDatabaseClass
-        Using New KcDatabase(oDbConnection)
+        Using New CaptureDataObjects.KcDatabase(oDbConnection)
             oDbConnection.ActivatePassword = absKdoDatabasePassword
             oDbConnection.Open()
             ' Assign the command object a recordset using this connection object
@@ -1757,7 +1757,7 @@ Partial Public Class Batch
                 ' Add the parameters to the command
                 Using New CaptureDataObjects.KcParameter(oCommand.AddParameter("strBatchName", strBatchName, 128, ParameterType.kParameterInput))
                     oBatchCountRS = oCommand.OpenRecordset()  ' This command should only have one row so an open instead of execute works nicely
-                    Using (New KcRecordset(oBatchCountRS))
+                    Using (New CaptureDataObjects.KcRecordset(oBatchCountRS))
                         ' Any non-zero BatchCount counts as the name already being taken.
                         bBatchExists = CBool(oBatchCountRS.FieldValueLong("BatchCount"))
                     End Using
@@ -1782,7 +1782,7 @@ Partial Public Class Batch
             m_oBatch.RecallRemoteBatch()
 
             ' Move the recalled batch to pending approval
-            BatchClose(KfxDbState.KFX_DBSTATE_PENDING_APROVAL, KfxDbQueue.KFX_DBQUEUE_GENERAL_PURPOSE, 0, "")
+            BatchClose(KfxDbState.KfxDbBatchSuspended, KfxDbQueue.KfxDbQueueRollback, 0, "")
         Catch ex As Exception
             Throw
         End Try
@@ -1805,7 +1805,7 @@ Partial Public Class Batch
                     CheckForOpenChildBatch(True)
                 Finally
                     If m_oBatch IsNot Nothing Then
-                        BatchClose(KfxDbState.KFX_DBSTATE_ERROR, KfxDbQueue.KFX_DBQUEUE_GENERAL_PURPOSE, 0, "")
+                        BatchClose(KfxDbState.KfxDbBatchError, KfxDbQueue.KfxDbQueueRollback, 0, "")
                     End If
                     'Clear the batch and database objects to release all references.
                     ClearBatchLocked()

@@ -48,7 +48,7 @@ Public Class Login2
 			' If this throws, the catch below retries only while a boost is active, and
 			' reverts the boost around the retry. If no boost is active, the id keeps only the
 			' GUID and the host.
-			strRtssUniqueId += "|" + Process.GetCurrentProcess.Id.ToString + " " + Process.GetCurrentProcess.MainModule.ModuleName
+			strRtssUniqueId += "|" + Diagnostics.Process.GetCurrentProcess.Id.ToString + " " + Diagnostics.Process.GetCurrentProcess.MainModule.ModuleName
 		Catch ex As Exception
 			' Can't get the module name, so revert the boost and try again.
 			If m_oSecurityBoost Is Nothing Then m_oSecurityBoost = New CBstClass()
@@ -59,7 +59,7 @@ Public Class Login2
 			' runs.
 			If m_oSecurityBoost.IsBoostActive() Then
 				m_oSecurityBoost.Revert()
-				strRtssUniqueId += "|" + Process.GetCurrentProcess.Id.ToString + " " + Process.GetCurrentProcess.MainModule.ModuleName
+				strRtssUniqueId += "|" + Diagnostics.Process.GetCurrentProcess.Id.ToString + " " + Diagnostics.Process.GetCurrentProcess.MainModule.ModuleName
 				m_oSecurityBoost.Boost()
 			End If
 		End Try
@@ -117,9 +117,9 @@ Public Class Login2
 			If Not m_bLoggedIn Then
 				m_bBoostAtLogin = Value
 			Else
-				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_SETBEFORELOGIN))
+				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbLoggedIn))
 				strErrMsg = String.Format(strErrMsg, "EnableSecurityBoost")
-				Throw New LoginException(strErrMsg, KfxDbError.KFXDBERR_SETBEFORELOGIN)
+				Throw New LoginException(strErrMsg, KfxDbError.KfxDbLoggedIn)
 			End If
 		End Set
 	End Property
@@ -134,13 +134,13 @@ Public Class Login2
 			' The checks run in order: validated user, then a resolved process id, then a
 			' session that has not been disposed.
 			If m_oProfile Is Nothing Then
-				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_VALIDATEUSERFAILED)), KfxDbError.KFXDBERR_VALIDATEUSERFAILED)
+				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidUser)), KfxDbError.KfxDbInvalidUser)
 			End If
 			If m_nProcessID = 0 Then
-				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_NOPROCESSID)), KfxDbError.KFXDBERR_NOPROCESSID)
+				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidProcessId)), KfxDbError.KfxDbInvalidProcessId)
 			End If
 			If m_oRuntimeSession Is Nothing Then
-				Throw New LoginException(String.Format(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_NOLONGERVALID)), "Login.RuntimeSession"), KfxDbError.KFXDBERR_NOLONGERVALID)
+				Throw New LoginException(String.Format(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbAlreadyLoggedOut)), "Login.RuntimeSession"), KfxDbError.KfxDbAlreadyLoggedOut)
 			End If
 
 			' The ops session is opened once, on the first read, and later reads return that
@@ -188,7 +188,7 @@ Public Class Login2
 			' A lookup result of zero leaves m_nProcessID at 0, so the RuntimeSession getter
 			' will also throw NOPROCESSID.
 			If m_nProcessID = 0 Then
-				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_NOPROCESSID)), KfxDbError.KFXDBERR_NOPROCESSID)
+				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidProcessId)), KfxDbError.KfxDbInvalidProcessId)
 			End If
 		End Set
 	End Property
@@ -244,7 +244,7 @@ Public Class Login2
 		oTempProfile.Dispose()
 		oTempProfile = Nothing
 		If bResult = False Then
-			Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_VALIDATEUSERFAILED)), KfxDbError.KFXDBERR_VALIDATEUSERFAILED)
+			Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidUser)), KfxDbError.KfxDbInvalidUser)
 		End If
 	End Sub
 
@@ -274,14 +274,14 @@ Public Class Login2
 				m_oProfile.Logout()
 				m_oProfile.Dispose()
 				m_oProfile = Nothing
-				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_VALIDATEUSERFAILED)), KfxDbError.KFXDBERR_VALIDATEUSERFAILED)
+				Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidUser)), KfxDbError.KfxDbInvalidUser)
 			End If
 		End If
 
 		' Both a denied and a granted logon are audited. A denied logon throws NORIGHTSOBJ.
-		If m_oProfile.HasRight(TableType.PROCESS, CStr(m_nProcessID)) = False Then
+		If m_oProfile.HasRight(TableType.ProcessTable, CStr(m_nProcessID)) = False Then
 			m_oProfile.AuditLogon(m_oProfile.GetUserId, m_oProfile.GetUserName, False)
-			Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_NORIGHTSOBJ)), KfxDbError.KFXDBERR_NORIGHTSOBJ)
+			Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbNoRights)), KfxDbError.KfxDbNoRights)
 		End If
 		m_oProfile.AuditLogon(m_oProfile.GetUserId, m_oProfile.GetUserName, True)
 
@@ -290,7 +290,7 @@ Public Class Login2
 			Dim nProcessID As Integer = nConnection.GetProcessID(strUniqueID)
 			Dim oProcess As BCDBCom.IProcessRow = nConnection.GetProcess(nProcessID)
 			' Monitor the idleness of the process if auto sign-out is enabled.
-			Dim nTimeOutSteadyState As Integer = CType(m_oProfile.GetUserTimeOut * 60, Integer)
+			Dim nTimeOutSteadyState As Integer = CType(m_oProfile.GetTimeOut * 60, Integer)
 			If oProcess.AutoSignOut And nTimeOutSteadyState > 0 Then
 				m_oRuntimeSession.InitMonitorProcess(nTimeOutSteadyState)
 			End If
@@ -362,7 +362,7 @@ Public Class Login2
 	''' objects may be using.  If this is the only user profile then it will do its auto-deletion work in the way
 	''' that is needed. NOTE!: This property must be set before the user profile object is initialized, typically
 	''' before login.   Otherwise the user profile object will not be properly configured.
-	''' This method will throw a <see cref="KfxDbError.KFXDBERR_SETBEFORELOGIN"/> error</remarks>
+	''' This method will throw a <see cref="KfxDbError.KfxDbLoggedIn"/> error</remarks>
 	Public Property SharedUserProfileModel As Boolean Implements ILogin2.SharedUserProfileModel
 		Get
 			Return m_bSharedUserProfileModel
@@ -373,9 +373,9 @@ Public Class Login2
 			If m_oProfile Is Nothing Then
 				m_bSharedUserProfileModel = value
 			Else
-				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_SETBEFORELOGIN))
+				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbLoggedIn))
 				strErrMsg = String.Format(strErrMsg, "SharedUserProfileModel")
-				Throw New LoginException(strErrMsg, KfxDbError.KFXDBERR_SETBEFORELOGIN)
+				Throw New LoginException(strErrMsg, KfxDbError.KfxDbLoggedIn)
 			End If
 		End Set
 	End Property
@@ -392,9 +392,9 @@ Public Class Login2
 		Set(value As Boolean)
 			' The value reaches the login object only inside Login.
 			If m_bLoggedIn Then
-				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_SETBEFORELOGIN))
+				Dim strErrMsg As String = My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbLoggedIn))
 				strErrMsg = String.Format(strErrMsg, "EnableReporting")
-				Throw New LoginException(strErrMsg, KfxDbError.KFXDBERR_SETBEFORELOGIN)
+				Throw New LoginException(strErrMsg, KfxDbError.KfxDbLoggedIn)
 			End If
 			m_bEnableReporting = value
 		End Set
@@ -430,7 +430,7 @@ Public Class Login2
 		If m_oLogin Is Nothing Then
 			' Every call into the login object goes through here, so use after disposal raises
 			' KFXDBERR_NOLONGERVALID naming the caller.
-			Throw New Galtarix.Capture.SDK.CustomModule.InvalidOperationException(String.Format(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KFXDBERR_NOLONGERVALID)), strFunction), KfxDbError.KFXDBERR_NOLONGERVALID)
+			Throw New Galtarix.Capture.SDK.CustomModule.InvalidOperationException(String.Format(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbAlreadyLoggedOut)), strFunction), KfxDbError.KfxDbAlreadyLoggedOut)
 		End If
 
 		Return m_oLogin
@@ -493,7 +493,7 @@ Public Class Login2
 	''' <summary>
 	''' Releases all resources used by the Login2 class.
 	''' </summary>
-	Public Sub Dispose()
+	Public Sub Dispose() Implements IDisposable.Dispose
 		Dispose(True)
 		GC.SuppressFinalize(Me)
 	End Sub

@@ -20,8 +20,10 @@ Public Class MonitorMgr
 	''' Gets the active window handle
 	''' </summary>
 	''' <returns>active window handle</returns>
-	<DllImport("user32.dll", CharSet:=CharSet.Auto, ExactSpelling:=True)>
+	' The user32/kernel32 calls are managed methods: window handles and messages are Windows-only,
+	' so there is no active or foreground window and a message gets no answer.
 	Public Shared Function GetActiveWindow() As IntPtr
+		Return IntPtr.Zero
 	End Function
 
 	''' <summary>
@@ -31,24 +33,26 @@ Public Class MonitorMgr
 	''' <param name="hwnd">HWND</param>
 	''' <param name="lpdwProcessId">process id</param>
 	''' <returns></returns>
-	<DllImport("user32.dll", SetLastError:=True)>
+	' The windows that this process can see are its own.
 	Public Shared Function GetWindowThreadProcessId(ByVal hwnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
+		lpdwProcessId = Diagnostics.Process.GetCurrentProcess().Id
+		Return Threading.Thread.CurrentThread.ManagedThreadId
 	End Function
 
 	''' <summary>
 	''' retrieves a handle to the foreground window
 	''' </summary>
 	''' <returns></returns>
-	<DllImport("user32.dll", CharSet:=CharSet.Auto, ExactSpelling:=True)>
 	Public Shared Function GetForegroundWindow() As IntPtr
+		Return IntPtr.Zero
 	End Function
 
 	''' <summary>
 	''' GetTickCount
 	''' </summary>
 	''' <returns>number of ticks</returns>
-	<DllImport("kernel32.dll", CharSet:=CharSet.Auto, ExactSpelling:=True)>
 	Public Shared Function GetTickCount() As Integer
+		Return Environment.TickCount
 	End Function
 
 	''' <summary>
@@ -59,8 +63,8 @@ Public Class MonitorMgr
 	''' <param name="wParam"></param>
 	''' <param name="lParam"></param>
 	''' <returns></returns>
-	<DllImport("user32.dll", SetLastError:=True)>
 	Public Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
+		Return IntPtr.Zero
 	End Function
 
 	''' <summary>
@@ -173,7 +177,7 @@ Public Class MonitorMgr
 	''' </remarks>
 	Private Sub InitNativeWnd()
 		Dim wnd As IntPtr
-		Dim mProcess As Process = Process.GetCurrentProcess()
+		Dim mProcess As Diagnostics.Process = Diagnostics.Process.GetCurrentProcess()
 		' A handle given through StartMonitor or AssignHandle takes precedence over the
 		' process main window.
 		If Not (m_hWnd = IntPtr.Zero) Then
@@ -236,7 +240,7 @@ Public Class MonitorMgr
 	''' </summary>
 	Public Overloads Shared Function IsProcessActivated() As Boolean
 		Dim ActiveWindowHandle As IntPtr = GetForegroundWindow()
-		Dim mProcess As Process = Process.GetCurrentProcess()
+		Dim mProcess As Diagnostics.Process = Diagnostics.Process.GetCurrentProcess()
 		Dim procId As Integer
 		GetWindowThreadProcessId(ActiveWindowHandle, procId)
 		' False when the foreground window belongs to another process, so input given to other
@@ -252,7 +256,7 @@ Public Class MonitorMgr
 	''' </summary>
 	Public Sub AssignHandle(ByVal hWnd As IntPtr)
 		Dim procId As Integer
-		Dim mProcess As Process = Process.GetCurrentProcess()
+		Dim mProcess As Diagnostics.Process = Diagnostics.Process.GetCurrentProcess()
 		' Handles owned by another process are ignored without an error.
 		If (GetWindowThreadProcessId(hWnd, procId) <> 0).Equals(True) And procId.Equals(mProcess.Id) Then
 			' assign a handle
@@ -302,7 +306,7 @@ Public Class MonitorMgr
 	''' run when the idle operation period ends
 	''' </summary>
 	Private Sub OnTimedEvent2(ByVal source As Object, ByVal e As ElapsedEventArgs)
-		Dim mProcess As Process = Process.GetCurrentProcess()
+		Dim mProcess As Diagnostics.Process = Diagnostics.Process.GetCurrentProcess()
 		Dim wnd As IntPtr
 		If (m_hWnd <> IntPtr.Zero) Then
 			wnd = m_hWnd

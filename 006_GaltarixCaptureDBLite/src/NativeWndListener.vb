@@ -37,8 +37,9 @@ Friend Class NativeWndListener
 	''' state of the specified window.
 	''' </summary>
 	''' <param name="pfwi">pointer to the FLASHWINFO structure</param>
-	<DllImport("user32.dll", SetLastError:=True, CharSet:=CharSet.Ansi, ExactSpelling:=True)>
+	' Flashing a window is Windows-only: the managed method does nothing and reports success.
 	Private Shared Function FlashWindowEx(ByRef pfwi As FLASHWINFO) As Integer
+		Return 1
 	End Function
 
 	''' <summary>
@@ -128,7 +129,7 @@ Friend Class NativeWndListener
 				FlashWindow(Handle, FLASHW_ALL, 5)
 				' The box is modal and owned by this window, so the sender's SendMessage
 				' returns only after it is closed.
-				MessageBox.Show(Me, strMsg, Process.GetCurrentProcess.MainWindowTitle)
+				MessageBox.Show(Me, strMsg, Diagnostics.Process.GetCurrentProcess.MainWindowTitle)
 			Case WM_DESTROY
 				'Need to release message, as handle is already destroyed.
 				ReleaseHandle()

@@ -4,7 +4,7 @@
 <System.Runtime.InteropServices.ComVisible(True)> _
 <System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> _
 <System.Runtime.InteropServices.Guid("0f474e01-9928-4537-9963-a5444bf5b858")> _
-<System.Runtime.InteropServices.ProgId("Galtarix.DBLite.ACDataElement")> _
+<System.Runtime.InteropServices.ProgId("Galtarix.DBLite.ProcessCollection")> _
 Public Class ProcessCollection
    Inherits Object
    Implements IProcessCollection
@@ -13,7 +13,7 @@ Public Class ProcessCollection
    ''' Wraps the SDK process collection for COM. Count, Refresh and Item go straight to the SDK
    ''' object, while GetEnumerator works on a snapshot of wrappers built at call time.
    ''' </summary>
-   Private m_oCollection As Collection
+   Private m_oCollection As Microsoft.VisualBasic.Collection
    ''' <summary>
    ''' Set by the Friend constructor and dereferenced without a Nothing check.
    ''' Utility.CreateProcessCollection checks for Nothing before constructing.
@@ -88,7 +88,7 @@ Public Class ProcessCollection
    Public Function GetEnumerator() As System.Collections.IEnumerator Implements IProcessCollection.GetEnumerator
       ' Each call builds a new Collection. The returned enumerator walks that snapshot, and a
       ' later Refresh does not change it.
-      m_oCollection = New Collection
+      m_oCollection = New Microsoft.VisualBasic.Collection
 
       Dim oProcess As Galtarix.Capture.SDK.CustomModule.IProcess
       Dim oProcessEnumerator As System.Collections.IEnumerator
@@ -223,7 +223,7 @@ Public Class PublishedBatchClassCollection
    ''' <summary>
    ''' Holds only the latest enumeration snapshot and is replaced on every GetEnumerator call.
    ''' </summary>
-   Private m_oCollection As Collection
+   Private m_oCollection As Microsoft.VisualBasic.Collection
 
    ' **********************************************************************
    ' * Property:   Item
@@ -258,7 +258,7 @@ Public Class PublishedBatchClassCollection
 
       ' A fresh Collection per call. The enumerator walks a snapshot that a later Refresh does
       ' not change.
-      m_oCollection = New Collection
+      m_oCollection = New Microsoft.VisualBasic.Collection
 
       Dim oBatchClass As Galtarix.Capture.SDK.CustomModule.IPublishedBatchClass
       Dim oPublishedBatchClassEnumerator As System.Collections.IEnumerator
@@ -412,7 +412,7 @@ Public Class RuntimeSession
          Dim oNetBatchCollection As Galtarix.Capture.SDK.CustomModule.IBatchCollection
          ' CType to the SDK enumerations does not check range. Any Integer, including the 0
          ' defaults, reaches the SDK unchanged.
-         oNetBatchCollection = m_oRuntimeSession.BatchCollection(CType(eFilterOptions, Galtarix.Capture.SDK.CustomModule.KfxDbFilter), _
+         oNetBatchCollection = m_oRuntimeSession.get_BatchCollection(CType(eFilterOptions, Galtarix.Capture.SDK.CustomModule.KfxDbFilter), _
                                                                   nProcessID, _
                                                                   CType(eStates, Galtarix.Capture.SDK.CustomModule.KfxDbState), _
                                                                   bUserFilter)
@@ -617,7 +617,7 @@ Public Class RuntimeSession
    Public ReadOnly Property BatchCollectionFiltered(Optional ByVal bUserFilter As Boolean = True) As IBatchCollection Implements IRuntimeSession.BatchCollectionFiltered
       Get
          Dim oNetBatchCollection As Galtarix.Capture.SDK.CustomModule.IBatchCollection
-         oNetBatchCollection = m_oRuntimeSession.BatchCollectionFiltered(bUserFilter)
+         oNetBatchCollection = m_oRuntimeSession.get_BatchCollectionFiltered(bUserFilter)
          ' A Nothing collection from the SDK comes back as Nothing.
          Return Utility.CreateBatchCollection(oNetBatchCollection)
       End Get
@@ -649,7 +649,7 @@ Public Class RuntimeSession
 
       Get
          Dim oNetBatchFieldNametCollection As Galtarix.Capture.SDK.CustomModule.IBatchFieldNamesCollection
-         oNetBatchFieldNametCollection = m_oRuntimeSession.BatchFieldNamesCollection(bUserFilter)
+         oNetBatchFieldNametCollection = m_oRuntimeSession.get_BatchFieldNamesCollection(bUserFilter)
          ' A Nothing collection from the SDK comes back as Nothing.
          Return Utility.CreateBatchFieldNamesCollection(oNetBatchFieldNametCollection)
       End Get
@@ -665,7 +665,7 @@ Public Class RuntimeSession
 
       Get
          Dim oNetBatchFieldValuesCollection As Galtarix.Capture.SDK.CustomModule.IBatchFieldValuesCollection
-         oNetBatchFieldValuesCollection = m_oRuntimeSession.BatchFieldValuesCollection(strBatchFieldName)
+         oNetBatchFieldValuesCollection = m_oRuntimeSession.get_BatchFieldValuesCollection(strBatchFieldName)
          ' The field name passes through unchanged. A Nothing collection from the SDK comes
          ' back as Nothing.
          Return Utility.CreateBatchFieldValuesCollection(oNetBatchFieldValuesCollection)

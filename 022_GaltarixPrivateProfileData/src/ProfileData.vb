@@ -260,11 +260,9 @@ Public Class ProfileData
 
             bRet = True
 
-#If DBCOPY Then
             Using xmlConv As New Galtarix.DBCopy.AcisDbXmlConverter
                 xmlConv.SimpleExportCatalogToXml()
             End Using
-#End If
 
         End If
 

@@ -15,10 +15,7 @@ Imports Galtarix.RENLETEC.Configuration
 ''' </summary>
 Friend Module SharedMethods
 
-    ' CEncryption and the catalog export are 052's (Galtarix.DBCopy); DBCOPY is defined where it is in the build.
-#If DBCOPY Then
     Public m_Encryption As New CEncryption
-#End If
     Public m_oProfileDataLog As New ProfileDataLog
     ''' <summary>
     ''' Caches IsUsingWinNTProvider. It is Nothing until the first call and then fixed for the rest

@@ -83,7 +83,7 @@ Public Class ACDataConnection
 
         Dim oNetElement, oNetRootElement As Galtarix.Capture.SDK.Data.IACDataElement
 
-        oNetElement = m_oACDataConnection.GetRootNode(strRootName, nHints)
+        oNetElement = m_oACDataConnection.GetRootNode(strRootName, nHints, False)
         oNetRootElement = oNetElement
 
         ' Nothing from the data layer comes back to the COM caller as Nothing, not as an empty

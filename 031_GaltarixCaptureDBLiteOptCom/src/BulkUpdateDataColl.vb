@@ -7,7 +7,7 @@ Imports Galtarix.Capture.DBLiteOpt
 <ComVisible(True) _
 , ClassInterface(ClassInterfaceType.None) _
 , Guid("68200152-EC34-47B2-9EAE-E0FE0001E016") _
-, ProgId("Galtarix.DBLiteOpt.AttributeValueColl") _
+, ProgId("Galtarix.DBLiteOpt.BulkUpdateDataColl") _
     > _
 Public Class BulkUpdateDataColl
     Implements IBulkUpdateDataColl

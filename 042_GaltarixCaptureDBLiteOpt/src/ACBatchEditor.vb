@@ -136,61 +136,61 @@ Class ACBatchEditor
             If String.Compare(strElementName, "Page", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "Batch", StringComparison.OrdinalIgnoreCase) = 0 Then
                 ElseIf String.Compare(strParentTableName, "BatchDocument", StringComparison.OrdinalIgnoreCase) = 0 And (oSourceElementRS Is Nothing) Then
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENT_HAS_INVALID_PARENT_TABLE, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENT_HAS_INVALID_PARENT_TABLE)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "PageCustomStorageString", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "BatchPage", StringComparison.OrdinalIgnoreCase) = 0 Then
                 Else
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "Document", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "Batch", StringComparison.OrdinalIgnoreCase) = 0 Then
                 ElseIf String.Compare(strParentTableName, "BatchFolder", StringComparison.OrdinalIgnoreCase) = 0 And (oSourceElementRS Is Nothing) Then
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "DocumentCustomStorageString", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "BatchDocument", StringComparison.OrdinalIgnoreCase) = 0 Then
                 Else
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "Folder", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "Batch", StringComparison.OrdinalIgnoreCase) = 0 Then
                 ElseIf String.Compare(strParentTableName, "BatchFolder", StringComparison.OrdinalIgnoreCase) = 0 And (oSourceElementRS Is Nothing) Then
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "FolderCustomStorageString", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "BatchFolder", StringComparison.OrdinalIgnoreCase) = 0 Then
                 Else
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "TableRow", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "BatchTable", StringComparison.OrdinalIgnoreCase) = 0 Then
                 Else
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             ElseIf String.Compare(strElementName, "DocumentProperty", StringComparison.OrdinalIgnoreCase) = 0 Then
                 If String.Compare(strParentTableName, "BatchDocument", StringComparison.OrdinalIgnoreCase) = 0 And (oSourceElementRS IsNot Nothing) Then
                 Else
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strParentTableName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strParentTableName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
                 End If
             Else
-                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION, strElementName)
-                Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENTS_PARENT_TABLE_IS_INCORRECT_FOR_THIS_OPERATION)
+                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidChild, strElementName)
+                Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrInvalidChild)
             End If
 
             ' Everything below works through IndexedRecordset and indexed moves, so a non-indexed
             ' table is rejected before any row is added.
             If oNewElementACDataTable.Indexed = False Then
-                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_INVALID_OPERATION_ON_NON_INDEXED_RECORDSET, "Operation requires an indexed recordset.")
-                Throw New OptimizedCustomModuleException(strMsg, ACDataElementErrorValue.ACDE_INVALID_OPERATION_ON_NON_INDEXED_RECORDSET)
+                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrRecordsetTableType, "Operation requires an indexed recordset.")
+                Throw New OptimizedCustomModuleException(strMsg, ACDataElementErrorValue.ErrRecordsetTableType)
             End If
 
             oKfxTable = oNewElementACDataTable.KfxTable
@@ -331,15 +331,15 @@ Class ACBatchEditor
                     If (Len(strObjName) = 0) Then
                         strObjName = oACDataTable.KfxTable.Name
                     End If
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_ELEMENT_CANNOT_BE_DELETED_BY_SIMPLE_DELETE_MODE, strObjName)
-                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ACDE_ELEMENT_CANNOT_BE_DELETED_BY_SIMPLE_DELETE_MODE)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNotAllowStructureUpdates, strObjName)
+                    Throw New InvalidOperationException(strMsg, ACDataElementErrorValue.ErrNotAllowStructureUpdates)
                 End If
 
                 ' The indexed deletes below go by the KfxTable. A recordset positioned on a
                 ' different table would delete unrelated rows, so the mismatch is rejected first.
                 If oACDataTable.KfxTable.Name <> oACDataTable.KdoRecordset.Table Then
-                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_TABLE_MISMATCH, oACDataTable.KfxTable.Name & ", " & oACDataTable.KdoRecordset.Table)
-                    Throw New InvalidArgumentException(strMsg, ACDataElementErrorValue.ACDE_TABLE_MISMATCH)
+                    strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrTableMismatch, oACDataTable.KfxTable.Name & ", " & oACDataTable.KdoRecordset.Table)
+                    Throw New InvalidArgumentException(strMsg, ACDataElementErrorValue.ErrTableMismatch)
                 End If
 
                 'First handle any special heavy-handed delete stuff
@@ -570,7 +570,7 @@ Class ACBatchEditor
         oAcDt.ParentTableName = "BatchFolder"
 
         oRS = oAcDt.IndexedRecordset.IndexedOpenIDRecordset(nDocID)
-        Using oWrap As New KcRecordset(oRS)
+        Using oWrap As New CaptureDataObjects.KcRecordset(oRS)
             Dim nPageCount As Integer
             nPageCount = oRS.FieldValue("PageCount")
             nPageCount = nPageCount + nDelta
@@ -608,7 +608,7 @@ Class ACBatchEditor
         oSubFolderRs = oFoldersIndexedRs.IndexedOpenChildRecordset(nFolderID)
 
         'First handle any child folders...
-        Using oWrap As New KcRecordset(oSubFolderRs)
+        Using oWrap As New CaptureDataObjects.KcRecordset(oSubFolderRs)
             While oSubFolderRs.EOF = False
                 nSubFolderID = oSubFolderRs.FieldValue("FolderID")
 
@@ -621,7 +621,7 @@ Class ACBatchEditor
         oDocsIndexedRS = GetIndexedRecordset(oACDataConnection, "Documents")
         oDocsRMRS = oDocsIndexedRS.IndexedOpenChildRecordset(nFolderID)
 
-        Using oWrap As New KcRecordset(oDocsRMRS)
+        Using oWrap As New CaptureDataObjects.KcRecordset(oDocsRMRS)
             While oDocsRMRS.EOF = False
                 'Ok, we are in the document set for this folder. Delete all pages for this doc.
                 nDocParentFieldVal = oDocsRMRS.FieldValue("DocID")
@@ -661,8 +661,8 @@ Class ACBatchEditor
                 nImageEDocCount = 1
             Case Else
                 Dim strMsg As String
-                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_INVALID_OPERATION_ON_NON_INDEXED_RECORDSET, "Unknown page type (" & CStr(eType) & ")")
-                Throw New OptimizedCustomModuleException(strMsg, ACDataElementErrorValue.ACDE_INVALID_OPERATION_ON_NON_INDEXED_RECORDSET)
+                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrRecordsetTableType, "Unknown page type (" & CStr(eType) & ")")
+                Throw New OptimizedCustomModuleException(strMsg, ACDataElementErrorValue.ErrRecordsetTableType)
         End Select
 
         If nImageEDocCount > 0 Then
@@ -683,8 +683,8 @@ Class ACBatchEditor
                 m_nCreatedImageFilePages = m_nCreatedImageFilePages + nImageFileCount
             Else
                 Dim strMsg As String
-                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ACDE_INVALID_OPERATION_ON_NON_INDEXED_RECORDSET, "")
-                Throw New LicensingException(strMsg, ACDataElementErrorValue.ACDE_DEFAULT_LICENSING_EXCEPTION)
+                strMsg = Utility.GetErrorMessage(ACDataElementErrorValue.ErrRecordsetTableType, "")
+                Throw New LicensingException(strMsg, ACDataElementErrorValue.ErrNoVolume)
             End If
         End If
 

@@ -59,7 +59,7 @@ Public Class ACDataConnection
     ''' </summary>
     ''' <remarks></remarks>
     <Obsolete("Method Init(ByRef oKdoDatabase As Galtarix.IKdoLib.IKdoDatabase, ByRef oBatchStatCache As Galtarix.DBCopy.BatchStatCache) is obsoleted. Uses method Init2 instead.")>
-    Public Sub Init(ByRef oKdoDatabase As IKdoDatabase, ByRef oBatchStatCache As BatchStatCache) Implements IACDataConnection.Init
+    Public Sub Init(ByRef oKdoDatabase As IKdoDatabase, ByRef oBatchStatCache As BatchStatCache)
         ' Init always throws, so Init2 is the only way to initialize this class.
         Dim strMessage As String
         strMessage = Utility.GetErrorMessage(11001, "Deprecated")
@@ -70,8 +70,8 @@ Public Class ACDataConnection
                                         ByRef oBatchStatCache As BatchStatCache,
                                         ByRef nPubBatchDefID As Integer,
                                         ByRef nBatchID As Integer,
-                                        ByRef recordsetArray As CaptureDataObjectsCom.IKdoRecordsetArray,
-                                        ByRef oReportingEditSession As IBatchEditSession) Implements IACDataConnection.Init2
+                                        Optional ByRef recordsetArray As CaptureDataObjectsCom.IKdoRecordsetArray = Nothing,
+                                        Optional ByRef oReportingEditSession As IBatchEditSession = Nothing)
 
         m_oKdoDatabase = oKdoDatabase
         m_oBatchStatCache = oBatchStatCache
@@ -130,7 +130,7 @@ Public Class ACDataConnection
                     If kdoRs IsNot Nothing Then
                         ' This releases the COM recordset right away, even when the query throws,
                         ' instead of waiting for garbage collection.
-                        Marshal.ReleaseComObject(kdoRs)
+                        If Marshal.IsComObject(kdoRs) Then Marshal.ReleaseComObject(kdoRs)
                     End If
                 End Try
             End If
@@ -167,7 +167,7 @@ Public Class ACDataConnection
         Return Nothing
     End Function
 
-    Public ReadOnly Property CachedRecordSets() As CaptureDataObjectsCom.IKdoRecordsetArray Implements IACDataConnection.CachedRecordSets
+    Public ReadOnly Property CachedRecordSets() As CaptureDataObjectsCom.IKdoRecordsetArray
         Get
             ' The empty array is created on first access. After that, CachedRecordset scans it
             ' instead of returning early.

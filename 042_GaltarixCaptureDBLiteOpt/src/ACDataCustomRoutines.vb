@@ -34,12 +34,12 @@ Friend Class ACDataCustomRoutines
                         ' that ID gives the DocumentDef name.
                         strIndexFieldID = oACDataElement.ACDataTable.RetrieveFieldValue("IndexFieldID", oACDataElement.KdoBookMark)
                         oKdoCommand = oACDataConnection.KdoDatabase.GetNewCommand("#", CommandType.ctSelect)
-                        Using oKcCommand As KcCommand = New KcCommand(oKdoCommand)
+                        Using oKcCommand As CaptureDataObjects.KcCommand = New CaptureDataObjects.KcCommand(oKdoCommand)
                             ' FormatCommandValue formats the value for the IndexField.IndexFieldID
                             ' column instead of appending the raw text.
                             oKdoCommand.Command = "Select DocDefID From IndexField Where IndexFieldID=" & oACDataConnection.KdoDatabase.FormatCommandValue("IndexField", "IndexFieldID", strIndexFieldID, oKdoCommand)
                             oKDORecordset = oACDataConnection.RetrieveKdoRecordset(oKdoCommand)
-                            Using oKDORecordsetWrapper As KcRecordset = New KcRecordset(oKDORecordset)
+                            Using oKDORecordsetWrapper As CaptureDataObjects.KcRecordset = New CaptureDataObjects.KcRecordset(oKDORecordset)
                                 oKDORecordset.MoveFirst()
                                 strDocDefID = oACDataConnection.RetrieveFieldValue(oKDORecordset, "DocDefID", oKDORecordset.Bookmark)
                                 ' ------------------------------------------------------------------------------------------------------------------------
@@ -49,10 +49,10 @@ Friend Class ACDataCustomRoutines
                                 ' bringing the documentdef data into an ADO recordset).
                                 ' ------------------------------------------------------------------------------------------------------------------------
                                 Dim oKdoCommand2 As KdoCommand = oACDataConnection.KdoDatabase.GetNewCommand("#", CommandType.ctSelect)
-                                Using oKcCommand2 As KcCommand = New KcCommand(oKdoCommand2)
+                                Using oKcCommand2 As CaptureDataObjects.KcCommand = New CaptureDataObjects.KcCommand(oKdoCommand2)
                                     oKdoCommand2.Command = "Select Name From DocumentDef Where DocDefID=" & oACDataConnection.KdoDatabase.FormatCommandValue("DocumentDef", "DocDefID", strDocDefID, oKdoCommand2)
                                     oKDORecordset2 = oACDataConnection.RetrieveKdoRecordset(oKdoCommand2)
-                                    Using oKDORecordsetWrapper2 As KcRecordset = New KcRecordset(oKDORecordset2)
+                                    Using oKDORecordsetWrapper2 As CaptureDataObjects.KcRecordset = New CaptureDataObjects.KcRecordset(oKDORecordset2)
                                         oKDORecordset2.MoveFirst()
                                         strFieldValue = oACDataConnection.RetrieveFieldValue(oKDORecordset2, "Name", oKDORecordset2.Bookmark)
                                     End Using
@@ -118,15 +118,15 @@ Friend Class ACDataCustomRoutines
                     Case CustomFieldName.ManualKeystrokes
                         ' Keystroke counts are looked up per form type, so a document with no
                         ' FormDefID reads the totals for form type 0.
-                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstManual)
+                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektMANUAL)
                     Case CustomFieldName.IcrKeyStrokes
-                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstIcr)
+                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektICR_REPAIR)
                     Case CustomFieldName.OcrKeyStrokes
-                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstOcr)
+                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektOCR_REPAIR)
                     Case CustomFieldName.OmrKeyStrokes
-                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstOmr)
+                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektOMR_REPAIR)
                     Case CustomFieldName.BarKeyStrokes
-                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstBar)
+                        strFieldValue = oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.GetFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektBC_REPAIR)
                     Case Else
                         bNotSupported = True
                 End Select
@@ -188,8 +188,8 @@ Friend Class ACDataCustomRoutines
                     Case CustomFieldName.Priority
                         If Not ValidateBatchPriorityValue(strFieldValue) Then
                             Dim strErrorDescription As String
-                            strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.acdeInvalidBatchPriority, strFieldValue)
-                            Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.acdeInvalidBatchPriority)
+                            strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidPriorityValue, strFieldValue)
+                            Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.ErrInvalidPriorityValue)
                         End If
                         ' Priority is only range-checked here. Nothing in this routine writes it.
                         bUpdated = True
@@ -307,22 +307,22 @@ Friend Class ACDataCustomRoutines
                     Case CustomFieldName.Completed
                         oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddCompletedDocs(GetFormTypeID(oACDataElement), iCtr)
                     Case CustomFieldName.ManualKeystrokes
-                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstManual, iCtr)
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektMANUAL, iCtr)
                     Case CustomFieldName.OcrKeyStrokes
-                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstOcr, iCtr)
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektOCR_REPAIR, iCtr)
                     Case CustomFieldName.IcrKeyStrokes
-                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstIcr, iCtr)
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektICR_REPAIR, iCtr)
                     Case CustomFieldName.OmrKeyStrokes
-                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstOmr, iCtr)
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektOMR_REPAIR, iCtr)
                     Case CustomFieldName.BarKeyStrokes
-                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.kstBar, iCtr)
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektBC_REPAIR, iCtr)
                 End Select
 
             ' Only Batch and BatchDocument counts are cached. Any other table with a nonzero count
             ' raises OptimizedCustomModuleException.
             Case Else
-                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.acdeCustomRoutineNotFound, "Custom Routine not found: " & eTableName.ToString & "." & eFieldName.ToString)
-                Throw New OptimizedCustomModuleException(strErrorDescription, ACDataElementErrorValue.acdeCustomRoutineNotFound)
+                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNoDBAttributesExists, "Custom Routine not found: " & eTableName.ToString & "." & eFieldName.ToString)
+                Throw New OptimizedCustomModuleException(strErrorDescription, ACDataElementErrorValue.ErrNoDBAttributesExists)
 
         End Select
 
@@ -414,8 +414,8 @@ Friend Class ACDataCustomRoutines
             ' An empty name clears the form type and is allowed. Only a non-empty name with no
             ' FormDef match is rejected.
             If strFormDefID = "" And strAttributeValue <> "" Then
-                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.acdeInvalidFormType, strAttributeValue)
-                Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.acdeInvalidFormType)
+                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidFormTypeName, strAttributeValue)
+                Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.ErrInvalidFormTypeName)
             End If
 
             ' The row value and the stored procedure both get the same ID inside one transaction,
@@ -425,11 +425,11 @@ Friend Class ACDataCustomRoutines
             oACDataElement.ACDataTable.UpdateFieldValue("FormDefID", strFormDefID, oACDataElement.KdoBookMark)
 
             Dim oKdoCommand As IKdoCommand = oACDataElement.ACDataTable.ACDataConnection.KdoDatabase.GetNewCommand("#ProcUpdateDocumentFields", CommandType.ctStoredProcedure)
-            Using oCommand As KcCommand = New KcCommand(oKdoCommand)
+            Using oCommand As CaptureDataObjects.KcCommand = New CaptureDataObjects.KcCommand(oKdoCommand)
                 Dim oKdoParameter As KdoParameter = oKdoCommand.AddParameter("DocID", strDocID, 0, ParameterType.ptInput)
-                Using oDocIDParameter As KcParameter = New KcParameter(oKdoParameter)
+                Using oDocIDParameter As CaptureDataObjects.KcParameter = New CaptureDataObjects.KcParameter(oKdoParameter)
                     oKdoParameter = oKdoCommand.AddParameter("FormDefID", strFormDefID, 0, ParameterType.ptInput)
-                    Using oFormDefIDParameter As KcParameter = New KcParameter(oKdoParameter)
+                    Using oFormDefIDParameter As CaptureDataObjects.KcParameter = New CaptureDataObjects.KcParameter(oKdoParameter)
                         oKdoCommand.Execute(False)
                     End Using
                 End Using
@@ -476,8 +476,8 @@ Friend Class ACDataCustomRoutines
             ' An empty name clears the folder class and is allowed. Only a non-empty name with no
             ' FolderDef match is rejected.
             If strFolderDefID = "" And strAttributeValue <> "" Then
-                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.acdeInvalidFolderClass, strAttributeValue)
-                Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.acdeInvalidFolderClass)
+                strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidFolderClassName, strAttributeValue)
+                Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.ErrInvalidFolderClassName)
             End If
 
             Dim strFolderID As String = oACDataElement.ACDataTable.RetrieveFieldValue("FolderID", oACDataElement.KdoBookMark)
@@ -485,11 +485,11 @@ Friend Class ACDataCustomRoutines
             oACDataElement.ACDataTable.UpdateFieldValue("FolderDefID", strFolderDefID, oACDataElement.KdoBookMark)
 
             Dim oKdoCommand As IKdoCommand = oACDataElement.ACDataTable.ACDataConnection.KdoDatabase.GetNewCommand("#ProcUpdateFolderFields", CommandType.ctStoredProcedure)
-            Using oCommand As KcCommand = New KcCommand(oKdoCommand)
+            Using oCommand As CaptureDataObjects.KcCommand = New CaptureDataObjects.KcCommand(oKdoCommand)
                 Dim oKdoParameter As KdoParameter = oKdoCommand.AddParameter("FolderID", strFolderID, 0, ParameterType.ptInput)
-                Using oFolderIDParameter As KcParameter = New KcParameter(oKdoParameter)
+                Using oFolderIDParameter As CaptureDataObjects.KcParameter = New CaptureDataObjects.KcParameter(oKdoParameter)
                     oKdoParameter = oKdoCommand.AddParameter("FolderDefID", strFolderDefID, 0, ParameterType.ptInput)
-                    Using oFolderDefIDParameter As KcParameter = New KcParameter(oKdoParameter)
+                    Using oFolderDefIDParameter As CaptureDataObjects.KcParameter = New CaptureDataObjects.KcParameter(oKdoParameter)
                         oKdoCommand.Execute(False)
                     End Using
                 End Using
@@ -514,8 +514,8 @@ Friend Class ACDataCustomRoutines
 
         ' An empty key always raises, so a translated field cannot be cleared through this path.
         If strValue = "" Then
-            strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.acdeCannotReverseTranslate, "")
-            Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.acdeCannotReverseTranslate)
+            strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNoRecordsExistInTranslateTable, "")
+            Throw New InvalidArgumentException(strErrorDescription, ACDataElementErrorValue.ErrNoRecordsExistInTranslateTable)
         End If
         oACDataElement.ACDataTable.UpdateFieldValue(oKfxField.Name, strValue, oACDataElement.KdoBookMark)
 
@@ -625,8 +625,8 @@ Friend Class ACDataCustomRoutines
         ' we have to decide which one wins, and there is no right answer here.
         ' -------------------------------------------------------------------------
         If Len(strExtension) > 0 Then
-            Dim strErrorDescription As String = Utility.GetErrorMessage(ACDataElementErrorValue.acdeCannotUpdateReadOnlyProperty, "")
-            Throw New InvalidOperationException(strErrorDescription, ACDataElementErrorValue.acdeCannotUpdateReadOnlyProperty)
+            Dim strErrorDescription As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, "")
+            Throw New InvalidOperationException(strErrorDescription, ACDataElementErrorValue.ErrViolateReadOnly)
         End If
 
         ' These flags are what make RetrieveBitonalImageFile fall through to the stored column.
@@ -645,13 +645,13 @@ Friend Class ACDataCustomRoutines
         If m_oUniqueIDs Is Nothing Then
             m_oUniqueIDs = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             Dim oKdoCommand As KdoCommand = oACDataElement.ACDataTable.ACDataConnection.KdoDatabase.GetNewCommand("#", CommandType.ctSelect)
-            Using oKcCommand As KcCommand = New KcCommand(oKdoCommand)
+            Using oKcCommand As CaptureDataObjects.KcCommand = New CaptureDataObjects.KcCommand(oKdoCommand)
                 Dim strSQLCommand, strOriginalProcessID, strUniqueID As String
                 strSQLCommand = "SELECT OriginalProcessID, UniqueID FROM PROCESSES WHERE PublishedBatchDefID="
                 strSQLCommand &= oACDataElement.ACDataTable.ACDataConnection.KdoDatabase.FormatCommandValue("Processes", "PublishedBatchDefID", oACDataElement.ACDataTable.ACDataConnection.PubBatchDefID, oKdoCommand)
                 oKdoCommand.Command = strSQLCommand
                 Dim oKDORecordset As KdoRecordset = oACDataElement.ACDataTable.ACDataConnection.RetrieveKdoRecordset(oKdoCommand)
-                Using oKDORecordsetWrapper As KcRecordset = New KcRecordset(oKDORecordset)
+                Using oKDORecordsetWrapper As CaptureDataObjects.KcRecordset = New CaptureDataObjects.KcRecordset(oKDORecordset)
                     Do While Not oKDORecordset.EOF
                         strOriginalProcessID = oKDORecordset.FieldValueString("OriginalProcessID")
                         strUniqueID = oKDORecordset.FieldValueString("UniqueID")

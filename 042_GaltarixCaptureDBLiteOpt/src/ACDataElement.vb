@@ -120,8 +120,8 @@ Public Class ACDataElement
 #Region "Reading Functionality"
     Public Function AttributeExists(ByVal strAttributeName As String) As Boolean Implements SDK.Data.IACDataElement.AttributeExists
         If m_bDeleted Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
         End If
         ' Table columns are checked first, then the virtual UTC names.
         Dim attrExists As Boolean = m_oACDataTable.AttributeExists(strAttributeName)
@@ -135,8 +135,8 @@ Public Class ACDataElement
     Public ReadOnly Property AttributeNames() As ArrayList Implements SDK.Data.IACDataElement.AttributeNames
         Get
             If m_bDeleted Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
             End If
             Return m_oACDataTable.RetrieveAttributeNames
         End Get
@@ -218,23 +218,23 @@ Public Class ACDataElement
             ' These GUID attributes can never be written. The names are compared exactly,
             ' including case.
             If strAttributeName.Equals("FolderGUID") Or strAttributeName.Equals("PageGUID") Or strAttributeName.Equals("BatchDocGUID") Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot, GetElementAndAttribute(strAttributeName))
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, GetElementAndAttribute(strAttributeName))
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrViolateReadOnly)
             End If
             ' Validation runs before the root check, so an unknown attribute is reported as
             ' such even on the root.
             Dim oKfxField As KfxFieldWrapper = ValidateAttributeAccessConditions(strAttributeName)
             If m_oACDataTable.IsRoot() Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDERootIsReadOnly, "")
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDERootIsReadOnly)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrRootAttributeUpdateNotAllowed, "")
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrRootAttributeUpdateNotAllowed)
             End If
             If m_oACDataTable.IsReadOnly Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot, GetElementAndAttribute(strAttributeName))
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, GetElementAndAttribute(strAttributeName))
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrViolateReadOnly)
             End If
             If oKfxField.PreservePrimaryKey Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot, GetElementAndAttribute(strAttributeName))
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, GetElementAndAttribute(strAttributeName))
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrViolateReadOnly)
             End If
             ' Only Boolean is normalised on write; a Signature value is stored as given.
             If oKfxField.DataType = KfxDataTypeEnum.Boolean Then
@@ -245,8 +245,8 @@ Public Class ACDataElement
                 End If
             End If
             If m_oACDataTable.IsTranslateField(oKfxField) And Not m_oACDataTable.AllowedTranslateAttribute(strAttributeName) Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDETranslateFieldsAreReadOnly, GetElementAndAttribute(strAttributeName))
-                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDETranslateFieldsAreReadOnly)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrTranslateAttributeUpdateNotAllowed, GetElementAndAttribute(strAttributeName))
+                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrTranslateAttributeUpdateNotAllowed)
             End If
             Dim enType As CustomTableName = TableNameEnum
             If (enType = CustomTableName.BatchField OrElse _
@@ -254,8 +254,8 @@ Public Class ACDataElement
                 Select Case strAttributeName
 
                     Case "ValidChanged", "ValueChanged"
-                        strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot, GetElementAndAttribute(strAttributeName))
-                        Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot)
+                        strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, GetElementAndAttribute(strAttributeName))
+                        Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrViolateReadOnly)
                 End Select
             End If
             Dim bIsContinue As Boolean
@@ -317,8 +317,8 @@ Public Class ACDataElement
     Public ReadOnly Property ElementName() As String Implements SDK.Data.IACDataElement.ElementName
         Get
             If m_bDeleted Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
             End If
             Return m_oACDataTable.ElementName
         End Get
@@ -327,8 +327,8 @@ Public Class ACDataElement
     Public ReadOnly Property ChildElementNames() As ArrayList Implements SDK.Data.IACDataElement.ChildElementNames
         Get
             If m_bDeleted Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
             End If
             Return m_oACDataTable.RetrieveChildElementNames()
         End Get
@@ -502,8 +502,8 @@ Public Class ACDataElement
 
         ValidateStructuralUpdateConditions()
         If Not m_oACDataTable.ChildExists(strElementName) Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDoesNotContainChildElement, strElementName)
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEDoesNotContainChildElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrChildNotExist, strElementName)
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrChildNotExist)
         End If
         Dim bIsOne As Boolean = m_oACDataTable.IsChildCollectionElement(strElementName)
         Dim oChildACDataTable As ACDataTable = m_oACDataTable.CreateChildACDataTable(strElementName, bIsOne)
@@ -512,8 +512,8 @@ Public Class ACDataElement
         Dim oNewRs As Galtarix.IKdoLib.IKdoRecordset = m_oACDataTable.ACDataConnection.ACBatchEditor.CreateElement(m_strExtractionKeyValue, oChildACDataTable, ePageType, oSourceElementRS, strGUID)
         oChildACDataTable.KdoRecordset = oNewRs
         If oNewRs Is Nothing Or oNewRs.RowCount = 0 Then
-            Dim strErrorMess As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "ACBatchEditor returned an empty recordset for CreateChildElement.")
-            Throw New SDK.Data.OptimizedCustomModuleException(strErrorMess, ACDataElementErrorValue.ACDEMiscellaneousError)
+            Dim strErrorMess As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "ACBatchEditor returned an empty recordset for CreateChildElement.")
+            Throw New SDK.Data.OptimizedCustomModuleException(strErrorMess, ACDataElementErrorValue.ErrUnexpectedError)
         End If
         Dim objNewACDEnt As New ACDataElement
         Dim kbm As Galtarix.IKdoLib.KdoBookmark = oNewRs.Bookmark
@@ -553,28 +553,28 @@ Public Class ACDataElement
     ''' </summary>
     Public Sub MoveElementBefore(ByRef oAfterSib As SDK.Data.IACDataElement) Implements SDK.Data.IACDataElement.MoveElementBefore
         If oAfterSib Is Nothing Then
-            Dim strErrMes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, "")
-            Throw New SDK.Data.InvalidOperationException(strErrMes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+            Dim strErrMes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, "")
+            Throw New SDK.Data.InvalidOperationException(strErrMes, ACDataElementErrorValue.ErrInvalidDest)
         End If
         Select Case Me.TableNameEnum
             Case CustomTableName.BatchPage
                 If String.Compare(oAfterSib.ElementName, "Page", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveIsAllowedForOnlyPageElement, oAfterSib.ElementName)
-                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEMoveIsAllowedForOnlyPageElement)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrExpectPagesAsParent, oAfterSib.ElementName)
+                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrExpectPagesAsParent)
                 End If
             Case CustomTableName.BatchDocument
                 If String.Compare(oAfterSib.ElementName, "Document", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oAfterSib.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oAfterSib.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case CustomTableName.BatchFolder
                 If String.Compare(oAfterSib.ElementName, "Folder", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oAfterSib.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oAfterSib.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case Else
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement, ElementName)
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidSource, ElementName)
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidSource)
         End Select
 
         ValidateStructuralUpdateConditions()
@@ -645,28 +645,28 @@ Public Class ACDataElement
         Dim nNewOrder As Integer
         Dim strErrmes As String
         If oParent Is Nothing Then
-            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, "")
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, "")
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
         End If
         Select Case TableNameEnum
             Case CustomTableName.BatchPage
                 If String.Compare(oParent.ElementName, "Pages", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveFrontBackNotAllowedOn, oParent.ElementName)
-                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEMoveFrontBackNotAllowedOn)
+                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrExpectPageAsSibling, oParent.ElementName)
+                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrExpectPageAsSibling)
                 End If
             Case CustomTableName.BatchDocument
                 If String.Compare(oParent.ElementName, "Documents", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oParent.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oParent.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case CustomTableName.BatchFolder
                 If String.Compare(oParent.ElementName, "Folders", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oParent.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oParent.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case Else
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement, ElementName)
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidSource, ElementName)
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidSource)
         End Select
 
         ValidateStructuralUpdateConditions()
@@ -768,7 +768,7 @@ Public Class ACDataElement
 
 
         If Me.TableNameEnum <> CustomTableName.BatchDocument Then
-            Throw New SDK.Data.InvalidOperationException(String.Concat("Can't use this operation on ", Me.ElementName), ACDataElementErrorValue.ACDEOperationNotAllowed)
+            Throw New SDK.Data.InvalidOperationException(String.Concat("Can't use this operation on ", Me.ElementName), ACDataElementErrorValue.ErrNotAllowStructureUpdates)
         End If
 
         If oData Is Nothing Then
@@ -807,8 +807,8 @@ Public Class ACDataElement
             End Using
         End If
         If oNewRs Is Nothing Then
-            Dim strErrorMess As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "RetrieveKdoRecordset returned nothing in CreateACDataElements")
-            Throw New SDK.Data.OptimizedCustomModuleException(strErrorMess, ACDataElementErrorValue.ACDEMiscellaneousError)
+            Dim strErrorMess As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "RetrieveKdoRecordset returned nothing in CreateACDataElements")
+            Throw New SDK.Data.OptimizedCustomModuleException(strErrorMess, ACDataElementErrorValue.ErrUnexpectedError)
         End If
         oChildACDataTable.KdoRecordset = oNewRs
         If oNewRs.RowCount = 0 Then
@@ -865,8 +865,8 @@ Public Class ACDataElement
             Return Nothing
         Else
             If oElements.Count > 1 Then
-                Dim strErrMes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMultipleExtractionsOnSingleElement, "")
-                Throw New SDK.Data.DataErrorException(strErrMes, ACDataElementErrorValue.ACDEMultipleExtractionsOnSingleElement)
+                Dim strErrMes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrOneDatabaseRecordExpected, "")
+                Throw New SDK.Data.DataErrorException(strErrMes, ACDataElementErrorValue.ErrOneDatabaseRecordExpected)
             Else
                 Return oElements(0)
             End If
@@ -895,8 +895,8 @@ Public Class ACDataElement
         ' Attribute lists apply only to row-backed children; a collection child rejects them.
         If oAttributeList IsNot Nothing Then
             If bIsOne Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotSpecifyAttributeListOnSingleton, "")
-                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDECannotSpecifyAttributeListOnSingleton)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNotAllowAttributesForCollectionElement, "")
+                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrNotAllowAttributesForCollectionElement)
             End If
             oChildACDataTable.SetExternalAttributeList(oAttributeList)
         End If
@@ -914,8 +914,8 @@ Public Class ACDataElement
 
         ElseIf m_oACDataTable.IsCollectionElement Then
             If oChildACDataTable.IsCollectionElement Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "Parent element cannot be collection and child be a collection in ExtractChildElementsByName")
-                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ACDEMiscellaneousError)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Parent element cannot be collection and child be a collection in ExtractChildElementsByName")
+                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ErrUnexpectedError)
 
             Else
                 oExtractedElements = CreateACDataElements(oChildACDataTable, bOneElement)
@@ -959,8 +959,8 @@ Public Class ACDataElement
         Dim bIsOne As Boolean = m_oACDataTable.IsChildCollectionElement(strChildElementName)
         Dim strErrmes As String
         If bIsOne Then
-            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotSpecifyAttributeListOnSingleton, "")
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDECannotSpecifyAttributeListOnSingleton)
+            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNotAllowAttributesForCollectionElement, "")
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrNotAllowAttributesForCollectionElement)
         End If
         Dim oChildACDataTable As ACDataTable = m_oACDataTable.CreateChildACDataTable(strChildElementName, bIsOne)
         ValidateFilteringAttributeConditions(oChildACDataTable, strChildElementName, strAttributeName)
@@ -1007,8 +1007,8 @@ Public Class ACDataElement
             ' A value with no key cannot match any row, so it is rejected rather than giving
             ' an empty result.
             If strAttrVal = "" Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEInvalidAttributeValue, "")
-                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEInvalidAttributeValue)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidAttributeValue, "")
+                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrInvalidAttributeValue)
             End If
             strAttributeValue1 = strAttrVal
         Else
@@ -1020,8 +1020,8 @@ Public Class ACDataElement
         If m_oACDataTable.IsRoot Then
 
             If oChildACDataTable.IsCollectionElement Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "Cannot extract with attributes on collection elements from root")
-                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ACDEMiscellaneousError)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Cannot extract with attributes on collection elements from root")
+                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ErrUnexpectedError)
 
             Else
                 oExtractedElements = CreateACDataElements(oChildACDataTable, bOneElement, oKfxField.Name, strAttributeValue1)
@@ -1029,8 +1029,8 @@ Public Class ACDataElement
 
         ElseIf m_oACDataTable.IsCollectionElement Then
             If oChildACDataTable.IsCollectionElement Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "Cannot extract collection from collection")
-                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ACDEMiscellaneousError)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Cannot extract collection from collection")
+                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ErrUnexpectedError)
 
             Else
                 oExtractedElements = CreateACDataElements(oChildACDataTable, bOneElement, oKfxField.Name, strAttributeValue1)
@@ -1039,8 +1039,8 @@ Public Class ACDataElement
 
         Else
             If bIsOne Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMiscellaneousError, "Cannot extract with attributes on collection elements")
-                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ACDEMiscellaneousError)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Cannot extract with attributes on collection elements")
+                Throw New SDK.Data.OptimizedCustomModuleException(strErrmes, ACDataElementErrorValue.ErrUnexpectedError)
 
             Else
                 Dim obj As ACDataElement = CreateACDataElement(oChildACDataTable, oKfxField.Name, strAttributeValue1)
@@ -1065,22 +1065,22 @@ Public Class ACDataElement
     Private Function ValidateAttributeAccessConditions(ByVal strAttributeName As String) As KfxFieldWrapper
         Dim oKfxField As KfxFieldWrapper
         If m_bDeleted Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
         End If
         If m_oACDataTable.IsCollectionElement Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeNotValidForThisElement, GetElementAndAttribute(strAttributeName))
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEAttributeNotValidForThisElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrAttributeNotExistInSelectedColumns, GetElementAndAttribute(strAttributeName))
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrAttributeNotExistInSelectedColumns)
         End If
         oKfxField = m_oACDataTable.RetrieveAttribute(strAttributeName)
         If oKfxField Is Nothing Then
             Dim strErrmes As String
             If Not m_oACDataTable.IsValidSchemaAttribute(strAttributeName) Then
-                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDENotValidSchemaAttribute, GetElementAndAttribute(strAttributeName))
-                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDENotValidSchemaAttribute)
+                strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrSelectedAttributeNotExistInDorvolinSchema, GetElementAndAttribute(strAttributeName))
+                Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrSelectedAttributeNotExistInDorvolinSchema)
             End If
-            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeNotExposedByAC, GetElementAndAttribute(strAttributeName))
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEAttributeNotExposedByAC)
+            strErrmes = Utility.GetErrorMessage(ACDataElementErrorValue.ErrAttributeNotExistInDorvolinSchema, GetElementAndAttribute(strAttributeName))
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrAttributeNotExistInDorvolinSchema)
         End If
         Return oKfxField
     End Function
@@ -1090,13 +1090,13 @@ Public Class ACDataElement
     Private Sub ValidateChildConditions(ByVal strChildElementName As String)
 
         If m_bDeleted Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
         End If
 
         If Not m_oACDataTable.ChildExists(strChildElementName) Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDoesNotContainChildElement, strChildElementName)
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEDoesNotContainChildElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrChildNotExist, strChildElementName)
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrChildNotExist)
         End If
     End Sub
 
@@ -1105,12 +1105,12 @@ Public Class ACDataElement
     ''' </summary>
     Private Sub ValidateFilteringAttributeConditions(ByRef oChildACDataTable As ACDataTable, ByVal strChildElementName As String, ByVal strAttributeName As String)
         If Not oChildACDataTable.AttributeExists(strAttributeName) Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDENoAttributeSpecifiedOnChildElement, strAttributeName)
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDENoAttributeSpecifiedOnChildElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrEmptySelectAttributeList, strAttributeName)
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrEmptySelectAttributeList)
         End If
         If Not oChildACDataTable.ACDataConnection.IsDatabaseField(strChildElementName, strAttributeName) Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEChildElementDoesNotContainAttr, strChildElementName + ", " + strAttributeName)
-            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEChildElementDoesNotContainAttr)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrFilteringAttributeNotExistInDorvolinSchema, strChildElementName + ", " + strAttributeName)
+            Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrFilteringAttributeNotExistInDorvolinSchema)
         End If
     End Sub
     ''' <summary>
@@ -1118,16 +1118,16 @@ Public Class ACDataElement
     ''' </summary>
     Private Sub ValidateStructuralUpdateConditions()
         If m_bDeleted Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEDeletedElement, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEDeletedElement)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrElementDeleted, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrElementDeleted)
         End If
         If m_oACDataTable.IsReadOnly Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAttributeIsReadOnlyButNot)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrViolateReadOnly, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrViolateReadOnly)
         End If
         If Not m_oACDataTable.AllowStructuralUpdates Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEAddDeleteMethodNotSupported, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEAddDeleteMethodNotSupported)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNotAllowStructureUpdates, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrNotAllowStructureUpdates)
         End If
     End Sub
 #End Region
@@ -1140,12 +1140,12 @@ Public Class ACDataElement
     ''' </summary>
     Public Function MoveElementToBatch(ByRef oElement As SDK.Data.IACDataElement) As SDK.Data.IACDataElement Implements SDK.Data.IACDataElement.MoveElementToBatch
         If oElement Is Nothing Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
         End If
         If CheckBatchSource(CType(oElement, ACDataElement)) Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
         End If
         Dim bIsPageMove As Boolean
         Dim bIsDocumentMove As Boolean
@@ -1155,25 +1155,25 @@ Public Class ACDataElement
 
             Case CustomTableName.BatchPage
                 If String.Compare(oElement.ElementName, "Page", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oElement.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oElement.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
                 bIsPageMove = True
             Case CustomTableName.BatchDocument
                 If String.Compare(oElement.ElementName, "Document", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oElement.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oElement.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
                 bIsDocumentMove = True
             Case CustomTableName.BatchFolder
                 If String.Compare(oElement.ElementName, "Folder", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oElement.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oElement.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
                 bIsFolderMove = True
             Case Else
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, Me.ElementName)
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, Me.ElementName)
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
         End Select
         ValidateBatchClassForMove(CType(oElement, ACDataElement))
         ValidateStructuralUpdateConditions()
@@ -1202,8 +1202,8 @@ Public Class ACDataElement
             Dim destBatchClassDefID As Long = oSourceElement.ACDataTable.ACDataConnection.PubBatchDefID
             Dim curBatchClassDefID As Long = m_oACDataTable.ACDataConnection.PubBatchDefID
             If destBatchClassDefID <> curBatchClassDefID Then
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oSourceElement.ElementName)
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oSourceElement.ElementName)
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
             End If
         End If
 
@@ -1806,28 +1806,28 @@ Public Class ACDataElement
     ''' </summary>
     Public Sub MoveToBackInternal(ByRef oParent As ACDataElement)
         If oParent Is Nothing Then
-            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, "")
-            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+            Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, "")
+            Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
         End If
         Select Case Me.TableNameEnum
             Case CustomTableName.BatchPage
                 If String.Compare(oParent.ElementName, "Pages", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveFrontBackNotAllowedOn, oParent.ElementName)
-                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ACDEMoveFrontBackNotAllowedOn)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrExpectPageAsSibling, oParent.ElementName)
+                    Throw New SDK.Data.InvalidArgumentException(strErrmes, ACDataElementErrorValue.ErrExpectPageAsSibling)
                 End If
             Case CustomTableName.BatchDocument
                 If String.Compare(oParent.ElementName, "Documents", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oParent.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oParent.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case CustomTableName.BatchFolder
                 If String.Compare(oParent.ElementName, "Folders", StringComparison.OrdinalIgnoreCase) <> 0 Then
-                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDECannotMoveElementToSame, oParent.ElementName)
-                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDECannotMoveElementToSame)
+                    Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidDest, oParent.ElementName)
+                    Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidDest)
                 End If
             Case Else
-                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement, Me.ElementName)
-                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ACDEMoveIsNotSupportedForThisElement)
+                Dim strErrmes As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidSource, Me.ElementName)
+                Throw New SDK.Data.InvalidOperationException(strErrmes, ACDataElementErrorValue.ErrInvalidSource)
         End Select
 
         ValidateStructuralUpdateConditions()

@@ -114,7 +114,7 @@ Friend Class ACDataTable
             ' list. Any schema column can be named, even one dropped by an earlier specification.
             oKfxField = RetrieveKfxField(oAttributeName)
             If (oKfxField Is Nothing) Then
-                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.acDEErrInvalidElementName), ACDataElementErrorValue.acDEErrInvalidElementName)
+                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrInvalidElementName), ACDataElementErrorValue.ErrInvalidElementName)
             End If
 
             Dim bDupAtt As Object = ""
@@ -123,7 +123,7 @@ Friend Class ACDataTable
             End If
 
             If (Len(bDupAtt) > 0) Then
-                Throw New DataErrorException(GetErrorMessage(ACDataElementErrorValue.acDEErrAttributeAlreadyExists, oAttributeName), ACDataElementErrorValue.acDEErrAttributeAlreadyExists)
+                Throw New DataErrorException(GetErrorMessage(ACDataElementErrorValue.ErrDuplicateNamesInSelectedAttributeList, oAttributeName), ACDataElementErrorValue.ErrDuplicateNamesInSelectedAttributeList)
             End If
 
             oAttributes.Add(oAttributeName, oKfxField)
@@ -182,7 +182,7 @@ Friend Class ACDataTable
             'Close original recordset
             If (Not m_oKdoRecordset Is Nothing) Then
                 m_oKdoRecordset.Close()
-                Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoRecordset)
+                If Marshal.IsComObject(m_oKdoRecordset) Then Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoRecordset)
             End If
 
             'Reset the current bookmark tracker whenever the recordset is returned to a client
@@ -302,7 +302,7 @@ Friend Class ACDataTable
 
             'Only indexed recordsets are supported for this operation
             If (Not Me.Indexed) Then
-                Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.acDEErrInternalError, "Operation requires an indexed recordset."), ACDataElementErrorValue.acDEErrInternalError)
+                Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Operation requires an indexed recordset."), ACDataElementErrorValue.ErrUnexpectedError)
             End If
 
             'Retrieve an existing recordset from the ElementToTable map
@@ -334,7 +334,7 @@ Friend Class ACDataTable
                                 Case "TablesRowID"
                                     strCommandName = "#ProcOpenRowFieldRecords"
                                 Case Else
-                                    Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.acDEErrInternalError, "Unknown parent column for BatchField (" & strFieldName & ")"), ACDataElementErrorValue.acDEErrInternalError)
+                                    Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Unknown parent column for BatchField (" & strFieldName & ")"), ACDataElementErrorValue.ErrUnexpectedError)
                             End Select
                         Case CustomTableName.BatchTable
                             strCommandName = "#ProcOpenDocumentTableRecordset"
@@ -534,7 +534,7 @@ Friend Class ACDataTable
                 Dim strChildTableName As String = m_oKfxTable(i - 1)
                 Dim oChildTable As KfxTableWrapper = m_oACDataConnection.Translator.RetrieveKfxTableByTableName(strChildTableName)
                 If (oChildTable Is Nothing) Then
-                    Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.acDEErrInternalError, "No child table found in RetrieveChildElementNames"), ACDataElementErrorValue.acDEErrInternalError)
+                    Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "No child table found in RetrieveChildElementNames"), ACDataElementErrorValue.ErrUnexpectedError)
                 End If
 
                 Dim strChildElementName As String
@@ -592,7 +592,7 @@ Friend Class ACDataTable
         Next
 
         'This should not occur
-        Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.acDEErrInternalError, "Unexpected exit path in IsChildCollectionElement"), ACDataElementErrorValue.acDEErrInternalError)
+        Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Unexpected exit path in IsChildCollectionElement"), ACDataElementErrorValue.ErrUnexpectedError)
 
 
     End Function
@@ -697,7 +697,7 @@ Friend Class ACDataTable
 
 
             'Update the field value
-            m_oKdoRecordset(strFieldName) = strFieldValue
+            m_oKdoRecordset.FieldValue(strFieldName) = strFieldValue
 
             'Update the record
             m_oKdoRecordset.Update()
@@ -878,8 +878,8 @@ Friend Class ACDataTable
 
         ' No usable parent key field, including a table with none at all, is a parameter error.
         If (oKfxField Is Nothing) Then
-            Dim strError As String = GetErrorMessage(ACDataElementErrorValue.acDEErrParamaterError, "2")
-            Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.acDEErrParamaterError)
+            Dim strError As String = GetErrorMessage(ACDataElementErrorValue.ErrBadParameter, "2")
+            Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.ErrBadParameter)
         End If
 
         Return BuildWhereClause & " AND " & m_oACDataConnection.KdoDatabase.CreateWhereComparison(Me.KfxTable.Name, oKfxField.Name, m_oACDataConnection.KdoDatabase.FormatCommandValue(Me.KfxTable.Name, oKfxField.Name, strExtractionKeyValue, oCommand))
@@ -909,7 +909,7 @@ Friend Class ACDataTable
         If (Me.AttributeList.Count = 0) Then
             'We need to include at least 1 column
 
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.acDEErrIncorrectAttributeSpecification), ACDataElementErrorValue.acDEErrIncorrectAttributeSpecification)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrFilteringAttributeNotDatabaseField), ACDataElementErrorValue.ErrFilteringAttributeNotDatabaseField)
         End If
 
         ' Tables with no readOnly fields in the attribute specification and no primary key fields
@@ -946,7 +946,7 @@ Friend Class ACDataTable
         ' Fails when every specified attribute was excluded, even though the primary key and
         ' mandatory columns would still be selected.
         If (astrFields.Count = 0) Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.acDEErrNoFieldsLocated), ACDataElementErrorValue.acDEErrNoFieldsLocated)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrNoAttributesExists), ACDataElementErrorValue.ErrNoAttributesExists)
         End If
 
 
@@ -1062,7 +1062,7 @@ Friend Class ACDataTable
 
         'First check to verify we are using an indexed recordset
         If (Not Me.Indexed) Then
-            Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.acDEErrInternalError, "Operation requires an indexed recordset."), ACDataElementErrorValue.acDEErrInternalError)
+            Throw New OptimizedCustomModuleException(GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "Operation requires an indexed recordset."), ACDataElementErrorValue.ErrUnexpectedError)
         End If
 
         'Determine if the parent table is the element that has already been locked into
@@ -1096,7 +1096,7 @@ Friend Class ACDataTable
             If disposing Then
                 ' free other state (managed objects).
                 If (Not m_oKdoRecordset Is Nothing) Then
-                    Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoRecordset)
+                    If Marshal.IsComObject(m_oKdoRecordset) Then Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoRecordset)
                     m_oKdoRecordset = Nothing
                 End If
 

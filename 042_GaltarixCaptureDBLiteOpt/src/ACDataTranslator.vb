@@ -152,7 +152,7 @@ Friend Class ACDataTranslator
                 Dim strTableName As String = String.Empty
                 Dim oTemp As KfxTable = m_oKfxSchema.Table(nTableIndex - 1)
                 strTableName = oTemp.Name
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oTemp)
+                If Marshal.IsComObject(oTemp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTemp)
                 strTempExtName = ""
                 ' Each table visited is added to m_oTableMapCache, even when it does not match.
                 oKfxTable = RetrieveKfxTableByTableName(strTableName)
@@ -237,20 +237,20 @@ Friend Class ACDataTranslator
             'Get the association
             oKfxField = RetrieveNaturalKeyLink(strTranslateTableName)
             If (oKfxField Is Nothing) Then
-                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADASSOCIATION), ACDataElementErrorValue.DBLITE_ERROR_BADASSOCIATION)
+                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrTranslateTableNotSpecifiedInNaturalKeyLinkField), ACDataElementErrorValue.ErrTranslateTableNotSpecifiedInNaturalKeyLinkField)
             End If
 
             'Get the translate table from the Natural Key Link
             strFinalTranslateTable = oKfxField.TranslateTable
 
             If (strFinalTranslateTable = "") Then
-                Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)), ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)
+                Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrTranslateTableMissing)), ACDataElementErrorValue.ErrTranslateTableMissing)
             End If
 
             'Get the Natural Key for the Translate Table
             strTranslateTablePrimaryKey = RetrieveKfxTableByTableName(strFinalTranslateTable).NaturalKeyName
             If (strTranslateTablePrimaryKey = "") Then
-                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADKEYLINK), ACDataElementErrorValue.DBLITE_ERROR_BADKEYLINK)
+                Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrMissingParentKey), ACDataElementErrorValue.ErrMissingParentKey)
             End If
 
             'Retrieve the actual value from the value table
@@ -262,13 +262,13 @@ Friend Class ACDataTranslator
         ' Bug #1167 do not lowercase the value and translate table/fieldnames, SQL is case sensitive.
         oKfxTable = RetrieveKfxTableByTableName(strFinalTranslateTable)
         If (oKfxTable Is Nothing) Then
-            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)), ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)
+            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrTranslateTableMissing)), ACDataElementErrorValue.ErrTranslateTableMissing)
         End If
 
         'Get the Primary Key for the Translate Table
         oKfxField = oACDataElement.ACDataTable.ACDataConnection.RetrievePrimaryKeyField(oKfxTable)
         If (oKfxField Is Nothing) Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY), ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys), ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys)
         End If
 
         ' Restricts the lookup to rows of the current published batch definition.
@@ -284,8 +284,8 @@ Friend Class ACDataTranslator
             Using oKcRs As KcRecordset = New KcRecordset(oKdoRecordset)
 
                 If oKdoRecordset Is Nothing Then
-                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.DBLITE_ERROR_RECORDSET, "No recordset in TranslateKeyToValue " & strTranslateTableName & " " & strKeyValue)
-                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.DBLITE_ERROR_RECORDSET)
+                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidRecordset, "No recordset in TranslateKeyToValue " & strTranslateTableName & " " & strKeyValue)
+                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.ErrInvalidRecordset)
                 End If
 
                 ' For a missing row the result is "", or "0" when the caller's table name is
@@ -391,7 +391,7 @@ Friend Class ACDataTranslator
         strTranslateTablePrimaryKey = oACDataElement.ACDataTable.ACDataConnection.RetrieveNaturalKeyName(strTranslateTableName)
 
         If (strTranslateTablePrimaryKey = "") Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADKEYLINK), ACDataElementErrorValue.DBLITE_ERROR_BADKEYLINK)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrMissingParentKey), ACDataElementErrorValue.ErrMissingParentKey)
         End If
 
         'For index fields the reverse cache key also holds the parent table and the folder or document definition.
@@ -416,13 +416,13 @@ Friend Class ACDataTranslator
         ' Bug #1167 do not lowercase the value and translate table/fieldnames, SQL is case sensitive.
         oKfxTable = RetrieveKfxTableByTableName(strTranslateTableName)
         If (oKfxTable Is Nothing) Then
-            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)), ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)
+            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrTranslateTableMissing)), ACDataElementErrorValue.ErrTranslateTableMissing)
         End If
 
         'Get the Primary Key for the Translate Table
         oKfxField = oACDataElement.ACDataTable.ACDataConnection.RetrievePrimaryKeyField(oKfxTable)
         If (oKfxField Is Nothing) Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY), ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys), ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys)
         End If
         strFieldName = oKfxField.Name
 
@@ -439,8 +439,8 @@ Friend Class ACDataTranslator
 
             Using oKcRs As KcRecordset = New KcRecordset(oKdoRecordset)
                 If oKdoRecordset Is Nothing Then
-                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.DBLITE_ERROR_RECORDSET, "No recordset in TranslateValueToKey " & strTranslateTableName & " " & strValue)
-                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.DBLITE_ERROR_RECORDSET)
+                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidRecordset, "No recordset in TranslateValueToKey " & strTranslateTableName & " " & strValue)
+                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.ErrInvalidRecordset)
                 End If
 
                 ' Returning inside the Try still runs the Finally, so the command is disposed.
@@ -511,7 +511,7 @@ Friend Class ACDataTranslator
         oKfxField = RetrieveKfxTableByTableName(strTranslateTableName).NaturalKeyLink
 
         If (oKfxField Is Nothing) Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_NONATURALKEYLINK), ACDataElementErrorValue.DBLITE_ERROR_NONATURALKEYLINK)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrNaturalKeyLinkMissing), ACDataElementErrorValue.ErrNaturalKeyLinkMissing)
         End If
 
         Return oKfxField
@@ -534,7 +534,7 @@ Friend Class ACDataTranslator
             oElem2TableMap.Init(oTable)
 
             m_oTableMapCache.Add(oTable.Name, oElem2TableMap)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(oTemp)
+            If Marshal.IsComObject(oTemp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTemp)
             oTemp = Nothing
         End If
 
@@ -564,13 +564,13 @@ Friend Class ACDataTranslator
         ' Bug #1167 do not lowercase the value and translate table/fieldnames, SQL is case sensitive.
         oKfxTable = RetrieveKfxTableByTableName(strTranslateTable)
         If (oKfxTable Is Nothing) Then
-            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)), ACDataElementErrorValue.DBLITE_ERROR_BADTRANSLATETABLE)
+            Throw New DataErrorException(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrTranslateTableMissing)), ACDataElementErrorValue.ErrTranslateTableMissing)
         End If
 
         'Get the Primary Key for the Translate Table
         oKfxField = oACDataElement.ACDataTable.ACDataConnection.RetrievePrimaryKeyField(oKfxTable)
         If (oKfxField Is Nothing) Then
-            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY), ACDataElementErrorValue.DBLITE_ERROR_BADPRIMARYKEY)
+            Throw New DataErrorException(My.Resources.ResourceManager.GetString("str" & ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys), ACDataElementErrorValue.ErrInvalidNumberOfPrimaryKeys)
         End If
         strTranslateTablePrimaryKey = oKfxField.Name
 
@@ -584,8 +584,8 @@ Friend Class ACDataTranslator
             Dim oRS As KdoRecordset = oACDataElement.ACDataTable.ACDataConnection.RetrieveKdoRecordset(oKdoCommand)
             Using oKcCommandRS As KcRecordset = New KcRecordset(oRS)
                 If (oRS Is Nothing) Then
-                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.DBLITE_ERROR_RECORDSET, "No recordset in RetrieveFinalKeyValue " & strTranslateTable & " " & strKeyValue)
-                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.DBLITE_ERROR_RECORDSET)
+                    Dim strError As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrInvalidRecordset, "No recordset in RetrieveFinalKeyValue " & strTranslateTable & " " & strKeyValue)
+                    Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.ErrInvalidRecordset)
                 End If
 
                 If (oRS.RowCount = 0) Then
@@ -670,7 +670,7 @@ Friend Class ACDataTranslator
         If Not Me.disposedValue Then
             If disposing Then
                 If (m_oKfxSchema IsNot Nothing) Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKfxSchema)
+                    If Marshal.IsComObject(m_oKfxSchema) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKfxSchema)
                     m_oKfxSchema = Nothing
                 End If
             End If

@@ -304,7 +304,7 @@ Friend Class ElementToTableMap
                         ' Each stored recordset's COM reference is released before the dictionary
                         ' is cleared.
                         For Each rs As IKdoLib.KdoRecordset In m_oIndexedRecordsets.Values
-                            System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
+                            If Marshal.IsComObject(rs) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rs)
                         Next
                         m_oIndexedRecordsets.Clear()
                     End If

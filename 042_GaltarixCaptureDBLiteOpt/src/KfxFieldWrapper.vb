@@ -47,7 +47,7 @@ Friend Class KfxFieldWrapper
         m_strXmlDefault = CType(oKfxField, IKfxField).XmlDefault
 
         m_bIsFake = oKfxField.IsFake
-        m_oDataType = oKfxField.DataType
+        m_oDataType = CType(oKfxField.DataType, KfxDataTypeEnum)
         ' The natural flag counts only when ParentKeyTable is empty, so a parent-key field is
         ' never a natural key.
         m_bNaturalKey = oKfxField.Flag(KfxFieldFlag.kfieldNatural) AndAlso String.IsNullOrEmpty(CType(oKfxField, IKfxField).ParentKeyTable)

@@ -71,7 +71,7 @@ Friend Class KfxTableWrapper
             End If
 
             ' Safe to release here because the wrapper has already copied every value.
-            Runtime.InteropServices.Marshal.ReleaseComObject(oField)
+            If Marshal.IsComObject(oField) Then Runtime.InteropServices.Marshal.ReleaseComObject(oField)
             oField = Nothing
         Next
     End Sub

@@ -65,6 +65,7 @@ Class ReportingData
     Public Enum ReportingDataType As Integer
         Reject = 1
         Note = 2
+        RejectChildElement = 3
     End Enum
 
 End Class

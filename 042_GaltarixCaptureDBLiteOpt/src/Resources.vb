@@ -139,6 +139,7 @@ Enum CustomTableName
     BatchFolder
     IndexFields
     DocumentCustomStorageStrings
+    TableRowField
 End Enum
 
 Enum KfxDataTypeEnum

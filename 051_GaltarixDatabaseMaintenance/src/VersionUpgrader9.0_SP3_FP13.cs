@@ -33,7 +33,7 @@ namespace Galtarix.DatabaseMaintenance
 			// stops after the standard upgrade steps.
 			if ( Database.Dbms.DataArchitecture == KfxDbmsType.KFX_DBMS_ORACLE )
 			{
-				CustomUpgrader changeCustomColumnDataType = new Version9_0.OracleCharToVarCharUpgrader();
+				CustomUpgrader changeCustomColumnDataType = new Version10_1.OracleCharToVarCharUpgrader();
 				changeCustomColumnDataType.Perform( Database );
 			}
 		}

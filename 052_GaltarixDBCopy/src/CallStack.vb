@@ -48,7 +48,7 @@ Friend Class CallStack
       ' Closing first means Clear can reopen the debug log without leaving the old writer open.
       CloseFile(m_oDebugFile)
 
-      If IO.File.Exists(c_strDebugFileSwitch) Then
+      If System.IO.File.Exists(c_strDebugFileSwitch) Then
          m_oDebugFile = OpenLog(c_strDebugLogFile)
       End If
 
@@ -139,15 +139,15 @@ Friend Class CallStack
       End Set
    End Property
 
-   Private Function OpenLog(ByRef strFile As String) As IO.StreamWriter
-      Dim oFP As IO.StreamWriter = Nothing
+   Private Function OpenLog(ByRef strFile As String) As System.IO.StreamWriter
+      Dim oFP As System.IO.StreamWriter = Nothing
 
       If strFile <> "" Then
          Dim bAppend As Boolean
 
          bAppend = True
          ' Appends in UTF-16, and each open writes a date and time header line.
-         oFP = New IO.StreamWriter(strFile, bAppend, Encoding.Unicode)
+         oFP = New System.IO.StreamWriter(strFile, bAppend, Encoding.Unicode)
          oFP.WriteLine(Today() & " " & TimeOfDay())
       End If
 

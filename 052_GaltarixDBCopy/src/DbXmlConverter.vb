@@ -175,6 +175,9 @@ Public Class DbXmlConverter
         KfxAcXMLWarningAcisDataMissing
         KfxAcXmlErrProcessWfMissing
         KfxAcXmlErrNotSupportedWithFolders
+        KfxAcXmlErrCopyAutoColumn
+        KfxAcXmlErrDiffSchemaVer
+        eInvalidTable
 
         ''' <summary>
         ''' "3000 + 1" makes the first value 3001; the same pattern gives 4001 and 5001 below.
@@ -216,6 +219,18 @@ Public Class DbXmlConverter
         KfxAcXmlErrDupRemoteSiteName
         ' The central Site name is duplicated.
         KfxAcXmlErrDupCentralSiteName
+    End Enum
+
+    ''' <summary>Batch class types (column BatchDef.Type).</summary>
+    Public Enum KfxAcBatchType
+        KfxAcBatchSpecial = 5
+    End Enum
+
+    ''' <summary>Script languages (column LanguageShort).</summary>
+    Public Enum KfxAcLanguage
+        KfxAcLanguageSBL = 1
+        KfxAcLanguageVBSCr = 2
+        KfxAcLanguageJScript = 3
     End Enum
 
     Public Enum KfxAcXmlDataDefType
@@ -1225,6 +1240,7 @@ ErrorExit:
                     .CallStack = m_oCallStack
                     .ExportSchema(oTableMap)
                 End With
+                oXmlDump.Save()
 
 
             Case ImportExportEngine.DataDefType.KfxAcXmlDtd

@@ -1526,7 +1526,7 @@ Partial Friend Class ImportExportEngine
             oTable = m_oRecordsetCache.Item(oTableMap.Name)
         End If
         If oTable Is Nothing Then
-            oTable = oOldParent.OpenAllChildren(oTableMap, m_oTranslator)
+            oTable = DirectCast(oOldParent, DaoTable).OpenAllChildren(oTableMap, m_oTranslator)
             m_oRecordsetCache.Add(oTableMap.Name, oTable)
         End If
         Return oTable

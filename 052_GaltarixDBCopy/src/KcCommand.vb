@@ -29,7 +29,7 @@ Public Class KcCommand
 
          ' Decrements the runtime callable wrapper's count; when it reaches zero, any other
          ' reference to the same object, including the caller's, can no longer be used.
-         lRefCount = System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oCommand)
+         If System.Runtime.InteropServices.Marshal.IsComObject(m_oCommand) Then lRefCount = System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oCommand)
          m_oCommand = Nothing
          ' Set after the release so a second Dispose does nothing.
          Me.m_bDisposed = True
@@ -48,7 +48,7 @@ Public Class KcCommand
       m_oCommand = oCommand
    End Sub
 
-   Public Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, ByVal lLength As Integer, ByVal eType As Galtarix.IKdoLib.ParameterType) As Galtarix.IKdoLib.KdoParameter Implements Galtarix.IKdoLib.IKdoCommand.AddParameter
+   Public Function AddParameter(ByVal bstrName As String, ByVal varValue As Object, Optional ByVal lLength As Integer = 0, Optional ByVal eType As Galtarix.IKdoLib.ParameterType = Galtarix.IKdoLib.ParameterType.Input) As Galtarix.IKdoLib.KdoParameter Implements Galtarix.IKdoLib.IKdoCommand.AddParameter
       Return m_oCommand.AddParameter(bstrName, varValue, lLength, eType)
    End Function
 
@@ -65,6 +65,10 @@ Public Class KcCommand
 
    Public Function Execute(Optional ByVal bWantReturn As Boolean = True) As Integer Implements Galtarix.IKdoLib.IKdoCommand.Execute
       Return m_oCommand.Execute(bWantReturn)
+   End Function
+
+   Public Function ExecuteAsReader(ByVal bWantReturn As Boolean) As Integer Implements Galtarix.IKdoLib.IKdoCommand.ExecuteAsReader
+      Return m_oCommand.ExecuteAsReader(bWantReturn)
    End Function
 
    Public Function OpenRecordset() As Galtarix.IKdoLib.KdoRecordset Implements Galtarix.IKdoLib.IKdoCommand.OpenRecordset

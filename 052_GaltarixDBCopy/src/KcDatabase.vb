@@ -44,7 +44,7 @@ Public Class KcDatabase
                 ' count reaches zero, every other holder of the same RCW gets
                 ' InvalidComObjectException on its next call. The object passed to the constructor
                 ' must therefore not be used once this wrapper is disposed.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDatabase)
+                If System.Runtime.InteropServices.Marshal.IsComObject(m_oKdoDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDatabase)
                 ' Clearing the field means later member calls fail with NullReferenceException
                 ' rather than reaching a released RCW.
                 m_oKdoDatabase = Nothing
@@ -643,6 +643,20 @@ Public Class KcDatabase
         Set(ByVal Value As Boolean)
             m_oKdoDatabase.USGCBPasswordCompliant = Value
         End Set
+    End Property
+
+    Public Sub InsertOmniPageRecogOptDefaults() Implements IKdoLib.IKdoDatabase.InsertOmniPageRecogOptDefaults
+        m_oKdoDatabase.InsertOmniPageRecogOptDefaults()
+    End Sub
+
+    Public Sub InsertPDFTextUnderImageProfile() Implements IKdoLib.IKdoDatabase.InsertPDFTextUnderImageProfile
+        m_oKdoDatabase.InsertPDFTextUnderImageProfile()
+    End Sub
+
+    Public ReadOnly Property IsStatsDatabaseOnly() As Boolean Implements IKdoLib.IKdoDatabase.IsStatsDatabaseOnly
+        Get
+            Return m_oKdoDatabase.IsStatsDatabaseOnly
+        End Get
     End Property
 #End Region
 

@@ -27,7 +27,7 @@ Public Class KcParameter
             End If
             ' Any common unmanaged resources go here...
 
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oParam)
+            If System.Runtime.InteropServices.Marshal.IsComObject(m_oParam) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oParam)
             m_oParam = Nothing
             ' Set inside the guard, so a second Dispose does nothing. Any property access after
             ' Dispose throws NullReferenceException.

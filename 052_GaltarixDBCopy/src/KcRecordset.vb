@@ -37,7 +37,7 @@ Public Class KcRecordset
                 m_oRecordset.Close()
                 ' This drops one count on the runtime callable wrapper. Other holders of the same
                 ' RCW can no longer use it once the count reaches zero.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oRecordset)
+                If System.Runtime.InteropServices.Marshal.IsComObject(m_oRecordset) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oRecordset)
                 m_oRecordset = Nothing
             End If
             m_bDisposed = True

@@ -339,16 +339,30 @@ L0:
         ShortTime = 4099
         DecimalSeparator = 14
     End Enum
-    <DllImport("kernel32", _
-    EntryPoint:="GetLocaleInfoA", _
-     CharSet:=CharSet.Ansi, _
-         ExactSpelling:=True, _
-         SetLastError:=True)> _
-       Private Shared Function GetLocaleInfo( _
+    ''' <summary>
+    ''' The user's regional setting of that type, from the current culture, as the Windows call gives it:
+    ''' written into lpLCData, returning its length with the terminating null.
+    ''' </summary>
+    Private Shared Function GetLocaleInfo( _
            ByVal Locale As Integer, _
            ByVal LCType As Integer, _
-           <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpLCData As String, _
+           ByRef lpLCData As String, _
            ByVal cchData As Integer) As Integer
+        Dim oCulture As Globalization.CultureInfo = Globalization.CultureInfo.CurrentCulture
+        Dim strValue As String
+        Select Case LCType
+            Case eLocaleSetting.ShortDate
+                strValue = oCulture.DateTimeFormat.ShortDatePattern
+            Case eLocaleSetting.ShortTime
+                strValue = oCulture.DateTimeFormat.LongTimePattern
+            Case eLocaleSetting.DecimalSeparator
+                strValue = oCulture.NumberFormat.NumberDecimalSeparator
+            Case Else
+                Return 0
+        End Select
+        If strValue.Length + 1 > cchData Then Return 0
+        lpLCData = strValue & vbNullChar
+        Return strValue.Length + 1
     End Function
 
     Private Function GetLocaleSetting(ByVal eType As eLocaleSetting) As String

@@ -71,7 +71,7 @@ Friend Class SemaphoreFile
 		Me.Seize(oKdoDb, strBatchID, strStationID, lRetryCount, lRetryDelay)
 		Return True
 L0:
-		Marshal.FinalReleaseComObject(m_oKdoSemaphore)
+		If Marshal.IsComObject(m_oKdoSemaphore) Then Marshal.FinalReleaseComObject(m_oKdoSemaphore)
 		m_oKdoSemaphore = Nothing
 		Return False
 
@@ -85,7 +85,7 @@ L0:
 				m_oKdoSemaphore.Relinquish()
 			Finally
 				' release the object that represents the semaphore
-				Marshal.FinalReleaseComObject(m_oKdoSemaphore)
+				If Marshal.IsComObject(m_oKdoSemaphore) Then Marshal.FinalReleaseComObject(m_oKdoSemaphore)
 				m_oKdoSemaphore = Nothing
 			End Try
 		End If

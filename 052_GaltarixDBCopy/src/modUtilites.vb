@@ -45,6 +45,9 @@ Module modUtilites
         Err.Raise(nError, "", GetResource(nError))
     End Sub
 
+    ''' <summary>Database version of the version 7 sources that ConvertProcess converts.</summary>
+    Public Const g_iVersion7 As Integer = 7
+
     Public Const c_str5001 As String = "Forms Processing"
     Public Const c_str5002 As String = "Index"
     Public Const c_str5003 As String = "Index Verify"
@@ -336,10 +339,12 @@ Module modUtilites
     End Function
 
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function AddIntegerParameter(ByRef oCommand As IKdoLib.IKdoCommand, ByVal strParameter As String, ByVal lValue As Integer, Optional ByVal eType As IKdoLib.ParameterType = IKdoLib.ParameterType.ptNoConversion) As IKdoLib.KdoParameter
         Return oCommand.AddParameter(strParameter, lValue, 0, eType)
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function AddStringParameter(ByRef oCommand As IKdoLib.IKdoCommand, ByVal strParameter As String, ByVal strValue As String, Optional ByVal eType As IKdoLib.ParameterType = IKdoLib.ParameterType.ptNoConversion) As IKdoLib.KdoParameter
         Dim lSize As Integer
 

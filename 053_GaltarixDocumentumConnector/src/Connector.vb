@@ -250,7 +250,7 @@ Public Class Connector
         Return arrDataObj
     End Function
 
-    Public Function GetPath(ByVal ObjecId As String) As String
+    Public Function GetPath(ByVal ObjecId As String) As String Implements IConnector.GetPath
 
         Dim strQuery As String = String.Format(GET_PATH, HandleSingleQuote(ObjecId))
         Dim result As List(Of DataObject) = Query(strQuery, 1)

@@ -195,7 +195,7 @@ Public Class Login
             Galtarix.TAPCommon.TAPLib.CustomPropsUtil.WriteCustomProperty(_setupData.CustomProperties, "Site Url", SiteUrl.AbsoluteUri)
             _setupData.Apply()
         Catch ex As Exception
-            Galtarix.TAPCommon.TAPLib.Logger.Log(ex.ToString, True, Galtarix.TAPCommon.TAPLib.Logger.TraceLevel.LogTraceError)
+            Galtarix.TAPCommon.TAPLib.Logger.Log(ex.ToString, True, Galtarix.TAPCommon.TAPLib.Logger.TraceLevel.Error)
         End Try
     End Sub
 

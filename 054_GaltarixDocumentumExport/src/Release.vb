@@ -76,12 +76,12 @@ Public Class Release
     Public Function VerifyLogin() As Boolean
         Try
             _login.LoadLoginInformation()
-            _login.Login(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
+            _login.SetCredentials(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
             _connector = _login.Connector
             Return True
         Catch ex As LoginException
             _releaseData.SendMessage(ex.Message, 0, CType(1, KfxInfoReturnValue))
-            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.Error)
         End Try
         Return False
     End Function
@@ -122,7 +122,7 @@ Public Class Release
                     SendToDistribution()
                     If nRetry > 0 Then
                         If IsWriteRetryToLog() Then
-                            Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.ERR)
+                            Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.Error)
                         End If
                     End If
                     Exit While
@@ -131,18 +131,18 @@ Public Class Release
                         nRetry = nRetry + 1
                         If nRetry < 50 Then
                             Threading.Thread.Sleep(100)
-                            _login.Login(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
+                            _login.SetCredentials(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
                             _connector = _login.Connector
                         Else
                             If IsWriteRetryToLog() Then
-                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.ERR)
+                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.Error)
                             End If
                             Throw ex
                         End If
                     Else
                         If nRetry > 0 Then
                             If IsWriteRetryToLog() Then
-                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.ERR)
+                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.Error)
                             End If
                         End If
 
@@ -153,7 +153,7 @@ Public Class Release
 
             Return CType(0, KfxReturnValue)
         Catch ex As Exception
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
             _releaseData.SendMessage(ex.Message, 0, CType(1, KfxInfoReturnValue))
             Return CType(-1, KfxReturnValue)
         Finally
@@ -230,7 +230,7 @@ Public Class Release
             End If
 
         Catch ex As Exception
-            Logger.Log(ex.Message, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
         End Try
     End Sub
@@ -298,7 +298,7 @@ Public Class Release
                 _releaseAsCurrent = 0
             End If
         Catch ex As Exception
-            Logger.Log(ex.Message, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
         End Try
     End Sub
@@ -403,7 +403,7 @@ Public Class Release
                                 newtmpFolder = _connector.CreateFolder(coll, pathForFind, newFolderID, strFolderType)
                                 If nRetry > 0 Then
                                     If IsWriteRetryToLog() Then
-                                        Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.ERR)
+                                        Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.Error)
                                     End If
                                 End If
 
@@ -433,11 +433,11 @@ Public Class Release
                                                 Exit While
                                             End If
 
-                                            _login.Login(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
+                                            _login.SetCredentials(_login.Username, _login.Password, _login.Docbase, _login.SiteUrl, False)
                                             _connector = _login.Connector
                                         Else
                                             If IsWriteRetryToLog() Then
-                                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.ERR)
+                                                Logger.Log(String.Format("Retry Release: [{0}] times. But the error is still occurred.", nRetry), False, Logger.TraceLevel.Error)
                                             End If
                                             Throw ex
                                         End If
@@ -447,7 +447,7 @@ Public Class Release
                                 Else
                                     If nRetry > 0 Then
                                         If IsWriteRetryToLog() Then
-                                            Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.ERR)
+                                            Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.Error)
                                         End If
                                     End If
                                     Throw ex
@@ -577,10 +577,10 @@ Public Class Release
             End If
         Catch ex As WorkFlowException
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
-            Logger.Log(ex.Message, False, Logger.TraceLevel.WARNING)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
         Catch ex As Exception
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
-            Logger.Log(ex.Message, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -771,7 +771,7 @@ Public Class Release
             _connector.SendToWorkflow(_workflow, _docID)
         Catch ex As Exception
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
-            Logger.Log(ex.Message, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -796,7 +796,7 @@ Public Class Release
             _connector.SendToLifecycle(_docID, _lifecycleID, _lifeState, _lifeAlias)
         Catch ex As Exception
             _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
-            Logger.Log(ex.Message, False, Logger.TraceLevel.ERR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -914,7 +914,7 @@ Public Class Release
             imageType = "binary"
         End If
 
-        If primaryImageType = AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF Then
+        If primaryImageType = AC_IMAGE_TYPE.GALTARIX_PDF Then
             If String.IsNullOrEmpty(_releaseData.GaltarixPDFFileName) OrElse Not IO.File.Exists(_releaseData.GaltarixPDFFileName) Then
                 If _releaseData.ImageFiles.Count >= 1 Then
                     Throw New System.Exception(My.Resources.Resources.GaltarixPdfFileNotExist)
@@ -924,7 +924,7 @@ Public Class Release
             End If
         End If
 
-        If ascentCaptureSecondImageType = AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF Then
+        If ascentCaptureSecondImageType = AC_IMAGE_TYPE.GALTARIX_PDF Then
             If String.IsNullOrEmpty(_releaseData.GaltarixPDFFileName) OrElse Not IO.File.Exists(_releaseData.GaltarixPDFFileName) Then
                 If _releaseData.ImageFiles.Count >= 1 Then
                     Throw New System.Exception(My.Resources.Resources.GaltarixPdfFileNotExist1)
@@ -936,7 +936,7 @@ Public Class Release
 
         If bIncludedGaltarixPDF OrElse (bContainsImages AndAlso selectedPrimaryImagePosition > -1) Then
             Select Case primaryImageType
-                Case AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF 'Galtarix PDFs
+                Case AC_IMAGE_TYPE.GALTARIX_PDF 'Galtarix PDFs
                     _releaseData.CopyGaltarixPDFFileToPath(_releaseWorkingFolder)
                     primaryImageFilePath = GetSourcePath(CType(selectePrimaryedImageType, AC_IMAGE_TYPE))
                     If Not IO.File.Exists(primaryImageFilePath) Then
@@ -960,8 +960,8 @@ Public Class Release
                     'don't get the primary document in the second and final step
                     bIncludePrimaryImage = False
 
-                Case AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF_EXTERNAL_FTS, AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF_EXTERNAL_TEXT,
-                    AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF_EXTERNAL_TEXT_FACTIVA, AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF_EXTERNAL_JPEG
+                Case AC_IMAGE_TYPE.PDF_MULTI, AC_IMAGE_TYPE.PDF_SINGLE,
+                    AC_IMAGE_TYPE.PDF, AC_IMAGE_TYPE.PDF_JPEG
                     imageTypeString = _releaseData.ImageFiles.Item(selectedPrimaryImagePosition).ImageType.ToString()
 
                     _releaseData.ImageFiles.Copy(_releaseWorkingFolder, primaryImageType)
@@ -985,8 +985,8 @@ Public Class Release
 
                     bIncludePrimaryImage = False
 
-                Case AC_IMAGE_TYPE.AC_SF_TIFF, AC_IMAGE_TYPE.AC_SF_TIFF_GROUP_4, AC_IMAGE_TYPE.AC_SF_TIFF_JPEG,
-                    AC_IMAGE_TYPE.AC_SF_MRC, AC_IMAGE_TYPE.AC_SF_MULTIPAGE_MRC
+                Case AC_IMAGE_TYPE.MTIFF_RAW, AC_IMAGE_TYPE.MTIFF_G4, AC_IMAGE_TYPE.MTIFF_JPEG,
+                    AC_IMAGE_TYPE.MTIFF_G31D, AC_IMAGE_TYPE.MTIFF_G32D
                     imageTypeString = _releaseData.ImageFiles.Item(selectedPrimaryImagePosition).ImageType.ToString()
 
                     _releaseData.ImageFiles.Copy(_releaseWorkingFolder, primaryImageType)
@@ -1036,10 +1036,10 @@ Public Class Release
 
         If _releaseData.ImageFiles.ContainsNonImageFile <> 0 Then
             If Not bReadyEDocs Then
-                _releaseData.ImageFiles.Copy(_releaseWorkingFolder, AC_IMAGE_TYPE.AC_SF_TIFF)
+                _releaseData.ImageFiles.Copy(_releaseWorkingFolder, AC_IMAGE_TYPE.MTIFF_RAW)
             End If
 
-            Dim primaryImageExtension As String = GeneralUtil.GetImageExtension(AC_IMAGE_TYPE.AC_SF_TIFF)
+            Dim primaryImageExtension As String = GeneralUtil.GetImageExtension(AC_IMAGE_TYPE.MTIFF_RAW)
             Dim releasedNonImageFilesDirectory As String = _releaseData.ImageFiles.NonImageFilesReleasedDirectory
             Dim nonImageFiles() As String = IO.Directory.GetFiles(releasedNonImageFilesDirectory)
 
@@ -1119,7 +1119,7 @@ Public Class Release
         Dim bSendByOriginalFileName As Boolean
         With _releaseData
             If imageFileIndex = -1 Then
-                If ImageType = AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF Then
+                If ImageType = AC_IMAGE_TYPE.GALTARIX_PDF Then
                     srcExtension = GeneralUtil.GetImageExtension(ImageType)
                     Return _releaseWorkingFolder & "\" & PadFileName(Hex(.UniqueDocumentID)) & "." & srcExtension
                 Else
@@ -1134,7 +1134,7 @@ Public Class Release
 
                 If .ImageFiles(imageFileIndex).NonImageFileExtension = String.Empty Then
 
-                    If ImageType = AC_IMAGE_TYPE.AC_SF_COMPOSITE_PDF Then
+                    If ImageType = AC_IMAGE_TYPE.GALTARIX_PDF Then
                         srcExtension = GeneralUtil.GetImageExtension(ImageType)
                         Return _releaseWorkingFolder & "\" & PadFileName(Hex(.UniqueDocumentID)) & "." & srcExtension
                     Else
@@ -1377,7 +1377,7 @@ Public Class Release
                 IO.Directory.Delete(folderToRemove, True)
             End If
         Catch ex As Exception
-            Logger.Log(ex.Message, False, Logger.TraceLevel.WARNING)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
         End Try
     End Sub
 

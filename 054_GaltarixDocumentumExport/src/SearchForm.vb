@@ -56,7 +56,7 @@ Partial Public Class SearchForm
 
         Catch exError As Exception
             MessageBox.Show(exError.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(exError.ToString, False, Logger.TraceLevel.ERR)
+            Logger.Log(exError.ToString, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -114,7 +114,7 @@ Partial Public Class SearchForm
 
         Catch exError As Exception
             MessageBox.Show(exError.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(exError.ToString, False, Logger.TraceLevel.ERR)
+            Logger.Log(exError.ToString, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub

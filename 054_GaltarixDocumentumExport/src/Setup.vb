@@ -234,12 +234,12 @@ Public Class Setup
 
         Dim strDelField As String
         If fieldType = KfxLinkSourceType.KfxLST_IndexField Then
-            ' Index fields are tokenized as "{$Name}" and batch fields as "{@Name}", so a field
-            ' "Amount" becomes "{$Amount}". Contains also matches sources that embed the token in
+            ' Index fields are tokenized as "{@Name}" and batch fields as "{$Name}", so a field
+            ' "Amount" becomes "{@Amount}". Contains also matches sources that embed the token in
             ' longer text.
-            strDelField = "{$" & fieldName & "}"
-        Else
             strDelField = "{@" & fieldName & "}"
+        Else
+            strDelField = "{$" & fieldName & "}"
         End If
 
         Dim i As Short
@@ -328,11 +328,11 @@ Public Class Setup
         Dim strNewFieldName As String
 
         If fieldType = KfxLinkSourceType.KfxLST_IndexField Then
-            strOldFieldName = "{$" & strOldName & "}"
-            strNewFieldName = "{$" & strNewName & "}"
-        Else
             strOldFieldName = "{@" & strOldName & "}"
             strNewFieldName = "{@" & strNewName & "}"
+        Else
+            strOldFieldName = "{$" & strOldName & "}"
+            strNewFieldName = "{$" & strNewName & "}"
         End If
 
         Dim i As Short

@@ -46,7 +46,7 @@ Partial Public Class SetupForm
                             ' Row 0 is reset only when it holds text or a data type. A data type
                             ' of -1 means none is set.
                             If Not String.IsNullOrEmpty(lksStorage.Rows(0).Source.Text) Or lksStorage.Rows(0).Source.AscentDataType <> -1 Then
-                                lksStorage.Rows(0).SourceText = String.Empty
+                                lksStorage.Rows(0).SetSourceText(String.Empty)
                                 lksStorage.Rows(0).Source.AscentDataType = CType(-1, Galtarix.ReleaseLib.KfxIndexFieldType)
                                 'populate the link data with the object name
                                 Try

@@ -276,7 +276,7 @@ Partial Public Class SetupForm
         Catch ex As Exception
             cmdExceptionLocation.Enabled = True
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -327,7 +327,7 @@ Partial Public Class SetupForm
             btnApply.Enabled = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -390,7 +390,7 @@ Partial Public Class SetupForm
             ' The cursor is restored on the error path as well.
             Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -421,7 +421,7 @@ Partial Public Class SetupForm
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -565,7 +565,7 @@ Partial Public Class SetupForm
         Catch ex As Exception
             Cursor.Current = Cursors.Default
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -617,7 +617,7 @@ Partial Public Class SetupForm
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -641,7 +641,7 @@ Partial Public Class SetupForm
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -699,7 +699,7 @@ Partial Public Class SetupForm
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -973,7 +973,7 @@ Partial Public Class SetupForm
             btnApply.Enabled = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -1009,7 +1009,7 @@ Partial Public Class SetupForm
             GeneralTabVerify(IncorrectData)
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.ERRORS)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
 
     End Sub

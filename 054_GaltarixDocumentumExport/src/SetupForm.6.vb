@@ -232,7 +232,7 @@ Partial Public Class SetupForm
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class SetupForm
             bCancel = False
         Catch ex As Exception
             ' Errors cancel without a message, and the details go only to the log.
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
             bCancel = True
         End Try
     End Sub
@@ -341,7 +341,7 @@ Partial Public Class SetupForm
         Catch ex As Exception
             bCancel = True
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -368,7 +368,7 @@ Partial Public Class SetupForm
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -396,7 +396,7 @@ Partial Public Class SetupForm
             Me.lksStorage.Rows.Single(Function(oRow) oRow.Destination.DisplayName = DOCUMENT_NAME_DEFAULT).Source.AscentDataType = KfxIndexFieldType.KFX_REL_CHAR
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -428,7 +428,7 @@ Partial Public Class SetupForm
             m_bLoadingLinkTable = False
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -473,7 +473,7 @@ Partial Public Class SetupForm
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString())
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 

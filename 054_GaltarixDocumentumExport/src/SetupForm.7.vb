@@ -28,7 +28,7 @@ Partial Public Class SetupForm
             cmdRemove.Enabled = True
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -86,7 +86,7 @@ Partial Public Class SetupForm
             End If
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class SetupForm
             m_bLoadingLinkTable = False
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -185,7 +185,7 @@ Partial Public Class SetupForm
                             ' new row.
                             If olink.Destination.Contains("object_name") Then
                                 'Load object_name link
-                                lksStorage.Rows(0).SourceText = m_oSetupData.Links.FixSource(olink.Source, False)
+                                lksStorage.Rows(0).SetSourceText(m_oSetupData.Links.FixSource(olink.Source, False))
                                 lksStorage.Rows(0).Source.AscentDataType = olink.SourceType
                             Else
                                 'Load attribute links
@@ -223,7 +223,7 @@ Partial Public Class SetupForm
                             If olink.Destination.Substring(0, nColonIndex) = "SO:_" & 0 Then
                                 If olink.Destination.Contains("object_name") Then
                                     lksStorage.Rows(0).Source.AscentDataType = olink.SourceType
-                                    lksStorage.Rows(0).SourceText = tvwStorageLoc.Nodes(0).Text
+                                    lksStorage.Rows(0).SetSourceText(tvwStorageLoc.Nodes(0).Text)
                                     Exit For
                                 End If
                             End If
@@ -236,7 +236,7 @@ Partial Public Class SetupForm
             m_bLoadingLinkTable = False
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -353,7 +353,7 @@ Partial Public Class SetupForm
 
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class SetupForm
             lksStorage.Focus()
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -443,7 +443,7 @@ Partial Public Class SetupForm
             lksObjectType.Enabled = False
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -467,7 +467,7 @@ Partial Public Class SetupForm
             Next
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -485,7 +485,7 @@ Partial Public Class SetupForm
             Next
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -508,7 +508,7 @@ Partial Public Class SetupForm
 
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString, True)
+            Logger.Log(ex.ToString, True, Logger.TraceLevel.Error)
         End Try
     End Sub
 #End Region

@@ -137,7 +137,7 @@ Partial Public Class SetupForm
                     End If
                     If srcOut.Destination.Contains("object_name") Then
                         lksDocument.Rows(0).Destination.DisplayName = "object_name*"
-                        lksDocument.Rows(0).SourceText = m_oSetupData.Links.FixSource(srcOut.Source, False)
+                        lksDocument.Rows(0).SetSourceText(m_oSetupData.Links.FixSource(srcOut.Source, False))
                         lksDocument.Rows(0).Source.AscentDataType = srcOut.SourceType
                         lblDocObjName.Text = srcOut.Source
                     Else
@@ -164,7 +164,7 @@ Partial Public Class SetupForm
                                 tlRow.Destination.DisplayName = strOutType
                             End If
                             Dim strnewsource As String = m_oSetupData.Links.FixSource(srcOut.Source, False)
-                            tlRow.SourceText = strnewsource
+                            tlRow.SetSourceText(strnewsource)
                             tlRow.Source.AscentDataType = srcOut.SourceType
                             'seems unneeded
                             lksDocument_Change()
@@ -259,7 +259,7 @@ Partial Public Class SetupForm
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), True, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), True, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -286,7 +286,7 @@ Partial Public Class SetupForm
             bCancel = False
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), True, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), True, Logger.TraceLevel.Error)
             bCancel = True
         End Try
     End Sub
@@ -362,7 +362,7 @@ Partial Public Class SetupForm
         Catch ex As Exception
             bCancel = True
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -392,7 +392,7 @@ Partial Public Class SetupForm
             cboLifecycle.SelectedIndex = 0
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -429,7 +429,7 @@ Partial Public Class SetupForm
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
 
     End Sub
@@ -533,7 +533,7 @@ Partial Public Class SetupForm
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
     End Sub
 
@@ -571,7 +571,7 @@ Partial Public Class SetupForm
             bCancel = False
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Logger.Log(ex.ToString(), False, Logger.TraceLevel.LOG_ERRORS)
+            Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
             bCancel = True
         End Try
     End Sub

@@ -116,8 +116,8 @@ Partial Class SetupForm
         Me.BrowseFolder = New System.Windows.Forms.FolderBrowserDialog()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.dctmImages = New System.Windows.Forms.ImageList(Me.components)
-        Me.lksObjectType = New Galtarix.Documentum.Export.KCValueBox()
-        Me.lksRouting = New Galtarix.Documentum.Export.KCValueBox()
+        Me.lksObjectType = New Galtarix.TAPCommon.TAPControls.KCValueBox()
+        Me.lksRouting = New Galtarix.TAPCommon.TAPControls.KCValueBox()
         Me.tabReleaseSetup.SuspendLayout()
         Me._tabStorageSetting.SuspendLayout()
         Me._frmTab_0.SuspendLayout()
@@ -223,13 +223,9 @@ Partial Class SetupForm
         Me.lksStorage.CustomMenuCaption = "Custom Constants"
         Me.lksStorage.CustomMenuItems = Nothing
         Me.lksStorage.DestinationHeadingText = "Destination"
-        Me.lksStorage.DisplayContextMenu = True
-        Me.lksStorage.IsVisibledSearchCheckBox = False
-        Me.lksStorage.MaxCustomMenuItem = 20
         Me.lksStorage.MaxEditTextLength = 254
         Me.lksStorage.Name = "lksStorage"
         Me.lksStorage.RequiredAttributePrefix = "*"
-        Me.lksStorage.SearchHeadingText = "Destination"
         Me.lksStorage.SourceHeadingText = "Source"
         Me.lksStorage.TabStop = False
         '
@@ -548,13 +544,9 @@ Partial Class SetupForm
         Me.lksDocument.CustomMenuCaption = "Custom Constants"
         Me.lksDocument.CustomMenuItems = Nothing
         Me.lksDocument.DestinationHeadingText = "Destination"
-        Me.lksDocument.DisplayContextMenu = True
-        Me.lksDocument.IsVisibledSearchCheckBox = False
-        Me.lksDocument.MaxCustomMenuItem = 20
         Me.lksDocument.MaxEditTextLength = 254
         Me.lksDocument.Name = "lksDocument"
         Me.lksDocument.RequiredAttributePrefix = "*"
-        Me.lksDocument.SearchHeadingText = "Destination"
         Me.lksDocument.SourceHeadingText = "Source"
         Me.lksDocument.TabStop = False
         '
@@ -669,13 +661,9 @@ Partial Class SetupForm
         Me.lksPermissions.CustomMenuCaption = "Custom Constants"
         Me.lksPermissions.CustomMenuItems = Nothing
         Me.lksPermissions.DestinationHeadingText = "Destination"
-        Me.lksPermissions.DisplayContextMenu = True
-        Me.lksPermissions.IsVisibledSearchCheckBox = False
-        Me.lksPermissions.MaxCustomMenuItem = 20
         Me.lksPermissions.MaxEditTextLength = 254
         Me.lksPermissions.Name = "lksPermissions"
         Me.lksPermissions.RequiredAttributePrefix = "*"
-        Me.lksPermissions.SearchHeadingText = "Destination"
         Me.lksPermissions.SourceHeadingText = "Source"
         Me.lksPermissions.TabStop = False
         '

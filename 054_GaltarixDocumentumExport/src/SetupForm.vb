@@ -21,8 +21,8 @@ Partial Public Class SetupForm
     ''' </summary>
     Friend WithEvents BrowseFolder As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents dctmImages As System.Windows.Forms.ImageList
-    Friend WithEvents lksObjectType As KCValueBox
-    Friend WithEvents lksRouting As KCValueBox
+    Friend WithEvents lksObjectType As Galtarix.TAPCommon.TAPControls.KCValueBox
+    Friend WithEvents lksRouting As Galtarix.TAPCommon.TAPControls.KCValueBox
     Friend WithEvents chkIgnoreRetryLog As System.Windows.Forms.CheckBox
     Friend WithEvents txtSplitter As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label

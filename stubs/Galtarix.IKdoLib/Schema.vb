@@ -406,9 +406,10 @@ Public Class KfxFieldClass
         End Get
     End Property
 
+    ''' <summary>The field's OrderNumber in the schema data file; -1 when it has none.</summary>
     Public ReadOnly Property OrderNumber As Integer Implements IKfxField.OrderNumber
         Get
-            Return m_nOrder
+            Return CInt(Attr(m_oElement, "OrderNumber", "-1"))
         End Get
     End Property
 

@@ -23,6 +23,7 @@ public class XmlConnectionTests : IDisposable
         oTable.Columns.Add("Name", typeof(string));
         oTable.Columns.Add("Active", typeof(bool));
         oTable.PrimaryKey = new[] { oTable.Columns["ID"] };
+        oTable.Columns["ID"].AutoIncrement = true;
         foreach (var row in rows) oTable.Rows.Add(row);
         string strFile = Path.Combine(m_strFolder, strName);
         oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema);
@@ -46,6 +47,9 @@ public class XmlConnectionTests : IDisposable
         oConnection.Execute("INSERT INTO Users VALUES (3, 'Zoe', TRUE);", false);
         oConnection.Execute("UPDATE Users SET Name = 'Root', Active = 0 WHERE ID = 1", false);
         oConnection.Execute("DELETE FROM Users WHERE ID = 3", false);
+        // a column with an auto number may be left out
+        oConnection.Execute("INSERT INTO Users (Name, Active) VALUES ('Zed', 1)", false);
+        Assert.Equal("Zed;", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE ID = 4")));
         Assert.Equal("Root;O'Neil;", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE Active = false ORDER BY ID")));
         Assert.Equal("O'Neil;", Names(oConnection.GetDataReader("SELECT TOP 1 Name FROM Users ORDER BY Name")));
         oConnection.Close();
@@ -69,6 +73,35 @@ public class XmlConnectionTests : IDisposable
         Assert.Throws<ObroViaException>(() => oConnection.Execute("INSERT INTO Users (ID, Name) VALUES (2, 'x')", false));
         Assert.Throws<ObroViaException>(() => oConnection.GetDataReader("DELETE FROM Users"));
         Assert.Throws<ObroViaException>(() => oConnection.Execute("SELECT * FROM Users", false));
+    }
+
+    [Fact]
+    public void Select_CountsRowsAndReadsConditionsAndSubSelects()
+    {
+        var oConnection = new Connection(CreateDatabase("db.xml",
+            new object[] { 1, "Admin", true }, new object[] { 2, "", false }, new object[] { 3, null, true }), null);
+        // as a custom module counts the pages of a batch
+        var oReader = oConnection.GetDataReader("SELECT COUNT(*) FROM Users WHERE ID>=1 AND (Name='' OR name IS NULL)");
+        Assert.Equal(2, oReader.GetFieldValue(0));
+        oReader = oConnection.GetDataReader("SELECT COUNT(*) AS Total FROM Users WHERE ID<>2 AND LEN(Name)>0");
+        Assert.Equal("Total", oReader.GetFieldName(0));
+        Assert.Equal(1, oReader.GetFieldValue(0));
+        // as the profiles procedures read one table through another
+        Assert.Equal("1;3;", Names(oConnection.GetDataReader("SELECT ID AS UserKey FROM Users WHERE ID IN (SELECT ID FROM Users WHERE Active = true) ORDER BY ID")));
+        Assert.Equal("2;", Names(oConnection.GetDataReader("SELECT ID FROM Users WHERE ID NOT IN (SELECT ID FROM Users WHERE Active = true)")));
+        Assert.Equal("", Names(oConnection.GetDataReader("SELECT ID FROM Users WHERE ID IN (SELECT ID FROM Users WHERE Name = 'no (such'' one)')")));
+    }
+
+    [Fact]
+    public void UpdateAndDelete_WithAConditionOtherThanTheKey_ActOnTheRowsItSelects()
+    {
+        var oConnection = new Connection(CreateDatabase("db.xml",
+            new object[] { 1, "Admin", true }, new object[] { 2, "Op", false }, new object[] { 3, "Guest", false }), null);
+        oConnection.Execute("UPDATE Users SET Name = 'Off in order' WHERE Active = false AND ID > 2", false);
+        oConnection.Execute("DELETE FROM Users WHERE ID IN (SELECT ID FROM Users WHERE Name = 'Op')", false);
+        Assert.Equal("Admin;Off in order;", Names(oConnection.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
+        oConnection.Execute("DELETE FROM Users WHERE Active = true", false);
+        Assert.Equal("Off in order;", Names(oConnection.GetDataReader("SELECT Name FROM Users ORDER BY ID")));
     }
 
     [Fact]

@@ -117,7 +117,7 @@ Namespace CustomRoutines
             ' Existing queue rows under the translated parent are deleted before the copy, so a
             ' repeated import replaces them instead of adding a second set.
             strSQL = "DELETE FROM " & oChildTable.Name & " WHERE " & _
-                m_oEngine.Translator.BuildParentWhereClause(oTableMap.ParentQueryColumns) _
+                m_oEngine.Translator.BuildParentWhereClause(oTableMap.ParentQueryColumns, False) _
                         & m_oEngine.AddBatchWhere(True, oTableMap, ImportExportEngine.tagSourceOrDest.eDestTable)
 
             m_oEngine.DestinationMdb.Execute(strSQL, True)
@@ -329,7 +329,7 @@ Namespace CustomRoutines
                         oDocumentDefDest = m_oTableMapCollection("DocumentDef")
                         ' In this case we should have added a DocDef row earlier
                         m_oEngine.Translator.SaveNewPrimaryKey(oDocumentDefDest,
-                                                     oDocumentDefDest.Columns(oDocumentDefDest.PrimaryKey), strDestDefID)
+                                                     oDocumentDefDest.Columns(oDocumentDefDest.PrimaryKey), strDestDefID, oOldTable.ColumnValue(oDocDefIDCol))
                         ' FolderDefID is not translated from the source. It is set to the current
                         ' new parent folder def, and the old-to-new pair is registered for later
                         ' translations.
@@ -461,12 +461,12 @@ Namespace CustomRoutines
             ' the query and any children use the destination ID.
             strDocDefID = m_oEngine.TranslateValue(oTableMap.Columns("DocDefID"), oOldTable.Value("DocDefID"), oOldTable.IsExternal, oNewTable.IsExternal)
             oDocumentDefTable = GetTable("DocumentDef")
-            m_oEngine.Translator.SaveNewPrimaryKey(oDocumentDefTable, oDocumentDefTable.Columns("DocDefID"), strDocDefID)
+            m_oEngine.Translator.SaveNewPrimaryKey(oDocumentDefTable, oDocumentDefTable.Columns("DocDefID"), strDocDefID, oOldTable.Value("DocDefID"))
             ' Test if the row already exists
             ' We are joining on the parents so we need to find the parent keys from the grandparents
             ' Find assuming one row in batchdef_docdeftable. This will no longer hold when we import into Enterprise
             Using oRs As IBaseTable = oNewTable.OpenChild(oTableMap, "Select * from " & oTableMap.Name & " where " & _
-                   m_oEngine.Translator.BuildParentWhereClause(oTableMap.ParentQueryColumns) & " and DocDefID=" & strDocDefID _
+                   m_oEngine.Translator.BuildParentWhereClause(oTableMap.ParentQueryColumns, False) & " and DocDefID=" & strDocDefID _
                            & m_oEngine.AddBatchWhere(True, oTableMap, ImportExportEngine.tagSourceOrDest.eDestTable))
                 If oRs.IsEOF Then
                     ' Add a new row

@@ -100,7 +100,7 @@ Namespace CustomRoutines
 
                 If (m_oBatchCat Is Nothing) = False Then
                     If Me.m_bCreatedBatchCat Then
-                        Marshal.ReleaseComObject(m_oBatchCat)
+                        If Marshal.IsComObject(m_oBatchCat) Then Marshal.ReleaseComObject(m_oBatchCat)
                     End If
                     m_oBatchCat = Nothing
                 End If

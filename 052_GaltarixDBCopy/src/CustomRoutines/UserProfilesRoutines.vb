@@ -259,7 +259,7 @@ Friend Class UserProfilesRoutines
                     m_oGroupNames.Add(strGroupName)
                 End If
             Case "Relationships.RightTablePrimaryKey"
-                If oOldTable.Value("RightTableType") = CStr(Relationship.RightTableType.WorkFlowProcess) Then
+                If oOldTable.Value("RightTableType") = CStr(CatalogRoutines.RightTableType.Processes) Then
                     CopyProcessUniqueID(oOldTable, oNewTable, oColumn)
                 Else
                     m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)

@@ -583,7 +583,7 @@ ErrorHandler:
             Return OpenChild(oTable, strQuery, oIndexedParentKey, strLikeColumn, strLikeValue)
         End Function
 
-        Public Function OpenChild(ByRef oTable As Schema.TableMap, ByVal strQuery As String, ByRef oIndexedParentKey As IndexedParentKeyData, ByRef strLikeColumn As String, ByRef strLikeValue As String) As DaoTable
+        Public Overloads Function OpenChild(ByRef oTable As Schema.TableMap, ByVal strQuery As String, ByRef oIndexedParentKey As IndexedParentKeyData, ByRef strLikeColumn As String, ByRef strLikeValue As String) As DaoTable
             Dim oRecordset As IKdoRecordset
             Dim strValues As String
             Dim strTableName As String

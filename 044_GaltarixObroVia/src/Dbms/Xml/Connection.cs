@@ -1021,6 +1021,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     private Boolean m_bDescEncountered;
                     private Boolean m_bFilterExprEncountered;
                     private Boolean m_bOrderByEncountered;
+                    private Boolean m_bCountRows;
+                    private Hashtable m_oColumnAliases;
 
                     public AttrSelectStmt(SymbolTable oSymbolTable)
                     {
@@ -1032,6 +1034,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         m_bDescEncountered = false;
                         m_bFilterExprEncountered = false;
                         m_bOrderByEncountered = false;
+                        m_bCountRows = false;
+                        m_oColumnAliases = new Hashtable(StringComparer.OrdinalIgnoreCase);
                     }
                     public String FilterExpression
                     {
@@ -1067,6 +1071,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     {
                     get { return m_bOrderByEncountered; }
                     set { m_bOrderByEncountered = value;}
+                    }
+                    // COUNT(*) was selected: the result is the number of the rows.
+                    public Boolean CountRows
+                    {
+                    get { return m_bCountRows; }
+                    set { m_bCountRows = value;}
+                    }
+                    // The "AS" names of the select list, by the column ("COUNT(*)" for the count).
+                    public Hashtable ColumnAliases
+                    {
+                    get { return m_oColumnAliases; }
                     }
                     /// <summary>
                     /// This builds the sort string for DataTable.Select, for example "col DESC".
@@ -1687,9 +1702,29 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 // the column name is stored.
                                 tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
                             }
+                            // COUNT(*) selects the number of the rows instead of a column.
+                            else if (tokenNext.TokenID == Token.TokenEnum.TLeftParen &&
+                                String.Compare(tokenLookAheadOneToken.Lexeme, "COUNT", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                Match(Token.TokenEnum.TLeftParen);
+                                Match(Token.TokenEnum.TAsterisk);
+                                Match(Token.TokenEnum.TRightParen);
+                                m_oSymbolTable.SelectStmtAttributes.CountRows = true;
+                                tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "COUNT(*)");
+                            }
 
                             // This is the unqualified column name.
                             m_oSymbolTable.ColumnNames.Add(tokenLookAheadOneToken.Lexeme);
+
+                            // "AS name" (AS is scanned as an identifier) names the column in the result.
+                            tokenNext = m_oScanner.LookAheadOneToken();
+                            if (tokenNext.TokenID == Token.TokenEnum.TIdentifier &&
+                                String.Compare(tokenNext.Lexeme, "AS", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                Match(Token.TokenEnum.TIdentifier);
+                                m_oSymbolTable.SelectStmtAttributes.ColumnAliases[tokenLookAheadOneToken.Lexeme.Trim('[', ']')] =
+                                    Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                            }
                             break;
 
                         // TOP is not consumed here. ParseSelectList sees it next and reads the row
@@ -1851,13 +1886,19 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // Get index of semicolon to identify end of filter expression, 
                     // if any ...
                     //
+                    // Both are searched after WHERE only, so that a SET value of an UPDATE before
+                    // it cannot end the filter.
                     iIndexSemicolon = strSearch.LastIndexOf("; ");
+                    if (iIndexSemicolon < iIndexFilterStartChar)
+                    {
+                        iIndexSemicolon = -1;
+                    }
 
                     //
                     // Get index of order clause to identify end of filter expression, 
                     // if any ...
                     //
-                    iIndexOrderStmt = strSearch.IndexOf(" order ");
+                    iIndexOrderStmt = strSearch.IndexOf(" order ", iIndexFilterStartChar);
 
                     //
                     // Now that we've searched ahead to determine where we should
@@ -2056,7 +2097,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// A WHERE clause here is one or two "column = literal" terms joined by AND. Each
                 /// term adds a key column and a key value, pairing them by position. OR and a third
-                /// term are not consumed here, so they fail later at the end-of-statement match.
+                /// term are not consumed here, so the WHERE is then kept as a filter only.
                 /// </summary>
                 private void ParseUpdateWhereClause()
                 {
@@ -2101,6 +2142,47 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         default:
                             break;
                     }
+                }
+                /// <summary>
+                /// The WHERE of an UPDATE or DELETE is kept as a filter, as in a SELECT. Where it is
+                /// no more than the key terms read above, they are kept too, so that the executor can
+                /// find the row by its key; otherwise the key lists stay empty.
+                /// </summary>
+                private void ParseKeyOrFilterWhereClause(ArrayList arrKeyNames, ArrayList arrKeyValues)
+                {
+                    int iWhereStart = m_oScanner.m_oInput.InputIndex;
+                    // A TRUE or FALSE term adds to the SET values; they are restored below.
+                    int iValueCount = m_oSymbolTable.Values.Count;
+                    ParseFilterExpression();
+                    int iWhereEnd = m_oScanner.m_oInput.InputIndex;
+
+                    m_oScanner.m_oInput.InputIndex = iWhereStart;
+                    Boolean bKeyTerms = true;
+                    try
+                    {
+                        if (SymbolTable.StmtTypeEnum.StmtDelete == m_oSymbolTable.StatementType)
+                        {
+                            ParseDeleteWhereClause();
+                        }
+                        else
+                        {
+                            ParseUpdateWhereClause();
+                        }
+                        Token.TokenEnum eNext = m_oScanner.LookAheadOneToken().TokenID;
+                        bKeyTerms = (arrKeyNames.Count == arrKeyValues.Count) &&
+                            (Token.TokenEnum.TSemicolon == eNext || Token.TokenEnum.TEOS == eNext);
+                    }
+                    catch (ObroViaException)
+                    {
+                        bKeyTerms = false;
+                    }
+                    if (!bKeyTerms)
+                    {
+                        arrKeyNames.Clear();
+                        arrKeyValues.Clear();
+                        m_oSymbolTable.Values.RemoveRange(iValueCount, m_oSymbolTable.Values.Count - iValueCount);
+                    }
+                    m_oScanner.m_oInput.InputIndex = iWhereEnd;
                 }
                 /// <summary>
                 /// The statement type selects where the column name is recorded. In a WHERE clause
@@ -2208,7 +2290,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // The flag tells UpdateDataSet to use the key lookup instead of updating
                         // every row.
                         m_oSymbolTable.UpdateStmtAttributes.WhereEncountered = true;
-                        ParseUpdateWhereClause();
+                        ParseKeyOrFilterWhereClause(m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames,
+                            m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnValues);
                     }
 
                     tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
@@ -2221,7 +2304,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
                 /// <summary>
-                /// The form is "DELETE FROM table [WHERE k = v [AND k2 = v2]] [;]". The table name
+                /// The form is "DELETE FROM table [WHERE condition] [;]". The table name
                 /// is the only identifier taken before WHERE.
                 /// </summary>
                 private void ParseDeleteStmt()
@@ -2242,7 +2325,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // The flag tells DeleteFromDataSet to use the key lookup instead of
                         // clearing the table.
                         m_oSymbolTable.DeleteStmtAttributes.WhereEncountered = true;
-                        ParseDeleteWhereClause();
+                        ParseKeyOrFilterWhereClause(m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames,
+                            m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnValues);
                     }
 
                     tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
@@ -2482,6 +2566,14 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             oDataColumns.Remove((String)arrColumnsToRemove[iIndex]);
                         }
                     }
+                    // A column named with "AS" takes that name in the result.
+                    foreach (DictionaryEntry oAlias in m_oSymbolTable.SelectStmtAttributes.ColumnAliases)
+                    {
+                        if (oDataColumns.Contains((String)oAlias.Key))
+                        {
+                            oDataColumns[(String)oAlias.Key].ColumnName = (String)oAlias.Value;
+                        }
+                    }
                     //
                     // Again, another pathological case ...
                     //
@@ -2543,6 +2635,95 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     return strReturn;
                 }
 
+                /// <summary>
+                /// Each "IN (SELECT ...)" of a filter is run on the same data and replaced by the list
+                /// of the values of its first column, the form DataTable.Select reads. A sub-select
+                /// that returns no rows becomes "IN (NULL)", which no row matches.
+                /// </summary>
+                private String ExpandSubSelects(String strFilter)
+                {
+                    Match oMatch;
+                    while (null != strFilter &&
+                        (oMatch = Regex.Match(strFilter, @"\bIN\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
+                    {
+                        // The sub-select ends at the parenthesis that closes the one after IN;
+                        // parentheses in quoted literals are skipped.
+                        int iStart = strFilter.IndexOf('(', oMatch.Index) + 1;
+                        int iEnd = iStart;
+                        Boolean bInLiteral = false;
+                        for (int iDepth = 1; iDepth > 0; iEnd++)
+                        {
+                            if (iEnd >= strFilter.Length)
+                            {
+                                Exception e = new Exception();
+                                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
+                                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+                            }
+                            char chCurrent = strFilter[iEnd];
+                            if ('\'' == chCurrent)
+                            {
+                                bInLiteral = !bInLiteral;
+                            }
+                            else if (!bInLiteral && '(' == chCurrent)
+                            {
+                                iDepth++;
+                            }
+                            else if (!bInLiteral && ')' == chCurrent)
+                            {
+                                iDepth--;
+                            }
+                        }
+                        SqlStmtTranslator oSubSelect =
+                            new SqlStmtTranslator(strFilter.Substring(iStart, iEnd - 1 - iStart), m_oDataSet);
+                        oSubSelect.Parse();
+                        ArrayList arrValues = new ArrayList();
+                        foreach (DataRow dataRow in oSubSelect.Exec.GetSelectedDataRows())
+                        {
+                            if (dataRow[0] is String)
+                            {
+                                arrValues.Add("'" + ((String)dataRow[0]).Replace("'", "''") + "'");
+                            }
+                            else if (DBNull.Value != dataRow[0])
+                            {
+                                arrValues.Add(Convert.ToString(dataRow[0], System.Globalization.CultureInfo.InvariantCulture));
+                            }
+                        }
+                        strFilter = strFilter.Substring(0, iStart) +
+                            (arrValues.Count > 0 ? String.Join(", ", (String[])arrValues.ToArray(typeof(String))) : "NULL") +
+                            strFilter.Substring(iEnd - 1);
+                    }
+                    return strFilter;
+                }
+
+                /// <summary>
+                /// The WHERE terms of an UPDATE or DELETE find the row by key when they are the
+                /// table's key columns in order, or when the table has no key yet (they become it).
+                /// </summary>
+                private static Boolean IsKeyCondition(DataTable dataTable, ArrayList arrKeyNames)
+                {
+                    if (arrKeyNames.Count < 1)
+                    {
+                        return false;
+                    }
+                    if (dataTable.PrimaryKey.Length < 1)
+                    {
+                        return true;
+                    }
+                    if (arrKeyNames.Count != dataTable.PrimaryKey.Length)
+                    {
+                        return false;
+                    }
+                    for (int iIndex = 0; iIndex < arrKeyNames.Count; iIndex++)
+                    {
+                        if (String.Compare(((String)arrKeyNames[iIndex]).Trim('[', ']'),
+                            dataTable.PrimaryKey[iIndex].ColumnName, StringComparison.OrdinalIgnoreCase) != 0)
+                        {
+                            return false;
+                        }
+                    }
+                    return true;
+                }
+
                 //
                 // Public Methods
                 //
@@ -2575,9 +2756,21 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     DataRow[] arrDataRows =
                         m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
-                            m_oSymbolTable.SelectStmtAttributes.FilterExpression,
+                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression),
                         m_oSymbolTable.SelectStmtAttributes.SortExpression
                         );
+                    //
+                    // COUNT(*) gives one row with one column: the number of the rows ...
+                    //
+                    if (m_oSymbolTable.SelectStmtAttributes.CountRows)
+                    {
+                        m_oDataSetSelectResults = new DataSet();
+                        DataTable oCountTable = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
+                        oCountTable.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases["COUNT(*)"] ?? "Count", typeof(int));
+                        oCountTable.Rows.Add(arrDataRows.Length);
+                        m_oSelectListColumns = oCountTable.Columns;
+                        return oCountTable.Select();
+                    }
                     //
                     // Limit array of DataRows to the requested N num
                     // of rows if TOP N rows were requested ...
@@ -2645,8 +2838,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
 
                 /// <summary>
-                /// With a WHERE clause, at most one row is updated: the row whose primary key
-                /// equals the WHERE values. Without one, every row in the table gets the SET
+                /// With a WHERE clause of key terms, at most one row is updated: the row whose primary
+                /// key equals the WHERE values; any other WHERE updates the rows its filter selects.
+                /// Without one, every row in the table gets the SET
                 /// values. ColumnNames and Values must have equal counts because they are paired by
                 /// index.
                 /// </summary>
@@ -2703,7 +2897,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //     until the update list is exhausted.
                     //
                     int iPrimaryKeyColumnCount;
-                    if (m_oSymbolTable.UpdateStmtAttributes.WhereEncountered)
+                    if (m_oSymbolTable.UpdateStmtAttributes.WhereEncountered &&
+                        IsKeyCondition(dataTable, m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames))
                     {
                         iPrimaryKeyColumnCount =
                             m_oSymbolTable.UpdateStmtAttributes.PrimaryKeyColumnNames.Count;
@@ -2806,18 +3001,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     else
                     {
                         //
-                        // No where clause was encountered, so just update ALL
-                        // rows in the indicated table. There is preferably exactly
-                        // one row to update. If the data base has more than one row, the
-                        // result is garbage except in the lucky case that the you
-                        // are updating a identical copies of the row when you
-                        // don't intend to. 
+                        // No key lookup: update the rows that the WHERE filter selects,
+                        // as a SELECT does, or ALL rows in the indicated table where
+                        // no where clause was encountered.
                         //
-                        for (int iIndexRow = 0; iIndexRow < dataTable.Rows.Count; iIndexRow++)
+                        DataRow[] arrDataRows = dataTable.Select(m_oSymbolTable.UpdateStmtAttributes.WhereEncountered ?
+                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
+                        for (int iIndexRow = 0; iIndexRow < arrDataRows.Length; iIndexRow++)
                         {
                             // The same SET values are written to every row. The bracket set is
                             // rebuilt on each pass, but it is the same every time.
-                            DataRow dataRow = (DataRow)dataTable.Rows[iIndexRow];
+                            DataRow dataRow = arrDataRows[iIndexRow];
                             char[] chBrackets = {'[', ']'}; 
 
                             //
@@ -2838,8 +3032,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
                 /// <summary>
-                /// With a WHERE clause, at most the single row found by primary key is marked
-                /// deleted. Without one, Clear empties the table. The key rules and the side effect
+                /// With a WHERE clause of key terms, at most the single row found by primary key is
+                /// marked deleted; any other WHERE deletes the rows its filter selects. Without one,
+                /// Clear empties the table. The key rules and the side effect
                 /// of setting PrimaryKey are the same as in UpdateDataSet.
                 /// </summary>
                 public void DeleteFromDataSet()
@@ -2871,7 +3066,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     int iPrimaryKeyColumnCount;
 
-                    if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered)
+                    if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered &&
+                        IsKeyCondition(m_oDataSet.Tables[m_oSymbolTable.TableName], m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames))
                     {
                         iPrimaryKeyColumnCount =
                             m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames.Count;
@@ -2954,6 +3150,15 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             //
                             dataRow.Delete();
                     }
+                    else if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered)
+                    {
+                        // Any other WHERE deletes the rows its filter selects, as a SELECT does.
+                        foreach (DataRow dataRow in m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
+                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression)))
+                        {
+                            dataRow.Delete();
+                        }
+                    }
                     else
                     {
                         //
@@ -2964,8 +3169,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
    
                 /// <summary>
-                /// A value must be given for every column of the table, in the same order as
-                /// ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
+                /// A value must be given for every column of the table that has no auto number or
+                /// default value, in the same order as ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
                 /// </summary>
                 public void InsertRowIntoDataSet()
                 {
@@ -2999,13 +3204,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // The column and value counts must be equal.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
-                    // An INSERT must list every column of the table, no more and no fewer.
-                    if (m_oSymbolTable.ColumnNames.Count !=
-                        m_oDataSet.Tables[m_oSymbolTable.TableName].Columns.Count)
+                    // An INSERT must list every column of the table that has no value of its own:
+                    // an auto number or a default value.
+                    foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
                     {
-                        Exception e = new Exception();
-                        // The insert must supply every column of the table.
-                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        if (!dataTableColumn.AutoIncrement && DBNull.Value == dataTableColumn.DefaultValue &&
+                            !m_oSymbolTable.IsColumnInColumns(dataTableColumn.ColumnName))
+                        {
+                            Exception e = new Exception();
+                            // The insert must supply every other column of the table.
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
                     }
 
                     DataTable dataTable = 

@@ -1,0 +1,16 @@
+using Galtarix.IKdoLib;
+
+namespace Galtarix.DatabaseMaintenance
+{
+    /// <summary>
+    /// Upgrade step for database version 33, service pack 2: no changes beyond the schema
+    /// comparison, so it only marks the version.
+    /// </summary>
+    class VersionUpgrader11_0_FP2 : VersionUpgrader
+    {
+        internal VersionUpgrader11_0_FP2()
+            : base( (KfxDatabaseVersion)33, (KfxServicePackNum)2 )
+        {
+        }
+    }
+}

@@ -1,0 +1,147 @@
+Imports System.IO
+Imports Galtarix.IKdoLib
+Imports Galtarix.Capture.SDK.CustomModule
+Imports Galtarix.Capture.DBLite
+Imports Galtarix.RENLETEC.Configuration
+Imports Xunit
+
+' A custom module's calls through the SDK contracts, on the database of a server folder that the
+' registry names (HKCU ServerPath) and the published batch classes that AbsDBPublished names; the
+' tests share both, so they share one class.
+Public Class CustomModuleTests
+    Implements IDisposable
+
+    Private Const cm_nProcessID As Integer = 100
+    Private Shared ReadOnly sm_strServer As String = Path.Combine(Path.GetTempPath(), "dblite-" & Guid.NewGuid().ToString("N"))
+    ' The repository, whose setup step ships the configuration file.
+    Private Shared ReadOnly sm_strRepository As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_oDatabase As KdoDatabase
+
+    Public Sub New()
+        AscentInfo.SetRegistrySetting("ServerPath", sm_strServer, True)
+        Directory.CreateDirectory(Path.Combine(sm_strServer, "Config"))
+        File.Copy(Path.Combine(sm_strRepository, "setup", "Config", "ACConfig.xml"), Path.Combine(sm_strServer, "Config", "ACConfig.xml"))
+        Dim strPublished As String = Path.Combine(sm_strServer, "Published.xml")
+        File.WriteAllText(strPublished, "<Published><BatchClass Name=""Invoices"" ID=""7"" LastPublished=""2024-01-01""><BatchField Name=""Region"" /></BatchClass></Published>")
+        Environment.SetEnvironmentVariable("AbsDBPublished", strPublished)
+        m_oDatabase = New KdoDatabaseClass()
+        m_oDatabase.Create()
+        Insert("Processes", "ProcessID", cm_nProcessID, "Name", "Invoice Checker", "UniqueID", "Invoice.Checker", "Custom", True)
+        ' The batches of the class go from scan to the custom module and on to export.
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 0, "ProcessID", 1)
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 1, "ProcessID", cm_nProcessID)
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 2, "ProcessID", 7)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_oDatabase.Close()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        Directory.Delete(sm_strServer, True)
+    End Sub
+
+    Private Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
+        Dim oRecordset As KdoRecordset = m_oDatabase.OpenTable(strTable)
+        oRecordset.AddNew()
+        For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
+            oRecordset.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
+        Next
+        oRecordset.Update()
+        oRecordset.Close()
+    End Sub
+
+    Private Function LogIn() As ILogin2
+        Dim oLogin As ILogin2 = New Login2()
+        oLogin.Login()
+        oLogin.ValidateUser("Invoice.Checker", False)
+        Return oLogin
+    End Function
+
+    <Fact>
+    Public Sub Login_GivesTheRuntimeSessionOfTheModulesProcess()
+        Using oLogin As ILogin2 = LogIn()
+            Assert.Equal(cm_nProcessID, oLogin.ProcessID)
+            Assert.Equal(cm_nProcessID, oLogin.RuntimeSession.ProcessID)
+            Assert.Same(oLogin.RuntimeSession, oLogin.RuntimeSession)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Login_OfAnUnknownModule_GivesNoRuntimeSession()
+        Using oLogin As ILogin2 = New Login2()
+            oLogin.Login()
+            Assert.ThrowsAny(Of Exception)(Sub() oLogin.ValidateUser("No.Such.Module", False))
+            Assert.Throws(Of LoginException)(Function() oLogin.RuntimeSession)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub BatchAvailable_IsRaisedForABatchWaitingInTheQueue()
+        Using oLogin As ILogin2 = LogIn()
+            Dim oSignal As New Threading.ManualResetEvent(False)
+            AddHandler oLogin.RuntimeSession.BatchAvailable, Sub() oSignal.Set()
+            Assert.False(oSignal.WaitOne(1500))
+            Insert("BatchCatalog", "BatchName", "Waiting", "ClassName", "Invoices", "BatchDefID", 7, "ProcessID", cm_nProcessID, "State", CInt(KfxDbState.KfxDbBatchReady), "CreationDate", Date.Now)
+            Assert.True(oSignal.WaitOne(5000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ComLogin_MadeByProgId_RaisesBatchAvailable()
+        Dim oLogin As Galtarix.Capture.DBLiteCom.ILogin2 = CreateObject("Galtarix.DBLite.Login2")
+        oLogin.Login()
+        oLogin.ValidateUser("Invoice.Checker", False)
+        Dim oSession As Galtarix.Capture.DBLiteCom.RuntimeSession = oLogin.RuntimeSession
+        Assert.Equal(cm_nProcessID, oSession.ProcessID)
+        Dim oSignal As New Threading.ManualResetEvent(False)
+        AddHandler oSession.BatchAvailable, Sub() oSignal.Set()
+        Insert("BatchCatalog", "BatchName", "Waiting", "ClassName", "Invoices", "BatchDefID", 7, "ProcessID", cm_nProcessID, "State", CInt(KfxDbState.KfxDbBatchReady), "CreationDate", Date.Now)
+        Assert.True(oSignal.WaitOne(5000))
+        oLogin.Logout()
+    End Sub
+
+    <Fact>
+    Public Sub IdleMonitor_RaisesTheSessionTimeOut()
+        Using oMonitor As New MonitorMgr()
+            Dim oSignal As New Threading.ManualResetEvent(False)
+            Dim nExpire As Integer = -1
+            AddHandler oMonitor.OnSessionTimeOut, Sub(e As TimeoutEventArg)
+                                                      nExpire = e.Expire
+                                                      e.Processed = True
+                                                      oSignal.Set()
+                                                  End Sub
+            oMonitor.StartMonitor(1)
+            Assert.True(oSignal.WaitOne(10000))
+            oMonitor.EndMonitor()
+            Assert.Equal(2, nExpire)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub Batches_AreMadeFilledAndMovedThroughTheQueues()
+        ' Scan makes two batches: the first, with a batch field and a document, goes on to the
+        ' custom module; the second stays in the scan queue until scan takes it up again.
+        Dim oScan As ILogin2 = New Login2()
+        oScan.Login()
+        oScan.ValidateUser("Scan", False)
+        Dim oBatch As IBatch = oScan.RuntimeSession.BatchCreate("Invoices", "Monday", 1)
+        Dim oTree As Galtarix.Capture.SDK.Data.IACDataElement = oBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch")
+        oTree.FindChildElementByName("BatchFields").FindChildElementByAttribute("BatchField", "Name", "Region")("Value") = "North"
+        oTree.FindChildElementByName("Documents").CreateChildElement("Document")
+        oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        oScan.RuntimeSession.BatchCreate("Invoices", "Tuesday", 1).BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueSame, 0, "")
+        Dim oNext As IBatch = oScan.RuntimeSession.NextBatchGet(1)
+        Assert.Equal("Tuesday", oNext.Name)
+        Assert.Null(oScan.RuntimeSession.NextBatchGet(1))
+        oNext.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        oScan.Logout()
+
+        Using oLogin As ILogin2 = LogIn()
+            Dim oSession As IRuntimeSession = oLogin.RuntimeSession
+            Dim oQueue As IBatchCollection = oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess Or KfxDbFilter.KfxDbFilterOnStates, cm_nProcessID, KfxDbState.KfxDbBatchReady)
+            Assert.Equal(2, oQueue.Count)
+            Assert.Equal(1, oQueue("Monday").DocumentCount)
+            Assert.Equal("Region", oSession.get_BatchFieldNamesCollection()(1))
+            Assert.True(oSession.SetBatchFilter("<Filter><BatchField Name=""Region"" Value=""North"" /></Filter>"))
+            Assert.Equal("Monday", oSession.get_BatchCollectionFiltered()(1).Name)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,182 @@
+Imports System.IO
+Imports System.Xml
+Imports Galtarix.DBCopy
+Imports Galtarix.IKdoLib
+Imports Galtarix.RENLETEC.Configuration
+Imports Xunit
+
+' Every test works on databases in a server folder that the registry names (ServerPath), so they share one class.
+Public Class DBCopyTests
+    Implements IDisposable
+
+    Private Shared ReadOnly sm_strServer As String = Path.Combine(Path.GetTempPath(), "dbcopy-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_oDb As KdoDatabase
+
+    Public Sub New()
+        AscentInfo.SetRegistrySetting("ServerPath", sm_strServer, True)
+        m_oDb = New KdoDatabase()
+        m_oDb.Create()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_oDb.Close()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        Directory.Delete(sm_strServer, True)
+    End Sub
+
+    Private Function NewDatabase(ByVal strName As String) As KdoDatabase
+        Dim strFile As String = Path.Combine(sm_strServer, strName & ".xml")
+        File.Copy(Path.Combine(Path.Combine(sm_strServer, "Database"), "ACSystem.xml"), strFile, True)
+        Dim oDb As KdoDatabase = New KdoDatabase()
+        oDb.OpenXmlFile(strFile)
+        Return oDb
+    End Function
+
+    Private Sub AddBatchClass(ByVal oDb As KdoDatabase, ByVal strName As String)
+        Dim oRs As KdoRecordset = oDb.OpenTable("BatchDef")
+        oRs.AddNew()
+        oRs.FieldValue("Name") = strName
+        oRs.Update()
+        oRs = oDb.OpenRecordset("SELECT * FROM BatchDef")
+        Dim nID As Integer = oRs.FieldValueLong("BatchDefID")
+        oRs = oDb.OpenTable("DocumentDef")
+        oRs.AddNew()
+        oRs.FieldValue("BatchDefID") = nID
+        oRs.FieldValue("Name") = "Invoice"
+        oRs.Update()
+    End Sub
+
+    <Fact>
+    Public Sub SetupData_ExportedToXml_ImportsIntoANewDatabase()
+        Dim oNew As KdoDatabase = NewDatabase("copy")
+        AddBatchClass(m_oDb, "Orders")
+        Dim strXml As String = Path.Combine(sm_strServer, "setup.xml")
+        Using oConverter As New DbXmlConverter()
+            oConverter.ExportSetupToXml(m_oDb, strXml, 0, 0)
+        End Using
+        Dim oDoc As New XmlDocument()
+        oDoc.Load(strXml)
+        Assert.Equal("Orders", oDoc.SelectSingleNode("//BatchClass/@Name").Value)
+
+        Try
+            Using oConverter As New DbXmlConverter()
+                oConverter.ImportSetupFromXml(oNew, strXml, 0)
+            End Using
+            Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM BatchDef")
+            Assert.False(oRs.EOF)
+            Assert.Equal("Orders", oRs.FieldValueString("Name"))
+            oRs = oNew.OpenRecordset("SELECT * FROM DocumentDef WHERE BatchDefID = " & oRs.FieldValueLong("BatchDefID"))
+            Assert.Equal("Invoice", oRs.FieldValueString("Name"))
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    ' An import of a batch class whose name the database holds already follows the transfer mode.
+    <Theory>
+    <InlineData(DbXmlConverter.KfxAcTransferModes.SkipDuplicates, 1, "old")>
+    <InlineData(DbXmlConverter.KfxAcTransferModes.UpdateDuplicates, 1, "new")>
+    <InlineData(DbXmlConverter.KfxAcTransferModes.RenameDuplicates, 2, "old")>
+    Public Sub SetupImport_OfADuplicateName_FollowsTheTransferMode(ByVal eMode As DbXmlConverter.KfxAcTransferModes, ByVal nRows As Integer, ByVal strOrdersDir As String)
+        Dim oNew As KdoDatabase = NewDatabase("dup")
+        AddBatchClass(oNew, "Orders")
+        oNew.Execute("UPDATE BatchDef SET ImageDirectory = 'old'", False)
+        AddBatchClass(m_oDb, "Orders")
+        m_oDb.Execute("UPDATE BatchDef SET ImageDirectory = 'new'", False)
+        Dim strXml As String = Path.Combine(sm_strServer, "dup.xml")
+        Using oConverter As New DbXmlConverter()
+            oConverter.ExportSetupToXml(m_oDb, strXml, 0, 0)
+        End Using
+        Try
+            Using oConverter As New DbXmlConverter()
+                oConverter.TransferMode = eMode
+                oConverter.ImportSetupFromXml(oNew, strXml, 0)
+            End Using
+            Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM BatchDef")
+            Assert.Equal(nRows, oRs.RowCount)
+            oRs = oNew.OpenRecordset("SELECT * FROM BatchDef WHERE Name = 'Orders'")
+            Assert.Equal(strOrdersDir, oRs.FieldValueString("ImageDirectory"))
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RuntimeData_OfABatch_IsExportedToXml()
+        Dim oRs As KdoRecordset = m_oDb.OpenTable("Batch")
+        oRs.AddNew()
+        oRs.FieldValue("Name") = "Batch 7"
+        oRs.Update()
+        Dim nBatchID As Integer = m_oDb.OpenRecordset("SELECT * FROM Batch").FieldValueLong("BatchID")
+        Dim strXml As String = Path.Combine(sm_strServer, "runtime.xml")
+        Using oConverter As New DbXmlConverter()
+            oConverter.ExportRuntimeToXml(m_oDb, strXml, 0, nBatchID)
+        End Using
+        Dim oDoc As New XmlDocument()
+        oDoc.Load(strXml)
+        Assert.NotNull(oDoc.SelectSingleNode("/AscentCaptureRuntime/Batch[@Name='Batch 7']"))
+    End Sub
+
+    <Fact>
+    Public Sub Catalog_ExportedToXml_ImportsIntoAnotherDatabase()
+        Dim strXml As String = Path.Combine(sm_strServer, "BatchCat.xml")
+        Using oConverter As New AcisDbXmlConverter()
+            oConverter.ExportCatalogToXml(m_oDb, strXml)
+        End Using
+        Dim oDoc As New XmlDocument()
+        oDoc.Load(strXml)
+        Assert.NotNull(oDoc.SelectSingleNode("/AscentCaptureAdministrativeCatalog/Processes[@Name='Scan']"))
+
+        Dim oNew As KdoDatabase = NewDatabase("catalog")
+        Try
+            oNew.Execute("DELETE FROM Processes WHERE ProcessID = 7", False)
+            Using oConverter As New AcisDbXmlConverter()
+                oConverter.TransferMode = DbXmlConverter.KfxAcTransferModes.UpdateDuplicates
+                oConverter.ImportCatalogFromXml(oNew, strXml)
+            End Using
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM Processes WHERE Name = 'Export'").RowCount)
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM Processes WHERE Name = 'Scan'").RowCount)
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SchemaGenerate_WritesTheDtdAndHtmlDefinitions()
+        Dim strPath As String = Path.Combine(sm_strServer, "defs")
+        Directory.CreateDirectory(strPath)
+        Using oConverter As New DbXmlConverter()
+            oConverter.SchemaGenerate(m_oDb.Schema, strPath)
+        End Using
+        Assert.Contains("<!ELEMENT BatchClass", File.ReadAllText(Path.Combine(strPath, "AcSetup.dtd")))
+        Assert.Contains("<!ELEMENT Document", File.ReadAllText(Path.Combine(strPath, "AcDocs.dtd")))
+        Assert.Contains("BatchClass", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
+        Assert.True(File.Exists(Path.Combine(strPath, "BatchCat.dtd")))
+    End Sub
+
+    <Fact>
+    Public Sub SetupDataDefinition_IsWrittenAsXmlSchema()
+        Dim strFile As String = Path.Combine(sm_strServer, "setup.xsd")
+        Using oConverter As New DbXmlConverter()
+            oConverter.DataDefinitionType = DbXmlConverter.KfxAcXmlDataDefType.KfxAcXmlSchema
+            oConverter.ExportSetupDataDefinition(m_oDb, strFile)
+        End Using
+        Dim oDoc As New XmlDocument()
+        oDoc.Load(strFile)
+        Assert.NotNull(oDoc.SelectSingleNode("/*[local-name()='Schema']/*[local-name()='ElementType'][@name='BatchClass']"))
+    End Sub
+
+    <Fact>
+    Public Sub RegionalConverter_ReadsTheUsersRegionalSettings()
+        Dim oPrevious As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim oConverter As New RegionalConverter()
+            Assert.Equal(",", oConverter.DecimalSymbol)
+            Assert.Equal("dd.MM.yyyy", oConverter.DateFormat)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oPrevious
+        End Try
+    End Sub
+End Class
