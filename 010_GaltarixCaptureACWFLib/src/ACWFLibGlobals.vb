@@ -10,7 +10,7 @@ Imports System.Runtime.InteropServices
 '''   Contains the basic enumerations and constants that are used throughout the ACWFLib library (all of its classes)
 ''' </summary>
 ''' <remarks>Only constants and enumerations used outside of single classes belong here.</remarks>
-Module ACWFLibGlobals
+Public Module ACWFLibGlobals
 
 #Region "Constants and Enums AbsBatchState"
     'Values EXACTLY matching internal batch state information,

@@ -29,7 +29,8 @@ Public Class ACWorkflowController
                                        ByRef strNextSiteGuid As String, ByRef strNextSiteName As String, _
                                        ByRef lBatchType As Integer, ByRef lErrorCode As Integer, ByRef strErrorText As String, _
                                        ByRef recordsetArray As Galtarix.AscentCapture.CaptureDataObjectsCom.IKdoRecordsetArray, _
-                                       ByVal reportingEditSession As IBatchEditSession)
+                                       ByVal reportingEditSession As IBatchEditSession, _
+                                       Optional ByVal oReserved1 As Object = Nothing, Optional ByVal oReserved2 As Object = Nothing, Optional ByVal oReserved3 As Object = Nothing)
 
         Dim bNextQueueAvailable As Boolean = False
         Dim strWorkflowAgentProgID As String
@@ -231,6 +232,25 @@ Public Class ACWorkflowController
                 strErrorText = strError
             End If
         End Try
+    End Sub
+
+    ''' <summary>The batch-level capture values of the batch being routed (name to value), as the caller built them.</summary>
+    Public Property CachedGaltarixValues As Object
+
+    ''' <summary>
+    ''' Runs the workflow agents when a batch is opened into the system (as the central site
+    ''' inserts an uploaded batch): the same run as InvokeWorkflowAgents_v3, without a process change.
+    ''' </summary>
+    Public Sub InvokeBatchOpen(ByRef oBatchDatabase As Galtarix.IKdoLib.KdoDatabase, ByVal lBatchID As Integer, _
+                               ByVal lCurrentProcess As Integer, ByVal bIsMonitoringEnabled As Boolean, _
+                               ByRef lNextState As Integer, ByRef lNextQueue As Integer, ByRef lNextProcess As Integer, _
+                               ByRef strNextSiteGuid As String, ByRef strNextSiteName As String, _
+                               ByRef lBatchType As Integer, ByRef lErrorCode As Integer, ByRef strErrorText As String, _
+                               ByRef recordsetArray As Galtarix.AscentCapture.CaptureDataObjectsCom.IKdoRecordsetArray, _
+                               ByVal reportingEditSession As IBatchEditSession, _
+                               Optional ByVal oReserved1 As Object = Nothing, Optional ByVal oReserved2 As Object = Nothing, Optional ByVal oReserved3 As Object = Nothing)
+        InvokeWorkflowAgents_v3(oBatchDatabase, lBatchID, False, lCurrentProcess, bIsMonitoringEnabled, lNextState, lNextQueue, lNextProcess, _
+                                strNextSiteGuid, strNextSiteName, lBatchType, lErrorCode, strErrorText, recordsetArray, reportingEditSession)
     End Sub
 
     ' Is it possible this batch advanced to NextState OR NewQueue = Completed(64?) Workflow in Job

@@ -246,7 +246,7 @@ Public Class ACWorkflowSites
                 ' We've reached the end of the implementation; so don't know how to find it; Log it as an Error.
                 ' For this to fail, then it is potentially a bug.
                 Err.Raise(WFAgentErrorValues.ErrWFAgentBadNextSite, THIS_FILE, _
-                          My.Resources.ResourceManager.GetString("str" & WFAgentErrorValues.ErrWFAgentBadNextSite.ToString))
+                          My.Resources.ResourceManager.GetString("str" & WFAgentErrorValues.ErrWFAgentBadNextSite.ToString("D")))
             End If
             ItemByGuid = oSiteObj
         End Get

@@ -184,7 +184,7 @@ Public Class ACWorkflowData
             ' The batch database came from Init and is only dropped here. The main database was
             ' opened by this class and is released as a COM object.
             m_oBatchDatabase = Nothing
-            If (m_oMainDatabase IsNot Nothing) Then
+            If (m_oMainDatabase IsNot Nothing) AndAlso Runtime.InteropServices.Marshal.IsComObject(m_oMainDatabase) Then
                 Runtime.InteropServices.Marshal.ReleaseComObject(m_oMainDatabase)
             End If
             m_oMainDatabase = Nothing
@@ -358,7 +358,7 @@ Public Class ACWorkflowData
                     ' -----------------------------------------------------------------------------------------
                     ' END SCR 29470
                     ' -----------------------------------------------------------------------------------------
-                    Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadNextModule.ToString)
+                    Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadNextModule.ToString("D"))
 
                     ' WFAgent: The next module is invalid.
                     Err.Raise(12003, THIS_FILE, sMsg)
@@ -576,7 +576,7 @@ Public Class ACWorkflowData
                 m_lBatchType = 1
             Catch ex As Exception
                 ' WFAgent: Failed to grant user '%s' to batch.
-                Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantUserToBatch.ToString)
+                Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantUserToBatch.ToString("D"))
                 sMsg = Replace(sMsg, "%s", user)
 
                 Err.Raise(12007, THIS_FILE, sMsg)
@@ -644,7 +644,7 @@ Public Class ACWorkflowData
                 m_lBatchType = 1
             Catch ex As Exception
                 ' WFAgent: Failed to grant group '%s' to batch.
-                Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantGroupToBatch.ToString)
+                Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantGroupToBatch.ToString("D"))
                 sMsg = Replace(sMsg, "%s", group)
 
                 Err.Raise(12008, THIS_FILE, sMsg)
@@ -685,7 +685,7 @@ Public Class ACWorkflowData
 
         Catch ex As Exception
             Dim message As String = Err.Description
-            Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailToSetAlternateSiteOverride.ToString)
+            Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailToSetAlternateSiteOverride.ToString("D"))
             sMsg = Replace(sMsg, "%s", message)
 
             Err.Raise(12009, THIS_FILE, sMsg)
@@ -737,7 +737,7 @@ Public Class ACWorkflowData
             End If
         Catch ex As Exception
             Dim sMsg As String
-            sMsg = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadPossibleCentralSite.ToString)
+            sMsg = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadPossibleCentralSite.ToString("D"))
             sMsg = Replace(sMsg, "%s", oSite.Name)
 
             Err.Raise(12010, , sMsg)

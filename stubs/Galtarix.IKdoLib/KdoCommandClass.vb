@@ -71,7 +71,8 @@ Public Class KdoCommandClass
 
     ''' <summary>The statements to run: the command text, or the statements of the named procedure.</summary>
     Private Function Statements() As List(Of String)
-        If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure Then Return New List(Of String)(New String() {m_strCommand})
+        ' A query command may name a query of the schema as well.
+        If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure AndAlso KfxSchemaClass.Default.Procedure(m_strCommand) Is Nothing Then Return New List(Of String)(New String() {m_strCommand})
         Dim oProcedure As KfxProcedureClass = DirectCast(KfxSchemaClass.Default.Procedure(m_strCommand), KfxProcedureClass)
         If oProcedure Is Nothing Then Throw New ArgumentException("The schema has no procedure " & m_strCommand & ".")
         Return oProcedure.Statements

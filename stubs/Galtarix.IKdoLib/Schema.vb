@@ -181,7 +181,10 @@ Public Class KfxTableClass
     Friend Function CreateDataTable() As DataTable
         Dim oTable As New DataTable(m_strName)
         For Each oField As KfxFieldClass In m_oFields
-            oTable.Columns.Add(oField.Name, oField.ClrType)
+            Dim oColumn As DataColumn = oTable.Columns.Add(oField.Name, oField.ClrType)
+            ' Auto numbers and defaults fill the columns that an INSERT leaves out.
+            oColumn.AutoIncrement = oField.IsAutoNumber
+            If oField.DefaultValue IsNot DBNull.Value Then oColumn.DefaultValue = oField.DefaultValue
         Next
         Dim oKey As List(Of KfxFieldClass) = KeyFields
         If oKey.Count > 0 Then
