@@ -259,12 +259,7 @@ Public Class Connector
                 'This make possible the serialization of more than 50 objects in the response as a response of ExecuteSearch.
                 mtomEncoderBindingElementFileNet.MaxReadPoolSize = Int32.MaxValue
                 mtomEncoderBindingElementFileNet.MaxWritePoolSize = Int32.MaxValue
-                Dim transport As TransportSecurityBindingElement = SecurityBindingElement.CreateUserNameOverTransportBindingElement()
-                transport.AllowInsecureTransport = True
-                transport.IncludeTimestamp = True
-                transport.EnableUnsecuredResponse = True
-
-                bindElements.Add(transport)
+                ' Mono's WCF has no message security: AddBoundaryBehavior writes the user name token instead.
                 bindElements.Add(mtomEncoderBindingElementFileNet)
                 bindElements.Add(httpsBinding)
             Else
@@ -280,12 +275,7 @@ Public Class Connector
                 'This make possible the serialization of more than 50 objects in the response as a response of ExecuteSearch.
                 mtomEncoderBindingElementFileNet.MaxReadPoolSize = Int32.MaxValue
                 mtomEncoderBindingElementFileNet.MaxWritePoolSize = Int32.MaxValue
-                Dim transport As TransportSecurityBindingElement = SecurityBindingElement.CreateUserNameOverTransportBindingElement()
-                transport.AllowInsecureTransport = True
-                transport.IncludeTimestamp = True
-                transport.EnableUnsecuredResponse = True
-
-                bindElements.Add(transport)
+                ' Mono's WCF has no message security: AddBoundaryBehavior writes the user name token instead.
                 bindElements.Add(mtomEncoderBindingElementFileNet)
                 bindElements.Add(httpBinding)
             End If

@@ -364,7 +364,7 @@ Public Class ActionEventHandler
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Image_Type", eImageType.ToString())
             Else
                 'Storing the Value as Tiff because that value is default value for Image_Type.
-                CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Image_Type", AC_IMAGE_TYPE.Tiff.ToString())
+                CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Image_Type", AC_IMAGE_TYPE.MTIFF_G4.ToString())
             End If
         End If
 
@@ -388,13 +388,7 @@ Public Class ActionEventHandler
         End If
         Dim crypto As New AscentDataCrypto(m_oSetupData)
 
-        If Utilities.IsEnhancedEncryption Then
-            ' The flag must be set before the Encrypt calls below so they use enhanced
-            ' encryption. It is also recorded in the custom properties.
-            crypto.EnhancedEncryption = True
-            CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, AscentDataCrypto.EnhancedEncryptionPropertyName, _
-                                                CStr(Utilities.IsEnhancedEncryption))
-        End If
+        ' AscentDataCrypto (029) has a single encryption mode, so no mode is recorded.
 
         strUserName = crypto.Encrypt(strUserName)
         strPassword = crypto.Encrypt(strPassword)

@@ -17,17 +17,15 @@ Public Class BackendForm
         m_oSetupForm = setupForm
 
         ' Initialize the FolderAttribute control.
-        m_oSetupForm.folderAttributes.Init(_setupData, False, False, True) ' No filename column.
-        m_oSetupForm.documentTAPLinks.Init(_setupData, False, False, True) ' No filename column.
+        m_oSetupForm.folderAttributes.Init(_setupData)
+        m_oSetupForm.documentTAPLinks.Init(_setupData)
 
         ' Set the column heading values.
         m_oSetupForm.folderAttributes.DestinationHeadingText = My.Resources.DestinationHeadingText
         m_oSetupForm.folderAttributes.SourceHeadingText = My.Resources.SourceHeadingText
-        m_oSetupForm.folderAttributes.SearchHeadingText = My.Resources.SearchHeadingText
 
         m_oSetupForm.documentTAPLinks.DestinationHeadingText = My.Resources.DestinationHeadingText
         m_oSetupForm.documentTAPLinks.SourceHeadingText = My.Resources.SourceHeadingText
-        m_oSetupForm.documentTAPLinks.SearchHeadingText = My.Resources.SearchHeadingText
         Me.m_oSetupData = _setupData
     End Sub
 #End Region
@@ -354,7 +352,7 @@ Public Class BackendForm
     End Sub
 
     Public Sub AddEmptyDocumentLinkRow(ByVal destination As TAPCommon.TAPControls.Destination)
-        m_oSetupForm.documentTAPLinks.AddRow(destination, String.Empty, False, True)
+        m_oSetupForm.documentTAPLinks.AddRow(destination, String.Empty)
     End Sub
 
     Public Sub UpdateDocumentLinkRow(ByVal destination As FileNetDestination)
@@ -632,55 +630,55 @@ Public Class BackendForm
         ' 12 in this order. SetImageType selects by that number.
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.MultipageTiffG4,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_MULTIPAGE_TIFF_G4,
+                             TAPLib.AC_IMAGE_TYPE.MTIFF_G4,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.MultipageTiffG3,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_MULTIPAGE_TIFF_G3,
+                             TAPLib.AC_IMAGE_TYPE.MTIFF_G31D,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.MultipageTiffG32D,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_MULTIPAGE_TIFF_G3_2D,
+                              TAPLib.AC_IMAGE_TYPE.MTIFF_G32D,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.MultipageTiffUncompressed,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_MULTIPAGE_TIFF_UNCOMPRESSED,
+                              TAPLib.AC_IMAGE_TYPE.MTIFF_RAW,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.MultipageTiffJPEG,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_MULTIPAGE_TIFF_JPEG,
+                             TAPLib.AC_IMAGE_TYPE.MTIFF_JPEG,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.TiffG4,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_TIFF_G4,
+                             TAPLib.AC_IMAGE_TYPE.TIFF_G4,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.TiffG3,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_TIFF_G3,
+                             TAPLib.AC_IMAGE_TYPE.TIFF_G31D,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.TiffUncompressed,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_TIFF_UNCOMPRESSED,
+                              TAPLib.AC_IMAGE_TYPE.TIFF_RAW,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.TiffG32D,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_TIFF_G3_2D,
+                              TAPLib.AC_IMAGE_TYPE.TIFF_G32D,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.TiffJPEGCompression,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_TIFF_JPEG,
+                              TAPLib.AC_IMAGE_TYPE.TIFF_JPEG,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.PCXPackBytes,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_PCX,
+                              TAPLib.AC_IMAGE_TYPE.PCX_PACKBYTES,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
              New ImageTypeDef(My.Resources.JPGJPEGCompression,
-                              TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_JPEG,
+                              TAPLib.AC_IMAGE_TYPE.JPG_JPEG,
                               Me.m_oSetupForm.imageTypeCombobox.Items.Count))
         Me.m_oSetupForm.imageTypeCombobox.Items.Add(
             New ImageTypeDef(My.Resources.GaltarixPDF,
-                             TAPLib.AC_IMAGE_TYPE.AC_IMAGE_TYPE_WINDOWS_PDF,
+                             TAPLib.AC_IMAGE_TYPE.GALTARIX_PDF,
                              Me.m_oSetupForm.imageTypeCombobox.Items.Count))
 
         ' The first entry, multipage TIFF G4, is the default selection.

@@ -14,8 +14,10 @@ Friend Class BrowseFoldersForm
     Inherits BaseForm
 
 #Region "Required Members"
-    ' Declare win API visible function
-    Private Declare Function EnableWindow Lib "user32" (ByVal hWnd As Integer, ByVal bEnable As Boolean) As Boolean
+    ' user32's EnableWindow, managed: Enabled already turns the tree and the form off and on, so this only reports success.
+    Private Function EnableWindow(ByVal hWnd As Integer, ByVal bEnable As Boolean) As Boolean
+        Return True
+    End Function
 #End Region
 
 #Region "Member Variables"
@@ -90,7 +92,7 @@ Friend Class BrowseFoldersForm
                 End If
             End If
         Catch exError As Exception
-            Logger.Log(exError.Message, True, Logger.TraceLevel.Normal)
+            Logger.Log(exError.Message, True, Logger.TraceLevel.Info)
         Finally
             ' Enable the treeView
             tvwWorkTree.Enabled = True
@@ -143,7 +145,7 @@ Friend Class BrowseFoldersForm
             Close()
 
         Catch exError As Exception
-            Logger.Log(exError.Message, False, Logger.TraceLevel.Normal)
+            Logger.Log(exError.Message, False, Logger.TraceLevel.Info)
         Finally
             ' Release our object references
             m_oBackend = Nothing

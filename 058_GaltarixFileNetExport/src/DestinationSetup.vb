@@ -1,6 +1,6 @@
 Imports Galtarix.FileNet.Connector
 Imports Galtarix.FileNet.ConnectorInterface
-Imports Galtarix.FileNet.ConnectorInterface.IBackendObjectClass
+Imports ObjectClassType = Galtarix.FileNet.ConnectorInterface.IBackendObjectClass.ObjectClassType
 Imports Galtarix.ReleaseLib
 Imports Galtarix.TAPCommon.TAPControls
 Imports Galtarix.TAPCommon.TAPLib

@@ -43,21 +43,21 @@ Public Class DocumentHandler
                 ' An empty document is rejected before anything is copied to the working
                 ' directory.
                 If (.ImageFiles.Count = 0) Then
-                    Logger.Log(My.Resources.NoPagesToRelease, False, Logger.TraceLevel.TRACE_ERROR)
+                    Logger.Log(My.Resources.NoPagesToRelease, False, Logger.TraceLevel.Error)
                     .SendMessage(My.Resources.NoPagesToRelease, 0, GaltarixRel.KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                     Return False
                 End If
 
                 bUseOriginalFileNames = .UseOriginalFileNames
 
-                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.DOCUMENT_DOCKEY Then
+                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.PDF Then
                     .CopyGaltarixPDFFileToPath(strTempWorkingDirectory)
                     ' For example, a document ID of 255 gives "000000FF" plus the image extension.
                     strKfxPDfFullPath = strTempWorkingDirectory & "\" & PadFileName(Hex(releaseDataNet.UniqueDocumentID)) & "." & GeneralUtil.GetImageExtension(imageType)
                     ' A missing combined PDF is an error only if at least one page is an image. A
                     ' document holding only non-image files still passes.
                     If File.Exists(strKfxPDfFullPath) = False And DocumentContainsImages(releaseDataNet) Then
-                        Logger.Log(My.Resources.GaltarixPdfFileNotExist, False, Logger.TraceLevel.TRACE_ERROR)
+                        Logger.Log(My.Resources.GaltarixPdfFileNotExist, False, Logger.TraceLevel.Error)
                         .SendMessage(My.Resources.GaltarixPdfFileNotExist, 0, GaltarixRel.KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                         Return False
                     End If
@@ -70,7 +70,7 @@ Public Class DocumentHandler
 
                 ' In this mode every image page becomes its own part. In any other mode the whole
                 ' document yields a single image part.
-                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.DOCUMENT_IMAGE_ONLY Then
+                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.SINGLE_PAGE Then
 
                     bIsPdfDocument = True
 
@@ -86,7 +86,7 @@ Public Class DocumentHandler
                         If (bInCaptureImageReleased = False) Then
 
                             If (bIsPdfDocument = False) Then
-                                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.DOCUMENT_DOCKEY Then
+                                If GeneralUtil.GetDocumentType(imageType) = TAPConstants.DocumentStructure.PDF Then
                                     If String.IsNullOrEmpty(strKfxPDfFullPath) = False Then
                                         strImageFileIn = strKfxPDfFullPath
                                     Else
@@ -213,7 +213,7 @@ Public Class DocumentHandler
                         ' OCR selected with no text files is an error only when the document has
                         ' image pages.
                         If bIsOcrChecked And DocumentContainsImages(releaseDataNet) Then
-                            Logger.Log(My.Resources.MissingOcrFile, 0, False, Logger.TraceLevel.TRACE_ERROR)
+                            Logger.Log(My.Resources.MissingOcrFile, 0, False, Logger.TraceLevel.Error)
                             .SendMessage(My.Resources.MissingOcrFile, 0, GaltarixRel.KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                             Return False
                         End If
@@ -227,7 +227,7 @@ Public Class DocumentHandler
             Return True
 
         Catch ex As Exception
-            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.Error)
             releaseDataNet.SendMessage(ex.Message, 0, GaltarixRel.KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Return False
 
@@ -250,7 +250,7 @@ Public Class DocumentHandler
             Next nPage
 
         Catch ex As Exception
-            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.Error)
             Throw ex
 
         End Try
@@ -279,7 +279,7 @@ Public Class DocumentHandler
 
                 If bNonImageFilesExist Then
 
-                    releaseDataNet.ImageFiles.Copy(strTempWorkingDirectory, AC_IMAGE_TYPE.IMAGE_TYPE_INDEXED_TIFF)
+                    releaseDataNet.ImageFiles.Copy(strTempWorkingDirectory, AC_IMAGE_TYPE.MTIFF_G4)
                     ' The copy also writes a TIFF under the padded document ID. That TIFF is
                     ' removed so it never becomes a part.
                     Dim strPdfNameInHex As String = PadFileName(Hex(releaseDataNet.UniqueDocumentID)) & ".TIF"
@@ -290,7 +290,7 @@ Public Class DocumentHandler
             End With
 
         Catch ex As Exception
-            Logger.Log(ex.Message, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
             Throw
 
         End Try
@@ -317,7 +317,7 @@ Public Class DocumentHandler
             End With
 
         Catch ex As Exception
-            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.Error)
             Throw ex
 
         End Try

@@ -507,7 +507,7 @@ Public Class FolderAttributesController
                 .Select(Of FileNetDestination)(Function(f) New FileNetDestination() With {.ID = f.SymbolicName, _
                    .DisplayName = f.DisplayName, .Type = f.DataType, .Required = f.Required})).ToList
             For ii As Integer = 0 To aDestinations.Count - 1
-                m_tplLinksControl.AddRow(aDestinations(ii), New Source With {.Text = m_oFolderDefinitionData.Links(ii)}, False, True)
+                m_tplLinksControl.AddRow(aDestinations(ii), New Source With {.SourceName = m_oFolderDefinitionData.Links(ii), .SourceType = Galtarix.ReleaseLib.KfxLinkSourceType.KFX_REL_TEXTCONSTANT})
             Next
         Else
             ' With no data the combo is left disabled, without restoring its earlier state,

@@ -103,7 +103,7 @@ Partial Public Class Release
         ' message. Trim drops the trailing space in the log entry only.
         strErrorMessage = String.Format(My.Resources.NotAbleToLogin, m_oLogin.SiteUrl) & " " & strErrorMessage
 
-        Logger.Log(strErrorMessage.Trim, 0, False, Logger.TraceLevel.TRACE_ERROR)
+        Logger.Log(strErrorMessage.Trim, 0, False, Logger.TraceLevel.Error)
         m_oReleaseData.SendMessage(strErrorMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class Release
                 strTempFolder = CreateReleaseWorkingFolder()
             Catch uae As UnauthorizedAccessException
                 Dim strMessage As String = String.Format(My.Resources.ReleaseWorkingDirectoryCannotAccess, m_oReleaseData.ImageFilePath)
-                Logger.Log(strMessage, False, Logger.TraceLevel.TRACE_ERROR)
+                Logger.Log(strMessage, False, Logger.TraceLevel.Error)
                 m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                 Return KfxReturnValue.KFX_REL_ERROR
             End Try
@@ -221,7 +221,7 @@ Partial Public Class Release
                 functionReturnValue = KfxReturnValue.KFX_REL_ERROR
             End If
         Catch ex As Exception
-            Logger.Log(ex.ToString, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
             m_oReleaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             functionReturnValue = KfxReturnValue.KFX_REL_ERROR
         Finally
@@ -293,8 +293,8 @@ Partial Public Class Release
                     strMessage = ex.Message
             End Select
 
-            Logger.Log(strMessage, 0, False, Logger.TraceLevel.TRACE_ERROR)
-            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(strMessage, 0, False, Logger.TraceLevel.Error)
+            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.Error)
             m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
         End Try
 
@@ -442,7 +442,7 @@ Partial Public Class Release
                             AddBackendValue(oMetaData, oFolderProperty, strBackendValue)
                         Else
                             Dim _strMessage As String = String.Format(My.Resources.FolderPropertyMissing, oResult.FolderDestination.Name)
-                            Logger.Log(_strMessage, 0, False, Logger.TraceLevel.TRACE_ERROR)
+                            Logger.Log(_strMessage, 0, False, Logger.TraceLevel.Error)
                             m_oReleaseData.SendMessage(_strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
 
                             Return False
@@ -453,7 +453,7 @@ Partial Public Class Release
                     'Create Folder if not found 
 
                     If String.IsNullOrEmpty(oBEFolder.Name) Then
-                        Logger.Log(My.Resources.MissingFolderName, 0, False, Logger.TraceLevel.TRACE_ERROR)
+                        Logger.Log(My.Resources.MissingFolderName, 0, False, Logger.TraceLevel.Error)
                         m_oReleaseData.SendMessage(My.Resources.MissingFolderName, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                         Return False
                     Else
@@ -502,8 +502,8 @@ Partial Public Class Release
                     strMessage = ex.Message
             End Select
 
-            Logger.Log(strMessage, 0, False, Logger.TraceLevel.TRACE_ERROR)
-            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(strMessage, 0, False, Logger.TraceLevel.Error)
+            Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.Error)
             m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Return False
         End Try
@@ -526,7 +526,7 @@ Partial Public Class Release
                     AddBackendValue(oMetaData, oDocumentProperty, oResult.Value, oResult.Destination)
                 Else
                     Dim strMessage As String = String.Format(My.Resources.DocPropMissing, oResult.Destination.Name)
-                    Logger.Log(strMessage, 0, False, Logger.TraceLevel.TRACE_ERROR)
+                    Logger.Log(strMessage, 0, False, Logger.TraceLevel.Error)
                     m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                     Return False
                 End If
@@ -534,7 +534,7 @@ Partial Public Class Release
 
             Return True
         Catch ex As Exception
-            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, 0, False, Logger.TraceLevel.Error)
             m_oReleaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
         End Try
 
@@ -576,7 +576,7 @@ Partial Public Class Release
                 m_oDocClass = m_oConnector.GetObjectClassByName(strDocClass, IBackendObjectClass.ObjectClassType.DocumentClass)
                 If m_oDocClass Is Nothing Then
                     Dim strMessage As String = String.Format(My.Resources.DocObjectClassNotFound, strDocClass)
-                    Logger.Log(strMessage, False, Logger.TraceLevel.TRACE_ERROR)
+                    Logger.Log(strMessage, False, Logger.TraceLevel.Error)
                     m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
                     Return False
                 End If
@@ -598,10 +598,10 @@ Partial Public Class Release
         Catch ex As Exception
             If TypeOf (ex) Is IObjectStoreNotFoundException OrElse TypeOf (ex) Is INoAccessToObjectStoreException Then
                 Dim strMessage As String = String.Format(My.Resources.UserNoPermissionObjStore, m_oCrypto.Decrypt(m_oLogin.Username), m_strObjectStore)
-                Logger.Log(strMessage, 0, False, Logger.TraceLevel.TRACE_ERROR)
+                Logger.Log(strMessage, 0, False, Logger.TraceLevel.Error)
                 m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Else
-                Logger.Log(ex.Message, False, Logger.TraceLevel.TRACE_ERROR)
+                Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
                 m_oReleaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             End If
         End Try
@@ -643,7 +643,7 @@ Partial Public Class Release
                 metaData.Add(metaDataValue)
             End If
         Catch ex As Exception
-            Logger.Log(ex.Message, True, Logger.TraceLevel.TRACE_ERROR)
+            Logger.Log(ex.Message, True, Logger.TraceLevel.Error)
             Throw ex
         End Try
     End Sub
@@ -665,18 +665,11 @@ Partial Public Class Release
         Catch ex As Exception
             ' A failed cleanup is only logged as a warning and does not change the release
             ' result.
-            Logger.Log(ex.Message, False, Logger.TraceLevel.TRACE_WARNING)
+            Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
         End Try
     End Sub
 
     Private Sub isEnhancedEncryptoForDecryption()
-        Dim customProperties As CustomPropertiesAdapter = m_oReleaseData.CustomProperties
-        Dim enhanceEncryptionFlag = CustomPropsUtil.ReadCustomProperty(customProperties, AscentDataCrypto.EnhancedEncryptionPropertyName)
-
-        If enhanceEncryptionFlag = "True" Then
-            m_oCrypto.EnhancedEncryption = True
-        Else
-            m_oCrypto.EnhancedEncryption = False
-        End If
+        ' AscentDataCrypto (029) has a single encryption mode, so there is no mode to choose.
     End Sub
 End Class

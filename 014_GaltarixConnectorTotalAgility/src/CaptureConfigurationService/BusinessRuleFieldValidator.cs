@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
+    using FieldValidator = Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldValidator;
     using System.Runtime.Serialization;
     using System;
     
@@ -8,7 +9,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.Runtime.Serialization.DataContractAttribute(Name="BusinessRuleFieldValidator", Namespace="http://www.galtarix.com/agility/services/sdk")]
-    public partial class BusinessRuleFieldValidator : Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldValidator {
+    public partial class BusinessRuleFieldValidator : Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldValidator {
         
         private Galtarix.Connector.TotalAgility.CaptureConfigurationService.BusinessRuleIdentity BusinessRulesField;
         

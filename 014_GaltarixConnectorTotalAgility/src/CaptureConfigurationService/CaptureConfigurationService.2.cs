@@ -1,4 +1,10 @@
 namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using FieldFormatter = Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldFormatter;
+    using FuzzyDatabaseIdentity = Galtarix.Connector.TotalAgility.CaptureDocumentService.FuzzyDatabaseIdentity;
+    using PdfGenerationProfileIdentity = Galtarix.Connector.TotalAgility.ProcessService.PdfGenerationProfileIdentity;
+    using ScanVrsProfile = Galtarix.Connector.TotalAgility.ProcessService.ScanVrsProfile;
+    using SeparationProfileIdentity = Galtarix.Connector.TotalAgility.ProcessService.SeparationProfileIdentity;
     using System.Runtime.Serialization;
     using System;
     

@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
+    using Validator = Galtarix.Connector.TotalAgility.CaptureDocumentService.Validator;
     using System.Runtime.Serialization;
     using System;
     
@@ -9,6 +10,6 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.Runtime.Serialization.DataContractAttribute(Name="DocumentValidator", Namespace="http://www.galtarix.com/agility/services/sdk")]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(Galtarix.Connector.TotalAgility.CaptureConfigurationService.BusinessRuleDocumentValidator))]
-    public partial class DocumentValidator : Galtarix.Connector.TotalAgility.CaptureConfigurationService.Validator {
+    public partial class DocumentValidator : Galtarix.Connector.TotalAgility.CaptureDocumentService.Validator {
     }
 }

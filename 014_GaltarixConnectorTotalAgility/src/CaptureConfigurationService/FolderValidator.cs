@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
+    using Validator = Galtarix.Connector.TotalAgility.CaptureDocumentService.Validator;
     using System.Runtime.Serialization;
     using System;
     
@@ -10,7 +11,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
     [System.Runtime.Serialization.DataContractAttribute(Name="FolderValidator", Namespace="http://www.galtarix.com/agility/services/sdk")]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(Galtarix.Connector.TotalAgility.CaptureConfigurationService.BusinessRuleFolderValidator))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(Galtarix.Connector.TotalAgility.CaptureConfigurationService.FolderStandardValidator))]
-    public partial class FolderValidator : Galtarix.Connector.TotalAgility.CaptureConfigurationService.Validator {
+    public partial class FolderValidator : Galtarix.Connector.TotalAgility.CaptureDocumentService.Validator {
         
         private short FolderValidatorTypeField;
         

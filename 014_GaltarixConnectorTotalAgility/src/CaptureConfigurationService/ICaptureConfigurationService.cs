@@ -1,4 +1,10 @@
 namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using FieldFormatter = Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldFormatter;
+    using FuzzyDatabaseIdentity = Galtarix.Connector.TotalAgility.CaptureDocumentService.FuzzyDatabaseIdentity;
+    using PdfGenerationProfileIdentity = Galtarix.Connector.TotalAgility.ProcessService.PdfGenerationProfileIdentity;
+    using ScanVrsProfile = Galtarix.Connector.TotalAgility.ProcessService.ScanVrsProfile;
+    using SeparationProfileIdentity = Galtarix.Connector.TotalAgility.ProcessService.SeparationProfileIdentity;
     [System.ServiceModel.ServiceContractAttribute(Namespace="http://www.galtarix.com/agility/services/sdk", ConfigurationName="CaptureConfigurationService.ICaptureConfigurationService")]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public interface ICaptureConfigurationService {
@@ -202,17 +208,17 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetScanVrsPr" +
             "ofile", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetScanVrsProfileRe" +
             "sponse")]
-        Galtarix.Connector.TotalAgility.CaptureConfigurationService.ScanVrsProfile GetScanVrsProfile(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.ScanVrsProfileIdentity profileIdentity);
+        Galtarix.Connector.TotalAgility.ProcessService.ScanVrsProfile GetScanVrsProfile(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.ScanVrsProfileIdentity profileIdentity);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/IsSeparati" +
             "onProfileInUse", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/IsSeparatio" +
             "nProfileInUseResponse")]
-        bool IsSeparationProfileInUse(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.SeparationProfileIdentity separationProfile);
+        bool IsSeparationProfileInUse(string sessionId, Galtarix.Connector.TotalAgility.ProcessService.SeparationProfileIdentity separationProfile);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/IsPdfGener" +
             "ationProfileInUse", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/IsPdfGenerati" +
             "onProfileInUseResponse")]
-        bool IsPdfGenerationProfileInUse(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.PdfGenerationProfileIdentity pdfGenerationProfile);
+        bool IsPdfGenerationProfileInUse(string sessionId, Galtarix.Connector.TotalAgility.ProcessService.PdfGenerationProfileIdentity pdfGenerationProfile);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetDocument" +
             "Group" +
@@ -240,17 +246,17 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/AddFieldFor" +
             "matter", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/AddFieldFormatter" +
             "Response")]
-        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatterIdentity AddFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatter fieldFormatter);
+        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatterIdentity AddFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldFormatter fieldFormatter);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFieldFor" +
             "matter", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFieldFormatte" +
             "rResponse")]
-        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatter GetFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatterIdentity formatterIdentity);
+        Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldFormatter GetFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatterIdentity formatterIdentity);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/UpdateField" +
             "Formatter", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/UpdateFieldForm" +
             "atterResponse")]
-        void UpdateFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.FieldFormatter fieldFormatter, bool overwrite);
+        void UpdateFieldFormatter(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.FieldFormatter fieldFormatter, bool overwrite);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/DeleteFiel" +
             "dFormatter", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/DeleteFieldFo" +
@@ -260,7 +266,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFieldFor" +
             "matters", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFieldFormatte" +
             "rsResponse")]
-        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FormatterSummaryCollection GetFieldFormatters(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.CategoryIdentity category);
+        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FormatterSummaryCollection GetFieldFormatters(string sessionId, Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity category);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFuzzyDat" +
             "abasesForDocumentType", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFuzzyData" +
@@ -270,7 +276,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureConfigurationService {
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFuzzyDat" +
             "abaseForDocumentType", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/GetFuzzyDataba" +
             "seForDocumentTypeResponse")]
-        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FuzzyDatabase GetFuzzyDatabaseForDocumentType(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.DocumentTypeIdentity documentType, Galtarix.Connector.TotalAgility.CaptureConfigurationService.FuzzyDatabaseIdentity fuzzyDatabase);
+        Galtarix.Connector.TotalAgility.CaptureConfigurationService.FuzzyDatabase GetFuzzyDatabaseForDocumentType(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.DocumentTypeIdentity documentType, Galtarix.Connector.TotalAgility.CaptureDocumentService.FuzzyDatabaseIdentity fuzzyDatabase);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/UpdateDocum" +
             "entTypeForms", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureConfigurationService/UpdateDocumentT" +

@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using StringCollection = Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection;
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public partial class CaptureDocumentServiceClient : System.ServiceModel.ClientBase<ICaptureDocumentService>, ICaptureDocumentService {

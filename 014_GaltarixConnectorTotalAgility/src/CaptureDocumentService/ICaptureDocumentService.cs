@@ -1,6 +1,8 @@
 #pragma warning disable 1591
 
 namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using StringCollection = Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection;
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     [System.ServiceModel.ServiceContractAttribute(Namespace="http://www.galtarix.com/agility/services/sdk", ConfigurationName="CaptureDocumentService.ICaptureDocumentService")]
     public interface ICaptureDocumentService {
@@ -108,7 +110,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/DeleteDocumentsCustomEx" +
             "ceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common.Err" +
             "orHandling")]
-        Galtarix.Connector.TotalAgility.CaptureDocumentService.DeletionResult DeleteDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, bool ignoreError);
+        Galtarix.Connector.TotalAgility.CaptureDocumentService.DeletionResult DeleteDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, bool ignoreError);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/SplitDocument", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/SplitDocumen" +
             "tResponse")]
@@ -138,7 +140,6 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
             "Handling")]
         void DeletePages(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, string documentId, Galtarix.Connector.TotalAgility.CaptureDocumentService.PageIndexCollection pageIndexes);
 
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SimpleField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupItemCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Folder))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldContainer))]
@@ -151,21 +152,17 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentImage))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(StringCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LockedItem))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageIndexCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageIndex))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FormattingResult))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LockedItemIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SplitDocumentInfoCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ReviewValidationResult))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RowIndexCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SplitDocumentInfo))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RejectedPages))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeField2Collection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeField2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldSystemProperties))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCell2Collection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RowIndex))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldValue))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCell2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSystemProperties))]
@@ -179,7 +176,6 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldValueCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidationResultCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FuzzyDatabaseIdentity))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentDataInput))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SearchQuery))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SearchResult))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FuzzyDatabaseFieldMappingCollection))]
@@ -197,8 +193,6 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FuzzyRecordItem))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSortResult))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSummaryCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageImageDataCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableRowCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSummary))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternativeCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageData2Collection))]
@@ -206,41 +200,26 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldFormatter))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternative))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternative2Collection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternative2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldIdentityCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderStandardValidator))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSourceFile))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CategoryIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentTypeIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternativesCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives2Collection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidationResult))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BusinessRuleFormatter))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(AmountFormatter))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ResourceIdentity))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableRow))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCellCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCell))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Document))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Page))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureAnnotationCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureAnnotation))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ReportingData))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ClassificationGroupIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentFieldValueCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentFieldValue))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderFieldValueCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BarcodeCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Barcode))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(WordCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderFieldValue))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Word))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentTypeSummary))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DeletionResult))]
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/SetDocumentFieldStatus", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/SetDocumentFie" +
             "ldStatusResponse")]
@@ -271,11 +250,9 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BusinessRuleValidatorInput))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldIdentity))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidatorIdentityCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderTypeIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(VerificationSettings))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupItem))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(TableField))]
@@ -292,21 +269,9 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldIdentity))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableRow))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCellCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableCell))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Document))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Page))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureAnnotationCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureAnnotation))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldIdentityCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Barcode))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(WordCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Word))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentTypeSummary))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ClassificationGroupIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderTypeIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeFieldCollection))]
@@ -314,19 +279,15 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(StringCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentImage))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageIndexCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageIndex))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentDataInputCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentDataInput))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageDataCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageData))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageImageDataCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageImageData))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentIdentityCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentSourceFile))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CategoryIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RowIndexCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RowIndex))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageData2Collection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(PageData2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldFormatter))]
@@ -355,20 +316,15 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternativeCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternative))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(Validator))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternative2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldIdentityCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternativesCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives2Collection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldAlternatives2))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(TableFieldIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(JobIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidatorIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LockedItemCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LockedItem))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LockedItemIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SplitDocumentInfoCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SplitDocumentInfo))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BusinessRuleFieldValidator))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldValidator))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RegularExpressionValidator))]
@@ -382,7 +338,6 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(System.Drawing.Size))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(string[]))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(System.ServiceModel.ExceptionDetail))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeTableRowCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BarcodeCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RejectedPages))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(RuntimeField2Collection))]
@@ -410,14 +365,11 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(BusinessRuleValidatorInput))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FieldIdentity))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidatorIdentityCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(VerificationSettings))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupItem))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(TableField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(CaptureFieldCollection))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(LookupItemCollection))]
-        [System.ServiceModel.ServiceKnownTypeAttribute(typeof(SimpleField))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(FolderStandardValidator))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(DocumentTypeIdentity))]
         [System.ServiceModel.ServiceKnownTypeAttribute(typeof(ValidationResult))]
@@ -492,7 +444,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/CreateFolderCustomEx" +
             "ceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common.Err" +
             "orHandling")]
-        string CreateFolder(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, string parentId, Galtarix.Connector.TotalAgility.CaptureDocumentService.RuntimeFieldCollection runtimeFields, int insertIndex, Galtarix.Connector.TotalAgility.CaptureDocumentService.CategoryIdentity folderTypeCategory, Galtarix.Connector.TotalAgility.CaptureDocumentService.FolderTypeIdentity folderTypeIdentity);
+        string CreateFolder(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, string parentId, Galtarix.Connector.TotalAgility.CaptureDocumentService.RuntimeFieldCollection runtimeFields, int insertIndex, Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity folderTypeCategory, Galtarix.Connector.TotalAgility.CaptureDocumentService.FolderTypeIdentity folderTypeIdentity);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UpdateFolderFieldValue", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/Updat" +
             "eFolderFieldValueResponse")]
@@ -734,21 +686,21 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/MergeDocumentsCustomE" +
             "xceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common.Err" +
             "orHandling")]
-        void MergeDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection documentIds);
+        void MergeDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection documentIds);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectDocuments", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectDocum" +
             "entsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectDocumentsCustomE" +
             "xceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common.Err" +
             "orHandling")]
-        void RejectDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, string reason);
+        void RejectDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData, string reason);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UnrejectDocuments", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UnrejectDo" +
             "cumentsResponse")]
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UnrejectDocumentsCus" +
             "tomExceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common." +
             "ErrorHandling")]
-        void UnrejectDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData);
+        void UnrejectDocuments(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection documentIds, Galtarix.Connector.TotalAgility.CaptureDocumentService.ReportingData reportingData);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UpdateDocumentTypeWithConfi" +
             "dence", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UpdateDocumentTypeWithConfid" +
@@ -785,7 +737,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/UpdateDocumentsProcessingComp" +
             "letedCustomExceptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integratio" +
             "n.Common.ErrorHandling")]
-        void UpdateDocumentsProcessingCompleted(string sessionId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection documentIds);
+        void UpdateDocumentsProcessingCompleted(string sessionId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection documentIds);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectDocument", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectDocume" +
             "ntResponse")]
@@ -796,7 +748,7 @@ namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
         [System.ServiceModel.FaultContractAttribute(typeof(CustomExceptionDetail), Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/CopyDocumentCustomExc" +
             "eptionDetailFault", Name="CustomExceptionDetail", Namespace="http://schemas.datacontract.org/2004/07/Agility.Server.Integration.Common.Erro" +
             "rHandling")]
-        string CopyDocument(string sessionId, string sourceDocumentId, string targetDocumentId, Galtarix.Connector.TotalAgility.CaptureDocumentService.StringCollection fieldNames, short copyDocumentOptions);
+        string CopyDocument(string sessionId, string sourceDocumentId, string targetDocumentId, Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection fieldNames, short copyDocumentOptions);
         
         [System.ServiceModel.OperationContractAttribute(Action="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectPages", ReplyAction="http://www.galtarix.com/agility/services/sdk/ICaptureDocumentService/RejectPages" +
             "Response")]

@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.CaptureDocumentService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using StringCollection = Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection;
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
     [System.Runtime.Serialization.DataContractAttribute(Name="FieldFormatter", Namespace="http://www.galtarix.com/agility/services/sdk")]

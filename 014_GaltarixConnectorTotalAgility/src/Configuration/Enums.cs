@@ -6,7 +6,8 @@ namespace Galtarix.Connector.TotalAgility.Configuration
         /// Zero, so default(OutputDataType) is PDF.
         /// </summary>
         PDF = 0,
-        Image
+        Image,
+        XmlFile
     }
 
     public enum TAJobType
@@ -16,7 +17,8 @@ namespace Galtarix.Connector.TotalAgility.Configuration
         /// </summary>
         Process = 0,
         Case,
-        CaseFragment
+        CaseFragment,
+        BusinessAdmin
     }
 
     public enum DuplicateNameHandling
@@ -31,5 +33,17 @@ namespace Galtarix.Connector.TotalAgility.Configuration
         Standard,
         Decimal,
         Custom
+    }
+
+    /// <summary>
+    /// Variable type codes of the TA process variables that the setup dialog treats apart.
+    /// </summary>
+    public enum ETAVariableType
+    {
+        ComplexList = 8204,
+        ComplexGrid = 8205,
+        Group = 8206,
+        TADocument = 32760,
+        StructuredTADocument = 32758
     }
 }

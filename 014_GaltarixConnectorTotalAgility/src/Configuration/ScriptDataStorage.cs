@@ -4,6 +4,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Galtarix.Connector.TotalAgility.Diagnostics;
+using Logger = Galtarix.Connector.TotalAgility.Diagnostics.Logger;
 using Galtarix.Connector.TotalAgility.Extensions;
 using Galtarix.Connector.TotalAgility.Properties;
 using Galtarix.Connector.TotalAgility.Runtime;
@@ -83,7 +84,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
             if (setupData == null) throw new ArgumentNullException("setupData");
 
             SetupDataAdapter = new SetupDataAdapterWrapper(setupData);
-            LoadCustomProperties(SetupDataAdapter.ICustomPropertiesNet);
+            LoadCustomProperties(SetupDataAdapter.CustomProperties);
         }
 
         /// <summary>
@@ -94,7 +95,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
             if (releaseData == null) throw new ArgumentNullException("releaseData");
 
             ReleaseDataAdapter = new ReleaseDataAdapter(releaseData);
-            LoadCustomProperties(ReleaseDataAdapter.ICustomPropertiesNet);
+            LoadCustomProperties(ReleaseDataAdapter.CustomProperties);
         }
 
         public virtual IEnumerable<string> DeletedFields
@@ -142,7 +143,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
             if (string.IsNullOrEmpty(url) && SetupDataAdapter != null)
             {
                 // Use "PDF" by default
-                imageFormatType = (long) AC_IMAGE_TYPE.AC_IMAGE_PDF;
+                imageFormatType = (long) AC_IMAGE_TYPE.PDF;
             }
 
             var configData = new ConfigurationData
@@ -308,7 +309,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
                 return null;
             }
 
-            foreach (var vField in (IIndexFields)SetupDataAdapter.IReleaseSetupData.IndexFields)
+            foreach (var vField in (IndexFields)SetupDataAdapter.IReleaseSetupData.IndexFields)
             {
                 var field = vField as IndexField;
                 if (field != null && string.Equals(fieldName, field.Name, StringComparison.OrdinalIgnoreCase))
@@ -382,8 +383,8 @@ namespace Galtarix.Connector.TotalAgility.Configuration
                 }
 
                 Logger.LogInfo("Remove link: {0} <- {1}, {2}", link.Destination, link.KCValue, link.LinkType);
-                object destination = link.Destination;
-                SetupDataAdapter.IReleaseSetupData.Links.Remove(ref destination);
+                object destination = ReleaseDataHelper.GetLinkDestination(link);
+                SetupDataAdapter.IReleaseSetupData.Links.Remove(destination);
             }
         }
 
@@ -396,11 +397,11 @@ namespace Galtarix.Connector.TotalAgility.Configuration
                 // SaveLinksData writes the new name.
                 var newLinkValue = link.KCValue.Replace(linkedOldFieldName, linkedNewFieldName);
                 Logger.LogInfo("Replacing link {0} <- {1} by {0} <- {2}", link.Destination, link.KCValue, newLinkValue);
-                object destination = link.Destination;
+                object destination = ReleaseDataHelper.GetLinkDestination(link);
                 // The stored link is removed and added again under the same destination, because
                 // its value cannot be edited in place.
-                SetupDataAdapter.IReleaseSetupData.Links.Remove(ref destination);
-                SetupDataAdapter.IReleaseSetupData.Links.Add(newLinkValue, link.LinkType, link.Destination);
+                SetupDataAdapter.IReleaseSetupData.Links.Remove(destination);
+                SetupDataAdapter.IReleaseSetupData.Links.Add(newLinkValue, link.LinkType, ReleaseDataHelper.GetLinkDestination(link));
                 link.RenameKCValue(newLinkValue);
             }
         }
@@ -510,7 +511,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
                 // All properties are cleared first so that only the dictionary contents remain.
                 // Keys this class does not know survive, because the dictionary was filled from
                 // every stored property.
-                SetupDataAdapter.ICustomPropertiesNet.RemoveAll();
+                SetupDataAdapter.CustomProperties.RemoveAll();
 
                 foreach (var kvp in _customProperties)
                 {
@@ -522,7 +523,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
                     }
 
                     Logger.LogInfo("{0} = {1}", kvp.Key, value);
-                    SetupDataAdapter.ICustomPropertiesNet.Add(kvp.Key, kvp.Value);
+                    SetupDataAdapter.CustomProperties.Add(kvp.Key, kvp.Value);
                 }
 
                 ApplyData();

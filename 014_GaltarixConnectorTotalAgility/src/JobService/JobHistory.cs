@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.JobService {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
     /// <summary>
     /// One history entry for a job step, as exchanged with the job service. The contract name and
     /// namespace must match the service's schema. If either changes, the service's elements no

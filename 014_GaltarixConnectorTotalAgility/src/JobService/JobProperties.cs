@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.JobService {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
     using System;
 
 

@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.JobService {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
     using System.Runtime.Serialization;
     using System;
     
@@ -28,7 +29,7 @@ namespace Galtarix.Connector.TotalAgility.JobService {
         
         private System.Nullable<System.DateTime> FinishTimeToField;
         
-        private Galtarix.Connector.TotalAgility.JobService.ResourceIdentity CreatorField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity CreatorField;
         
         private bool IsWorkerResourceField;
         
@@ -54,7 +55,7 @@ namespace Galtarix.Connector.TotalAgility.JobService {
         
         private Galtarix.Connector.TotalAgility.JobService.FieldFilter FieldFilterField;
         
-        private Galtarix.Connector.TotalAgility.JobService.ResourceIdentity JobOwnerField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity JobOwnerField;
         
         private string JobStateField;
         
@@ -192,7 +193,7 @@ namespace Galtarix.Connector.TotalAgility.JobService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=7)]
-        public Galtarix.Connector.TotalAgility.JobService.ResourceIdentity Creator {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity Creator {
             get {
                 return this.CreatorField;
             }
@@ -361,7 +362,7 @@ namespace Galtarix.Connector.TotalAgility.JobService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=20)]
-        public Galtarix.Connector.TotalAgility.JobService.ResourceIdentity JobOwner {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity JobOwner {
             get {
                 return this.JobOwnerField;
             }

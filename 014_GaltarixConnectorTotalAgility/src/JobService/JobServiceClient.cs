@@ -1,5 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.JobService
 {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using RoleIdentity = Galtarix.Connector.TotalAgility.ProcessService.RoleIdentity;
     /// <summary>
     /// Generated JobService client.
     /// </summary>

@@ -1,14 +1,13 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CSharpScriptActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobOwnerActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(DataAccessActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(XmlActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(WebServiceActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(DesignActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScanCaptureActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ExtractionCaptureActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(DocumentReviewCaptureActivity))]
@@ -23,10 +22,6 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(SleepActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScriptActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ResourceInfoActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CreateSubJobActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CreateNewJobActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(OrdinaryActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableInfoActivity))]
     [System.Runtime.Serialization.DataContractAttribute(Name="ActivityNode", Namespace="http://www.galtarix.com/agility/services/sdk")]
     public class ActivityNode : Node
     {

@@ -1,5 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]

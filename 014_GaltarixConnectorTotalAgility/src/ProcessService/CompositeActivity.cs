@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     using System.Runtime.Serialization;
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]

@@ -5,6 +5,7 @@ using System.Runtime.Serialization;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ClassificationGroupIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity;
 	[Serializable]
 	[DebuggerStepThrough]
 	[GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]

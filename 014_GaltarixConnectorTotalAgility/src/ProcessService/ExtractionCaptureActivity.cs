@@ -5,6 +5,8 @@ using System.Runtime.Serialization;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
 	[Serializable]
 	[DebuggerStepThrough]
 	[DataContractAttribute(Name = "ExtractionCaptureActivity", Namespace = "http://www.galtarix.com/agility/services/sdk")]

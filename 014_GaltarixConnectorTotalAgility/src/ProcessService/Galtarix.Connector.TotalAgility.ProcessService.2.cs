@@ -7,6 +7,8 @@ using System.Runtime.Serialization;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
     [GeneratedCode("System.Runtime.Serialization", "4.0.0.0"), DebuggerStepThrough, DataContract(Name = "Trigger", Namespace = "http://www.galtarix.com/agility/services/sdk"), Serializable]
     public class Trigger : IExtensibleDataObject, INotifyPropertyChanged
     {

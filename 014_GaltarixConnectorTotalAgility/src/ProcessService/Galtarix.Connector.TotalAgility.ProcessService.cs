@@ -1,4 +1,12 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using CaseIdentity = Galtarix.Connector.TotalAgility.JobService.CaseIdentity;
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using ClassificationGroupIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity;
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using RoleCollection = Galtarix.Connector.TotalAgility.JobService.RoleCollection;
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
+    using VariableIdentityCollection = Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection;
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
@@ -8,17 +16,17 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         [System.NonSerializedAttribute()]
         private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity IdentityField;
+        private Galtarix.Connector.TotalAgility.JobService.ProcessIdentity IdentityField;
         
         private string DescriptionField;
         
         private System.DateTime CreationDateField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity AuthorField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity AuthorField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.CategoryIdentity CategoryField;
+        private Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity CategoryField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LastModifiedByField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LastModifiedByField;
         
         private System.DateTime LastModifiedOnField;
         
@@ -62,9 +70,9 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.WorkQueueDefinitionIdentity WorkQueueDefinitionField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection InputVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection InputVariablesField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection OutputVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection OutputVariablesField;
         
         private Galtarix.Connector.TotalAgility.ProcessService.ActivityNotification ActivityNotificationField;
         
@@ -98,11 +106,11 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.MilestoneCollection MilestonesField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity OnReleaseProcessField;
+        private Galtarix.Connector.TotalAgility.JobService.ProcessIdentity OnReleaseProcessField;
         
         private bool IgnoreDuplicateNameCheckField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.RoleCollection RolesField;
+        private Galtarix.Connector.TotalAgility.JobService.RoleCollection RolesField;
         
         private bool HasFloatingRolesField;
         
@@ -122,7 +130,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.TriggerCollection TriggersField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LockedByField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LockedByField;
         
         private bool OverwriteField;
         
@@ -140,13 +148,13 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private bool UpdateProcessIntelligenceField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableCollection SkinVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableCollection SkinVariablesField;
         
         private CaseIdentity AssociatedCaseField;
         
         private Galtarix.Connector.TotalAgility.ProcessService.CaseCompletion CaseCompletionField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection InitializationVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection InitializationVariablesField;
         
         private Galtarix.Connector.TotalAgility.ProcessService.AnnotationCollection AnnotationsField;
         
@@ -164,7 +172,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.BusinessProcessSettings SettingsField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ClassificationGroupIdentity ClassificationGroupField;
+        private Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity ClassificationGroupField;
         
         private bool CaptureEnabledField;
         
@@ -181,7 +189,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity Identity {
+        public Galtarix.Connector.TotalAgility.JobService.ProcessIdentity Identity {
             get {
                 return this.IdentityField;
             }
@@ -220,7 +228,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=3)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity Author {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity Author {
             get {
                 return this.AuthorField;
             }
@@ -233,7 +241,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=4)]
-        public Galtarix.Connector.TotalAgility.ProcessService.CategoryIdentity Category {
+        public Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity Category {
             get {
                 return this.CategoryField;
             }
@@ -246,7 +254,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=5)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LastModifiedBy {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LastModifiedBy {
             get {
                 return this.LastModifiedByField;
             }
@@ -532,7 +540,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=27)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection InputVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection InputVariables {
             get {
                 return this.InputVariablesField;
             }
@@ -545,7 +553,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=28)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection OutputVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection OutputVariables {
             get {
                 return this.OutputVariablesField;
             }
@@ -766,7 +774,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=45)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity OnReleaseProcess {
+        public Galtarix.Connector.TotalAgility.JobService.ProcessIdentity OnReleaseProcess {
             get {
                 return this.OnReleaseProcessField;
             }
@@ -792,7 +800,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=47)]
-        public Galtarix.Connector.TotalAgility.ProcessService.RoleCollection Roles {
+        public Galtarix.Connector.TotalAgility.JobService.RoleCollection Roles {
             get {
                 return this.RolesField;
             }
@@ -922,7 +930,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=57)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LockedBy {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LockedBy {
             get {
                 return this.LockedByField;
             }
@@ -1039,7 +1047,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=66)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableCollection SkinVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableCollection SkinVariables {
             get {
                 return this.SkinVariablesField;
             }
@@ -1078,7 +1086,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=69)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableIdentityCollection InitializationVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableIdentityCollection InitializationVariables {
             get {
                 return this.InitializationVariablesField;
             }
@@ -1195,7 +1203,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=78)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ClassificationGroupIdentity ClassificationGroup {
+        public Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity ClassificationGroup {
             get {
                 return this.ClassificationGroupField;
             }

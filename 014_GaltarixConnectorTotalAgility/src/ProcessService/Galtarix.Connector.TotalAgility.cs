@@ -1,5 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
 
     /// <summary>
     /// Every member is IsRequired, so deserializing a message that lacks any of them throws
@@ -22,7 +24,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         [global::System.NonSerializedAttribute()]
         private global::System.Runtime.Serialization.ExtensionDataObject extensionDataField;
 
-        private global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity ProcessField;
+        private global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity ProcessField;
 
         private string CodeField;
 
@@ -57,7 +59,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         /// element must be present.
         /// </summary>
         [global::System.Runtime.Serialization.DataMemberAttribute(IsRequired = true)]
-        public global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity Process
+        public global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity Process
         {
             get
             {
@@ -361,7 +363,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         [global::System.NonSerializedAttribute()]
         private global::System.Runtime.Serialization.ExtensionDataObject extensionDataField;
 
-        private global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity CreateJobProcessField;
+        private global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity CreateJobProcessField;
 
         private RestartAtNode RestartAtNodeField;
 
@@ -371,7 +373,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
 
         private EventDefinitionDataMappingCollection EventProcessInitParametersField;
 
-        private global::Galtarix.Connector.TotalAgility.ProcessService.VariableIdentity SelectedVariableField;
+        private global::Galtarix.Connector.TotalAgility.JobService.VariableIdentity SelectedVariableField;
 
         private short CreateJobTypeField;
 
@@ -397,7 +399,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         /// renaming either can swap their positions on the wire.
         /// </summary>
         [global::System.Runtime.Serialization.DataMemberAttribute(IsRequired = true)]
-        public global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity CreateJobProcess
+        public global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity CreateJobProcess
         {
             get
             {
@@ -487,7 +489,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         }
 
         [global::System.Runtime.Serialization.DataMemberAttribute(IsRequired = true, Order = 5)]
-        public global::Galtarix.Connector.TotalAgility.ProcessService.VariableIdentity SelectedVariable
+        public global::Galtarix.Connector.TotalAgility.JobService.VariableIdentity SelectedVariable
         {
             get
             {
@@ -587,7 +589,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
 
         private short NodeTypeField;
 
-        private global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity ProcessIdentityField;
+        private global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity ProcessIdentityField;
 
         private RestartAtNode ParentNodeField;
 
@@ -660,7 +662,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         }
 
         [global::System.Runtime.Serialization.DataMemberAttribute(IsRequired = true)]
-        public global::Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity ProcessIdentity
+        public global::Galtarix.Connector.TotalAgility.JobService.ProcessIdentity ProcessIdentity
         {
             get
             {
@@ -752,7 +754,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
 
         private int ModeField;
 
-        private global::Galtarix.Connector.TotalAgility.ProcessService.VariableIdentity EventIdentifierField;
+        private global::Galtarix.Connector.TotalAgility.JobService.VariableIdentity EventIdentifierField;
 
         [global::System.ComponentModel.BrowsableAttribute(false)]
         public global::System.Runtime.Serialization.ExtensionDataObject ExtensionData
@@ -802,7 +804,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService
         }
 
         [global::System.Runtime.Serialization.DataMemberAttribute(IsRequired = true, Order = 2)]
-        public global::Galtarix.Connector.TotalAgility.ProcessService.VariableIdentity EventIdentifier
+        public global::Galtarix.Connector.TotalAgility.JobService.VariableIdentity EventIdentifier
         {
             get
             {

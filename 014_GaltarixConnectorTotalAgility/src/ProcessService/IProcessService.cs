@@ -1,4 +1,11 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using NodeIdentity = Galtarix.Connector.TotalAgility.JobService.NodeIdentity;
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using RoleCollection = Galtarix.Connector.TotalAgility.JobService.RoleCollection;
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     [System.ServiceModel.ServiceContractAttribute(Namespace="http://www.galtarix.com/agility/services/sdk", ConfigurationName="ProcessService.IProcessService")]
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")]
     public interface IProcessService {

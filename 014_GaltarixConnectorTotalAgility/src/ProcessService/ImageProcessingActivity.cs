@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using VariableIdentity2 = Galtarix.Connector.TotalAgility.JobService.VariableIdentity2;
     using System.Runtime.Serialization;
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]

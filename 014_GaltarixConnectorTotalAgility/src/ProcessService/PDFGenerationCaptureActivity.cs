@@ -5,6 +5,8 @@ using System.Runtime.Serialization;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
 	[Serializable]
 	[DebuggerStepThrough]
 	[GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]

@@ -1,5 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
     using System.Runtime.Serialization;
 
     /// <summary>

@@ -1,5 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ClassificationGroupIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity;
+    using JobVariableCollection = Galtarix.Connector.TotalAgility.JobService.JobVariableCollection;
 
     [System.SerializableAttribute()]
     [System.Runtime.Serialization.DataContractAttribute(Name="ProcessDocumentSettings", Namespace="http://www.galtarix.com/agility/services/sdk")]

@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using NodeIdentity = Galtarix.Connector.TotalAgility.JobService.NodeIdentity;
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
     [System.Runtime.Serialization.DataContractAttribute(Name="ProcessActivity", Namespace="http://www.galtarix.com/agility/services/sdk")]
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
@@ -9,7 +11,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         [System.NonSerializedAttribute()]
         private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.NodeIdentity IdentityField;
+        private Galtarix.Connector.TotalAgility.JobService.NodeIdentity IdentityField;
         
         private short NodeTypeField;
         
@@ -63,9 +65,9 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.BusinessEventCollection BusinessEventsField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableCollection InputVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableCollection InputVariablesField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.VariableCollection OutputVariablesField;
+        private Galtarix.Connector.TotalAgility.JobService.VariableCollection OutputVariablesField;
         
         private System.DateTime CreationDateField;
         
@@ -100,7 +102,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true)]
-        public Galtarix.Connector.TotalAgility.ProcessService.NodeIdentity Identity {
+        public Galtarix.Connector.TotalAgility.JobService.NodeIdentity Identity {
             get {
                 return this.IdentityField;
             }
@@ -451,7 +453,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=27)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableCollection InputVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableCollection InputVariables {
             get {
                 return this.InputVariablesField;
             }
@@ -464,7 +466,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=28)]
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableCollection OutputVariables {
+        public Galtarix.Connector.TotalAgility.JobService.VariableCollection OutputVariables {
             get {
                 return this.OutputVariablesField;
             }

@@ -1,5 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
     using System.Runtime.Serialization;
     using System;
     using System.Collections.Generic;

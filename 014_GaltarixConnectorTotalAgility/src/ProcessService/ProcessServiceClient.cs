@@ -1,4 +1,11 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+    using NodeIdentity = Galtarix.Connector.TotalAgility.JobService.NodeIdentity;
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using RoleCollection = Galtarix.Connector.TotalAgility.JobService.RoleCollection;
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]
@@ -24,7 +31,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
                 base(binding, remoteAddress) {
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity SaveProcess(string sessionId, Process process, SaveProcessOptions saveProcessOptions) {
+        public Galtarix.Connector.TotalAgility.JobService.ProcessIdentity SaveProcess(string sessionId, Process process, SaveProcessOptions saveProcessOptions) {
             return base.Channel.SaveProcess(sessionId, process, saveProcessOptions);
         }
         
@@ -108,7 +115,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
             return base.Channel.GetProcessTemplate(sessionId, processIdentity);
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.VariableCollection GetProcessVariables(string sessionId, ProcessIdentity processIdentity) {
+        public Galtarix.Connector.TotalAgility.JobService.VariableCollection GetProcessVariables(string sessionId, ProcessIdentity processIdentity) {
             return base.Channel.GetProcessVariables(sessionId, processIdentity);
         }
         
@@ -136,11 +143,11 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
             return base.Channel.GetLatestProcessVersion(sessionId, processIdentity, status);
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity AddAlertProcess(string sessionId, CategoryIdentity category, string processName) {
+        public Galtarix.Connector.TotalAgility.JobService.ProcessIdentity AddAlertProcess(string sessionId, CategoryIdentity category, string processName) {
             return base.Channel.AddAlertProcess(sessionId, category, processName);
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.RoleCollection GetProcessRoles(string sessionId, ProcessIdentity processIdentity, RoleFilter roleFilter) {
+        public Galtarix.Connector.TotalAgility.JobService.RoleCollection GetProcessRoles(string sessionId, ProcessIdentity processIdentity, RoleFilter roleFilter) {
             return base.Channel.GetProcessRoles(sessionId, processIdentity, roleFilter);
         }
         
@@ -188,7 +195,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
             return base.Channel.GetProcessPriority(sessionId, processIdentity);
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity GetProcessIdentityForProcessName(string sessionId, string processName) {
+        public Galtarix.Connector.TotalAgility.JobService.ProcessIdentity GetProcessIdentityForProcessName(string sessionId, string processName) {
             return base.Channel.GetProcessIdentityForProcessName(sessionId, processName);
         }
         
@@ -200,7 +207,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
             return base.Channel.GetProcessVariableAssociations(sessionId, processIdentity, varId, isProcessEvent);
         }
         
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity IsProcessLocked(string sessionId, ProcessIdentity processIdentity) {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity IsProcessLocked(string sessionId, ProcessIdentity processIdentity) {
             return base.Channel.IsProcessLocked(sessionId, processIdentity);
         }
         

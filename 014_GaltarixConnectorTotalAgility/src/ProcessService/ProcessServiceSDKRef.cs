@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using NodeIdentity = Galtarix.Connector.TotalAgility.JobService.NodeIdentity;
     using System.Runtime.Serialization;
     using System;
     
@@ -141,15 +142,11 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
     [System.SerializableAttribute()]
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(VerificationCaptureActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CreateSubJobActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CreateNewJobActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(CSharpScriptActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(DataAccessActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ResourceInfoActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobOwnerActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(VBDotNetScriptActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(WebServiceActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(EndNode))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ActivityNode))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScanCaptureActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ExtractionCaptureActivity))]
@@ -159,16 +156,10 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(PDFGenerationCaptureActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(SeparationClassificationCaptureActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ImageProcessingActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(EmbeddedProcessNode))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(XmlActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(SleepActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(ScriptActivity))]
     [System.Runtime.Serialization.KnownTypeAttribute(typeof(CompositeActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(OrdinaryActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(JobVariableInfoActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(DesignActivity))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(StartNode))]
-    [System.Runtime.Serialization.KnownTypeAttribute(typeof(DecisionNode))]
     [System.Runtime.Serialization.DataContractAttribute(Name="Node", Namespace="http://www.galtarix.com/agility/services/sdk")]
     public partial class Node : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
         
@@ -177,7 +168,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.ProcessSummary ProcessField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.NodeIdentity IdentityField;
+        private Galtarix.Connector.TotalAgility.JobService.NodeIdentity IdentityField;
         
         private short NodeTypeField;
         
@@ -289,7 +280,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=1)]
-        public Galtarix.Connector.TotalAgility.ProcessService.NodeIdentity Identity {
+        public Galtarix.Connector.TotalAgility.JobService.NodeIdentity Identity {
             get {
                 return this.IdentityField;
             }

@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    using StringCollection = Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection;
     using System.Runtime.Serialization;
     
     
@@ -47,7 +49,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private bool IsNewSkinField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LockedByResourceField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LockedByResourceField;
         
         private SkinVariableCollection SkinProcessVariablesField;
         
@@ -304,7 +306,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=18)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity LockedByResource {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity LockedByResource {
             get {
                 return this.LockedByResourceField;
             }
@@ -426,7 +428,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         
         private Galtarix.Connector.TotalAgility.ProcessService.RagStatus RagField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity ProcessOwnerField;
+        private Galtarix.Connector.TotalAgility.UserService.ResourceIdentity ProcessOwnerField;
         
         private string ThreadPoolModifiedField;
         
@@ -562,7 +564,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true, Order=9)]
-        public Galtarix.Connector.TotalAgility.ProcessService.ResourceIdentity ProcessOwner {
+        public Galtarix.Connector.TotalAgility.UserService.ResourceIdentity ProcessOwner {
             get {
                 return this.ProcessOwnerField;
             }
@@ -826,7 +828,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         [System.NonSerializedAttribute()]
         private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
         
-        private Galtarix.Connector.TotalAgility.ProcessService.StringCollection valueField;
+        private Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection valueField;
         
         private System.ComponentModel.PropertyChangedEventHandler PropertyChangedField;
         
@@ -841,7 +843,7 @@ namespace Galtarix.Connector.TotalAgility.ProcessService {
         }
         
         [System.Runtime.Serialization.DataMemberAttribute(IsRequired=true)]
-        public Galtarix.Connector.TotalAgility.ProcessService.StringCollection value {
+        public Galtarix.Connector.TotalAgility.CaptureConfigurationService.StringCollection value {
             get {
                 return this.valueField;
             }

@@ -1,4 +1,6 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using VariableCollection = Galtarix.Connector.TotalAgility.JobService.VariableCollection;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     using System.Runtime.Serialization;
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]

@@ -1,5 +1,3 @@
-using Galtarix.Connector.TotalAgility.ProcessService.ProcessServiceProxy;
-using Galtarix.TAP.V1.Lib.ProcessService.SDK;
 using System;
 using System.CodeDom.Compiler;
 using System.Collections.Generic;
@@ -10,7 +8,8 @@ using System.ServiceModel;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
-    public class EventManager : ManagerBase
+    using ResourceIdentity = Galtarix.Connector.TotalAgility.UserService.ResourceIdentity;
+    public class EventManager
     {
     }
 

@@ -1,4 +1,3 @@
-using Galtarix.Connector.TotalAgility.ProcessService.ProcessServiceProxy;
 using System;
 using System.CodeDom.Compiler;
 using System.ComponentModel;
@@ -8,7 +7,8 @@ using System.ServiceModel;
 
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
-    public class MilestoneManager: ManagerBase
+    using VariableIdentity2 = Galtarix.Connector.TotalAgility.JobService.VariableIdentity2;
+    public class MilestoneManager
     {
 
     }

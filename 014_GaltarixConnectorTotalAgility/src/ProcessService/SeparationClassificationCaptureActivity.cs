@@ -1,4 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using ClassificationGroupIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity;
+    using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     using System.Runtime.Serialization;
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]

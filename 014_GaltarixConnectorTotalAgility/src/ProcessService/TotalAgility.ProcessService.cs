@@ -1,5 +1,9 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService
 {
+    using ClassificationGroupIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.ClassificationGroupIdentity;
+    using NodeIdentity = Galtarix.Connector.TotalAgility.JobService.NodeIdentity;
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
+    using VariableIdentity2 = Galtarix.Connector.TotalAgility.JobService.VariableIdentity2;
     using System.Runtime.Serialization;
     using System;
     

@@ -1,4 +1,5 @@
 namespace Galtarix.Connector.TotalAgility.ProcessService {
+    using VariableIdentity = Galtarix.Connector.TotalAgility.JobService.VariableIdentity;
     using System.Runtime.Serialization;
     
     [System.Diagnostics.DebuggerStepThroughAttribute()]

@@ -705,33 +705,33 @@ namespace Galtarix.Connector.TotalAgility.Runtime
             var mimeType = string.Empty;
             switch (imageFormat)
             {
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_JPEG_FORMAT:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_JPG_JPEG:
                     mimeType = "image/jpeg";
                     break;
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_PDF_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_CCITT_PDF_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_JBIG2_PDF_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_PDF_G4_SS_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_PDF_MIXED_RASTER_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_PDF_FORMAT:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_SINGLE:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_MULTI:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_JPEG:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_PCX:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_GALTARIX_PDF:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF:
                     mimeType = "application/pdf";
                     break;
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_UNCOMPRESSED_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_RLE_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_PACK_BITS_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_G4_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_G3_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_G3_2D_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_GRAY_TIFF_JPEG_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_JBIG2_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_TIFF_FORMAT:
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_TIFF_2_RLE_FORMAT:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_RAW:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_TIFF2:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_LZW:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_G4:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_G31D:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_G32D:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_MTIFF_JPEG:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_TIFF_G4:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_TIFF_RAW:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_TIFF_TIFF2:
                     mimeType = "image/tiff";
                     break;
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_PCX_FORMAT:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PCX_PACKBYTES:
                     mimeType = "image/pcx";
                     break;
-                case TAPConstants.TAP_IMAGE_FORMAT.TAP_BMP_FORMAT:
+                case TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_BMP_PACKDIB:
                     mimeType = "image/bmp";
                     break;
                 // Unknown formats are logged and sent as TIFF.
@@ -860,11 +860,11 @@ namespace Galtarix.Connector.TotalAgility.Runtime
 
         private bool IsPdfImage(TAPConstants.TAP_IMAGE_FORMAT imageFormat)
         {
-            return imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_PDF_FORMAT ||
-                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_JBIG2_PDF_FORMAT ||
-                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_SS_CCITT_PDF_FORMAT ||
-                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_PDF_FORMAT ||
-                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_PDF_G4_SS_FORMAT;
+            return imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_SINGLE ||
+                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_JPEG ||
+                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_MULTI ||
+                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF ||
+                   imageFormat == TAPConstants.TAP_IMAGE_FORMAT.TAP_FORMAT_PDF_PCX;
         }
 
         private string CreateFileName(ConfigurationData configData, IEnumerable<FieldsLink> links)

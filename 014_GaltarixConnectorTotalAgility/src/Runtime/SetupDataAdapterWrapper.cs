@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Galtarix.Connector.TotalAgility.Configuration;
 using Galtarix.Connector.TotalAgility.Diagnostics;
+using Logger = Galtarix.Connector.TotalAgility.Diagnostics.Logger;
 using Galtarix.ReleaseLib;
 using Galtarix.TAPCommon.TAPLib;
 
@@ -91,12 +92,12 @@ namespace Galtarix.Connector.TotalAgility.Runtime
 
         public CustomPropertiesAdapter ICustomPropertiesNet
         {
-            get { return _setupDataAdapter.ICustomPropertiesNet; }
+            get { return _setupDataAdapter.CustomProperties; }
         }
 
         public IndexFieldsAdapter IIndexFieldsNet
         {
-            get { return _setupDataAdapter.IIndexFieldsNet; }
+            get { return _setupDataAdapter.IndexFields; }
         }
 
         public BatchFieldsAdapter IBatchFieldsNet
@@ -124,7 +125,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
         /// </summary>
         public CustomPropertiesAdapter CustomProperties
         {
-            get { return _setupDataAdapter.ICustomPropertiesNet; }
+            get { return _setupDataAdapter.CustomProperties; }
         }
 
         public int DocClassID
@@ -164,7 +165,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
         /// </summary>
         public IndexFieldsAdapter IndexFields
         {
-            get { return _setupDataAdapter.IIndexFieldsNet; }
+            get { return _setupDataAdapter.IndexFields; }
         }
 
         public int GaltarixPDFDocClassEnabled
@@ -186,7 +187,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
 
         public LinksAdapter Links
         {
-            get { return _setupDataAdapter.ILinksNet; }
+            get { return _setupDataAdapter.Links; }
         }
 
         public string Name

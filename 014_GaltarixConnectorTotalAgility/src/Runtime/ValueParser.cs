@@ -184,7 +184,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
         private static void LogParseError(Galtarix.ReleaseLib.IValue galtarixValue, TAVariable variable)
         {
             Logger.LogError("Unable to convert Galtarix Value {0} ({1}) to TotalAgility process variable {2} ({3}). Value is: {4}.",
-                galtarixValue.SourceName, galtarixValue.DataType, variable.Name, variable.VariableType, galtarixValue.Value ?? "<null>");
+                galtarixValue.SourceName, galtarixValue.SourceType, variable.Name, variable.VariableType, galtarixValue.Value ?? "<null>");
         }
 
         private static void LogParseError(string value, TADocumentField field)
@@ -196,7 +196,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
         private static void LogParseError(Galtarix.ReleaseLib.IValue galtarixValue, TADocumentField field)
         {
             Logger.LogError("Unable to convert Galtarix Value {0} ({1}) to TotalAgility document field {2} ({3}). Value is: {4}.",
-                galtarixValue.SourceName, galtarixValue.DataType, field.Name, field.FieldType, galtarixValue.Value ?? "<null>");
+                galtarixValue.SourceName, galtarixValue.SourceType, field.Name, field.FieldType, galtarixValue.Value ?? "<null>");
         }
 
         #region Parser rules

@@ -251,12 +251,12 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient {
         /// <summary>
         /// Gets the define dialog initialization for a process.
         /// </summary>
-        Galtarix.Connector.TotalAgility.ProcessService.ProcessInitialization GetProcessInitialization(string sessionId, Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity process);
+        Galtarix.Connector.TotalAgility.ProcessService.ProcessInitialization GetProcessInitialization(string sessionId, Galtarix.Connector.TotalAgility.JobService.ProcessIdentity process);
         
         /// <summary>
         /// Gets the Job Capture settings for a process.
         /// </summary>
-        Galtarix.Connector.TotalAgility.ProcessService.ProcessCaptureRuntimeSettings GetProcessCaptureSettings(string sessionId, Galtarix.Connector.TotalAgility.ProcessService.ProcessIdentity process);
+        Galtarix.Connector.TotalAgility.ProcessService.ProcessCaptureRuntimeSettings GetProcessCaptureSettings(string sessionId, Galtarix.Connector.TotalAgility.JobService.ProcessIdentity process);
     }
     
     /// <summary>

@@ -40,6 +40,9 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
             if (_webService != null && _webService.ClientCredentials != null)
             {
                 _webService.ClientCredentials.Windows.ClientCredential = credentials;
+                // Mono's WCF takes the NTLM user from the user-name credential.
+                _webService.ClientCredentials.UserName.UserName = credentials.UserName;
+                _webService.ClientCredentials.UserName.Password = credentials.Password;
             }
         }
     }

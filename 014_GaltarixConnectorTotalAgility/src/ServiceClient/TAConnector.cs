@@ -20,6 +20,10 @@ using Galtarix.Connector.TotalAgility.Properties;
 using Galtarix.Connector.TotalAgility.Runtime;
 using Galtarix.Connector.TotalAgility.UserService;
 using System.Configuration;
+using Action = System.Action;
+using JobIdentity = Galtarix.Connector.TotalAgility.JobService.JobIdentity;
+using ProcessSummary = Galtarix.Connector.TotalAgility.ProcessService.ProcessSummary;
+using TableField = Galtarix.Connector.TotalAgility.CaptureConfigurationService.TableField;
 
 namespace Galtarix.Connector.TotalAgility.ServiceClient
 {
@@ -560,7 +564,7 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
             {
             var classificationGroupFilter = new ClassificationGroupFilter
                                                 {
-                                                    Category = new CaptureConfigurationService.CategoryIdentity
+                                                    Category = new CategoryService.CategoryIdentity
                                                                    {Id = AllCategoriesId}
                                                 };
             var classificationGroups = _captureConfigurationService.GetClassificationGroups(_currentSession.SessionId, classificationGroupFilter);
@@ -661,8 +665,8 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
                 }
 
                 // An empty category Id lists processes under AllCategoriesId instead.
-                ProcessService.CategoryIdentity categoryIdentity = String.IsNullOrEmpty(category.Id) ? 
-                    new ProcessService.CategoryIdentity () { Id = AllCategoriesId } :
+                CategoryService.CategoryIdentity categoryIdentity = String.IsNullOrEmpty(category.Id) ? 
+                    new CategoryService.CategoryIdentity () { Id = AllCategoriesId } :
                     category.ToCategoryIdentity ();
 
                 ProcessSummaryCollection processes = this._processService.GetProcesses(this._currentSession.SessionId, new ProcessFilter {Category = categoryIdentity });

@@ -1,6 +1,8 @@
 using Galtarix.Connector.TotalAgility.CaptureConfigurationService;
 using Galtarix.Connector.TotalAgility.JobService;
 using Galtarix.Connector.TotalAgility.ProcessService;
+using CategoryIdentity = Galtarix.Connector.TotalAgility.CategoryService.CategoryIdentity;
+using DocumentTypeIdentity = Galtarix.Connector.TotalAgility.CaptureConfigurationService.DocumentTypeIdentity;
 
 namespace Galtarix.Connector.TotalAgility.ServiceClient
 {

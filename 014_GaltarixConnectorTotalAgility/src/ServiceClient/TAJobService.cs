@@ -72,6 +72,9 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
             if (_jobService != null && _jobService.ClientCredentials != null)
             {
                 _jobService.ClientCredentials.Windows.ClientCredential = credentials;
+                // Mono's WCF takes the NTLM user from the user-name credential.
+                _jobService.ClientCredentials.UserName.UserName = credentials.UserName;
+                _jobService.ClientCredentials.UserName.Password = credentials.Password;
             }
         }
     }

@@ -1,6 +1,7 @@
 using System;
 using Galtarix.Connector.TotalAgility.Configuration;
 using Galtarix.Connector.TotalAgility.ProcessService;
+using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
 using System.Xml.Serialization;
 
 namespace Galtarix.Connector.TotalAgility.ServiceClient

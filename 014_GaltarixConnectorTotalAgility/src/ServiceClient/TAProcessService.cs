@@ -2,6 +2,7 @@ using System.Net;
 using System.ServiceModel;
 using System.ServiceModel.Channels;
 using Galtarix.Connector.TotalAgility.ProcessService;
+using ProcessIdentity = Galtarix.Connector.TotalAgility.JobService.ProcessIdentity;
 
 namespace Galtarix.Connector.TotalAgility.ServiceClient
 {
@@ -81,6 +82,9 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
             if (_processService != null && _processService.ClientCredentials != null)
             {
                 _processService.ClientCredentials.Windows.ClientCredential = credentials;
+                // Mono's WCF takes the NTLM user from the user-name credential.
+                _processService.ClientCredentials.UserName.UserName = credentials.UserName;
+                _processService.ClientCredentials.UserName.Password = credentials.Password;
             }
         }
     }

@@ -119,6 +119,9 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
             if (Connected && _userServiceWs.ClientCredentials != null)
             {
                 _userServiceWs.ClientCredentials.Windows.ClientCredential = credentials;
+                // Mono's WCF takes the NTLM user from the user-name credential.
+                _userServiceWs.ClientCredentials.UserName.UserName = credentials.UserName;
+                _userServiceWs.ClientCredentials.UserName.Password = credentials.Password;
             }
         }
 

@@ -13,6 +13,7 @@ namespace Galtarix.Connector.TotalAgility.UI
 	using System.Windows.Forms;
 
 	using Galtarix.Connector.TotalAgility.Configuration;
+	using Galtarix.Connector.TotalAgility.Extensions;
 	using Galtarix.Connector.TotalAgility.Runtime;
 	using Galtarix.Connector.TotalAgility.ServiceClient;
 
@@ -883,7 +884,7 @@ namespace Galtarix.Connector.TotalAgility.UI
 		    Logger.LogInfo("Available image types:");
             // Rebuilt from the setup adapter on each logon. The stored format is selected when it
             // is in the list.
-            foreach (Object imageType in this._dataStorage.SetupDataAdapter.ImageTypes)
+            foreach (Object imageType in (System.Collections.IEnumerable)this._dataStorage.SetupDataAdapter.ImageTypes)
             {
                 var newImageType = this.CreateImageType(imageType);
                 Logger.LogInfo("{0} ({1})", newImageType, newImageType.FormatType);
@@ -1061,10 +1062,10 @@ namespace Galtarix.Connector.TotalAgility.UI
             {
                 // Rows are matched by destination ID. A stored link whose destination is no longer
                 // offered is orphaned.
-                var row = tapLinksControl.GetRowByID(link.Destination);
+                var row = tapLinksControl.Rows.FirstOrDefault(r => r.Destination.ID == link.Destination);
                 if (row != null)
                 {
-                    row.SourceText = link.KCValue;
+                    row.Source = new Galtarix.TAPCommon.TAPControls.Source(link.KCValue, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, string.Empty);
                 }
                 else
                 {

@@ -50,8 +50,11 @@ namespace Galtarix.Connector.TotalAgility.UI
             internal const UInt32 ECM_FIRST = 0x1500;         // Edit control messages
             internal const UInt32 EM_SETCUEBANNER = ECM_FIRST + 1;
 
-            [DllImport("user32.dll", CharSet = CharSet.Unicode)]
-            public static extern nint SendMessageW(nint hWnd, UInt32 Msg, nint wParam, [MarshalAs(UnmanagedType.LPWStr)] string lParam);
+            // Window messages exist only on Windows: the cue banner is not shown, and the call reports success.
+            public static nint SendMessageW(nint hWnd, UInt32 Msg, nint wParam, [MarshalAs(UnmanagedType.LPWStr)] string lParam)
+            {
+                return 1;
+            }
         }
 
         #endregion

@@ -162,7 +162,7 @@ namespace Galtarix.Connector.TotalAgility.UI
             {
                 return;
             }
-            foreach (var variableName in setupData.BatchVariableNames)
+            foreach (var variableName in (System.Collections.IEnumerable)setupData.BatchVariableNames)
             {
                 galtarixCaptureValuesMenuItem.DropDownItems.Add(variableName.ToString(), null, GaltarixCaptureValuesMenuItem_Click).Tag = variableName.ToString();
             }

@@ -53,6 +53,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property ExceptionUnexpectedType() As String
+            Get
+                Return ResourceManager.GetString("ExceptionUnexpectedType", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property ExceptionAttemptToAccess() As String
             Get
                 Return ResourceManager.GetString("ExceptionAttemptToAccess", resourceCulture)
