@@ -575,6 +575,36 @@ namespace Galtarix.ACConfiguration {
       return string.Empty;
     }
 
+    /// <summary>
+    /// Decrypts a password stored or exported in any of the codec's forms (the first character names it),
+    /// without an init token of the caller's.
+    /// </summary>
+    public string ACUtilExtended2(string strSource)
+    {
+      return ACUtilExtended(cm_nDecrypt, cm_strInit, strSource);
+    }
+
+    /// <summary>
+    /// Encrypts in the legacy form (3DES with an MD5 key, first character G to V) that ACUtilExtended2
+    /// and decrypting ACUtilExtended read back; strInit must match the expected init value, else fail.
+    /// </summary>
+    public string ACUtilExtended3(string strInit, string strSource)
+    {
+      if (IsInvalid(strInit, strSource))
+      {
+        return string.Empty;
+      }
+
+      Init(true);
+      byte[] byteaRandom = new byte[1];
+      using (RandomNumberGenerator oRandom = RandomNumberGenerator.Create())
+      {
+        oRandom.GetBytes(byteaRandom);
+      }
+      string strRandom = Convert.ToString(Convert.ToChar('G' + (byteaRandom[0] % 16)));
+      return DeriveKeyAndEncrypt(strRandom, strSource, cm_strMD5, m_oTDESCryptoService);
+    }
+
     private string EncryptSource(string strSource)
     {
       Init(true);

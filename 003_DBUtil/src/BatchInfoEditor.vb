@@ -237,6 +237,12 @@ Friend Class BatchInfoEditor
         Return listClasses
     End Function
 
+    ''' <summary>Releases the batch locked for its properties in the state and queue it had.</summary>
+    Private Sub UnlockBatch(ByVal oBatch As AbsBatch)
+        Const nQueueSame As Integer = 1
+        m_oAbsOps.UnlockBatch(oBatch, m_oAbsBatchInfo.State, nQueueSame, 0, "")
+    End Sub
+
     ''' <summary>
     ''' Reads DataLen single characters, stepping the position by 2 each time. For example,
     ''' StartByte 10 and DataLen 3 read at 10, 12 and 14.
@@ -273,7 +279,7 @@ Friend Class BatchInfoEditor
                     ' Closes the batch catalog before releasing the COM reference. The session
                     ' cannot be used after this.
                     m_oAbsOps.CloseBatchCatDb()
-                    Runtime.InteropServices.Marshal.ReleaseComObject(m_oAbsOps)
+                    If Runtime.InteropServices.Marshal.IsComObject(m_oAbsOps) Then Runtime.InteropServices.Marshal.ReleaseComObject(m_oAbsOps)
                 End If
             End If
         End If

@@ -13,7 +13,7 @@ Class ComDisposer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If comObject IsNot Nothing Then
-            Runtime.InteropServices.Marshal.ReleaseComObject(comObject)
+            If Runtime.InteropServices.Marshal.IsComObject(comObject) Then Runtime.InteropServices.Marshal.ReleaseComObject(comObject)
             comObject = Nothing
         End If
     End Sub

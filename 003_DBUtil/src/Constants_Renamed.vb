@@ -99,6 +99,36 @@ Module Constants_Renamed
     End Enum
 
     'API remove for looking up in win.ini file
-    Public Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileString" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+    ' Managed in place of the kernel32 function: the file is read and written as lines of [section]
+    ' and key=value, names compared without case; a Nothing key removes the section, a Nothing value
+    ' the key.
+    Public Function WritePrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+        If lpApplicationName Is Nothing Then Return 1
+        Dim lines As New List(Of String)
+        If System.IO.File.Exists(lpFileName) Then lines.AddRange(System.IO.File.ReadAllLines(lpFileName))
+        Dim nSection As Integer = lines.FindIndex(Function(l) String.Equals(l.Trim(), "[" & lpApplicationName & "]", StringComparison.OrdinalIgnoreCase))
+        If nSection < 0 Then
+            If lpKeyName Is Nothing OrElse lpString Is Nothing Then Return 1
+            lines.Add("[" & lpApplicationName & "]")
+            lines.Add(lpKeyName & "=" & lpString)
+        Else
+            Dim nEnd As Integer = lines.FindIndex(nSection + 1, Function(l) l.TrimStart().StartsWith("["))
+            If nEnd < 0 Then nEnd = lines.Count
+            If lpKeyName Is Nothing Then
+                lines.RemoveRange(nSection, nEnd - nSection)
+            Else
+                Dim nKey As Integer = lines.FindIndex(nSection + 1, nEnd - nSection - 1, Function(l) l.Contains("=") AndAlso String.Equals(l.Substring(0, l.IndexOf("="c)).Trim(), lpKeyName, StringComparison.OrdinalIgnoreCase))
+                If nKey < 0 Then
+                    If lpString IsNot Nothing Then lines.Insert(nEnd, lpKeyName & "=" & lpString)
+                ElseIf lpString Is Nothing Then
+                    lines.RemoveAt(nKey)
+                Else
+                    lines(nKey) = lpKeyName & "=" & lpString
+                End If
+            End If
+        End If
+        System.IO.File.WriteAllLines(lpFileName, lines)
+        Return 1
+    End Function
 
 End Module

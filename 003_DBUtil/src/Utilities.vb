@@ -907,10 +907,10 @@ Friend Module Utilities
 
             If oProfileCapture.ValidateUser(bShowUI:=True) Then
 
-                ' Requires the Modify right on the profile table, passed as its numeric value in
-                ' text form.
+                ' Requires the administration utility right on the profile table, passed as its numeric
+                ' value in text form.
                 If Not oProfileCapture.HasRight(TableType.ProfileTable, _
-                    ProfileRight.pr_Modify.ToString("d")) Then
+                    ProfileRight.AdminUtilityRight.ToString("d")) Then
 
                     ShowMsgBox(My.Resources.AccessRightsError, MsgBoxStyle.Exclamation)
                 Else

@@ -122,7 +122,7 @@ Friend Class frmMain
             Return oOps.UniqueDocID
         Finally
             oOps.CloseBatchCatDb()
-            Runtime.InteropServices.Marshal.ReleaseComObject(oOps)
+            If Runtime.InteropServices.Marshal.IsComObject(oOps) Then Runtime.InteropServices.Marshal.ReleaseComObject(oOps)
         End Try
 
     End Function
@@ -579,7 +579,7 @@ Friend Class frmMain
                         oOps.UniqueDocID = iNewID
                     Finally
                         oOps.CloseBatchCatDb()
-                        Runtime.InteropServices.Marshal.ReleaseComObject(oOps)
+                        If Runtime.InteropServices.Marshal.IsComObject(oOps) Then Runtime.InteropServices.Marshal.ReleaseComObject(oOps)
                     End Try
                 End If
                 ShowMsgBox(My.Resources.UniqueDocIDChanged, MsgBoxStyle.Information)

@@ -50,6 +50,16 @@ Partial Class FormProfile
         Me.lblConfirm.Text = "&Confirm password:"
         Me.lblTimeOut.Text = "&Time-out (minutes):"
         Me.txtUserID.Name = "txtUserID"
+        Me.txtName.Name = "txtName"
+        Me.txtDescription.Name = "txtDescription"
+        Me.txtPassword.Name = "txtPassword"
+        Me.txtConfirm.Name = "txtConfirm"
+        Me.numTimeOut.Name = "numTimeOut"
+        Me.membersAddRemove.Name = "membersAddRemove"
+        Me.rightsAddRemove.Name = "rightsAddRemove"
+        Me.tabProfile.Name = "tabProfile"
+        Me.cmdOK.Name = "cmdOK"
+        Me.cmdCancel.Name = "cmdCancel"
         Me.txtPassword.UseSystemPasswordChar = True
         Me.txtConfirm.UseSystemPasswordChar = True
         Me.numTimeOut.Maximum = 9999

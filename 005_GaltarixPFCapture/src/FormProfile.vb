@@ -113,19 +113,29 @@ Friend Class FormProfile
             Dim oProfile As IProfile = If(m_bIsUser, CType(m_oUser, IProfile), m_oGroup)
             txtName.Text = oProfile.Name
             txtDescription.Text = oProfile.Description
-            If m_bIsUser And m_eMode = enumMode.modeEdit Then txtUserID.Text = m_oUser.UserID
-            txtUserID.ReadOnly = m_eMode = enumMode.modeEdit AndAlso m_oUser.IsReadOnly
+            If m_bIsUser And m_eMode = enumMode.modeEdit Then
+                txtUserID.Text = m_oUser.UserID
+                txtUserID.ReadOnly = m_oUser.IsReadOnly
+                ' The stored password stays unless it is typed anew.
+                txtPassword.Text = m_oUser.UserPwd
+                txtConfirm.Text = txtPassword.Text
+            End If
         End If
 
         ' Members: the groups of a user, or the users of a group. A copy starts with the source's.
+        ' AddUser makes every new user (and copy) a member of Everyone, so that membership shows as made.
         Dim bNewItems As Boolean = m_eMode = enumMode.modecopy
         If m_bIsUser Then
             For Each oGroup As GroupInfo In If(m_eMode = enumMode.modeNew, m_oPFData.GetGroupsColl(), m_oPFData.GetNonMemberGroupsColl(SourceKey)).Values
-                membersAddRemove.AddItemToAvailableList(CStr(oGroup.PrimaryKey), oGroup.Name, oGroup.Description, oGroup.LinkType)
+                If m_eMode <> enumMode.modeEdit AndAlso oGroup.IsEveryOneGroup() Then
+                    membersAddRemove.AddItemToAssignedList(CStr(oGroup.PrimaryKey), oGroup.Name, oGroup.Description, oGroup.LinkType)
+                Else
+                    membersAddRemove.AddItemToAvailableList(CStr(oGroup.PrimaryKey), oGroup.Name, oGroup.Description, oGroup.LinkType)
+                End If
             Next
             If m_eMode <> enumMode.modeNew Then
                 For Each oGroup As GroupInfo In m_oPFData.GetMemberGroupsColl(SourceKey).Values
-                    AddAssigned(membersAddRemove, CStr(oGroup.PrimaryKey), oGroup.Name, oGroup.Description, oGroup.LinkType, bNewItems)
+                    AddAssigned(membersAddRemove, CStr(oGroup.PrimaryKey), oGroup.Name, oGroup.Description, oGroup.LinkType, bNewItems AndAlso Not oGroup.IsEveryOneGroup())
                 Next
             End If
         Else

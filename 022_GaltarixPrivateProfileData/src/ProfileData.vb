@@ -1056,8 +1056,7 @@ Public Class ProfileData
         Dim oADUserEntry As DirectoryEntry
         Dim bLinkedUserOrGroup As Boolean = False
         Dim bIsBoost As Boolean = False
-        ' Late bound: the boost calls (IsBoostActive, Boost, Revert) are not in the CBst stand-in yet.
-        Dim oWinboost As Object = New CBst
+        Dim oWinboost As CBst = New CBst
 
         Try
             Call oWinboost.Init(cm_singlekey)

@@ -209,6 +209,9 @@ End Enum
   Public Interface IACDataConnection
     Inherits IDisposable
     ' Return the root element; bReadOnlyMode opens it read-only
+    Sub Init(ByRef oKdoDatabase As Galtarix.IKdoLib.IKdoDatabase, ByRef oBatchStatCache As Galtarix.DBCopy.BatchStatCache)
+    Sub Init2(ByRef oKdoDatabase As Galtarix.IKdoLib.KdoDatabase, ByRef oBatchStatCache As Galtarix.DBCopy.BatchStatCache, ByRef nPubBatchDefID As Integer, ByRef nBatchID As Integer, Optional ByRef recordsetArray As Galtarix.AscentCapture.CaptureDataObjectsCom.IKdoRecordsetArray = Nothing, Optional ByRef oReportingEditSession As Galtarix.Capture.ReportingCom.Interfaces.IBatchEditSession = Nothing)
+    ReadOnly Property CachedRecordSets As Galtarix.AscentCapture.CaptureDataObjectsCom.IKdoRecordsetArray
     Function GetRootNode(ByRef strRootName As String, ByRef nHints As Integer, ByVal bReadOnlyMode As Boolean) As IACDataElement
     Sub FlushLicensing()
   End Interface

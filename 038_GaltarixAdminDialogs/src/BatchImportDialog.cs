@@ -554,8 +554,8 @@ namespace Galtarix.AdminDialogs
 			if (disposing && m_work != null) {m_work.Dispose(); m_work = null;}
             // COM references are released on both the dispose and finalizer paths. Managed members
             // are released only when disposing.
-            if (m_oKdbObj != null) { Marshal.ReleaseComObject(m_oKdbObj); m_oKdbObj = null; }
-            if (m_oAbsAdminSession != null) { Marshal.ReleaseComObject(m_oAbsAdminSession); m_oAbsAdminSession = null; }
+            if (m_oKdbObj != null) { if (Marshal.IsComObject(m_oKdbObj)) Marshal.ReleaseComObject(m_oKdbObj); m_oKdbObj = null; }
+            if (m_oAbsAdminSession != null) { if (Marshal.IsComObject(m_oAbsAdminSession)) Marshal.ReleaseComObject(m_oAbsAdminSession); m_oAbsAdminSession = null; }
 			base.Dispose(disposing);
 		}
 

@@ -59,7 +59,7 @@ Public Class ACDataConnection
     ''' </summary>
     ''' <remarks></remarks>
     <Obsolete("Method Init(ByRef oKdoDatabase As Galtarix.IKdoLib.IKdoDatabase, ByRef oBatchStatCache As Galtarix.DBCopy.BatchStatCache) is obsoleted. Uses method Init2 instead.")>
-    Public Sub Init(ByRef oKdoDatabase As IKdoDatabase, ByRef oBatchStatCache As BatchStatCache)
+    Public Sub Init(ByRef oKdoDatabase As IKdoDatabase, ByRef oBatchStatCache As BatchStatCache) Implements IACDataConnection.Init
         ' Init always throws, so Init2 is the only way to initialize this class.
         Dim strMessage As String
         strMessage = Utility.GetErrorMessage(11001, "Deprecated")
@@ -71,7 +71,7 @@ Public Class ACDataConnection
                                         ByRef nPubBatchDefID As Integer,
                                         ByRef nBatchID As Integer,
                                         Optional ByRef recordsetArray As CaptureDataObjectsCom.IKdoRecordsetArray = Nothing,
-                                        Optional ByRef oReportingEditSession As IBatchEditSession = Nothing)
+                                        Optional ByRef oReportingEditSession As IBatchEditSession = Nothing) Implements IACDataConnection.Init2
 
         m_oKdoDatabase = oKdoDatabase
         m_oBatchStatCache = oBatchStatCache
@@ -167,7 +167,7 @@ Public Class ACDataConnection
         Return Nothing
     End Function
 
-    Public ReadOnly Property CachedRecordSets() As CaptureDataObjectsCom.IKdoRecordsetArray
+    Public ReadOnly Property CachedRecordSets() As CaptureDataObjectsCom.IKdoRecordsetArray Implements IACDataConnection.CachedRecordSets
         Get
             ' The empty array is created on first access. After that, CachedRecordset scans it
             ' instead of returning early.

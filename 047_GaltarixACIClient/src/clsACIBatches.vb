@@ -45,7 +45,7 @@ Public Class clsACIBatches
     Private m_bStopSynchronization As Boolean
 
     ' Class that handles sending batches to rsn
-    Private m_oBatchUpload As New Galtarix.ACIServer.BatchUpload
+    Private m_oBatchUpload As New Galtarix.ACIClient.BatchUpload
 
     ' Object used to single thread access to
     Private m_oLockerObject As New Object

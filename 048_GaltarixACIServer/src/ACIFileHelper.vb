@@ -6,19 +6,21 @@ Imports Galtarix.RENLETEC.Interop
 ''' so callers cannot tell from the call whether the work was done.
 ''' </summary>
 Public Module ACIFileHelper
-    Public Declare Function GetLastError Lib "kernel32" () As Integer
+    ' The kernel32 calls of this module are managed methods of the same name: CreateFile opens a
+    ' FileStream kept in a table of handles; FormatMessage cannot fill the caller's string and
+    ' returns 0 (no text); GetLastError gives the error of the last CreateFile.
+    Private ReadOnly m_oFileHandles As New System.Collections.Generic.Dictionary(Of Integer, FileStream)
+    Private m_nLastError As Integer
+
+    Public Function GetLastError() As Integer
+        Return m_nLastError
+    End Function
+
     Private Const THIS_FILE As String = "FileHelper"
 
-    Private Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" _
-      (
-        ByVal dwFlags As Integer,
-          ByRef lpSource As Object,
-        ByVal dwMessageId As Integer,
-        ByVal dwLanguageId As Integer,
-        ByVal lpBuffer As String,
-        ByVal nSize As Integer,
-        ByRef Arguments As Integer
-      ) As Integer
+    Private Function FormatMessage(ByVal dwFlags As Integer, ByRef lpSource As Object, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByRef Arguments As Integer) As Integer
+        Return 0
+    End Function
 
     'MSDN KB299596 MS Office File operations from within NT Services
     '  Function to open a file for writing, with read sharing allowed
@@ -41,15 +43,22 @@ Public Module ACIFileHelper
     Private Const ERR_PATH_NOT_FOUND As Integer = 76
 
 
-    Private Declare Function CreateFile Lib "kernel32" Alias "CreateFileA" ( _
-      ByVal lpFileName As String, _
-      ByVal dwDesiredAccess As Integer, _
-      ByVal dwShareMode As Integer, _
-      ByRef lpSecurityAttributes As Object, _
-      ByVal dwCreationDisposition As Integer, _
-      ByVal dwFlagsAndAttributes As Integer, _
-      ByVal hTemplateFile As Integer _
-    ) As Integer
+    Private Function CreateFile(ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByRef lpSecurityAttributes As Object, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As Integer
+        Try
+            Dim oStream As New FileStream(lpFileName, FileMode.OpenOrCreate, FileAccess.ReadWrite, If(dwShareMode = FILE_SHARE_READ, FileShare.Read, FileShare.None))
+            SyncLock m_oFileHandles
+                Dim hFile As Integer = m_oFileHandles.Count + 1
+                While m_oFileHandles.ContainsKey(hFile)
+                    hFile += 1
+                End While
+                m_oFileHandles(hFile) = oStream
+                Return hFile
+            End SyncLock
+        Catch ex As IOException
+            m_nLastError = 32 ' ERROR_SHARING_VIOLATION
+            Return INVALID_HANDLE_VALUE
+        End Try
+    End Function
 
     ''' <summary>
     ''' Failures are only logged and never reach the caller, so a file that could not be deleted

@@ -39,7 +39,7 @@ Public Class BatchCatalogXml
     Private m_nReserved01 As Integer
     Private m_strScanUserID As String
     Private m_strScanStationID As String
-    Private m_colCustomStringStorages As Collection
+    Private m_colCustomStringStorages As Microsoft.VisualBasic.Collection
     Private m_lReleasedDocs As Integer
     Private m_lReleasedPages As Integer
 
@@ -89,7 +89,7 @@ Public Class BatchCatalogXml
             Return m_nReserved01
         End Get
     End Property
-    Public ReadOnly Property CustomStringStorages() As Collection
+    Public ReadOnly Property CustomStringStorages() As Microsoft.VisualBasic.Collection
         Get
             Return m_colCustomStringStorages
         End Get
@@ -168,13 +168,13 @@ Public Class BatchCatalogXml
     ''' errors are logged and not rethrown.
     ''' </summary>
     Public Sub ReadXML(lBatchID As Integer, strUploadDir As String)
-        Dim oCustomStringStorages As Collection
+        Dim oCustomStringStorages As Microsoft.VisualBasic.Collection
         Dim oAcisBCXml As Galtarix.RENLETEC.Xml.DataElement
         Dim oChildElement As Galtarix.RENLETEC.Xml.DataElement
         Dim strFileName As String
 
         Try
-            oCustomStringStorages = New Collection
+            oCustomStringStorages = New Microsoft.VisualBasic.Collection
             strFileName = strUploadDir & cm_strAcisBCXML
 
             If Galtarix.ACIServer.ACIFileHelper.DoesFileExist(strFileName) Then
@@ -212,12 +212,12 @@ Public Class BatchCatalogXml
     ''' under BatchCustomStringStorages. The result is an empty collection when the file is absent
     ''' or cannot be loaded.
     ''' </summary>
-    Public Function GetCustomStringStoragesFromXMLFor6x(lBatchID As Integer, strUploadDir As String) As Collection
-        Dim oCustomStringStoragesCollection As Collection
+    Public Function GetCustomStringStoragesFromXMLFor6x(lBatchID As Integer, strUploadDir As String) As Microsoft.VisualBasic.Collection
+        Dim oCustomStringStoragesCollection As Microsoft.VisualBasic.Collection
         Dim oBatchStr As Galtarix.RENLETEC.Xml.DataElement
         Dim strFileName As String
 
-        oCustomStringStoragesCollection = New Collection
+        oCustomStringStoragesCollection = New Microsoft.VisualBasic.Collection
 
         Try
             ' Needs a folder that ends with a path separator, as in ReadXML.
@@ -249,13 +249,13 @@ Public Class BatchCatalogXml
     ''' Every child element becomes one row, whatever its element name. If an error occurs, rows
     ''' added before it are kept and returned, so the result can be partial.
     ''' </summary>
-    Private Function GetCustomStringStoragesCollection(lBatchID As Integer, oDataElement As Galtarix.RENLETEC.Xml.DataElement) As Collection
-        Dim oCustomStringStoragesCollection As Collection
+    Private Function GetCustomStringStoragesCollection(lBatchID As Integer, oDataElement As Galtarix.RENLETEC.Xml.DataElement) As Microsoft.VisualBasic.Collection
+        Dim oCustomStringStoragesCollection As Microsoft.VisualBasic.Collection
         Dim oChildElement As Galtarix.RENLETEC.Xml.DataElement
         Dim oChildEnumerator As System.Collections.IEnumerator
         Dim oBatchCustomStorageRow As BCDBCom.BatchCustomStorageRow
 
-        oCustomStringStoragesCollection = New Collection
+        oCustomStringStoragesCollection = New Microsoft.VisualBasic.Collection
 
         Try
             oChildEnumerator = oDataElement.GetChildElements()

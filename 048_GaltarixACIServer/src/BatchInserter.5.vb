@@ -280,7 +280,7 @@ Partial Friend Class BatchInserter
                 ' guaranteed
                 If Not (IsNothing(pageRec)) Then
                     pageRec.Close()
-                    Marshal.ReleaseComObject(pageRec)
+                    If Marshal.IsComObject(pageRec) Then Marshal.ReleaseComObject(pageRec)
                     pageRec = Nothing
                 End If
             End If
@@ -291,7 +291,7 @@ Partial Friend Class BatchInserter
                 ' guaranteed
                 If Not (IsNothing(docRec)) Then
                     docRec.Close()
-                    Marshal.ReleaseComObject(docRec)
+                    If Marshal.IsComObject(docRec) Then Marshal.ReleaseComObject(docRec)
                     docRec = Nothing
                 End If
             End If

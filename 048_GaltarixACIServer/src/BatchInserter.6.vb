@@ -403,7 +403,7 @@ Partial Class BatchInserter
 
             Try
 22:
-                Dim oCustomStringStorages As Collection
+                Dim oCustomStringStorages As Microsoft.VisualBasic.Collection
                 Dim strLocalBatchFolder As String
                 strLocalBatchFolder = GetLocalWorkingFolder()
 
@@ -460,7 +460,7 @@ Partial Class BatchInserter
             End Try
         End Using
     End Sub
-    Private Sub AddBatchCustomStringStorages(ByVal lBatchID As Integer, ByVal oCollection As Collection)
+    Private Sub AddBatchCustomStringStorages(ByVal lBatchID As Integer, ByVal oCollection As Microsoft.VisualBasic.Collection)
         Dim oBatchCustomStorageRow As BatchCustomStorageRow
         Try
 25:

@@ -108,6 +108,8 @@ Partial Class BatchInserter
         BatchXML
         Current_BatchMdb
         Old_BatchMdb
+        ABF
+        ARC
     End Enum
 
 

@@ -108,7 +108,7 @@ Partial Friend Class BatchInserter
                     If rs IsNot Nothing Then
                         ' Released in Finally so the COM recordset is freed even when the query or
                         ' the conversion throws.
-                        Marshal.ReleaseComObject(rs)
+                        If Marshal.IsComObject(rs) Then Marshal.ReleaseComObject(rs)
                     End If
                 End Try
             End If

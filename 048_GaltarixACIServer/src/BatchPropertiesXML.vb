@@ -144,9 +144,9 @@ Public Class BatchPropertiesXML
         Dim sbFilesListXml As New System.Text.StringBuilder()
 
         Try
-            Dim colFiles As Collection
+            Dim colFiles As Microsoft.VisualBasic.Collection
             Dim oFolder As Folder
-            colFiles = New Collection
+            colFiles = New Microsoft.VisualBasic.Collection
             oFolder = New Folder
             oFolder.Path = strRootPath
             oFolder.FillDirectoryCollection(colFiles)
@@ -255,7 +255,7 @@ Public Class BatchPropertiesXML
         HexBatchNumber = Right("00000000" & Hex(lBatchID), 8)
     End Function
 
-    Public Sub CopyChangedFiles(ByVal strSrcRootPath As String, ByRef oFiles As DataElement, ByVal strDestRootPath As String, ByRef oColExisting As Collection)
+    Public Sub CopyChangedFiles(ByVal strSrcRootPath As String, ByRef oFiles As DataElement, ByVal strDestRootPath As String, ByRef oColExisting As Microsoft.VisualBasic.Collection)
         Try
             Dim oFileElements As List(Of DataElement)
             Dim fileElement As XmlFileElement
@@ -299,13 +299,13 @@ Public Class BatchPropertiesXML
         End Try
     End Sub
 
-    Public Sub CopyMissingFiles(ByVal strSrcRootPath As String, ByVal strDestRootPath As String, ByRef oColExisting As Collection)
+    Public Sub CopyMissingFiles(ByVal strSrcRootPath As String, ByVal strDestRootPath As String, ByRef oColExisting As Microsoft.VisualBasic.Collection)
         Try
-            Dim colFiles As Collection
+            Dim colFiles As Microsoft.VisualBasic.Collection
             Dim oFolder As Folder
             oFolder = New Folder
             oFolder.Path = strSrcRootPath & "\"
-            colFiles = New Collection
+            colFiles = New Microsoft.VisualBasic.Collection
             oFolder.FillDirectoryCollection(colFiles)
             If colFiles.Count > 0 Then
                 Try
@@ -490,7 +490,7 @@ Public Class BatchPropertiesXML
             End If
             ' Runs on the first call only, whether or not disposing is set. After this, the
             ' methods that use m_oRFileSys fail and log errors.
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oRFileSys)
+            If System.Runtime.InteropServices.Marshal.IsComObject(m_oRFileSys) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oRFileSys)
             m_oRFileSys = Nothing
         End If
         Me.disposedValue = True

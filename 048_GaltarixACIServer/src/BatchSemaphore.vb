@@ -48,7 +48,7 @@ Public Class BatchSemaphore
             Seize(oKdoDb, strBatchID, strStationID, lRetryCount, lRetryDelay)
             Return True
         Catch ex As Exception
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oKdoSemaphore)
+            If System.Runtime.InteropServices.Marshal.IsComObject(m_oKdoSemaphore) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oKdoSemaphore)
             m_oKdoSemaphore = Nothing
             Return False
         End Try
@@ -61,7 +61,7 @@ Public Class BatchSemaphore
                 If m_oKdoSemaphore.IsSeized Then
                     m_oKdoSemaphore.Relinquish()
                 End If
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oKdoSemaphore)
+                If System.Runtime.InteropServices.Marshal.IsComObject(m_oKdoSemaphore) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch ex As Exception

@@ -6,12 +6,12 @@ Imports Microsoft.Win32
 Module DebugCode
     <MethodImpl(MethodImplOptions.NoInlining Or MethodImplOptions.NoOptimization)> _
     Public Sub LogError(ByRef lErrCode1 As Integer, _
-        ByRef lErrCode2 As Integer, _
-        ByRef lErrCode3 As Integer, _
-        ByRef strSource As String, _
-        ByRef lLineNum As Integer, _
-        ByRef strDesc As String, _
-        ByRef bRaise As Boolean)
+        Optional ByRef lErrCode2 As Integer = 0, _
+        Optional ByRef lErrCode3 As Integer = 0, _
+        Optional ByRef strSource As String = "", _
+        Optional ByRef lLineNum As Integer = 0, _
+        Optional ByRef strDesc As String = "", _
+        Optional ByRef bRaise As Boolean = False)
         Dim strLogMsg As String
         strLogMsg = ""
         ' Pads hex to eight digits; negative codes already give eight, e.g. 255 logs as

@@ -25,31 +25,62 @@ Public Class Mutex
     Private Const WAIT_ABANDONED As Integer = 128
     Private Const WAIT_FAILED As Integer = -1
 
-    Private Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" _
-  (
-    ByVal dwFlags As Integer,
-      ByRef lpSource As Object,
-    ByVal dwMessageId As Integer,
-    ByVal dwLanguageId As Integer,
-    ByVal lpBuffer As String,
-    ByVal nSize As Integer,
-    ByRef Arguments As Integer
-  ) As Integer
+    ' The kernel32 calls below are managed methods of the same name: named .NET mutexes kept in a
+    ' table of handles. FormatMessage cannot fill the caller's string and returns 0 (no text).
+    Private Shared ReadOnly sm_oHandles As New System.Collections.Generic.Dictionary(Of Integer, System.Threading.Mutex)
+    Private Shared sm_nNextHandle As Integer = 1
 
-    Private Declare Function CreateMutex Lib "kernel32" Alias "CreateMutexA" _
-      (
-        ByVal lpMutexAttributes As Integer,
-        ByVal bInitialOwner As Integer,
-        ByVal lpName As String
-      ) As Integer
+    Private Shared Function FormatMessage(ByVal dwFlags As Integer, ByRef lpSource As Object, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByRef Arguments As Integer) As Integer
+        Return 0
+    End Function
 
-    Private Declare Function ReleaseMutex Lib "kernel32" (ByVal hMutex As Integer) As Integer
+    Private Shared Function CreateMutex(ByVal lpMutexAttributes As Integer, ByVal bInitialOwner As Integer, ByVal lpName As String) As Integer
+        SyncLock sm_oHandles
+            Dim hMutex As Integer = sm_nNextHandle
+            sm_nNextHandle += 1
+            sm_oHandles(hMutex) = New System.Threading.Mutex(bInitialOwner <> 0, lpName)
+            Return hMutex
+        End SyncLock
+    End Function
 
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
+    Private Shared Function HandleMutex(ByVal hMutex As Integer) As System.Threading.Mutex
+        SyncLock sm_oHandles
+            Dim oMutex As System.Threading.Mutex = Nothing
+            sm_oHandles.TryGetValue(hMutex, oMutex)
+            Return oMutex
+        End SyncLock
+    End Function
 
-    Private Declare Function WaitForSingleObject Lib "kernel32" _
-        (ByVal hHandle As Integer,
-         ByVal dwMilliseconds As Integer) As Integer
+    Private Shared Function ReleaseMutex(ByVal hMutex As Integer) As Integer
+        Dim oMutex As System.Threading.Mutex = HandleMutex(hMutex)
+        If oMutex Is Nothing Then Return 0
+        Try
+            oMutex.ReleaseMutex()
+            Return 1
+        Catch ex As ApplicationException
+            Return 0
+        End Try
+    End Function
+
+    Private Shared Function CloseHandle(ByVal hObject As Integer) As Integer
+        SyncLock sm_oHandles
+            Dim oMutex As System.Threading.Mutex = Nothing
+            If Not sm_oHandles.TryGetValue(hObject, oMutex) Then Return 0
+            sm_oHandles.Remove(hObject)
+            oMutex.Dispose()
+            Return 1
+        End SyncLock
+    End Function
+
+    Private Shared Function WaitForSingleObject(ByVal hHandle As Integer, ByVal dwMilliseconds As Integer) As Integer
+        Dim oMutex As System.Threading.Mutex = HandleMutex(hHandle)
+        If oMutex Is Nothing Then Return WAIT_FAILED
+        Try
+            Return If(oMutex.WaitOne(dwMilliseconds), WAIT_OBJECT_0, WAIT_TIMEOUT)
+        Catch ex As System.Threading.AbandonedMutexException
+            Return WAIT_ABANDONED
+        End Try
+    End Function
 
     ReadOnly Property MutexName()
         Get

@@ -73,7 +73,7 @@ Module ServerMain
 				If (Not (IsNothing(KfxFieldVer))) Then
 					m_lBatchCatSchemaVersion = KfxFieldVer.DefaultValue
 					' Releases the COM reference as soon as its default value has been read.
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(KfxFieldVer)
+					If System.Runtime.InteropServices.Marshal.IsComObject(KfxFieldVer) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(KfxFieldVer)
 				End If
 
 			End Using

@@ -111,7 +111,7 @@ Friend Class Stats
 			        oStatsDatabase.Close()
                     ' Released after Close so the COM reference is dropped only once the
                     ' connection is finished with.
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
                 End If
 		    End If
 
@@ -119,7 +119,7 @@ Friend Class Stats
                 ' The system connection exists only when a process ID was given.
                 If oConnection.IsOpen Then
                     oConnection.Close()
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oConnection)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oConnection) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oConnection)
                 End If
             End If
 
@@ -163,7 +163,7 @@ Friend Class Stats
             If Not (IsNothing(oStatsDatabase)) Then
                 If oStatsDatabase.IsOpen Then
 				    oStatsDatabase.Close()
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
                 End If
 		    End If
 
@@ -209,7 +209,7 @@ Friend Class Stats
             If Not (IsNothing(oStatsDatabase)) Then
                 If oStatsDatabase.IsOpen Then
 				    oStatsDatabase.Close()
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
                 End If
 		    End If
 
@@ -254,7 +254,7 @@ Friend Class Stats
             If Not (IsNothing(oStatsDatabase)) Then
                 If oStatsDatabase.IsOpen Then
                     oStatsDatabase.Close()
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
                 End If
             End If
 
@@ -308,7 +308,7 @@ Friend Class Stats
 			If Not IsNothing(oStatsDatabase) Then
 				If oStatsDatabase.IsOpen Then
 					oStatsDatabase.Close()
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+					If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
 				End If
 			End If
 			
@@ -358,7 +358,7 @@ Friend Class Stats
 			If Not IsNothing(oStatsDatabase) Then
 				If oStatsDatabase.IsOpen Then
 					oStatsDatabase.Close()
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
+					If System.Runtime.InteropServices.Marshal.IsComObject(oStatsDatabase) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oStatsDatabase)
 				End If
 			End If
 			

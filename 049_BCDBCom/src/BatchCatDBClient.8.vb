@@ -129,6 +129,7 @@ Partial Public Class BatchCatDBClient
                                                                                     Using oScanUserIDParam As New KcParameter(AddStringParameter(oCommand, "strScanUserID", .ScanUserID, 128, CType(0, Galtarix.IKdoLib.ParameterType)))
                                                                                         Using oReserved01Param As New KcParameter(AddIntegerParameter(oCommand, "lReserved01", .Reserved01, CType(0, Galtarix.IKdoLib.ParameterType)))
                                                                                             oCommand.Execute(False)
+                                                                                            CommitReleasedCounts()
                                                                                         End Using
 
                                                                                     End Using

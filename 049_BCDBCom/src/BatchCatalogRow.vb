@@ -101,6 +101,8 @@ Public Class BatchCatalogRow
         ScanStationID = Value(oRecordSet, "ScanStationID", ScanStationID)
         ScanUserID = Value(oRecordSet, "ScanUserID", ScanUserID)
         Reserved01 = Value(oRecordSet, "Reserved01", Reserved01)
+        ReleasedDocs = Value(oRecordSet, "ReleasedDocs", ReleasedDocs)
+        ReleasedPages = Value(oRecordSet, "ReleasedPages", ReleasedPages)
     End Sub
 
     ''' <summary>The value of a column, or the current value when it is missing or NULL.</summary>

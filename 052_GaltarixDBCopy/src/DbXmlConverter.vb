@@ -121,12 +121,16 @@ Public Class DbXmlConverter
         SkipDuplicates
         RenameDuplicates
         UpdateDuplicates
+        kfxAcTransferModeLocalToLocal = RenameDuplicates
+        kAcTransferAdvancedStats = UpdateDuplicates
     End Enum
 
     Public Enum KfxAcDatabaseType
         KfxAcDbAdmin
         KfxAcDbPublish
         KfxAcDbBatch
+        kfxAcDatabaseTypeAdmin = KfxAcDbAdmin
+        kfxAcDbReceiving = KfxAcDbBatch
     End Enum
 
     ''' <summary>
@@ -238,6 +242,7 @@ Public Class DbXmlConverter
         KfxAcXmlDtd = 0
         KfxAcHtmlDoc = 2
         KfxAcNone = 3
+        kfxAcXmlDataDefTypeAcisServer = KfxAcXmlSchema
     End Enum
 
     ' ********** Member Functions **********

@@ -43,6 +43,36 @@ namespace Galtarix.ACSBST
         {
             return m_bBoosted;
         }
+
+        // The security boost account of this machine: kept for the process, as no Windows account can be used here.
+        static bool sm_bBoostEnabled;
+        static string sm_strUserInfo = "";
+        static string sm_strPassword = "";
+
+        public bool IsBoostEnabled()
+        {
+            return sm_bBoostEnabled;
+        }
+
+        /// <summary>Sets whether boost is on and the account (DOMAIN\user) and password it runs as.</summary>
+        public void Update(bool bEnable, string strUserInfo, string strPassword)
+        {
+            sm_bBoostEnabled = bEnable;
+            sm_strUserInfo = strUserInfo ?? "";
+            sm_strPassword = strPassword ?? "";
+        }
+
+        /// <summary>The password of the boost account.</summary>
+        public string GBWUP()
+        {
+            return sm_strPassword;
+        }
+
+        /// <summary>The boost account, DOMAIN\user.</summary>
+        public string GBWUI()
+        {
+            return sm_strUserInfo;
+        }
     }
 
     public class CBstClass : CBst

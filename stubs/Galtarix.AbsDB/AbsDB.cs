@@ -7,10 +7,13 @@ namespace Galtarix.AbsDB
 {
     public enum AbsCollType
     {
-        ActiveColl = 1
+        ActiveColl = 1,
+        AbsCollNames = 2,
+        allDocs = 3,
+        allObjects = 4
     }
 
-    public class AbsSiteInfo
+    public partial class AbsSiteInfo
     {
         public int SiteID { get; set; }
     }
@@ -24,7 +27,7 @@ namespace Galtarix.AbsDB
         public string UserDescription { get; set; }
     }
 
-    public class AbsAdminSession : AbsSession
+    public partial class AbsAdminSession : AbsSession
     {
     }
 

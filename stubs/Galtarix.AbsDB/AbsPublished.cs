@@ -13,6 +13,7 @@ namespace Galtarix.AbsDB
         void Login(string strUserID, string strPassword);
         void SetAppInfo(string strAppName, string strVersion);
         AbsOpsSession OpenOpsSession(int nSiteID);
+        AbsSiteInfo SiteInfo { get; }
         bool ReportingEnabled { get; set; }
         void LogError(int nType, string strSource, int nLine, int nReserved, int nErr1, int nErr2, int nErr3, string strDescription, string strInfo1, string strInfo2);
     }
@@ -46,7 +47,7 @@ namespace Galtarix.AbsDB
     {
     }
 
-    public class AbsFieldDef
+    public partial class AbsFieldDef
     {
         public short Type { get; set; }
     }

@@ -66,7 +66,7 @@ namespace Galtarix.AbsDB
     }
 
     /// <summary>A row of the batch catalog.</summary>
-    public class AbsBatchInfo
+    public partial class AbsBatchInfo
     {
         internal readonly AbsOpsSession Session;
 

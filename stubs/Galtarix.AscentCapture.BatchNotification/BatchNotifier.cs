@@ -5,8 +5,11 @@ namespace Galtarix.AscentCapture.BatchNotification
 {
     public delegate void BatchAvailableEventHandler();
 
-    public class BatchNotifier
+    public class BatchNotifier : System.IDisposable
     {
+        /// <summary>The notifiers of this process that watch a queue.</summary>
+        private static readonly System.Collections.Generic.List<BatchNotifier> s_listening = new System.Collections.Generic.List<BatchNotifier>();
+
         private Timer m_timer;
         private int m_pid;
         private int m_busy;
@@ -23,7 +26,21 @@ namespace Galtarix.AscentCapture.BatchNotification
             m_pid = pid;
             int interval = pollInterval > 0 ? pollInterval : 1000;
             m_timer = new Timer(Poll, null, interval, interval);
+            lock (s_listening)
+                s_listening.Add(this);
         }
+
+        /// <summary>Tells the notifiers of this process that watch the queue of the process that a batch arrived there; other processes find it when they poll.</summary>
+        public void RaiseBatchAvailableEvent(int pid)
+        {
+            BatchNotifier[] listening;
+            lock (s_listening)
+                listening = s_listening.FindAll(n => n.m_pid == pid).ToArray();
+            foreach (BatchNotifier n in listening)
+                n.BatchAvailableEventHandler?.Invoke();
+        }
+
+        public void Dispose() => DisableBatchNotificationEvents();
 
         private string m_strNotificationXml = "";
 
@@ -58,6 +75,8 @@ namespace Galtarix.AscentCapture.BatchNotification
         {
             Timer timer = m_timer;
             m_timer = null;
+            lock (s_listening)
+                s_listening.Remove(this);
             if (timer != null)
                 timer.Dispose();
         }

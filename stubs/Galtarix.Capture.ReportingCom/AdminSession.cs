@@ -39,7 +39,7 @@ namespace Galtarix.Capture.ReportingCom
 {
     using Galtarix.Capture.ReportingCom.Interfaces;
 
-    public class SessionInfo : ISessionInfo
+    public partial class SessionInfo : ISessionInfo
     {
         public string Station { get; set; } = "";
         public int SiteId { get; set; }

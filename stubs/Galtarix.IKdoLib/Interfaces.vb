@@ -256,7 +256,7 @@ Public Interface IKfxTable
     Inherits IKfxSchemaObject
     ReadOnly Property Field(ByVal varIndex As Object) As KfxField
     ReadOnly Property FieldCount As Integer
-    ReadOnly Property Constraint(ByVal lIndex As Integer) As KfxConstraint
+    ReadOnly Property Constraint(ByVal varIndex As Object) As KfxConstraint
     ReadOnly Property ConstraintCount As Integer
     ReadOnly Property PrimaryKeyConstraint As KfxConstraint
     ReadOnly Property Flag(ByVal eFlag As KfxTableFlag) As Boolean
@@ -273,6 +273,8 @@ Public Interface IKfxTable
     ReadOnly Property IsBuffered As Boolean
     ReadOnly Property CurrentRootType As KfxTableRootType
     ReadOnly Property StatusDisplayColumnName As String
+    ReadOnly Property DatabaseVersion As Integer
+    ReadOnly Property SchemaVersion As KfxSchemaVersion
 End Interface
 
 <ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A14")>
@@ -298,6 +300,7 @@ Public Interface IKfxField
     ReadOnly Property ParentKeyTable As String
     ReadOnly Property XmlDefault As String
     ReadOnly Property IsFake As Boolean
+    Function GetNullType() As KfxNullType
 End Interface
 
 <ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A16")>
@@ -314,18 +317,23 @@ End Interface
 
 ''' <summary>A key of a schema table.</summary>
 <ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A18")>
-Public Interface KfxConstraint
+Public Interface IKfxConstraint
     Inherits IKfxSchemaObject
     ReadOnly Property Type As KfxConstraintType
     ReadOnly Property Table As KfxTable
-    ReadOnly Property Field(ByVal lIndex As Integer) As KfxField
+    ReadOnly Property Field(ByVal lIndex As Integer) As String
     ReadOnly Property FieldCount As Integer
-    ReadOnly Property RefTable As KfxTable
-    ReadOnly Property RefField(ByVal lIndex As Integer) As KfxField
+    ReadOnly Property RefTable As String
+    ReadOnly Property RefField(ByVal lIndex As Integer) As String
     ReadOnly Property RefFieldCount As Integer
-    ReadOnly Property IncludedField(ByVal lIndex As Integer) As KfxField
+    ReadOnly Property IncludedField(ByVal lIndex As Integer) As String
     ReadOnly Property IncludedFieldCount As Integer
     Function FormatExists(ByVal pDbms As KfxDbms) As String
+End Interface
+
+<ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A1E")>
+Public Interface KfxConstraint
+    Inherits IKfxConstraint
 End Interface
 
 ''' <summary>A named query or procedure of the schema.</summary>
@@ -350,7 +358,7 @@ End Interface
 
 ''' <summary>The DBMS a database is kept in, and the DDL it takes.</summary>
 <ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A1C")>
-Public Interface KfxDbms
+Public Interface IKfxDbms
     ReadOnly Property DataArchitecture As KfxDbmsType
     Function GetDataArchitecture() As KfxDbmsType
     Function GetSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema
@@ -373,6 +381,11 @@ Public Interface KfxDbms
     Function FormatDropProcedure(ByVal pProcedure As KfxProcedure) As String
     Function GenerateCaseInsensitiveIndexes(ByVal pTable As KfxTable) As String()
     Function GetBufferFunctionDefinition(ByVal pTable As KfxTable) As String
+End Interface
+
+<ComImport, Guid("5C1E6A3D-0B2A-4F5E-9C41-6A1D2E3F4A1F")>
+Public Interface KfxDbms
+    Inherits IKfxDbms
 End Interface
 
 ''' <summary>The version of a database schema.</summary>

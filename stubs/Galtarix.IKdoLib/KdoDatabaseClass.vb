@@ -233,15 +233,23 @@ Public Class KdoDatabaseClass
     Public Sub PopulateSchema() Implements IKdoDatabase.PopulateSchema
     End Sub
 
+    ''' <summary>The schema version the database is at, kept in its DatabaseVars row.</summary>
     Public Function ReadSchemaVersion() As KfxSchemaVersion Implements IKdoDatabase.ReadSchemaVersion
+        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT VersionNumber, ServicePackNum FROM DatabaseVars WHERE PublishedBatchDefID = 0")
         Dim oVersion As New KfxSchemaVersionClass()
-        oVersion.ServicePackNumber = KfxServicePackNum.kdfSPNumCurrent
+        oVersion.DatabaseVersion = CType(CInt(oReader.GetFieldValue(0)), KfxDatabaseVersion)
+        oVersion.ServicePackNumber = CType(CInt(oReader.GetFieldValue(1)), KfxServicePackNum)
         Return oVersion
     End Function
 
+    ''' <summary>The schema version of the schema data file: its DatabaseVars row.</summary>
     Public ReadOnly Property CurrentSchemaVersion As KfxSchemaVersion Implements IKdoDatabase.CurrentSchemaVersion
         Get
-            Return ReadSchemaVersion()
+            Dim oRow As System.Data.DataRow = CType(KfxSchemaClass.Default.Table("DatabaseVars"), KfxTableClass).CreateDataTable().Rows(0)
+            Dim oVersion As New KfxSchemaVersionClass()
+            oVersion.DatabaseVersion = CType(CInt(oRow("VersionNumber")), KfxDatabaseVersion)
+            oVersion.ServicePackNumber = CType(CInt(oRow("ServicePackNum")), KfxServicePackNum)
+            Return oVersion
         End Get
     End Property
 
@@ -434,20 +442,21 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("CreateBatch")
     End Sub
 
+    ''' <summary>Makes the template database that publishing copies, PubType.xml in the local PubTypes folder.</summary>
     Public Sub CreatePubTypeTemplate() Implements IKdoDatabase.CreatePubTypeTemplate
-        Throw KdoEngine.NotInStandIn("CreatePubTypeTemplate")
+        KdoEngine.CreateFile(Path.Combine(Path.Combine(Galtarix.RENLETEC.Configuration.AscentInfo.LocalPath, "PubTypes"), "PubType.xml"))
     End Sub
 
     Public Sub CreatePubTypes(ByVal lBatchDefID As Integer) Implements IKdoDatabase.CreatePubTypes
         Throw KdoEngine.NotInStandIn("CreatePubTypes")
     End Sub
 
+    ' The named procedures of the XML engine are those of the schema data file; none is made in the database.
     Public Sub CreatePublishStoredProcedure(ByVal pSchema As KfxSchema) Implements IKdoDatabase.CreatePublishStoredProcedure
-        Throw KdoEngine.NotInStandIn("CreatePublishStoredProcedure")
     End Sub
 
+    ' The XML engine runs no triggers and the schema data file defines none.
     Public Sub CreateTriggers(ByVal pSchema As KfxSchema) Implements IKdoDatabase.CreateTriggers
-        Throw KdoEngine.NotInStandIn("CreateTriggers")
     End Sub
 
     Public Sub CreateWithConfig(ByVal bstrConfig As String) Implements IKdoDatabase.CreateWithConfig
@@ -470,8 +479,8 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("DisablePasswordSecurityPolicy")
     End Sub
 
+    ' The XML engine runs no triggers and the schema data file defines none.
     Public Sub DropTriggers(ByVal pSchema As KfxSchema) Implements IKdoDatabase.DropTriggers
-        Throw KdoEngine.NotInStandIn("DropTriggers")
     End Sub
 
     Public Sub ExportAcisXml(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String) Implements IKdoDatabase.ExportAcisXml
@@ -486,8 +495,9 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("GetBlobs")
     End Function
 
+    ''' <summary>The schema data file is the one schema, whatever DBMS it is asked for.</summary>
     Public Function GetDbmsSchema(ByVal eType As KfxDbmsType) As KfxSchema Implements IKdoDatabase.GetDbmsSchema
-        Throw KdoEngine.NotInStandIn("GetDbmsSchema")
+        Return Schema
     End Function
 
     Public Function GetFieldDefsByTableName(ByVal bstrTable As String) As KdoFieldDefArray Implements IKdoDatabase.GetFieldDefsByTableName
@@ -502,12 +512,14 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("ImportAcisXml")
     End Sub
 
+    ''' <summary>A database made from the schema data file already holds its default rows (site, auto numbers, versions).</summary>
     Public Sub InitDefaultValues() Implements IKdoDatabase.InitDefaultValues
-        Throw KdoEngine.NotInStandIn("InitDefaultValues")
+        If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
     End Sub
 
+    ''' <summary>An existing database of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
-        Throw KdoEngine.NotInStandIn("InitializeExistingDatabase")
+        If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
     End Sub
 
     Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
@@ -575,15 +587,14 @@ Public Class KdoDatabaseClass
     End Sub
 
     Public Sub UpdateSchemaVersion(ByVal pSchemaVersion As KfxSchemaVersion) Implements IKdoDatabase.UpdateSchemaVersion
-        Throw KdoEngine.NotInStandIn("UpdateSchemaVersion")
+        Execute("UPDATE DatabaseVars SET VersionNumber = " & CInt(pSchemaVersion.DatabaseVersion) & ", ServicePackNum = " & CInt(pSchemaVersion.ServicePackNumber) & " WHERE PublishedBatchDefID = 0", False)
     End Sub
 
+    ' Database users and roles exist only on a DBMS server; the standard database has none to set up.
     Public Sub InitSecurityObjects() Implements IKdoDatabase.InitSecurityObjects
-        Throw KdoEngine.NotInStandIn("InitSecurityObjects")
     End Sub
 
     Public Sub CompleteChangingSecurityObjects() Implements IKdoDatabase.CompleteChangingSecurityObjects
-        Throw KdoEngine.NotInStandIn("CompleteChangingSecurityObjects")
     End Sub
 
     Public Sub InsertOmniPageRecogOptDefaults() Implements IKdoDatabase.InsertOmniPageRecogOptDefaults

@@ -184,6 +184,7 @@ Public Class KfxTableClass
             Dim oColumn As DataColumn = oTable.Columns.Add(oField.Name, oField.ClrType)
             ' Auto numbers and defaults fill the columns that an INSERT leaves out.
             oColumn.AutoIncrement = oField.IsAutoNumber
+            oColumn.AutoIncrementSeed = 1
             If oField.DefaultValue IsNot DBNull.Value Then oColumn.DefaultValue = oField.DefaultValue
         Next
         Dim oKey As List(Of KfxFieldClass) = KeyFields
@@ -221,9 +222,11 @@ Public Class KfxTableClass
         End Get
     End Property
 
-    Public ReadOnly Property Constraint(ByVal lIndex As Integer) As KfxConstraint Implements IKfxTable.Constraint
+    Public ReadOnly Property Constraint(ByVal varIndex As Object) As KfxConstraint Implements IKfxTable.Constraint
         Get
-            If lIndex <> 0 OrElse ConstraintCount = 0 Then Throw New ArgumentOutOfRangeException("lIndex")
+            ' The primary key is the one constraint: asked for by its name or by index 0.
+            Dim bFound As Boolean = If(TypeOf varIndex Is String, String.Compare(CStr(varIndex), m_oPrimaryKey.Name, True) = 0, CInt(varIndex) = 0)
+            If Not bFound OrElse ConstraintCount = 0 Then Throw New ArgumentOutOfRangeException("varIndex")
             Return m_oPrimaryKey
         End Get
     End Property
@@ -321,6 +324,20 @@ Public Class KfxTableClass
     Public ReadOnly Property StatusDisplayColumnName As String Implements IKfxTable.StatusDisplayColumnName
         Get
             Return Attr(m_oElement, "StatusDisplayColumnName", "")
+        End Get
+    End Property
+
+    ''' <summary>The schema version in which the table first exists (0: in every version).</summary>
+    Public ReadOnly Property DatabaseVersion As Integer Implements IKfxTable.DatabaseVersion
+        Get
+            Return CInt(Attr(m_oElement, "DatabaseVersion", "0"))
+        End Get
+    End Property
+
+    ''' <summary>The schema version that last changed the table's layout: the schema data file keeps none.</summary>
+    Public ReadOnly Property SchemaVersion As KfxSchemaVersion Implements IKfxTable.SchemaVersion
+        Get
+            Return Nothing
         End Get
     End Property
 End Class
@@ -469,6 +486,11 @@ Public Class KfxFieldClass
             Return Attr(m_oElement, "Fake", "false") = "true"
         End Get
     End Property
+
+    ''' <summary>How an empty value of the field is stored: as null unless the field says ZeroLength.</summary>
+    Public Function GetNullType() As KfxNullType Implements IKfxField.GetNullType
+        Return If(Attr(m_oElement, "NullType", "") = "ZeroLength", KfxNullType.KFX_NULLTYPE_ZEROLENGTH, KfxNullType.KFX_NULLTYPE_NULL)
+    End Function
 End Class
 
 ''' <summary>The length of a column and the column that keys a memo.</summary>
@@ -516,61 +538,61 @@ Public Class KfxConstraintClass
         End Get
     End Property
 
-    Public ReadOnly Property Type As KfxConstraintType Implements KfxConstraint.Type
+    Public ReadOnly Property Type As KfxConstraintType Implements IKfxConstraint.Type
         Get
             Return KfxConstraintType.kfxPrimary
         End Get
     End Property
 
-    Public ReadOnly Property Table As KfxTable Implements KfxConstraint.Table
+    Public ReadOnly Property Table As KfxTable Implements IKfxConstraint.Table
         Get
             Return m_oTable
         End Get
     End Property
 
-    Public ReadOnly Property Field(ByVal lIndex As Integer) As KfxField Implements KfxConstraint.Field
+    Public ReadOnly Property Field(ByVal lIndex As Integer) As String Implements IKfxConstraint.Field
         Get
-            Return m_oFields(lIndex)
+            Return m_oFields(lIndex).Name
         End Get
     End Property
 
-    Public ReadOnly Property FieldCount As Integer Implements KfxConstraint.FieldCount
+    Public ReadOnly Property FieldCount As Integer Implements IKfxConstraint.FieldCount
         Get
             Return m_oFields.Count
         End Get
     End Property
 
-    Public ReadOnly Property RefTable As KfxTable Implements KfxConstraint.RefTable
+    Public ReadOnly Property RefTable As String Implements IKfxConstraint.RefTable
         Get
-            Return Nothing
+            Return ""
         End Get
     End Property
 
-    Public ReadOnly Property RefField(ByVal lIndex As Integer) As KfxField Implements KfxConstraint.RefField
-        Get
-            Throw New ArgumentOutOfRangeException("lIndex")
-        End Get
-    End Property
-
-    Public ReadOnly Property RefFieldCount As Integer Implements KfxConstraint.RefFieldCount
-        Get
-            Return 0
-        End Get
-    End Property
-
-    Public ReadOnly Property IncludedField(ByVal lIndex As Integer) As KfxField Implements KfxConstraint.IncludedField
+    Public ReadOnly Property RefField(ByVal lIndex As Integer) As String Implements IKfxConstraint.RefField
         Get
             Throw New ArgumentOutOfRangeException("lIndex")
         End Get
     End Property
 
-    Public ReadOnly Property IncludedFieldCount As Integer Implements KfxConstraint.IncludedFieldCount
+    Public ReadOnly Property RefFieldCount As Integer Implements IKfxConstraint.RefFieldCount
         Get
             Return 0
         End Get
     End Property
 
-    Public Function FormatExists(ByVal pDbms As KfxDbms) As String Implements KfxConstraint.FormatExists
+    Public ReadOnly Property IncludedField(ByVal lIndex As Integer) As String Implements IKfxConstraint.IncludedField
+        Get
+            Throw New ArgumentOutOfRangeException("lIndex")
+        End Get
+    End Property
+
+    Public ReadOnly Property IncludedFieldCount As Integer Implements IKfxConstraint.IncludedFieldCount
+        Get
+            Return 0
+        End Get
+    End Property
+
+    Public Function FormatExists(ByVal pDbms As KfxDbms) As String Implements IKfxConstraint.FormatExists
         Throw KdoEngine.NotInStandIn("FormatExists")
     End Function
 End Class
@@ -651,95 +673,98 @@ End Class
 Public Class KfxDbmsClass
     Implements KfxDbms
 
-    Public ReadOnly Property DataArchitecture As KfxDbmsType Implements KfxDbms.DataArchitecture
+    Public ReadOnly Property DataArchitecture As KfxDbmsType Implements IKfxDbms.DataArchitecture
         Get
             Return KfxDbmsType.kfxDbmsXml
         End Get
     End Property
 
-    Public Function GetDataArchitecture() As KfxDbmsType Implements KfxDbms.GetDataArchitecture
+    Public Function GetDataArchitecture() As KfxDbmsType Implements IKfxDbms.GetDataArchitecture
         Return DataArchitecture
     End Function
 
-    Public ReadOnly Property CreateViewsBeforeFunctions As Boolean Implements KfxDbms.CreateViewsBeforeFunctions
+    Public ReadOnly Property CreateViewsBeforeFunctions As Boolean Implements IKfxDbms.CreateViewsBeforeFunctions
         Get
             Return False
         End Get
     End Property
 
-    Public Function GetSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements KfxDbms.GetSchemaWithDatabaseVersion
-        Throw KdoEngine.NotInStandIn("GetSchemaWithDatabaseVersion")
+    ''' <summary>The schema data file holds one layout, that of the current version, so it stands for every version.</summary>
+    Public Function GetSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements IKfxDbms.GetSchemaWithDatabaseVersion
+        Return KfxSchemaClass.Default
     End Function
 
-    Public Function GetStatsSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements KfxDbms.GetStatsSchemaWithDatabaseVersion
+    Public Function GetStatsSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements IKfxDbms.GetStatsSchemaWithDatabaseVersion
         Throw KdoEngine.NotInStandIn("GetStatsSchemaWithDatabaseVersion")
     End Function
 
-    Public Function FormatCreateTable(ByVal pTable As KfxTable) As String Implements KfxDbms.FormatCreateTable
-        Throw KdoEngine.NotInStandIn("FormatCreateTable")
+    ' The XML engine takes no DDL: the tables, columns and keys of a database are those of the schema data file it is made from.
+    Public Function FormatCreateTable(ByVal pTable As KfxTable) As String Implements IKfxDbms.FormatCreateTable
+        Return ""
     End Function
 
-    Public Function FormatAddColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements KfxDbms.FormatAddColumn
-        Throw KdoEngine.NotInStandIn("FormatAddColumn")
+    Public Function FormatAddColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAddColumn
+        Return ""
     End Function
 
-    Public Function FormatDropColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements KfxDbms.FormatDropColumn
-        Throw KdoEngine.NotInStandIn("FormatDropColumn")
+    Public Function FormatDropColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatDropColumn
+        Return ""
     End Function
 
-    Public Function FormatAlterColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements KfxDbms.FormatAlterColumn
-        Throw KdoEngine.NotInStandIn("FormatAlterColumn")
+    Public Function FormatAlterColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAlterColumn
+        Return ""
     End Function
 
-    Public Function FormatAddConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements KfxDbms.FormatAddConstraint
-        Throw KdoEngine.NotInStandIn("FormatAddConstraint")
+    Public Function FormatAddConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements IKfxDbms.FormatAddConstraint
+        Return ""
     End Function
 
-    Public Function FormatDropConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements KfxDbms.FormatDropConstraint
-        Throw KdoEngine.NotInStandIn("FormatDropConstraint")
+    Public Function FormatDropConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements IKfxDbms.FormatDropConstraint
+        Return ""
     End Function
 
-    Public Function FormatAddConstraintsOnField(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements KfxDbms.FormatAddConstraintsOnField
-        Throw KdoEngine.NotInStandIn("FormatAddConstraintsOnField")
+    Public Function FormatAddConstraintsOnField(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAddConstraintsOnField
+        Return ""
     End Function
 
-    Public Function FormatDropConstraintsOnField(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements KfxDbms.FormatDropConstraintsOnField
-        Throw KdoEngine.NotInStandIn("FormatDropConstraintsOnField")
+    Public Function FormatDropConstraintsOnField(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatDropConstraintsOnField
+        Return ""
     End Function
 
-    Public Function FormatDropPrimaryKey(ByVal pTable As KfxTable, ByVal bstrName As String) As String Implements KfxDbms.FormatDropPrimaryKey
-        Throw KdoEngine.NotInStandIn("FormatDropPrimaryKey")
+    Public Function FormatDropPrimaryKey(ByVal pTable As KfxTable, ByVal bstrName As String) As String Implements IKfxDbms.FormatDropPrimaryKey
+        Return ""
     End Function
 
-    Public Function FormatCreateView(ByVal pView As KfxView) As String Implements KfxDbms.FormatCreateView
-        Throw KdoEngine.NotInStandIn("FormatCreateView")
+    ' Named queries, views and functions of the XML engine live in the schema data file, not in the database: no DDL makes or drops them.
+    Public Function FormatCreateView(ByVal pView As KfxView) As String Implements IKfxDbms.FormatCreateView
+        Return ""
     End Function
 
-    Public Function FormatDropView(ByVal pView As KfxView) As String Implements KfxDbms.FormatDropView
-        Throw KdoEngine.NotInStandIn("FormatDropView")
+    Public Function FormatDropView(ByVal pView As KfxView) As String Implements IKfxDbms.FormatDropView
+        Return ""
     End Function
 
-    Public Function FormatCreateFunction(ByVal pFunction As KfxFunction) As String Implements KfxDbms.FormatCreateFunction
-        Throw KdoEngine.NotInStandIn("FormatCreateFunction")
+    Public Function FormatCreateFunction(ByVal pFunction As KfxFunction) As String Implements IKfxDbms.FormatCreateFunction
+        Return ""
     End Function
 
-    Public Function FormatDropFunction(ByVal pFunction As KfxFunction) As String Implements KfxDbms.FormatDropFunction
-        Throw KdoEngine.NotInStandIn("FormatDropFunction")
+    Public Function FormatDropFunction(ByVal pFunction As KfxFunction) As String Implements IKfxDbms.FormatDropFunction
+        Return ""
     End Function
 
-    Public Function FormatCreateProcedure(ByVal pProcedure As KfxProcedure) As String Implements KfxDbms.FormatCreateProcedure
-        Throw KdoEngine.NotInStandIn("FormatCreateProcedure")
+    Public Function FormatCreateProcedure(ByVal pProcedure As KfxProcedure) As String Implements IKfxDbms.FormatCreateProcedure
+        Return ""
     End Function
 
-    Public Function FormatDropProcedure(ByVal pProcedure As KfxProcedure) As String Implements KfxDbms.FormatDropProcedure
-        Throw KdoEngine.NotInStandIn("FormatDropProcedure")
+    Public Function FormatDropProcedure(ByVal pProcedure As KfxProcedure) As String Implements IKfxDbms.FormatDropProcedure
+        Return ""
     End Function
 
-    Public Function GenerateCaseInsensitiveIndexes(ByVal pTable As KfxTable) As String() Implements KfxDbms.GenerateCaseInsensitiveIndexes
+    Public Function GenerateCaseInsensitiveIndexes(ByVal pTable As KfxTable) As String() Implements IKfxDbms.GenerateCaseInsensitiveIndexes
         Throw KdoEngine.NotInStandIn("GenerateCaseInsensitiveIndexes")
     End Function
 
-    Public Function GetBufferFunctionDefinition(ByVal pTable As KfxTable) As String Implements KfxDbms.GetBufferFunctionDefinition
+    Public Function GetBufferFunctionDefinition(ByVal pTable As KfxTable) As String Implements IKfxDbms.GetBufferFunctionDefinition
         Throw KdoEngine.NotInStandIn("GetBufferFunctionDefinition")
     End Function
 End Class

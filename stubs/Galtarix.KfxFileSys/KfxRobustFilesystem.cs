@@ -25,6 +25,8 @@ namespace Galtarix.KfxFileSys
         void WriteFile(string strPath, string strText);
         void OperationStart(string strReadPath, string strWritePath);
         bool OperationNeedsRetry(bool bRetry);
+        int GetFileAttributes(string strPath);
+        void SetFileAttributes(string strPath, int nAttributes);
     }
 
     [ComImport, Guid("8C1F6E20-2B7A-4D0E-9A51-0B1C2D3E4F02"), CoClass(typeof(KfxRobustFilesystemClass))]
@@ -79,6 +81,9 @@ namespace Galtarix.KfxFileSys
         public DateTime GetLastWriteTime(string strPath) => Directory.Exists(strPath) ? Directory.GetLastWriteTime(strPath) : File.GetLastWriteTime(strPath);
         public string ReadFile(string strPath) => File.ReadAllText(strPath);
         public void WriteFile(string strPath, string strText) => File.WriteAllText(strPath, strText);
+
+        public int GetFileAttributes(string strPath) => (int)File.GetAttributes(strPath);
+        public void SetFileAttributes(string strPath, int nAttributes) => File.SetAttributes(strPath, (FileAttributes)nAttributes);
 
         /// <summary>Starts an operation on the files; the retries are counted from here.</summary>
         public void OperationStart(string strReadPath, string strWritePath) => m_nAttempt = 0;

@@ -14,7 +14,10 @@ Public Class ProfileCaptureTests
     Private ReadOnly m_strServer As String = Path.Combine(Path.GetTempPath(), "pfcapture-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
-        Directory.CreateDirectory(m_strServer)
+        Directory.CreateDirectory(Path.Combine(m_strServer, "Config"))
+        Directory.CreateDirectory(Path.Combine(m_strServer, "BatchDb", "Catalog"))
+        ' The installer's folders and the shipped configuration (this is no remote site).
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "setup", "Config", "ACConfig.xml"), Path.Combine(m_strServer, "Config", "ACConfig.xml"))
         AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
         Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabase
         oDb.Open()
@@ -87,19 +90,96 @@ Public Class ProfileCaptureTests
             oCapture.Logout()
         End Using
     End Sub
-    ''' <summary>Answers the dialogs that open: each answer gets the top form and says whether it is done.</summary>
+    ''' <summary>
+    ''' Answers the dialogs that open: each answer gets the top form and says whether it is done. A dialog
+    ''' that no answer expects is closed after a minute, so that a failing test ends.
+    ''' </summary>
+    Private Shared sm_oTimer As Timer
+
     Private Shared Sub Answer(ParamArray aAnswers() As Func(Of Form, Boolean))
         Dim nNext As Integer = 0
+        Dim dtDeadline As Date = Date.Now.AddMinutes(1)
+        ' The answers of an earlier test end here.
+        If sm_oTimer IsNot Nothing Then sm_oTimer.Stop()
         Dim oTimer As New Timer() With {.Interval = 300}
+        sm_oTimer = oTimer
         AddHandler oTimer.Tick, Sub()
                                     Dim oForm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
                                     If oForm IsNot Nothing AndAlso nNext < aAnswers.Length AndAlso oForm.Visible Then
                                         If aAnswers(nNext)(oForm) Then nNext += 1
                                     End If
+                                    If Date.Now > dtDeadline AndAlso oForm IsNot Nothing Then oForm.Close()
                                     If nNext >= aAnswers.Length Then oTimer.Stop()
                                 End Sub
         oTimer.Start()
     End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal oParent As Control, ByVal strName As String) As T
+        Return CType(oParent.Controls.Find(strName, True)(0), T)
+    End Function
+
+    ''' <summary>Selects the item of that text in a list, as a click does.</summary>
+    Private Shared Sub SelectItem(ByVal oList As ListView, ByVal strText As String)
+        oList.SelectedItems.Clear()
+        Dim oItem As ListViewItem = oList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = strText)
+        oItem.Selected = True
+        oItem.Focused = True
+    End Sub
+
+    ''' <summary>Moves an item of an AddRemove control to the assigned list (bAdd) or back, by its button.</summary>
+    Private Shared Sub Move(ByVal oAddRemove As Control, ByVal strText As String, ByVal bAdd As Boolean)
+        SelectItem(Find(Of ListView)(oAddRemove, If(bAdd, "ListAvailable", "ListAssigned")), strText)
+        Find(Of Button)(oAddRemove, If(bAdd, "commandAdd", "commandRemove")).PerformClick()
+    End Sub
+
+    ''' <summary>Clicks the button after this answer returns, so that a dialog it opens runs on its own.</summary>
+    Private Shared Sub PostClick(ByVal oForm As Form, ByVal strButton As String)
+        oForm.BeginInvoke(New Action(Sub() Find(Of Button)(oForm, strButton).PerformClick()))
+    End Sub
+
+    ''' <summary>On the profiles setup: makes a list the active one, selects an item of it and clicks a button.</summary>
+    Private Shared Function OnSetup(ByVal strList As String, ByVal strItem As String, ByVal strButton As String) As Func(Of Form, Boolean)
+        Return Function(oForm)
+                   If oForm.Name <> "FormProfilesSetup" Then Return False
+                   Dim oList As ListView = Find(Of ListView)(oForm, strList)
+                   Raise(oList, "OnEnter", EventArgs.Empty)
+                   If strItem IsNot Nothing Then SelectItem(oList, strItem)
+                   PostClick(oForm, strButton)
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>In the profile dialog: sets the given text boxes, moves a member in or out and a right in, clicks OK.</summary>
+    Private Shared Function OnProfile(ByVal astrTexts() As String, Optional ByVal strMemberIn As String = Nothing, Optional ByVal strMemberOut As String = Nothing, Optional ByVal strRightIn As String = Nothing) As Func(Of Form, Boolean)
+        Return Function(oForm)
+                   If oForm.Name <> "FormProfile" Then Return False
+                   For n As Integer = 0 To astrTexts.Length - 1 Step 2
+                       Find(Of TextBox)(oForm, astrTexts(n)).Text = astrTexts(n + 1)
+                   Next
+                   Dim oTabs As TabControl = Find(Of TabControl)(oForm, "tabProfile")
+                   oTabs.SelectedIndex = 1
+                   If strMemberIn IsNot Nothing Then Move(Find(Of Control)(oForm, "membersAddRemove"), strMemberIn, True)
+                   If strMemberOut IsNot Nothing Then Move(Find(Of Control)(oForm, "membersAddRemove"), strMemberOut, False)
+                   oTabs.SelectedIndex = 2
+                   If strRightIn IsNot Nothing Then Move(Find(Of Control)(oForm, "rightsAddRemove"), strRightIn, True)
+                   PostClick(oForm, "cmdOK")
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function CloseSetup(ByVal oForm As Form) As Boolean
+        If oForm.Name <> "FormProfilesSetup" Then Return False
+        oForm.Close()
+        Return True
+    End Function
+
+    ''' <summary>The profile data as the setup screen reads it.</summary>
+    Private Shared Function NewProfileData() As Galtarix.PrivateProfileData.ProfileData
+        Dim oData As New Galtarix.PrivateProfileData.ProfileData()
+        oData.InitProfileData()
+        oData.InitUserProfilesSetup()
+        Return oData
+    End Function
 
     Private Shared Sub Raise(ByVal oControl As Control, ByVal strOnEvent As String, ByVal oArgs As EventArgs)
         GetType(Control).GetMethod(strOnEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oControl, New Object() {oArgs})
@@ -181,6 +261,86 @@ Public Class ProfileCaptureTests
             oData.InitProfileData()
             oData.InitUserProfilesSetup()
             Assert.Equal(New String() {"Administrator"}, oData.GetUsersColl().Values.Select(Function(u) u.UserID).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheProfileDialogAddsEditsAndCopiesUsersWithTheirGroups()
+        Using oCapture As ProfileCapture = NewCapture()
+            Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
+            Answer(OnSetup("LVUsers", Nothing, "cmdNew"),
+                   OnProfile({"txtUserID", "asmith", "txtName", "Ann Smith", "txtPassword", "abcd", "txtConfirm", "abcd"}, strMemberIn:="Operators"),
+                   OnSetup("LVUsers", "jdoe", "cmdEdit"),
+                   OnProfile({"txtName", "Johnny Doe"}, strMemberOut:="Operators"),
+                   OnSetup("LVUsers", "asmith", "cmdCopy"),
+                   OnProfile({"txtUserID", "bsmith", "txtName", "Bob Smith"}),
+                   AddressOf CloseSetup)
+            oCapture.ShowUserProfilesSetup()
+            oCapture.Logout()
+        End Using
+        Using oData As Galtarix.PrivateProfileData.ProfileData = NewProfileData()
+            Assert.Equal(New String() {"Administrator", "asmith", "bsmith", "jdoe"}, oData.GetUsersColl().Values.Select(Function(u) u.UserID).OrderBy(Function(u) u).ToArray())
+            Dim GroupsOf = Function(strUserID As String) oData.GetMemberGroupsColl(oData.GetUserInfoByID(strUserID).PrimaryKey).Values.Select(Function(g) g.Name).OrderBy(Function(g) g).ToArray()
+            ' A new user is in Everyone and the groups given to it; a copy is in the same groups.
+            Assert.Equal(New String() {"Everyone", "Operators"}, GroupsOf("asmith"))
+            Assert.Equal(New String() {"Everyone", "Operators"}, GroupsOf("bsmith"))
+            Assert.Equal("Bob Smith", oData.GetUserInfoByID("bsmith").Name)
+            Assert.Empty(GroupsOf("jdoe"))
+            Assert.Equal("Johnny Doe", oData.GetUserInfoByID("jdoe").Name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheProfileDialogAddsEditsAndCopiesGroupsWithTheirMembersAndRights()
+        Using oCapture As ProfileCapture = NewCapture()
+            Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
+            Answer(OnSetup("LVGroups", Nothing, "cmdNew"),
+                   OnProfile({"txtName", "Scanners", "txtDescription", "Scan stations"}, strMemberIn:="jdoe", strRightIn:="Batch Editing"),
+                   OnSetup("LVGroups", "Operators", "cmdEdit"),
+                   OnProfile({"txtDescription", "Day shift"}, strMemberOut:="jdoe"),
+                   OnSetup("LVGroups", "Scanners", "cmdCopy"),
+                   OnProfile({"txtName", "Night scanners"}),
+                   AddressOf CloseSetup)
+            oCapture.ShowUserProfilesSetup()
+            oCapture.Logout()
+        End Using
+        Using oData As Galtarix.PrivateProfileData.ProfileData = NewProfileData()
+            Dim oGroups As List(Of Galtarix.PrivateProfileData.GroupInfo) = oData.GetGroupsColl().Values.ToList()
+            Assert.Equal(New String() {"Everyone", "Night scanners", "Operators", "Scanners"}, oGroups.Select(Function(g) g.Name).OrderBy(Function(g) g).ToArray())
+            For Each strGroup As String In {"Scanners", "Night scanners"}
+                Dim lKey As Integer = oGroups.First(Function(g) g.Name = strGroup).PrimaryKey
+                Assert.Equal(New String() {"jdoe"}, oData.GetMemberUsersColl(lKey).Values.Select(Function(u) u.UserID).ToArray())
+                Assert.Equal(New String() {"Batch Editing"}, oData.GetAssignedRightItemsColl(lKey, TableType.RightsTable).Cast(Of Galtarix.PrivateProfileData.RightItem)().Select(Function(r) r.Name).ToArray())
+            Next
+            Dim oOperators As Galtarix.PrivateProfileData.GroupInfo = oGroups.First(Function(g) g.Name = "Operators")
+            Assert.Equal("Day shift", oOperators.Description)
+            Assert.Empty(oData.GetMemberUsersColl(oOperators.PrimaryKey).Values)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheAssignedUsersAndGroupsOfABatchClassAreSaved()
+        Using oCapture As ProfileCapture = NewCapture()
+            Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
+            Assert.False(oCapture.UsersCheckOK(TableType.BatchDefIDTable, "Invoices"))
+            Answer(Function(oForm)
+                       If oForm.Name <> "FormAssignedUsers" Then Return False
+                       Move(Find(Of Control)(oForm, "arUsers"), "jdoe", True)
+                       Find(Of TabControl)(oForm, "SSTab1").SelectedIndex = 1
+                       Move(Find(Of Control)(oForm, "arGroups"), "Operators", True)
+                       ' Applied, then closed: Mono closes the form before OK's Click runs.
+                       Find(Of Button)(oForm, "cmdApply").PerformClick()
+                       Find(Of Button)(oForm, "cmdCancel").PerformClick()
+                       Return True
+                   End Function)
+            oCapture.ShowAssignedProfiles(7, "Invoices")
+            Assert.True(oCapture.UsersCheckOK(TableType.BatchDefIDTable, "Invoices"))
+            oCapture.Logout()
+        End Using
+        Using oData As Galtarix.PrivateProfileData.ProfileData = NewProfileData()
+            ' Batch classes are assigned by name.
+            Assert.Equal(New String() {"jdoe"}, oData.GetAssignedUsersColl(TableType.BatchDefIDTable, "Invoices").Values.Select(Function(u) u.UserID).ToArray())
+            Assert.Equal(New String() {"Operators"}, oData.GetAssignedGroupsColl(TableType.BatchDefIDTable, "Invoices").Values.Select(Function(g) g.Name).ToArray())
         End Using
     End Sub
 End Class

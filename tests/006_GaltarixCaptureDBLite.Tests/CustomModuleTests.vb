@@ -63,6 +63,9 @@ Public Class CustomModuleTests
             Assert.Equal(cm_nProcessID, oLogin.ProcessID)
             Assert.Equal(cm_nProcessID, oLogin.RuntimeSession.ProcessID)
             Assert.Same(oLogin.RuntimeSession, oLogin.RuntimeSession)
+            ' With user profiles on, a wrong password is refused.
+            m_oDatabase.Execute("UPDATE BatchCatalogSettings SET EnableUserProfiles = 1")
+            Assert.Throws(Of LoginException)(Sub() oLogin.ValidateUser2("Nobody", "wrong"))
         End Using
     End Sub
 
@@ -142,6 +145,37 @@ Public Class CustomModuleTests
             Assert.Equal("Region", oSession.get_BatchFieldNamesCollection()(1))
             Assert.True(oSession.SetBatchFilter("<Filter><BatchField Name=""Region"" Value=""North"" /></Filter>"))
             Assert.Equal("Monday", oSession.get_BatchCollectionFiltered()(1).Name)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CustomModule_OpensTheNextFilteredOrNamedBatch_AndClosesItOnOrIntoQualityControl()
+        Dim oScan As ILogin2 = New Login2()
+        oScan.Login()
+        oScan.ValidateUser("Scan", False)
+        For Each strName As String In {"Monday", "Tuesday", "Wednesday"}
+            Dim oNew As IBatch = oScan.RuntimeSession.BatchCreate("Invoices", strName, 1)
+            oNew.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").FindChildElementByName("BatchFields").FindChildElementByAttribute("BatchField", "Name", "Region")("Value") = If(strName = "Tuesday", "North", "South")
+            oNew.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        Next
+        oScan.Logout()
+
+        Using oLogin As ILogin2 = LogIn()
+            Dim oSession As IRuntimeSession = oLogin.RuntimeSession
+            Assert.True(oSession.SetBatchFilter("<Filter><BatchField Name=""Region"" Value=""North"" /></Filter>"))
+            Dim oBatch As IBatch = oSession.NextBatchFilteredGet()
+            Assert.Equal("Tuesday", oBatch.Name)
+            oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+            Assert.Null(oSession.NextBatchFilteredGet())
+            oBatch = oSession.NextBatchGet(cm_nProcessID)
+            Dim strFirst As String = oBatch.Name
+            oBatch.BatchClose(KfxDbState.KfxDbBatchError, KfxDbQueue.KfxDbQueueException, 1, "Unreadable")
+            Dim nLast As Integer = oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, cm_nProcessID)(1).BatchId
+            oBatch = oSession.BatchOpen(nLast, cm_nProcessID)
+            Assert.NotEqual(strFirst, oBatch.Name)
+            oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+            ' Two batches went on to export, the one with the error to quality control.
+            Assert.Equal(2, oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, 7).Count)
+            Assert.Equal(strFirst, oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, 2)(1).Name)
         End Using
     End Sub
 End Class

@@ -25,6 +25,9 @@ public class XmlConnectionTests : IDisposable
         oTable.PrimaryKey = new[] { oTable.Columns["ID"] };
         oTable.Columns["ID"].AutoIncrement = true;
         foreach (var row in rows) oTable.Rows.Add(row);
+        var oRights = oDataSet.Tables.Add("Rights");
+        oRights.Columns.Add("UserID", typeof(int));
+        oRights.Columns.Add("Module", typeof(string));
         string strFile = Path.Combine(m_strFolder, strName);
         oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema);
         return strFile;
@@ -90,6 +93,24 @@ public class XmlConnectionTests : IDisposable
         Assert.Equal("1;3;", Names(oConnection.GetDataReader("SELECT ID AS UserKey FROM Users WHERE ID IN (SELECT ID FROM Users WHERE Active = true) ORDER BY ID")));
         Assert.Equal("2;", Names(oConnection.GetDataReader("SELECT ID FROM Users WHERE ID NOT IN (SELECT ID FROM Users WHERE Active = true)")));
         Assert.Equal("", Names(oConnection.GetDataReader("SELECT ID FROM Users WHERE ID IN (SELECT ID FROM Users WHERE Name = 'no (such'' one)')")));
+    }
+
+    [Fact]
+    public void Select_JoinsTablesOnEqualColumns()
+    {
+        var oConnection = new Connection(CreateDatabase("db.xml",
+            new object[] { 1, "Admin", true }, new object[] { 2, "Op", true }, new object[] { 3, "Guest", false }), null);
+        oConnection.Execute("INSERT INTO Rights VALUES (1, 'Scan')", false);
+        oConnection.Execute("INSERT INTO Rights VALUES (1, 'Export')", false);
+        oConnection.Execute("INSERT INTO Rights VALUES (2, 'Scan')", false);
+        oConnection.Execute("INSERT INTO Rights VALUES (3, 'Verify')", false);
+        // as a custom module finds the index fields that a batch's documents lack
+        var oReader = oConnection.GetDataReader("SELECT Rights.Module, Users.Name FROM ((Users INNER JOIN Rights ON Users.ID = Rights.UserID)) " +
+            "WHERE Users.Active = true AND Rights.Module NOT IN (SELECT Module FROM Rights INNER JOIN Users ON Rights.UserID = Users.ID WHERE Users.Name = 'Op')");
+        Assert.Equal("Name", oReader.GetFieldName(1));
+        Assert.Equal("Admin", oReader.GetFieldValue(1));
+        Assert.Equal("Export;", Names(oReader));
+        Assert.Equal("Admin;Op;", Names(oConnection.GetDataReader("SELECT Users.Name FROM Users, Rights WHERE Users.ID = Rights.UserID AND Rights.Module = 'Scan'")));
     }
 
     [Fact]

@@ -48,4 +48,18 @@ Public Class BatchCatDBClientTests
         m_oClient.RemoveProfileRight(1, 1, "3")
         Assert.False(m_oClient.DoesProfileHaveRight(1, 1, "3"))
     End Sub
+
+    <Fact>
+    Public Sub ADeletedUserLeavesNoRightsAndTheAdminViewListsTheAdministrators()
+        Dim lUser As Integer = m_oClient.AddUser("jdoe", "", "John Doe", "", False, 0, "", False, 15)
+        m_oClient.AddProfileRight(lUser, 3, "Invoices")
+        Assert.False(m_oClient.UsersCheck(3, "Invoices"))
+        Dim astrAdmins As New List(Of String)
+        For Each oRow As IUserRow In m_oClient.GetAdminUsers()
+            astrAdmins.Add(oRow.UserID)
+        Next
+        Assert.Equal(New String() {"Administrator"}, astrAdmins.ToArray())
+        m_oClient.DeleteUser(lUser)
+        Assert.True(m_oClient.UsersCheck(3, "Invoices"))
+    End Sub
 End Class

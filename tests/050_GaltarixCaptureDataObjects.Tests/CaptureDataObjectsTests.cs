@@ -121,7 +121,7 @@ public class CaptureDataObjectsTests : IDisposable
         KfxTable oTable = m_oDatabase.Schema.get_Table("Semaphore");
         Assert.Equal("SemaphoreName", oTable.get_Field(0).Name);
         Assert.Equal(KfxDataType.kdtDateTime, oTable.get_Field("SeizedAt").DataType);
-        Assert.Equal("SemaphoreName", oTable.PrimaryKeyConstraint.get_Field(0).Name);
+        Assert.Equal("SemaphoreName", oTable.PrimaryKeyConstraint.get_Field(0));
         Assert.NotNull(m_oDatabase.Schema.get_Procedure("procGetBatchSepCode"));
     }
 

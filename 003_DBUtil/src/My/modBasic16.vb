@@ -149,7 +149,7 @@ Namespace My
 
                     ' Unpatch all databases
                     If Not Regex.IsMatch(Command, "[-/]workstation", RegexOptions.IgnoreCase) Then
-                        UnPatchDatabases()
+                        UnPatchDatabases(0)
                     End If
 
                     Return False

@@ -20,6 +20,10 @@ namespace Galtarix.RENLETEC.Interop
             this.comObject = comObject;
         }
         /// <summary>
+        /// The wrapped object, late bound as the callers use it.
+        /// </summary>
+        public dynamic Value => comObject;
+        /// <summary>
         /// Dispose does not clear the field, so calling it twice releases the object twice.
         /// </summary>
         public void Dispose()

@@ -638,6 +638,8 @@ GetModuleRowToUpdate_Error:
 
                         BatchModuleID = oNewTable.Value("BatchModuleID")
                     End If
+                    ' A caller that named the module itself skips the lookup; the BatchModuleID is taken all the same.
+                    If Len(BatchModuleID) = 0 Then BatchModuleID = oNewTable.Value("BatchModuleID")
 
                     Select Case oColumn.Name
                         Case "EndDateTime"

@@ -858,6 +858,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 private ArrayList m_strColumnNameArray;
                 private ArrayList m_strTableNameArray;
                 private ArrayList m_oValueArray;
+                private ArrayList m_oColumnQualifierArray;
+                private ArrayList m_oJoinConditionArray;
                 private AttrSelectStmt m_oAttrSelectStmt;
                 private AttrUpdateStmt m_oAttrUpdateStmt;
                 private AttrDeleteStmt m_oAttrDeleteStmt;
@@ -871,6 +873,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_strColumnNameArray = new ArrayList();
                     m_strTableNameArray = new ArrayList();
                     m_oValueArray = new ArrayList();
+                    m_oColumnQualifierArray = new ArrayList();
+                    m_oJoinConditionArray = new ArrayList();
                     m_oAttrSelectStmt = new AttrSelectStmt(this);
                     m_oAttrUpdateStmt = new AttrUpdateStmt(this);
                     m_oAttrDeleteStmt = new AttrDeleteStmt(this);
@@ -903,6 +907,18 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 public ArrayList Values
                 {
                     get { return m_oValueArray; }
+                }
+
+                // The table that qualifies each select-list column, or null.
+                public ArrayList ColumnQualifiers
+                {
+                    get { return m_oColumnQualifierArray; }
+                }
+
+                // For each FROM table after the first, its "ON a = b" names, or null for a comma join.
+                public ArrayList JoinConditions
+                {
+                    get { return m_oJoinConditionArray; }
                 }
 
                 public AttrSelectStmt SelectStmtAttributes
@@ -1691,12 +1707,14 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         case Token.TokenEnum.TIdentifier:
                             Match(Token.TokenEnum.TIdentifier);
 
-                            // An optional "qualifier." prefix is accepted and dropped. It is not
-                            // checked against the FROM table.
+                            // An optional "qualifier." prefix is accepted and kept aside for a
+                            // join. It is not checked against the FROM table.
                             Token tokenNext = m_oScanner.LookAheadOneToken();
+                            String strQualifier = null;
                             if (tokenNext.TokenID == Token.TokenEnum.TPeriod)
                             {
                                 Match(Token.TokenEnum.TPeriod);
+                                strQualifier = tokenLookAheadOneToken.Lexeme;
 
                                 // The identifier after the period replaces the qualifier, so only
                                 // the column name is stored.
@@ -1715,6 +1733,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                             // This is the unqualified column name.
                             m_oSymbolTable.ColumnNames.Add(tokenLookAheadOneToken.Lexeme);
+                            m_oSymbolTable.ColumnQualifiers.Add(strQualifier);
 
                             // "AS name" (AS is scanned as an identifier) names the column in the result.
                             tokenNext = m_oScanner.LookAheadOneToken();
@@ -1938,7 +1957,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // identifiers on columns to be qualified by the table name.
                     //
                     String strTableName = m_oSymbolTable.TableName;
-                    if (null != strTableName && strTableName.Length > 0)
+                    if (null != strTableName && strTableName.Length > 0 && m_oSymbolTable.TableNames.Count < 2)
                     {
                         // Only the exact prefix "tableName." is removed, with case ignored. A
                         // column qualified by any other name is left as it is.
@@ -1960,7 +1979,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oScanner.m_oInput.InputIndex = iIndexFilterStartChar + iFilterExpressionLength;
                 }
                 /// <summary>
-                /// Order of clauses: select list, FROM table, optional WHERE, optional ORDER BY,
+                /// Order of clauses: select list, FROM table (or joined tables), optional WHERE, optional ORDER BY,
                 /// optional ';'. The caller then requires TEOS, so any other trailing text fails
                 /// the parse.
                 /// </summary>
@@ -1972,12 +1991,40 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TFrom);
 
+                    // Parentheses around joins are skipped.
+                    while (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TLeftParen);
+                    }
                     tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
                     // The table name keeps any brackets here. It is used both as a DataSet table
                     // key and to strip qualifiers from the filter.
                     m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+                    m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    // More tables follow "INNER JOIN t ON a = b" or a comma (their condition then
+                    // stands in the WHERE).
+                    while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
+                        Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
+                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                    {
+                        if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
+                        {
+                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
+                            m_oSymbolTable.JoinConditions.Add(null);
+                        }
+                        else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
+                        {
+                            Match(Token.TokenEnum.TIdentifier);     // JOIN
+                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
+                            Match(Token.TokenEnum.TIdentifier);     // ON
+                            String strLeft = ParseQualifiedName();
+                            Match(Token.TokenEnum.TEqual);
+                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
+                        }
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    }
 
                     // WHERE and ORDER BY are optional, but when both are present they must come in
                     // that order.
@@ -2001,6 +2048,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // The semicolon is consumed so that the TEOS match follows.
                         Match(Token.TokenEnum.TSemicolon);
                     }
+                }
+                // "table.column" or "column", as written.
+                private String ParseQualifiedName()
+                {
+                    String strName = Match(Token.TokenEnum.TIdentifier).Lexeme;
+                    if (Token.TokenEnum.TPeriod == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TPeriod);
+                        strName += "." + Match(Token.TokenEnum.TIdentifier).Lexeme;
+                    }
+                    return strName;
                 }
                 /// <summary>
                 /// Literal lexemes are stored unchanged, quotes included. When bAttrPriKeyValue is
@@ -2724,6 +2782,115 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     return true;
                 }
 
+                private Boolean IsJoinedTable(String strName)
+                {
+                    foreach (String strTable in m_oSymbolTable.TableNames)
+                    {
+                        if (String.Compare(strTable.Trim('[', ']'), strName, StringComparison.OrdinalIgnoreCase) == 0)
+                        {
+                            return true;
+                        }
+                    }
+                    return false;
+                }
+
+                /// <summary>
+                /// The FROM tables joined into one table whose columns are named "table.column": each
+                /// next table's rows are paired with the rows so far, and an ON condition keeps the
+                /// pairs whose two columns are equal (a comma join keeps them all).
+                /// </summary>
+                private DataTable JoinTables()
+                {
+                    DataTable oJoined = new DataTable(m_oSymbolTable.TableName);
+                    ArrayList arrRows = new ArrayList();
+                    arrRows.Add(new object[0]);
+                    for (int iTable = 0; iTable < m_oSymbolTable.TableNames.Count; iTable++)
+                    {
+                        String strTable = ((String)m_oSymbolTable.TableNames[iTable]).Trim('[', ']');
+                        DataTable oTable = m_oDataSet.Tables[strTable];
+                        foreach (DataColumn oColumn in oTable.Columns)
+                        {
+                            oJoined.Columns.Add(strTable + "." + oColumn.ColumnName, oColumn.DataType);
+                        }
+                        String[] arrOn = iTable > 0 ? (String[])m_oSymbolTable.JoinConditions[iTable - 1] : null;
+                        int iLeft = null == arrOn ? -1 : oJoined.Columns.IndexOf(arrOn[0].Replace("[", "").Replace("]", ""));
+                        int iRight = null == arrOn ? -1 : oJoined.Columns.IndexOf(arrOn[1].Replace("[", "").Replace("]", ""));
+                        if (null != arrOn && (iLeft < 0 || iRight < 0))
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
+                                new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+                        }
+                        ArrayList arrNext = new ArrayList();
+                        foreach (object[] arrRow in arrRows)
+                        {
+                            foreach (DataRow oRow in oTable.Rows)
+                            {
+                                object[] arrPair = new object[arrRow.Length + oTable.Columns.Count];
+                                arrRow.CopyTo(arrPair, 0);
+                                oRow.ItemArray.CopyTo(arrPair, arrRow.Length);
+                                if (iLeft < 0 || (DBNull.Value != arrPair[iLeft] &&
+                                    Convert.ToString(arrPair[iLeft], System.Globalization.CultureInfo.InvariantCulture) ==
+                                    Convert.ToString(arrPair[iRight], System.Globalization.CultureInfo.InvariantCulture)))
+                                {
+                                    arrNext.Add(arrPair);
+                                }
+                            }
+                        }
+                        arrRows = arrNext;
+                    }
+                    foreach (object[] arrRow in arrRows)
+                    {
+                        oJoined.Rows.Add(arrRow);
+                    }
+                    return oJoined;
+                }
+
+                /// <summary>
+                /// The select list of a join: each column is taken from its table, or from the first
+                /// table that has it when unqualified, and is named without the table.
+                /// </summary>
+                private DataRow[] SelectJoinedColumns(DataTable oJoined, DataRow[] arrDataRows)
+                {
+                    m_oDataSetSelectResults = new DataSet();
+                    DataTable oResult = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
+                    ArrayList arrIndexes = new ArrayList();
+                    Boolean bAll = m_oSymbolTable.SelectStmtAttributes.SelectAllColumns;
+                    for (int iIndex = 0; iIndex < (bAll ? oJoined.Columns.Count : m_oSymbolTable.ColumnNames.Count); iIndex++)
+                    {
+                        DataColumn oFound = bAll ? oJoined.Columns[iIndex] : null;
+                        String strColumn = bAll ? oFound.ColumnName : ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
+                        String strQualifier = bAll ? null : (String)m_oSymbolTable.ColumnQualifiers[iIndex];
+                        foreach (DataColumn oColumn in oJoined.Columns)
+                        {
+                            if (null == oFound && (null == strQualifier ?
+                                oColumn.ColumnName.EndsWith("." + strColumn, StringComparison.OrdinalIgnoreCase) :
+                                String.Compare(oColumn.ColumnName, strQualifier.Trim('[', ']') + "." + strColumn, StringComparison.OrdinalIgnoreCase) == 0))
+                            {
+                                oFound = oColumn;
+                            }
+                        }
+                        if (null == oFound)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                        }
+                        arrIndexes.Add(oFound.Ordinal);
+                        oResult.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn, oFound.DataType);
+                    }
+                    foreach (DataRow oRow in arrDataRows)
+                    {
+                        object[] arrValues = new object[arrIndexes.Count];
+                        for (int iIndex = 0; iIndex < arrIndexes.Count; iIndex++)
+                        {
+                            arrValues[iIndex] = oRow[(int)arrIndexes[iIndex]];
+                        }
+                        oResult.Rows.Add(arrValues);
+                    }
+                    m_oSelectListColumns = oResult.Columns;
+                    return oResult.Select();
+                }
+
                 //
                 // Public Methods
                 //
@@ -2754,9 +2921,18 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // SELECT clause wherein is encoded the WHERE and ORDER BY
                     // expressions from equivelant SQL SELECT statement.
                     //
+                    Boolean bJoin = m_oSymbolTable.TableNames.Count > 1;
+                    String strFilter = ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression);
+                    if (bJoin && null != strFilter)
+                    {
+                        // A column of the joined rows is named "table.column", which the filter brackets.
+                        strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
+                            m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
+                    }
+                    DataTable oFromTable = bJoin ? JoinTables() : m_oDataSet.Tables[m_oSymbolTable.TableName];
                     DataRow[] arrDataRows =
-                        m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
-                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression),
+                        oFromTable.Select(
+                            strFilter,
                         m_oSymbolTable.SelectStmtAttributes.SortExpression
                         );
                     //
@@ -2790,6 +2966,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                     }
 
+                    if (bJoin)
+                    {
+                        return SelectJoinedColumns(oFromTable, arrDataRows);
+                    }
                     //
                     // The result of an SQL Select statement is conceptually
                     // an XML DataSet, with table xmlns="" qualified row 

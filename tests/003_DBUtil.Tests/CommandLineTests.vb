@@ -1,0 +1,82 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports Xunit
+
+''' <summary>The command-line tasks that DBUtil's OnStartup runs, on a standard database in a folder of its own.</summary>
+Public Class CommandLineTests
+    Implements IDisposable
+
+    Private ReadOnly m_strRoot As String = Path.Combine(Path.GetTempPath(), "dbutil-" & Guid.NewGuid().ToString("N"))
+
+    Private ReadOnly Property ServerPath As String
+        Get
+            Return Path.Combine(m_strRoot, "Server")
+        End Get
+    End Property
+
+    Public Sub New()
+        ' What the installer leaves: the server folders, a configuration with the standard database installed,
+        ' and the registry values, in a registry and home folder of this test's own.
+        Directory.CreateDirectory(Path.Combine(ServerPath, "Config"))
+        Directory.CreateDirectory(Path.Combine(ServerPath, "PubTypes"))
+        Directory.CreateDirectory(Path.Combine(ServerPath, "BatchDB", "Catalog"))
+        Directory.CreateDirectory(Path.Combine(m_strRoot, "Local", "PubTypes"))
+        Directory.CreateDirectory(Path.Combine(m_strRoot, "home"))
+        File.WriteAllText(Path.Combine(ServerPath, "Config", "ACConfig.xml"),
+            "<ACConfig><Database><IsDatabaseInstalled>1</IsDatabaseInstalled></Database></ACConfig>")
+        Dim strKey As String = Path.Combine(m_strRoot, "registry", "LocalMachine", "software", "galtarix image products", "ascent capture", "3.0")
+        Directory.CreateDirectory(strKey)
+        File.WriteAllText(Path.Combine(strKey, "values.xml"),
+            "<values><value name=""ServerPath"" type=""string"">" & ServerPath & "</value>" &
+            "<value name=""LocalPath"" type=""string"">" & Path.Combine(m_strRoot, "Local") & "</value></values>")
+    End Sub
+
+    ''' <summary>Runs DBUtil with the arguments and returns what it wrote to its -logfile.</summary>
+    Private Function RunDBUtil(ByVal strArguments As String) As String
+        Dim strFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(strFolder, "bin", "DBUtil.exe"))
+            strFolder = Path.GetDirectoryName(strFolder.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Dim strLog As String = Path.Combine(m_strRoot, "status.ini")
+        Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(strFolder, "bin", "DBUtil.exe") & """ " & strArguments & " -logfile:" & strLog)
+        oStart.UseShellExecute = False
+        oStart.EnvironmentVariables("HOME") = Path.Combine(m_strRoot, "home")
+        oStart.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(m_strRoot, "registry")
+        oStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        oStart.RedirectStandardOutput = True
+        oStart.RedirectStandardError = True
+        ' Now and then Mono's WinForms cannot open the virtual display at start; such a run is repeated.
+        For nTry As Integer = 1 To 3
+            Using oProcess As Process = Process.Start(oStart)
+                Dim oError = oProcess.StandardError.ReadToEndAsync()
+                Dim strOutput As String = oProcess.StandardOutput.ReadToEnd()
+                Assert.True(oProcess.WaitForExit(120000), "DBUtil " & strArguments & " did not end")
+                If Not (strOutput & oError.Result).Contains("Could not open display") Then Exit For
+            End Using
+        Next
+        Return If(File.Exists(strLog), File.ReadAllText(strLog), "")
+    End Function
+
+    <Fact>
+    Public Sub TryExclusiveOpensTheDatabaseAlone()
+        Assert.Contains("Status=0", RunDBUtil("-tryexclusive"))
+    End Sub
+
+    <Fact>
+    Public Sub DumpSchemaListsTheBatchCatalogTables()
+        RunDBUtil("-DumpSchema")
+        Dim strDump As String = File.ReadAllText(Path.Combine(ServerPath, "BatchDB", "Catalog", "bcinfo.txt"))
+        Assert.Contains("BatchCatalog", strDump)
+    End Sub
+
+    <Fact>
+    Public Sub PatchRegeneratesTheSchemaFiles()
+        RunDBUtil("-patch")
+        Assert.Contains("<!ELEMENT", File.ReadAllText(Path.Combine(ServerPath, "AcBatch.dtd")))
+        Assert.True(File.Exists(Path.Combine(ServerPath, "PubTypes", "Admin.dtd")))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(m_strRoot, True)
+    End Sub
+End Class

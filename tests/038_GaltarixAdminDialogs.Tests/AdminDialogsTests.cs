@@ -1,0 +1,179 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Galtarix.AbsDB;
+using Galtarix.AdminDialogs;
+using Galtarix.IKdoLib;
+using Galtarix.RENLETEC.Configuration;
+using Microsoft.Win32;
+using Xunit;
+
+// The tests write the registry (ServerPath, LocalPath, the validation plug-ins), so they share one class.
+// Each plays Administration: it calls the COM class, and a timer plays the user on the dialog it opens.
+public class AdminDialogsTests : IDisposable
+{
+    const string cm_strPlugins = @"Software\Galtarix Image Products\Validation Plugins";
+    readonly string m_strRoot = Path.Combine(Path.GetTempPath(), "admindlg-" + Guid.NewGuid().ToString("N"));
+    readonly string m_strServerPath = AscentInfo.GetRegistrySetting("ServerPath", true);
+    readonly string m_strLocalPath = AscentInfo.GetRegistrySetting("LocalPath", true);
+    readonly List<string> m_oMessages = new List<string>();
+
+    public AdminDialogsTests()
+    {
+        AscentInfo.SetRegistrySetting("LocalPath", Path.Combine(m_strRoot, "Local"), true);
+    }
+
+    public void Dispose()
+    {
+        AscentInfo.SetRegistrySetting("ServerPath", m_strServerPath, true);
+        AscentInfo.SetRegistrySetting("LocalPath", m_strLocalPath, true);
+        if (Directory.Exists(m_strRoot))
+            Directory.Delete(m_strRoot, true);
+    }
+
+    static KdoDatabase CreateDatabase(string strServer)
+    {
+        AscentInfo.SetRegistrySetting("ServerPath", strServer, true);
+        KdoDatabase oDb = new KdoDatabaseClass();
+        oDb.Create();
+        return oDb;
+    }
+
+    static void AddBatchClass(KdoDatabase oDb, string strName)
+    {
+        KdoRecordset oRs = oDb.OpenTable("BatchDef");
+        oRs.AddNew();
+        oRs.set_FieldValue("Name", strName);
+        oRs.Update();
+        int nID = oDb.OpenRecordset("SELECT BatchDefID FROM BatchDef WHERE Name = '" + strName + "'").get_FieldValueLong("BatchDefID");
+        oRs = oDb.OpenTable("DocumentDef");
+        oRs.AddNew();
+        oRs.set_FieldValue("BatchDefID", nID);
+        oRs.set_FieldValue("Name", strName + " Document");
+        oRs.Update();
+    }
+
+    static T Find<T>(Form oForm, string strName) where T : Control
+    {
+        return (T)oForm.Controls.Find(strName, true).Single();
+    }
+
+    /// <summary>Acts once on the first shown dialog of type TForm; message boxes shown meanwhile are noted and closed. Dispose stops it.</summary>
+    Timer WhenShown<TForm>(Action<TForm> oUser) where TForm : Form
+    {
+        Timer oTimer = new Timer { Interval = 200 };
+        bool bDone = false;
+        oTimer.Tick += delegate
+        {
+            foreach (Form oForm in Application.OpenForms.Cast<Form>().ToArray())
+            {
+                if (!bDone && oForm is TForm && oForm.Visible)
+                {
+                    bDone = true;
+                    // Run from the message loop, so that the timer keeps ticking while the action waits on a message box.
+                    oForm.BeginInvoke(new Action(() => oUser((TForm)oForm)));
+                }
+                else if (oForm.GetType().Name == "MessageBoxForm")
+                {
+                    FieldInfo oText = oForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
+                    m_oMessages.Add(oText != null ? (string)oText.GetValue(oForm) : oForm.Text);
+                    oForm.Close();
+                }
+            }
+        };
+        oTimer.Start();
+        return oTimer;
+    }
+
+    [Fact]
+    public void BatchClasses_ExportedToACab_ImportIntoANewDatabase()
+    {
+        KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
+        AddBatchClass(oDb, "Invoices");
+        AddBatchClass(oDb, "Orders");
+        oDb.Close();
+        string strCab = Path.Combine(m_strRoot, "Classes.cab");
+        IAdminDialogCom oCom = new AdminDialogCom();
+
+        int nResult, nCount;
+        int[] nIDs;
+        string[] strNames;
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<CheckBox>(oDialog, "chkExportKCNSProfiles").Checked = false;
+            Find<CheckBox>(oDialog, "chkExportUserProfiles").Checked = false;
+            Find<TextBox>(oDialog, "txtSaveAs").Text = strCab;
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            nResult = oCom.ShowBatchExportDialog(new AbsAdminSession(), out nIDs, out strNames, out nCount);
+        Assert.Equal((int)DialogResult.OK, nResult);
+        Assert.Equal(new[] { "Invoices", "Orders" }, strNames);
+        string[] strUsers, strGroups, strOldNames;
+        oCom.CloseExportDialog(false, out strUsers, out strGroups, out string strCabName);
+        Assert.Equal(strCab, strCabName);
+        Assert.True(File.Exists(strCab), string.Join(" | ", m_oMessages));
+
+        KdoDatabase oNew = CreateDatabase(Path.Combine(m_strRoot, "NewServer"));
+        oNew.Close();
+        bool bCatalogUpdated;
+        using (WhenShown<BatchImportDialog>(oDialog =>
+        {
+            Assert.Equal(2, Find<ListBox>(oDialog, "lstAvailableBC").Items.Count);
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<Button>(oDialog, "buttonImport").PerformClick();
+        }))
+            nResult = oCom.ShowBatchImportDialog(strCab, new AbsAdminSession(), out nIDs, out strOldNames, out nCount, out bCatalogUpdated, out strNames, out strUsers, out strGroups);
+        Assert.Equal((int)DialogResult.OK, nResult);
+        Assert.Equal(2, nCount);
+        Assert.True(bCatalogUpdated);
+
+        List<string> oImported = new AbsAdminSession().GetBatchDefColl(2, AbsCollType.AbsCollNames).Select(o => o.Name).ToList();
+        Assert.Equal(new[] { "Invoices", "Orders" }, oImported);
+        Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
+        // The licence server refuses the profile update after the import; the user is told.
+        Assert.Contains(m_oMessages, s => s.Contains("license server"));
+    }
+
+    [Fact]
+    public void ExternalFieldDialog_ListsTheRegisteredPlugins()
+    {
+        using (RegistryKey oKey = Registry.LocalMachine.CreateSubKey(cm_strPlugins))
+        {
+            foreach (string strName in new[] { "Alpha", "Beta" })
+                using (RegistryKey oPlugin = oKey.CreateSubKey("Test" + strName))
+                {
+                    oPlugin.SetValue("Name", strName);
+                    oPlugin.SetValue("Assembly", strName + ".dll");
+                }
+        }
+        try
+        {
+            string[] strListed = null;
+            AbsFieldDef oField;
+            using (WhenShown<ExternalFieldDialog>(oDialog =>
+            {
+                ListBox oList = Find<ListBox>(oDialog, "extFieldList");
+                strListed = oList.Items.Cast<object>().Select(o => o.ToString()).ToArray();
+                oList.SelectedIndex = Array.IndexOf(strListed, "Beta");
+                Find<Button>(oDialog, "btnOk").PerformClick();
+            }))
+                oField = new AdminDialogCom().ShowExternalFieldDialog(new AbsAdminSession());
+            Assert.Contains("Alpha", strListed);
+            Assert.Contains("Beta", strListed);
+            Assert.Equal("Beta", oField.Name);
+            Assert.Equal("Beta.dll", oField.Assembly);
+        }
+        finally
+        {
+            using (RegistryKey oKey = Registry.LocalMachine.OpenSubKey(cm_strPlugins, true))
+            {
+                oKey.DeleteSubKeyTree("TestAlpha");
+                oKey.DeleteSubKeyTree("TestBeta");
+            }
+        }
+    }
+}
