@@ -377,7 +377,9 @@ Module modUtilites
                         readerSettings.ValidationType = eValidationType
                         AddHandler readerSettings.ValidationEventHandler, AddressOf XmlValidationEventHandler
 
-                        Dim Reader As XmlReader = XmlReader.Create(New XmlTextReader(strFileName), readerSettings)
+                        ' The external DTD beside the file is read through a URL resolver; Mono's XmlTextReader has none by default.
+                        Dim oTextReader As New XmlTextReader(strFileName) With {.XmlResolver = New XmlUrlResolver()}
+                        Dim Reader As XmlReader = XmlReader.Create(oTextReader, readerSettings)
                         Using Reader
                             oDocument.Load(Reader)
                         End Using

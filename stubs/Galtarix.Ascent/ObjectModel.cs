@@ -1,4 +1,4 @@
-// Stand-in for the native runtime object model: batch, batch class, document, form type and page objects.
+// Stand-in for the native runtime object model: batch, batch class, document, form type and page objects, read from the suite's database.
 using System.Collections.Generic;
 using System.Xml;
 
@@ -127,12 +127,10 @@ namespace Galtarix.Ascent
     public class Batch : IBatch
     {
         internal readonly XmlDocument Xml;
-        internal readonly string FileName;
 
-        internal Batch(XmlDocument xml, string fileName)
+        internal Batch(XmlDocument xml)
         {
             Xml = xml;
-            FileName = fileName;
         }
 
         public XmlElement Element => Xml.DocumentElement;
@@ -143,8 +141,8 @@ namespace Galtarix.Ascent
         public int TotalDocumentPageCount => Element.SelectNodes("Document/Page").Count;
         public int LoosePageCount => Element.SelectNodes("Page").Count;
 
-        /// <summary>Folder of the batch's images and of the files that modules write for it.</summary>
-        public string Folder => System.IO.Path.Combine(System.IO.Path.GetDirectoryName(FileName), ID.ToString());
+        /// <summary>Folder of the batch's images and of the files that modules write for it (the runtime's batch image folder).</summary>
+        public string Folder => System.IO.Path.Combine(Galtarix.RENLETEC.Configuration.AscentInfo.ServerPath ?? "", "Images", ID.ToString("X8"));
 
         public List<KCDocument> Documents
         {
@@ -168,7 +166,7 @@ namespace Galtarix.Ascent
             }
         }
 
-        /// <summary>Writes the batch's state back to its file.</summary>
-        public void Save() => Xml.Save(FileName);
+        /// <summary>Writes the state of the batch's documents back to the suite's database.</summary>
+        public void Save() => Session.Save(this);
     }
 }

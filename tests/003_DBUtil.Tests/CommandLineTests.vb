@@ -19,7 +19,9 @@ Public Class CommandLineTests
         ' and the registry values, in a registry and home folder of this test's own.
         Directory.CreateDirectory(Path.Combine(ServerPath, "Config"))
         Directory.CreateDirectory(Path.Combine(ServerPath, "PubTypes"))
-        Directory.CreateDirectory(Path.Combine(ServerPath, "BatchDB", "Catalog"))
+        ' The code spells the folder both ways (052 BatchDb, 003 BatchDB): one folder and a link, as the README sets it up.
+        Directory.CreateDirectory(Path.Combine(ServerPath, "BatchDb", "Catalog"))
+        Process.Start("ln", "-s BatchDb """ & Path.Combine(ServerPath, "BatchDB") & """").WaitForExit()
         Directory.CreateDirectory(Path.Combine(m_strRoot, "Local", "PubTypes"))
         Directory.CreateDirectory(Path.Combine(m_strRoot, "home"))
         File.WriteAllText(Path.Combine(ServerPath, "Config", "ACConfig.xml"),
@@ -74,6 +76,12 @@ Public Class CommandLineTests
         RunDBUtil("-patch")
         Assert.Contains("<!ELEMENT", File.ReadAllText(Path.Combine(ServerPath, "AcBatch.dtd")))
         Assert.True(File.Exists(Path.Combine(ServerPath, "PubTypes", "Admin.dtd")))
+    End Sub
+
+    <Fact>
+    Public Sub InstallStandardCreatesTheDatabaseAndExportsTheCatalog()
+        Assert.Contains("Status=0", RunDBUtil("-install -standard"))
+        Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(ServerPath, "BatchDb", "Catalog", "BatchCat.xml")))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

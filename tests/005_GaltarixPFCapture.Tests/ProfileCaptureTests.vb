@@ -221,6 +221,31 @@ Public Class ProfileCaptureTests
         End Try
     End Sub
     <Fact>
+    Public Sub ChangePasswordFromTheLoginDialogExportsTheCatalog()
+        Using oCapture As ProfileCapture = NewCapture()
+            Answer(Function(oForm)
+                       If oForm.Name <> "FormLogin" Then Return False
+                       oForm.Controls.Find("txtUserID", True)(0).Text = "jdoe"
+                       PostClick(oForm, "cmdChangePwd")
+                       Return True
+                   End Function,
+                   Function(oForm)
+                       If oForm.Name <> "FormChangePsw" Then Return False
+                       Find(Of TextBox)(oForm, "txtNewPwd").Text = "secret"
+                       Find(Of TextBox)(oForm, "txtConfirmPwd").Text = "secret"
+                       PostClick(oForm, "cmdOK")
+                       Return True
+                   End Function,
+                   LogIn("jdoe"))
+            Assert.True(oCapture.ValidateUser(bShowUI:=True))
+            oCapture.Logout()
+        End Using
+        ' 022 exports the catalog, with the DTD beside it, after a changed password.
+        Dim strCatalog As String = Path.Combine(m_strServer, "BatchDb", "Catalog")
+        Assert.Contains("<!ELEMENT AscentCaptureAdministrativeCatalog", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.dtd")))
+        Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.xml")))
+    End Sub
+    <Fact>
     Public Sub TheProfilesSetupListsTheProfilesAndDeletesAUserOnTheDeleteKey()
         Dim astrUsers() As String = Nothing
         Dim astrGroups() As String = Nothing

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
+Imports Galtarix.IKdoLib
 Imports Galtarix.Release
 Imports Galtarix.RENLETEC.Configuration
 Imports Galtarix.UnattendedModules
@@ -32,7 +33,7 @@ End Class
 
 ''' <summary>
 ''' Runs the Release module as 028 hosts it (AppStateHolder.Init, GetMainForm().GetKcControl(),
-''' Start) on batches waiting in its queue of a server folder of its own.
+''' Start) on batches waiting in its queue of the suite's database of a server folder of its own.
 ''' </summary>
 Public Class ReleaseModuleTests
     Private Shared ReadOnly s_strServer As String = Path.Combine(Path.GetTempPath(), "ReleaseModuleTests")
@@ -46,24 +47,57 @@ Public Class ReleaseModuleTests
         If oldValue IsNot Nothing Then
             Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
         End If
+        ' The release setups of the batch class, as the ReleaseLib stand-in keeps them.
+        Dim setupFile As String = Path.Combine(s_strServer, "Invoices.xml")
+        System.IO.File.WriteAllText(setupFile,
+            "<BatchClass Name='Invoices'><DocumentClass Name='Invoice'><ReleaseSetup Name='Test script'/></DocumentClass></BatchClass>")
+        ' Batch classes Invoices (1, released through the recording script) and Unset (2, no script), each exported only.
+        Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices", "ReleaseScript", "Galtarix.Release.Tests.RecordingScript", "ReleaseSetupFile", setupFile)
+        Insert("BatchDef", "BatchDefID", 2, "Name", "Unset")
+        For id As Integer = 1 To 2
+            Insert("DocumentDef", "DocumentDefID", id, "BatchDefID", id, "Name", "Invoice")
+            Insert("FormDef", "FormDefID", id, "DocumentDefID", id, "Name", "Invoice")
+            Insert("BatchDefQueue", "BatchDefID", id, "Sequence", 1, "ProcessID", 7)
+        Next
     End Sub
 
-    Private Shared Function QueueBatch(ByVal id As Integer, ByVal script As String) As String
-        Dim folder As String = Path.Combine(s_strServer, "Batches")
-        Directory.CreateDirectory(Path.Combine(folder, id.ToString()))
-        ' The release setups of the batch class, as the ReleaseLib stand-in keeps them.
-        System.IO.File.WriteAllText(Path.Combine(folder, "Invoices.xml"),
-            "<BatchClass Name='Invoices'><DocumentClass Name='Invoice'><ReleaseSetup Name='Test script'/></DocumentClass></BatchClass>")
-        Dim file As String = Path.Combine(folder, id & ".xml")
-        System.IO.File.WriteAllText(file,
-            "<Batch ID='" & id & "' Name='Batch " & id & "' Modules='7' QueuePid='7' State='Ready'>" &
-            "<BatchClass Name='Invoices' ReleaseScript='" & script & "' File='Invoices.xml'><FormType Name='Invoice' DocumentClass='Invoice'/></BatchClass>" &
-            "<Document FormType='Invoice'><Page ImageFile='a.tif'/><Page ImageFile='b.tif'/></Document>" &
-            "<Document FormType='Invoice'><Page ImageFile='c.tif'/></Document></Batch>")
-        Return file
+    Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
+        Dim oDb As KdoDatabase = New KdoDatabaseClass()
+        oDb.Open()
+        Try
+            Return work(oDb)
+        Finally
+            oDb.Close()
+        End Try
     End Function
 
-    Private Shared Function RunBatch(ByVal id As Integer) As List(Of String)
+    Private Shared Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
+        Database(Function(oDb)
+                     Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
+                     oRs.AddNew()
+                     For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
+                         oRs.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
+                     Next
+                     oRs.Update()
+                     Return 0
+                 End Function)
+    End Sub
+
+    Private Shared Function State(ByVal id As Integer) As Integer
+        Return Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & id).FieldValueLong("State"))
+    End Function
+
+    ''' <summary>Queues a batch of the batch class for the module: documents of two and one pages, and runs it.</summary>
+    Private Shared Function RunBatch(ByVal id As Integer, ByVal batchClass As Integer) As List(Of String)
+        Insert("BatchCatalog", "ExternalBatchID", id, "BatchName", "Batch " & id, "ClassName", If(batchClass = 1, "Invoices", "Unset"), "BatchDefID", batchClass, "ProcessID", 7, "State", 2, "CreationDate", Now)
+        Insert("Batch", "BatchID", id, "Name", "Batch " & id)
+        Dim pages()() As String = {New String() {"a.tif", "b.tif"}, New String() {"c.tif"}}
+        For d As Integer = 0 To pages.Length - 1
+            Insert("BatchDocument", "DocID", id * 10 + d, "BatchID", id, "OrderNumber", d + 1, "FormDefID", batchClass)
+            For p As Integer = 0 To pages(d).Length - 1
+                Insert("BatchPage", "BatchID", id, "DocID", id * 10 + d, "OrderNumber", p + 1, "ImageFile", pages(d)(p))
+            Next
+        Next
         Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
         Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
         kc.listLog.Items.Clear()
@@ -73,14 +107,14 @@ Public Class ReleaseModuleTests
 
     <Fact>
     Public Sub ReleasesEachDocumentThroughTheBatchClassScript()
-        Dim file As String = QueueBatch(71, "Galtarix.Release.Tests.RecordingScript")
         RecordingScript.Calls.Clear()
 
-        Dim log As List(Of String) = RunBatch(71)
+        Dim log As List(Of String) = RunBatch(71, 1)
 
         Assert.Equal({"OpenScript", "ReleaseDoc 1: 2 pages", "ReleaseDoc 2: 1 pages", "CloseScript"}, RecordingScript.Calls)
         Assert.Contains(log, Function(l) l.EndsWith("Message: KFX_REL_DOC_MESSAGE [0] stored 2"))
-        Assert.Contains("State=""Finished""", System.IO.File.ReadAllText(file))
+        ' Released by the last module of its batch class, the batch is completed.
+        Assert.Equal(64, State(71))
         Assert.Equal(2, log.Where(Function(l) l.Contains("Document released #")).Count())
         Assert.Contains(log, Function(l) l.Contains("Batch opened ""Batch 71"", class ""Invoices"""))
         Assert.Equal("Waiting for batches", ApplicationState.Instance.Status)
@@ -88,12 +122,10 @@ Public Class ReleaseModuleTests
 
     <Fact>
     Public Sub DocumentsOfABatchWithoutScriptAreReportedAndTheBatchStaysInError()
-        Dim file As String = QueueBatch(72, "")
-
-        Dim log As List(Of String) = RunBatch(72)
+        Dim log As List(Of String) = RunBatch(72, 2)
 
         Assert.Equal(2, log.Where(Function(l) l.Contains("Document error #") AndAlso l.Contains("No release script")).Count())
-        Assert.Contains("State=""Error""", System.IO.File.ReadAllText(file))
+        Assert.Equal(32, State(72))
     End Sub
 
     <Fact>

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Galtarix.IKdoLib
 Imports Galtarix.OcrFullText
 Imports Galtarix.RENLETEC.Configuration
 Imports Galtarix.UnattendedModules
@@ -7,7 +8,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Runs the OCR Full Text module as 028 hosts it (AppStateHolder.Init, GetMainForm().GetKcControl(),
-''' Start) on a batch waiting in its queue of a server folder of its own.
+''' Start) on a batch waiting in its queue of the suite's database of a server folder of its own.
 ''' </summary>
 Public Class OcrFullTextModuleTests
     Private Shared ReadOnly s_strServer As String = Path.Combine(Path.GetTempPath(), "OcrFullTextModuleTests")
@@ -21,23 +22,60 @@ Public Class OcrFullTextModuleTests
         If oldValue IsNot Nothing Then
             Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
         End If
+        ' Batch class Invoices: form type Invoice of document class Invoice; OCR, then export.
+        Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices")
+        Insert("DocumentDef", "DocumentDefID", 1, "BatchDefID", 1, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 1, "DocumentDefID", 1, "Name", "Invoice")
+        Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 6)
+        Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 7)
     End Sub
 
-    Private Shared Function QueueBatch(ByVal id As Integer, ByVal documents As String) As String
-        Dim folder As String = Path.Combine(s_strServer, "Batches")
-        Dim batchFile As String = Path.Combine(folder, id & ".xml")
-        Directory.CreateDirectory(Path.Combine(folder, id.ToString()))
-        File.WriteAllText(batchFile,
-            "<Batch ID='" & id & "' Name='Batch " & id & "' Modules='6 7' QueuePid='6' State='Ready'>" &
-            "<BatchClass Name='Invoices'><FormType Name='Invoice' DocumentClass='Invoice'/></BatchClass>" &
-            documents & "</Batch>")
-        Return batchFile
+    Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
+        Dim oDb As KdoDatabase = New KdoDatabaseClass()
+        oDb.Open()
+        Try
+            Return work(oDb)
+        Finally
+            oDb.Close()
+        End Try
     End Function
+
+    Private Shared Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
+        Database(Function(oDb)
+                     Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
+                     oRs.AddNew()
+                     For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
+                         oRs.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
+                     Next
+                     oRs.Update()
+                     Return 0
+                 End Function)
+    End Sub
+
+    ''' <summary>The queue (process) and state of the batch in the batch catalog.</summary>
+    Private Shared Function Queue(ByVal id As Integer) As Integer()
+        Return Database(Function(oDb)
+                            Dim oRs As KdoRecordset = oDb.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & id)
+                            Return {oRs.FieldValueLong("ProcessID"), oRs.FieldValueLong("State")}
+                        End Function)
+    End Function
+
+    ''' <summary>Queues batch id for the module, one document of form type Invoice per array of page image names.</summary>
+    Private Shared Sub QueueBatch(ByVal id As Integer, ParamArray documents As String()())
+        Insert("BatchCatalog", "ExternalBatchID", id, "BatchName", "Batch " & id, "ClassName", "Invoices", "BatchDefID", 1, "ProcessID", 6, "State", 2, "CreationDate", Now)
+        Insert("Batch", "BatchID", id, "Name", "Batch " & id)
+        For d As Integer = 0 To documents.Length - 1
+            Insert("BatchDocument", "DocID", id * 10 + d, "BatchID", id, "OrderNumber", d + 1, "FormDefID", 1)
+            For p As Integer = 0 To documents(d).Length - 1
+                Insert("BatchPage", "BatchID", id, "DocID", id * 10 + d, "OrderNumber", p + 1, "ImageFile", documents(d)(p))
+            Next
+        Next
+    End Sub
 
     <Fact>
     Public Sub WithoutABatchIdEveryWaitingBatchIsConverted()
-        Dim first As String = QueueBatch(62, "")
-        Dim second As String = QueueBatch(63, "")
+        QueueBatch(62)
+        QueueBatch(63)
 
         Assert.True(AppStateHolder.Init("/nologo /wait:3600", True))
         Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
@@ -45,14 +83,14 @@ Public Class OcrFullTextModuleTests
         Assert.NotEqual(IntPtr.Zero, kc.Handle)
         kc.Start()
 
-        Assert.Contains("QueuePid=""7"" State=""Ready""", File.ReadAllText(first))
-        Assert.Contains("QueuePid=""7"" State=""Ready""", File.ReadAllText(second))
+        Assert.Equal({7, 2}, Queue(62))
+        Assert.Equal({7, 2}, Queue(63))
     End Sub
 
     <Fact>
     Public Sub ConvertsEveryPageAndLogsEachDocumentsConfidence()
-        Dim folder As String = Path.Combine(s_strServer, "Batches")
-        Dim images As String = Path.Combine(folder, "61")
+        ' The batch's image folder, as the runtime names it.
+        Dim images As String = Path.Combine(s_strServer, "Images", "0000003D")
         Directory.CreateDirectory(images)
         For Each name As String In {"a", "b", "c"}
             File.WriteAllText(Path.Combine(images, name & ".tif"), "")
@@ -61,9 +99,7 @@ Public Class OcrFullTextModuleTests
         File.WriteAllText(Path.Combine(images, "b.txt"), "Total 120")
         ' One unreadable character of four: 75 %.
         File.WriteAllText(Path.Combine(images, "c.txt"), "AB" & ChrW(&HFFFD) & "C")
-        Dim batchFile As String = QueueBatch(61,
-            "<Document FormType='Invoice'><Page ImageFile='a.tif'/><Page ImageFile='b.tif'/></Document>" &
-            "<Document FormType='Invoice'><Page ImageFile='c.tif'/></Document>")
+        QueueBatch(61, {"a.tif", "b.tif"}, {"c.tif"})
 
         Assert.True(AppStateHolder.Init("/b:61 /nologo", True))
         Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
@@ -72,9 +108,10 @@ Public Class OcrFullTextModuleTests
         Dim log As List(Of String) = kc.listLog.Items.Cast(Of String)().ToList()
         Assert.Contains(log, Function(l) l.EndsWith("Document converted ( 100% confidence  )"))
         Assert.Contains(log, Function(l) l.EndsWith("Document converted ( 75% confidence  )"))
-        Assert.Equal("INVOICE 4711" & Environment.NewLine & "Total 120" & Environment.NewLine,
-                     File.ReadAllText(Path.Combine(images, "FullText", "1.txt")))
-        ' Done here, the batch waits for the next module of its batch class.
-        Assert.Contains("QueuePid=""7"" State=""Ready""", File.ReadAllText(batchFile))
+        Dim fullText As String = Path.Combine(images, "FullText", "1.txt")
+        Assert.Equal("INVOICE 4711" & Environment.NewLine & "Total 120" & Environment.NewLine, File.ReadAllText(fullText))
+        ' The document keeps its full text file; done here, the batch waits for the next module of its batch class.
+        Assert.Equal(fullText, Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM BatchDocument WHERE DocID = 610").FieldValueString("OcrConvertedFileName")))
+        Assert.Equal({7, 2}, Queue(61))
     End Sub
 End Class

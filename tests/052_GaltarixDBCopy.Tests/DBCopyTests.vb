@@ -120,9 +120,10 @@ Public Class DBCopyTests
 
     <Fact>
     Public Sub Catalog_ExportedToXml_ImportsIntoAnotherDatabase()
-        Dim strXml As String = Path.Combine(sm_strServer, "BatchCat.xml")
+        ' As 003's install and 022's change password call it: the catalog and its DTD go to BatchDb/Catalog.
+        Dim strXml As String = Path.Combine(Directory.CreateDirectory(Path.Combine(sm_strServer, "BatchDb", "Catalog")).FullName, "BatchCat.xml")
         Using oConverter As New AcisDbXmlConverter()
-            oConverter.ExportCatalogToXml(m_oDb, strXml)
+            oConverter.SimpleExportCatalogToXml()
         End Using
         Dim oDoc As New XmlDocument()
         oDoc.Load(strXml)
