@@ -23,6 +23,8 @@ namespace Galtarix.KfxFileSys
         DateTime GetLastWriteTime(string strPath);
         string ReadFile(string strPath);
         void WriteFile(string strPath, string strText);
+        void AppendStringToFile(string strPath, string strText);
+        void WriteUTF8File(string strPath, string strText);
         void OperationStart(string strReadPath, string strWritePath);
         bool OperationNeedsRetry(bool bRetry);
         int GetFileAttributes(string strPath);
@@ -81,6 +83,8 @@ namespace Galtarix.KfxFileSys
         public DateTime GetLastWriteTime(string strPath) => Directory.Exists(strPath) ? Directory.GetLastWriteTime(strPath) : File.GetLastWriteTime(strPath);
         public string ReadFile(string strPath) => File.ReadAllText(strPath);
         public void WriteFile(string strPath, string strText) => File.WriteAllText(strPath, strText);
+        public void AppendStringToFile(string strPath, string strText) => File.AppendAllText(strPath, strText);
+        public void WriteUTF8File(string strPath, string strText) => File.WriteAllText(strPath, strText, new System.Text.UTF8Encoding(false));
 
         public int GetFileAttributes(string strPath) => (int)File.GetAttributes(strPath);
         public void SetFileAttributes(string strPath, int nAttributes) => File.SetAttributes(strPath, (FileAttributes)nAttributes);
