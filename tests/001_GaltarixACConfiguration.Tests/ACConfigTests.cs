@@ -33,6 +33,7 @@ public class ACConfigTests
         finally
         {
             if (oOldServerPath != null) AscentInfo.SetRegistrySetting("ServerPath", oOldServerPath, false);
+            else using (var k = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM, true)) k?.DeleteValue("ServerPath", false);
         }
         Assert.Contains("<ACIServer RemoteSite=\"0\" />", oConfig.Read());
         Assert.False(oConfig.IsChanged());

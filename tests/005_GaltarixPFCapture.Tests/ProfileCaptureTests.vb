@@ -30,7 +30,7 @@ Public Class ProfileCaptureTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
         Try
             Directory.Delete(m_strServer, True)
         Catch ex As IOException

@@ -46,6 +46,8 @@ Public Class ReleaseModuleTests
         AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
         If oldValue IsNot Nothing Then
             Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
+        Else
+            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
         End If
         ' The release setups of the batch class, as the ReleaseLib stand-in keeps them.
         Dim setupFile As String = Path.Combine(s_strServer, "Invoices.xml")

@@ -42,7 +42,7 @@ Public Class WorkflowAgentTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_oDatabase.Close()
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
         Directory.Delete(sm_strServer, True)
     End Sub
 

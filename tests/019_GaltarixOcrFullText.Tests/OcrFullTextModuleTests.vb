@@ -21,6 +21,8 @@ Public Class OcrFullTextModuleTests
         AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
         If oldValue IsNot Nothing Then
             Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
+        Else
+            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
         End If
         ' Batch class Invoices: form type Invoice of document class Invoice; OCR, then export.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices")

@@ -48,6 +48,7 @@ public sealed class InstallationFixture : IDisposable
     {
         for (int i = 0; i < Names.Length; i++)
             if (m_aOld[i] != null) Registry.SetValue(HKLM, Names[i], m_aOld[i]);
+            else using (RegistryKey k = Registry.LocalMachine.OpenSubKey(HKLM.Substring(HKLM.IndexOf('\\') + 1), true)) k?.DeleteValue(Names[i], false);
         for (int i = 0; i < UserNames.Length; i++)
             if (m_aOldUser[i] != null) Registry.SetValue(HKCU, UserNames[i], m_aOldUser[i]); else Clear(HKCU, UserNames[i]);
         Environment.SetEnvironmentVariable("windir", m_strOldWindir);

@@ -21,6 +21,8 @@ Public Class RecognitionServerModuleTests
         AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
         If oldValue IsNot Nothing Then
             Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
+        Else
+            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
         End If
         ' Batch class Mail: form types Invoice and CreditNote of document class Invoices; Recognition Server, then OCR.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Mail")

@@ -12,10 +12,13 @@ Public Class ServerTests
     Private ReadOnly m_strServer As String = Path.Combine(Path.GetTempPath(), "aciserver-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly m_strUpload As String
     Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_oPreviousExe As Object = AscentInfo.GetRegistrySetting("ExePath", Nothing, False)
     Private ReadOnly m_oDatabase As KdoDatabase
 
     Public Sub New()
         AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
+        ' The version checks read absdb.dll under ExePath: the stand-in beside the tests.
+        AscentInfo.SetRegistrySetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
         m_oDatabase = New KdoDatabaseClass()
         m_oDatabase.Create()
         m_strUpload = Path.Combine(m_strServer, "Upload") & Path.DirectorySeparatorChar
@@ -24,7 +27,8 @@ Public Class ServerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_oDatabase.Close()
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_oPreviousExe Is Nothing Then Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM, True)?.DeleteValue("ExePath", False) Else AscentInfo.SetRegistrySetting("ExePath", m_oPreviousExe, False)
         Directory.Delete(m_strServer, True)
     End Sub
 

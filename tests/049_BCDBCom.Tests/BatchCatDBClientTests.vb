@@ -20,7 +20,7 @@ Public Class BatchCatDBClientTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_oClient.Dispose()
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
         Try
             Directory.Delete(m_strServer, True)
         Catch ex As IOException
