@@ -66,6 +66,7 @@ namespace Galtarix.AscentCapture.UserInterface.Tests
                 Assert.True(oCheck.Checked);
                 Assert.False(oFirst.Checked);
                 Assert.True(oSecond.Checked);
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(@"Software\Galtarix Image Products\Ascent Capture\Galtarix.UserInterface.Tests", false);
             }
         }
     }

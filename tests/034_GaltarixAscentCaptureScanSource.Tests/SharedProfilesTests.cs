@@ -49,7 +49,8 @@ namespace Galtarix.AscentCapture.ScanSource.Tests
         public void Dispose()
         {
             SetUserSetting("ServerPath", m_aOld[0]);
-            AscentInfo.SetRegistrySetting("LocalPath", m_aOld[1] ?? "", false);
+            if (m_aOld[1] != null) AscentInfo.SetRegistrySetting("LocalPath", m_aOld[1], false);
+            else using (RegistryKey k = Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM, true)) k?.DeleteValue("LocalPath", false);
         }
 
         private static string NewFolder(string strName)

@@ -20,6 +20,7 @@ public class AdminDialogsTests : IDisposable
     readonly string m_strServerPath = AscentInfo.GetRegistrySetting("ServerPath", true);
     readonly string m_strLocalPath = AscentInfo.GetRegistrySetting("LocalPath", true);
     readonly List<string> m_oMessages = new List<string>();
+    readonly bool m_bHadDialogs = Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU + @"\Galtarix Capture Administration") != null;
 
     public AdminDialogsTests()
     {
@@ -28,8 +29,13 @@ public class AdminDialogsTests : IDisposable
 
     public void Dispose()
     {
-        AscentInfo.SetRegistrySetting("ServerPath", m_strServerPath, true);
-        AscentInfo.SetRegistrySetting("LocalPath", m_strLocalPath, true);
+        using (RegistryKey k = Registry.CurrentUser.CreateSubKey(AscentInfo.AscentHKCU))
+        {
+            // A value that was absent goes again, and so do the dialogs' remembered ticks.
+            if (m_strServerPath == "") k.DeleteValue("ServerPath", false); else k.SetValue("ServerPath", m_strServerPath);
+            if (m_strLocalPath == "") k.DeleteValue("LocalPath", false); else k.SetValue("LocalPath", m_strLocalPath);
+            if (!m_bHadDialogs) k.DeleteSubKeyTree("Galtarix Capture Administration", false);
+        }
         if (Directory.Exists(m_strRoot))
             Directory.Delete(m_strRoot, true);
     }

@@ -27,7 +27,8 @@ public class CaptureDataObjectsTests : IDisposable
     {
         m_oDatabase.Close();
         m_oDatabase.Dispose();
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, true);
+        if (m_strPrevious != "") AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, true);
+        else using (var k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, true)) k?.DeleteValue("ServerPath", false);
         Directory.Delete(sm_strServer, true);
     }
 
