@@ -333,7 +333,8 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 		}
 		public string GetTypeCustomStorageString(string strName)
 		{
-			return m_oBatchField.get_TypeCustomStorageString(strName);
+			// The interop declares the type's custom storage on the class alone, not on its interface.
+			return ((Galtarix.Capture.CaptureModule.InteropServices.BatchField)m_oBatchField).get_TypeCustomStorageString(strName);
 		}
 
 		public object Field
@@ -441,7 +442,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 
 		public string GetTypeCustomStorageString(string strName)
 		{
-			return m_oIndexField.get_TypeCustomStorageString(strName);
+			return ((Galtarix.Capture.CaptureModule.InteropServices.IndexField)m_oIndexField).get_TypeCustomStorageString(strName);
 		}
 
 		public object Field

@@ -719,7 +719,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                     {
                         scriptingApi.PostRecognitionEventArgs args = (scriptingApi.PostRecognitionEventArgs)InvokeScriptMethod(
                             typeof(scriptingApi.RecognitionScript), m_oScriptObject,
-                            "RaiseRecognitionPostProcessinggEvent", oParams);
+                            "RaiseRecognitionPostProcessingEvent", oParams);
                         nConfidence = args.Confidence;
                         nRegistrationHorizBMU = args.RegistrationHorizBMU;
                         nRegistrationVertBMU = args.RegistrationVertBMU;
@@ -729,7 +729,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                     {
                         netScriptingApi.PostRecognitionEventArgs args = (netScriptingApi.PostRecognitionEventArgs)InvokeScriptMethod(
                             typeof(netScriptingApi.RecognitionScript), m_oScriptObject,
-                            "RaiseRecognitionPostProcessinggEvent", oParams);
+                            "RaiseRecognitionPostProcessingEvent", oParams);
                         nConfidence = args.Confidence;
                         nRegistrationHorizBMU = args.RegistrationHorizBMU;
                         nRegistrationVertBMU = args.RegistrationVertBMU;
