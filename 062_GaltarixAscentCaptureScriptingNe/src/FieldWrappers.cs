@@ -333,8 +333,9 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 		}
 		public string GetTypeCustomStorageString(string strName)
 		{
-			// The interop declares the type's custom storage on the class alone, not on its interface.
-			return ((Galtarix.Capture.CaptureModule.InteropServices.BatchField)m_oBatchField).get_TypeCustomStorageString(strName);
+			// The interop declares the type's custom storage on the class alone, not on its interface, and gives
+			// Nothing for a string never set.
+			return ((Galtarix.Capture.CaptureModule.InteropServices.BatchField)m_oBatchField).get_TypeCustomStorageString(strName) ?? String.Empty;
 		}
 
 		public object Field
@@ -442,7 +443,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 
 		public string GetTypeCustomStorageString(string strName)
 		{
-			return ((Galtarix.Capture.CaptureModule.InteropServices.IndexField)m_oIndexField).get_TypeCustomStorageString(strName);
+			return ((Galtarix.Capture.CaptureModule.InteropServices.IndexField)m_oIndexField).get_TypeCustomStorageString(strName) ?? String.Empty;
 		}
 
 		public object Field

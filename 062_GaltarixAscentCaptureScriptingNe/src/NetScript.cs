@@ -1189,8 +1189,8 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                 oField = GetFieldFromType(oBaseType, typeof(scriptingApi.ApplicationEnum));
             }
             // Throws a NullReferenceException if the base type has no private field of the
-            // ApplicationEnum type.
-            oField.SetValue(oScriptObject, eApplication);
+            // ApplicationEnum type. The value is converted to the field's enum, which Mono's reflection does not do.
+            oField.SetValue(oScriptObject, Enum.ToObject(oField.FieldType, eApplication));
         }
 
         private void SetUserIDField(object oScriptObject, System.Type oBaseType, string strUserID)
