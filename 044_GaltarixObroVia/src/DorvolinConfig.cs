@@ -129,11 +129,14 @@ namespace Galtarix.ObroVia
 		public bool IsDBMSSqlServer { get { return String.Compare(DBMS, cm_strSqlServer, true) == 0; } }
 		public bool IsDBMSOracle { get { return String.Compare(DBMS, cm_strOracle, true) == 0; } }
 		public bool IsDBMSIbmDb2 { get { return String.Compare(DBMS, cm_strIbmDb2, true) == 0; } }
-		public bool IsAscentCaptureInstance { get { return IsStandardArchitecture && IsDBMSSqlServer; } }
+		/// <summary>
+		/// The product's own SQL Server instance: no other server named, or the standard instance.
+		/// </summary>
+		public bool IsAscentCaptureInstance { get { return IsStandardArchitecture && IsDBMSSqlServer && (SqlServerInstance.Length == 0 || String.Compare(SqlServerInstance, SqlStandardInstance, true) == 0); } }
 		public bool IsCreatedDatabase { get { return Bool(cm_strDatabase, "IsCreatedDatabase", false); } set { Set(cm_strDatabase, "IsCreatedDatabase", value); } }
 		public bool IsDatabaseInstalled { get { return Bool(cm_strDatabase, "IsDatabaseInstalled", false); } set { Set(cm_strDatabase, "IsDatabaseInstalled", value); } }
 		public bool BatchStorageOption { get { return Bool(cm_strDatabase, "BatchStorageOption", false); } set { Set(cm_strDatabase, "BatchStorageOption", value); } }
-		public void SetAcSystemInstance() { DataArchitecture = cm_strStandard; DBMS = cm_strSqlServer; }
+		public void SetAcSystemInstance() { DataArchitecture = cm_strStandard; DBMS = cm_strSqlServer; SqlServerInstance = ""; }
 
 		public string DatabaseServer { get { return IsDBMSOracle ? OracleServiceName : IsDBMSIbmDb2 ? Db2Server : SqlServerInstance; } }
 		public string DatabaseName { get { return IsDBMSOracle ? OracleServiceName : IsDBMSIbmDb2 ? Db2Database : SqlDatabase; } }

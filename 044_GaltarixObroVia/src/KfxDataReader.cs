@@ -6,7 +6,7 @@ namespace Galtarix.ObroVia
 	/// <summary>
 	/// Wraps an ADO.NET data reader as an IKfxDataReader.
 	/// </summary>
-	internal class KfxDataReader : Galtarix.IKfxDb.IKfxDataReader
+	internal class KfxDataReader : Galtarix.IKfxDb.IKfxDataReader, IDorvolinDataReader
 	{
 
 		#region Internal

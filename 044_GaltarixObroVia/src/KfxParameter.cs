@@ -24,7 +24,7 @@ namespace Galtarix.ObroVia
 			m_eDirection = eDirection;
 		}
 
-		public string Name { get { return m_strName; } }
+		public string Name { get { return m_strName; } set { m_strName = value; } }
 		public object Value { get { return m_oValue; } set { m_oValue = value; } }
 		public KfxDbDataTypeEnum DataType { get { return m_eDataType; } }
 		public int Length { get { return m_nLength; } }

@@ -2,7 +2,8 @@ namespace Galtarix.IKfxDb
 {
 	/// <summary>
 	/// Column and parameter data types. The data layer knows one type under the names of its
-	/// generations (KfxData*, _kfxType*, dorvolinDataType*); names of one type share a value.
+	/// generations (KfxData*, _kfxType*, dorvolinDataType*); names of one type share a value
+	/// (the Oracle declarations tell medium text, memo, OID and varnumeric apart).
 	/// </summary>
 	public enum KfxDbDataTypeEnum
 	{
@@ -60,18 +61,18 @@ namespace Galtarix.IKfxDb
 		dorvolinDataTypeInteger = KfxDataInt,
 		dorvolinDataTypeLongBinary = KfxDataLongBinary,
 		dorvolinDataTypeLongInteger = KfxDataBigInt,
-		dorvolinDataTypeMedium = KfxDataVarcharLarge,
-		dorvolinDataTypeMemo = KfxDataText,
+		dorvolinDataTypeMedium = KfxDataError + 1,
+		dorvolinDataTypeMemo = KfxDataError + 2,
 		dorvolinDataTypeNChar = KfxDataCharLarge,
 		dorvolinDataTypeNVarChar = KfxDataVarcharLarge,
 		dorvolinDataTypeNumeric = KfxDataNumeric,
-		dorvolinDataTypeOID = KfxDataBigInt,
+		dorvolinDataTypeOID = KfxDataError + 3,
 		dorvolinDataTypeShort = KfxDataSmallInt,
 		dorvolinDataTypeSingle = KfxDataFloat,
 		dorvolinDataTypeText = KfxDataText,
 		dorvolinDataTypeUniqueIdentifier = KfxDataUniqueIdentifier,
 		dorvolinDataTypeVarChar = KfxDataVarchar,
-		dorvolinDataTypeVarNumeric = KfxDataNumeric
+		dorvolinDataTypeVarNumeric = KfxDataError + 4
 	}
 
 	/// <summary>

@@ -15,7 +15,8 @@ namespace Galtarix.IObroVia
 		V5X_RUNTIME,
 		DORVOLIN_VERSION_550,
 		SQLServer2000,
-		dorvolinVersionOracle10Plus
+		dorvolinVersionOracle10Plus,
+		dorvolinVersionIbmDb2
 	}
 
 	public enum DorvolinEditionEnum
@@ -54,7 +55,7 @@ namespace Galtarix.IObroVia
 	/// </summary>
 	public interface IDorvolinParameter
 	{
-		string Name { get; }
+		string Name { get; set; }
 		object Value { get; set; }
 		KfxDbDataTypeEnum DataType { get; }
 		int Length { get; }

@@ -4,7 +4,7 @@ using System.Data.OleDb;
 using System.IO;
 using Galtarix.RENLETEC.Interop;
 using Galtarix.IObroVia;
-using Galtarix.DorvolinFileSys;
+using Galtarix.DorvolinFileSys.Interop;
 using Galtarix.MSJRO.Interop;
 
 namespace Galtarix.ObroVia.Dbms.AdoAccess

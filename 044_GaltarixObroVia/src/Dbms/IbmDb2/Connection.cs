@@ -2,7 +2,7 @@ using System;
 using System.Data;
 using System.Text;
 
-using Galtarix.RENLETEC.Logging;
+using Galtarix.RENLETEC.Log;
 using Galtarix.IObroVia;
 using Galtarix.ObroVia;
 using Galtarix.DorvolinFileSys.Interop;

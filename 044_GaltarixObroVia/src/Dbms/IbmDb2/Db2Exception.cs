@@ -1,7 +1,6 @@
 using System;
 using System.Data;
 using Galtarix.IObroVia;
-using Galtarix.IObroVia.Dbms.IbmDb2;
 
 namespace Galtarix.ObroVia.Dbms.IbmDb2
 {

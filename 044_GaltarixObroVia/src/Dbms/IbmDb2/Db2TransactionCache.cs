@@ -1,7 +1,6 @@
 using System.Data;
 using Galtarix.RENLETEC.Error;
 using Galtarix.IObroVia;
-using Galtarix.IObroVia.Dbms.IbmDb2;
 
 namespace Galtarix.ObroVia.Dbms.IbmDb2
 {

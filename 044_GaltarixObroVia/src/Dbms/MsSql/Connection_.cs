@@ -691,7 +691,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
         /// <returns>Return the good password</returns>
         string ReTryOldPWDs()
         {
-            StringCollection OldStandardPwds = Galtarix.IObroVia.DorvolinWorkspace.GetOldStandardPwds(Galtarix.IObroVia.ACVersionsEnum.Unknown);
+            StringCollection OldStandardPwds = Galtarix.IObroVia.DorvolinWorkspace.GetOldStandardPwds(Galtarix.IKfxDb.ACVersionsEnum.Unknown);
 
             Exception exp = null;
 
@@ -853,7 +853,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
                 {
                     ExecuteNonQuery(o.ToString());
                 }
-                else if (!Connection.m_bSetMultiUser)
+                else if (!m_bSetMultiUser)
                 {
                     // HACK We have to query if this is needed since the developer
                     // has chosen to ignore the NO_WAIT flag and this coomand may
@@ -896,7 +896,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
                     }
                     // The flag is set even when the check or the ALTER failed, so the attempt is
                     // made at most once per process.
-                    Connection.m_bSetMultiUser = true;
+                    m_bSetMultiUser = true;
                 }
                 // new cmd string before next execute
                 o = new StringBuilder();

@@ -4,7 +4,7 @@ using IObroVia = Galtarix.IObroVia;
 
 using Galtarix.IObroVia;
 
-namespace Galtarix.ObroVia.Dbms.MsSql
+namespace Galtarix.ObroVia
 {
     /// <summary>
     /// Wraps database failures as ObroViaException so callers see the product's error codes

@@ -1,6 +1,6 @@
 using IObroVia = Galtarix.IObroVia;
 
-using Galtarix.AcConfig;
+using Galtarix.ACConfiguration;
 
 
 namespace Galtarix.ObroVia.Dbms.Oracle

@@ -450,8 +450,8 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                 // Inline statements declare every parameter. Procedure calls declare only the
                 // parameters that carry a value back.
                 if (bBindVariables ||
-                    oParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionInputOutput ||
-                    oParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionOutput)
+                    oParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionInputOutput ||
+                    oParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionOutput)
                 {
                     // A ":v" bind name is turned into a local PL/SQL variable by dropping the
                     // colon. Every use in the statement text is rewritten to match, and the change
@@ -469,7 +469,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                     // Pure output variables are declared without an initial value. Inputs and
                     // in-out values are set from their formatted literal.
                     if (bBindVariables ||
-                        oParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionInputOutput)
+                        oParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionInputOutput)
                     {
                         string strParmValue = SqlFormatter.Format(oParameter.DataType, oParameter.Value);
                         strValue.AppendFormat(" := {0}", strParmValue);
@@ -484,51 +484,51 @@ namespace Galtarix.ObroVia.Dbms.Oracle
         {
             switch(oParameter.DataType)
             {
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeInteger:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeBit:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeByte:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeDecimal:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeLongInteger:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeShort:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeOID:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeError:
+                case ObroViaDataTypeEnum.dorvolinDataTypeInteger:
+                case ObroViaDataTypeEnum.dorvolinDataTypeBit:
+                case ObroViaDataTypeEnum.dorvolinDataTypeByte:
+                case ObroViaDataTypeEnum.dorvolinDataTypeDecimal:
+                case ObroViaDataTypeEnum.dorvolinDataTypeLongInteger:
+                case ObroViaDataTypeEnum.dorvolinDataTypeShort:
+                case ObroViaDataTypeEnum.dorvolinDataTypeOID:
+                case ObroViaDataTypeEnum.dorvolinDataTypeError:
                 // Long binary is declared as NUMBER here, grouped with the numeric types.
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeLongBinary:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeNumeric:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeVarNumeric:
+                case ObroViaDataTypeEnum.dorvolinDataTypeLongBinary:
+                case ObroViaDataTypeEnum.dorvolinDataTypeNumeric:
+                case ObroViaDataTypeEnum.dorvolinDataTypeVarNumeric:
                             return "NUMBER";
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeNChar:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeNVarChar:
+                case ObroViaDataTypeEnum.dorvolinDataTypeNChar:
+                case ObroViaDataTypeEnum.dorvolinDataTypeNVarChar:
                         return String.Format("NVARCHAR2({0})", oParameter.Length);
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeVarChar:
+                case ObroViaDataTypeEnum.dorvolinDataTypeVarChar:
                         return String.Format("VARCHAR2({0})", oParameter.Length);
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeChar:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeUniqueIdentifier:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeGUID:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeBinary:
+                case ObroViaDataTypeEnum.dorvolinDataTypeChar:
+                case ObroViaDataTypeEnum.dorvolinDataTypeUniqueIdentifier:
+                case ObroViaDataTypeEnum.dorvolinDataTypeGUID:
+                case ObroViaDataTypeEnum.dorvolinDataTypeBinary:
                             // Fixed-width types with no length default to CHAR(38). This matches
                             // the size given to such parameters in AddCommand.
                             return String.Format("CHAR({0})", (oParameter.Length > 0) ? oParameter.Length : 38);
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeDateTime:
+                case ObroViaDataTypeEnum.dorvolinDataTypeDateTime:
                         return "date";
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeMedium:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeText:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeImage:
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeMemo:
+                case ObroViaDataTypeEnum.dorvolinDataTypeMedium:
+                case ObroViaDataTypeEnum.dorvolinDataTypeText:
+                case ObroViaDataTypeEnum.dorvolinDataTypeImage:
+                case ObroViaDataTypeEnum.dorvolinDataTypeMemo:
                         return "NCLOB";
               
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeSingle:
+                case ObroViaDataTypeEnum.dorvolinDataTypeSingle:
                         return "BINARY_FLOAT";
 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeBLOb:
+                case ObroViaDataTypeEnum.dorvolinDataTypeBLOb:
                         return "BLOB";
                 
-                case Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeDouble:
+                case ObroViaDataTypeEnum.dorvolinDataTypeDouble:
                         return "BINARY_DOUBLE";
                	default:
                 		// An unknown type yields an empty type name, which gives a declaration
@@ -550,8 +550,8 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                 string strParmValue;
 				// Parameters that carry a value back are passed by their declared variable name.
 				// Inputs are inlined as literals.
-				if (oParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionInputOutput ||
-					oParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionOutput)
+				if (oParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionInputOutput ||
+					oParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionOutput)
 				{					
 					strParmValue = oParameter.Name;
 				}
@@ -888,7 +888,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 					bool bKeep				= true;
 					oDorvolinParameter = oParameterList[cParm];
 
-					if (oDorvolinParameter.DataType == Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeDateTime && oDorvolinParameter.Value != null)
+					if (oDorvolinParameter.DataType == ObroViaDataTypeEnum.dorvolinDataTypeDateTime && oDorvolinParameter.Value != null)
 					{
 						// A date value of "0" means null. "SYSDATE" is written into the command
 						// text in place of the parameter name and is not bound.
@@ -914,9 +914,9 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 					{
 						oParameter.Size = oDorvolinParameter.Length;
 					}
-                    else if (oDorvolinParameter.DataType == Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeChar ||
-                            oDorvolinParameter.DataType == Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeBinary ||
-                            oDorvolinParameter.DataType == Galtarix.IObroVia.ObroViaDataTypeEnum.dorvolinDataTypeGUID)
+                    else if (oDorvolinParameter.DataType == ObroViaDataTypeEnum.dorvolinDataTypeChar ||
+                            oDorvolinParameter.DataType == ObroViaDataTypeEnum.dorvolinDataTypeBinary ||
+                            oDorvolinParameter.DataType == ObroViaDataTypeEnum.dorvolinDataTypeGUID)
 					{
 						// Provider parameters need a size. 38 matches the default CHAR(38) width
 						// used in the declarations.
@@ -924,13 +924,13 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 					}
 					switch(oDorvolinParameter.Direction)
 					{
-						case Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionInputOutput:
+						case DorvolinParameterDirection.dorvolinParameterDirectionInputOutput:
 							oParameter.Direction = ParameterDirection.InputOutput;
 							break;
-						case Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionOutput:
+						case DorvolinParameterDirection.dorvolinParameterDirectionOutput:
 							oParameter.Direction = ParameterDirection.Output;
 							break;
-						case Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionReturnValue:
+						case DorvolinParameterDirection.dorvolinParameterDirectionReturnValue:
 							oParameter.Direction = ParameterDirection.ReturnValue;
 							break;
 						default:
@@ -960,8 +960,8 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                 for (int cParm = 0; cParm < oParameterList.Count - iIgnore; ++cParm)
 				{
 					oDorvolinParameter = oParameterList[cParm];
-					if (oDorvolinParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionOutput ||
-						oDorvolinParameter.Direction == Galtarix.IObroVia.DorvolinParameterDirection.dorvolinParameterDirectionInputOutput)
+					if (oDorvolinParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionOutput ||
+						oDorvolinParameter.Direction == DorvolinParameterDirection.dorvolinParameterDirectionInputOutput)
 					{
 						// Looked up by the name as stored in the list. After a ":v" rename in the
 						// declarations, this is the name without the colon.

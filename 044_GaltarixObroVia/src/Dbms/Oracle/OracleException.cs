@@ -6,7 +6,6 @@ using Galtarix.IObroVia;
 using System.Data.Common;
 
 
-using Galtarix.ObroVia.Shared;
 
 namespace Galtarix.ObroVia.Dbms.Oracle
 {

@@ -1,6 +1,5 @@
 using Galtarix.IObroVia;
 using System.Data;
-using Galtarix.ObroVia.Shared;
 
 namespace Galtarix.ObroVia.Dbms.Oracle
 {

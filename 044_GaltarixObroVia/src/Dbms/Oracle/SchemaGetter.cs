@@ -1,5 +1,4 @@
 using Galtarix.IObroVia;
-using Galtarix.ObroVia.Shared;
 
 namespace Galtarix.ObroVia.Dbms.Oracle
 {
