@@ -29,6 +29,7 @@ Friend NotInheritable Class KdoEngine
         SyncLock sm_oFiles
             Dim oFile As OpenFile = Nothing
             If Not sm_oFiles.TryGetValue(strFile, oFile) Then
+                If String.Equals(strFile, SystemDatabaseFile, StringComparison.OrdinalIgnoreCase) Then OpenConfiguredServer()
                 If Not File.Exists(strFile) Then
                     If Not bCreate Then Throw New FileNotFoundException("The database does not exist.", strFile)
                     CreateFile(strFile)
@@ -40,6 +41,22 @@ Friend NotInheritable Class KdoEngine
             End If
             oFile.Users += 1
         End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' The system database of a configuration that names SQL Server (other than the product's own
+    ''' instance), Oracle or IBM DB2 is on that server: the data layer's connection of that DBMS opens
+    ''' it and reports what fails. Only the standard configuration's runs on the XML engine here.
+    ''' </summary>
+    Private Shared Sub OpenConfiguredServer()
+        If Not File.Exists(Path.Combine(Path.Combine(Galtarix.RENLETEC.Configuration.AscentInfo.ServerPath, "Config"), "ACConfig.xml")) Then Return
+        Dim oConfig As New Galtarix.ObroVia.KfxConfig()
+        Dim oConnection As IDorvolinConnection = New DorvolinWorkspace().CreateConnection(oConfig)
+        If oConnection Is Nothing Then Return
+        Using oConnection
+            oConnection.Open()
+        End Using
+        Throw NotInStandIn("A suite database on " & oConfig.DBMS)
     End Sub
 
     ''' <summary>The connection of a database file that users have joined.</summary>
