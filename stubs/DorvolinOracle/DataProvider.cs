@@ -50,7 +50,8 @@ namespace Galtarix.DorvolinOracle
             int nPort = 1521;
             int i = strHost.LastIndexOf(':');
             if (i > 0 && int.TryParse(strHost.Substring(i + 1), out int n)) { nPort = n; strHost = strHost.Substring(0, i); }
-            if (strHost.Length == 0 || strHost == strSource && strSource.IndexOf('.') < 0 && strSource != "localhost")
+            // A name without host syntax is a net service name, which only a tnsnames file resolves.
+            if (strHost.Length == 0 || strSource.IndexOfAny(new[] { '/', ':', '.' }) < 0 && strSource != "localhost")
                 throw new OracleClientException(12154, "TNS:could not resolve the connect identifier specified");
             try
             {
