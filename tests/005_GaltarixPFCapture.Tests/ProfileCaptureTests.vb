@@ -12,6 +12,7 @@ Public Class ProfileCaptureTests
 
     Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
     Private ReadOnly m_strPreviousHide As String = AscentInfo.GetRegistrySetting("HideLastLogonUserID", True)
+    Private ReadOnly m_bHadUserProfiles As Boolean = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU & "\User Profiles") IsNot Nothing
     Private ReadOnly m_strServer As String = Path.Combine(Path.GetTempPath(), "pfcapture-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
@@ -33,6 +34,7 @@ Public Class ProfileCaptureTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
         If m_strPreviousHide = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("HideLastLogonUserID", False)
+        If Not m_bHadUserProfiles Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AscentInfo.AscentHKCU & "\User Profiles", False)
         Try
             Directory.Delete(m_strServer, True)
         Catch ex As IOException
@@ -219,7 +221,7 @@ Public Class ProfileCaptureTests
             Assert.Equal("Login", strMessage)
             Assert.Equal("jdoe", AscentInfo.GetSubKeyValue("User Profiles", "Last UserID", "", True))
         Finally
-            If CStr(oPrevious) = "" Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AscentInfo.AscentHKCU & "\User Profiles", False) Else AscentInfo.SetSubKeyValue("User Profiles", "Last UserID", oPrevious, True)
+            AscentInfo.SetSubKeyValue("User Profiles", "Last UserID", oPrevious, True)
         End Try
     End Sub
     <Fact>
