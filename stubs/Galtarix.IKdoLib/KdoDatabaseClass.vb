@@ -517,9 +517,9 @@ Public Class KdoDatabaseClass
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
     End Sub
 
-    ''' <summary>An existing database of the data layer needs no tables added: it was made from the schema data file.</summary>
+    ''' <summary>Opens the configured system database; one of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
-        If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
+        If Not IsOpen Then Open()
     End Sub
 
     Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
