@@ -4,7 +4,8 @@ using System.Data;
 namespace Galtarix.ObroVia
 {
 	/// <summary>
-	/// Wraps an ADO.NET data reader as an IKfxDataReader.
+	/// Wraps an ADO.NET data reader as an IKfxDataReader; the DBMS connections know it as
+	/// DorvolinDataReader.
 	/// </summary>
 	internal class KfxDataReader : Galtarix.IKfxDb.IKfxDataReader, IDorvolinDataReader
 	{

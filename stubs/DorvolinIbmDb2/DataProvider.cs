@@ -15,8 +15,8 @@ namespace Galtarix.DorvolinIbmDb2
     {
         public override IDbConnection CreateConnection() { return new DB2Connection(); }
         public override Assembly Assembly { get { return typeof(DataProvider).Assembly; } }
-        // any build of the stand-in
-        public override bool IsSupportedDataProviderVersion { get { return CheckSupportedDataProviderVersion("0.0.0", AppSettings["DorvolinIbmDb2Version"]); } }
+        // every build of the stand-in serves
+        public override bool IsSupportedDataProviderVersion { get { return true; } }
         public override IDbDataParameter CreateParameter() { throw new NotSupportedException("No DB2 client is installed."); }
     }
 

@@ -16,8 +16,8 @@ namespace Galtarix.DorvolinOracle
     {
         public override IDbConnection CreateConnection() { return new OracleConnection(); }
         public override Assembly Assembly { get { return typeof(DataProvider).Assembly; } }
-        // any build of the stand-in
-        public override bool IsSupportedDataProviderVersion { get { return CheckSupportedDataProviderVersion("0.0.0", AppSettings["DorvolinOracleVersion"]); } }
+        // every build of the stand-in serves
+        public override bool IsSupportedDataProviderVersion { get { return true; } }
         public override IDbDataParameter CreateParameter() { throw NoClient(); }
         public IDbDataParameter CreateParameter(IDorvolinParameter oParameter) { throw NoClient(); }
         public IDbDataParameter CreateResultSetParameter() { throw NoClient(); }
