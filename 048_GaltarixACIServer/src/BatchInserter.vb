@@ -517,15 +517,17 @@ Partial Friend Class BatchInserter
                 strErrSource = Err.Source & ";" & strErrSource
             End If
 
+            ' The cleanup's own handlers reset Err, so the failure's number and text are kept first.
+            Dim lErrNumber As Integer = Err.Number, strErrDescription As String = Err.Description
             InsertBatchCleanUp()
 
             Call LogError(
-                 Err.Number,
+                 lErrNumber,
                  0,
                  0,
                  strErrSource,
                  lERL,
-                 Err.Description,
+                 strErrDescription,
                  True)
         End Try
 
@@ -605,15 +607,17 @@ Partial Friend Class BatchInserter
                 strErrSource = Err.Source & ";" & strErrSource
             End If
 
+            ' The cleanup's own handlers reset Err, so the failure's number and text are kept first.
+            Dim lErrNumber As Integer = Err.Number, strErrDescription As String = Err.Description
             InsertBatchCleanUp()
 
             Call LogError(
-                 Err.Number,
+                 lErrNumber,
                  0,
                  0,
                  strErrSource,
                  Erl(),
-                 Err.Description,
+                 strErrDescription,
                  True)
         End Try
 
@@ -678,15 +682,17 @@ Partial Friend Class BatchInserter
                 strErrSource = Err.Source & ";" & strErrSource
             End If
 
+            ' The cleanup's own handlers reset Err, so the failure's number and text are kept first.
+            Dim lErrNumber As Integer = Err.Number, strErrDescription As String = Err.Description
             InsertBatchCleanUp()
 
             Call LogError(
-                 Err.Number,
+                 lErrNumber,
                  0,
                  0,
                  strErrSource,
                  Erl(),
-                 Err.Description,
+                 strErrDescription,
                  True)
         End Try
 

@@ -384,12 +384,12 @@ Partial Public Class BatchCatDBClient
         Dim lCount As Integer
         Dim lLockCount As Integer
         Using oCommand As New KcCommand(InitCommand("procCheckBatchExistance"))
-            Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
-                Using pLockID As KcParameter = AddStringParameter(oCommand, "strLockID", strLockID, 38)
+            Using pExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
+                Using pLockID As New KcParameter(AddStringParameter(oCommand, "strLockID", strLockID, 38))
                     ' Both counts are outputs read after Execute(True), while their parameters are
                     ' still alive.
-                    Using pCount As KcParameter = oCommand.AddParameter("lBatchCount", 0, 0, 2)
-                        Using pLockCount As KcParameter = oCommand.AddParameter("lLockCount", 0, 0, 2)
+                    Using pCount As New KcParameter(oCommand.AddParameter("lBatchCount", 0, 0, 2))
+                        Using pLockCount As New KcParameter(oCommand.AddParameter("lLockCount", 0, 0, 2))
                             oCommand.Execute(True)
 
                             lCount = pCount.Value

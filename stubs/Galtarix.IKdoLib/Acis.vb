@@ -40,10 +40,10 @@ Partial Public Class KdoCommandClass
 End Class
 
 Partial Public Class KdoSemaphoreClass
-    ''' <summary>The holder's own token, written beside what it locked.</summary>
+    ''' <summary>The holder's own lock ID (the braced GUID of its token), written beside what it locked.</summary>
     Public ReadOnly Property LockID As String Implements IKdoSemaphore.LockID
         Get
-            Return m_strToken
+            Return m_strToken.Substring(m_strToken.LastIndexOf("|"c) + 1)
         End Get
     End Property
 End Class

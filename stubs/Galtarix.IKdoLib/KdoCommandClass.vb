@@ -83,6 +83,8 @@ Public Class KdoCommandClass
         Return Regex.Replace(strStatement, "@(\w+)",
             Function(m As Match)
                 Dim oParameter As KdoParameterClass = m_oParameters.Find(Function(p) String.Compare(p.Name, m.Groups(1).Value, True) = 0)
+                ' @BatchID without a parameter of that name is the batch of a batch database.
+                If oParameter Is Nothing AndAlso String.Compare(m.Groups(1).Value, "BatchID", True) = 0 AndAlso m_oDatabase.BatchID <> 0 Then Return CStr(m_oDatabase.BatchID)
                 If oParameter Is Nothing Then Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
                 Return KdoEngine.FormatLiteral(m_oDatabase.Connection, oParameter.Value)
             End Function)

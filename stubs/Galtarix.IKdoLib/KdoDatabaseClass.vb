@@ -93,6 +93,7 @@ Public Class KdoDatabaseClass
             If Connection.IsInTransaction() Then Connection.RollbackTransaction()
             KdoEngine.Disconnect(m_strFile)
             m_strFile = Nothing
+            m_nBatchID = 0
         End If
     End Sub
 
@@ -418,10 +419,6 @@ Public Class KdoDatabaseClass
 #End Region
 
 #Region "Engine jobs the stand-in does not do"
-    Public Sub AcisSetNewBatchID(ByVal lBatchID As Integer) Implements IKdoDatabase.AcisSetNewBatchID
-        Throw KdoEngine.NotInStandIn("AcisSetNewBatchID")
-    End Sub
-
     Public Sub BackupExistingDatabase() Implements IKdoDatabase.BackupExistingDatabase
         Throw KdoEngine.NotInStandIn("BackupExistingDatabase")
     End Sub
@@ -432,10 +429,6 @@ Public Class KdoDatabaseClass
 
     Public Sub Compact() Implements IKdoDatabase.Compact
         Throw KdoEngine.NotInStandIn("Compact")
-    End Sub
-
-    Public Sub CreateAcisBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateAcisBatch
-        Throw KdoEngine.NotInStandIn("CreateAcisBatch")
     End Sub
 
     Public Sub CreateBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateBatch
@@ -467,10 +460,6 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("CreateWithConfig2")
     End Sub
 
-    Public Sub DeleteBatch(ByVal lExternalBatchID As Integer) Implements IKdoDatabase.DeleteBatch
-        Throw KdoEngine.NotInStandIn("DeleteBatch")
-    End Sub
-
     Public Sub DeletePubTypes(ByVal lBatchDefID As Integer) Implements IKdoDatabase.DeletePubTypes
         Throw KdoEngine.NotInStandIn("DeletePubTypes")
     End Sub
@@ -481,14 +470,6 @@ Public Class KdoDatabaseClass
 
     ' The XML engine runs no triggers and the schema data file defines none.
     Public Sub DropTriggers(ByVal pSchema As KfxSchema) Implements IKdoDatabase.DropTriggers
-    End Sub
-
-    Public Sub ExportAcisXml(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String) Implements IKdoDatabase.ExportAcisXml
-        Throw KdoEngine.NotInStandIn("ExportAcisXml")
-    End Sub
-
-    Public Sub ExportAcisXml2(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String, ByVal eServicePackNum As KfxServicePackNum) Implements IKdoDatabase.ExportAcisXml2
-        Throw KdoEngine.NotInStandIn("ExportAcisXml2")
     End Sub
 
     Public Function GetBlobs(ByVal bstrTable As String, ByVal lParentID As Integer) As String Implements IKdoDatabase.GetBlobs
@@ -508,10 +489,6 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("GetSchemaDump")
     End Function
 
-    Public Sub ImportAcisXml(ByVal bstrFilename As String, ByVal bstrNewID As String, ByVal eType As KdoAcisXmlType, Optional ByVal bstrBatchDefGUID As String = "") Implements IKdoDatabase.ImportAcisXml
-        Throw KdoEngine.NotInStandIn("ImportAcisXml")
-    End Sub
-
     ''' <summary>A database made from the schema data file already holds its default rows (site, auto numbers, versions).</summary>
     Public Sub InitDefaultValues() Implements IKdoDatabase.InitDefaultValues
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
@@ -526,16 +503,8 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("OpenAdminDatabaseForOldACISInsert")
     End Sub
 
-    Public Sub OpenBatch(ByVal lExternalBatchID As Integer) Implements IKdoDatabase.OpenBatch
-        Throw KdoEngine.NotInStandIn("OpenBatch")
-    End Sub
-
     Public Sub OpenExistingConnection(ByVal eConnectionType As Galtarix.IKfxDb.KfxConnectionTypeEnum, ByVal varConnection As Object, Optional ByVal bInTransaction As Boolean = True) Implements IKdoDatabase.OpenExistingConnection
         Throw KdoEngine.NotInStandIn("OpenExistingConnection")
-    End Sub
-
-    Public Sub OpenMdbConnection(ByVal bstrFilename As String, Optional ByVal vbExclusive As Boolean = True, Optional ByVal vbReadOnly As Boolean = True) Implements IKdoDatabase.OpenMdbConnection
-        Throw KdoEngine.NotInStandIn("OpenMdbConnection")
     End Sub
 
     Public Sub OpenOldAdmin(ByVal bstrFilename As String, ByVal eVersion As Galtarix.IKfxDb.ACVersionsEnum) Implements IKdoDatabase.OpenOldAdmin

@@ -30,7 +30,7 @@ Friend NotInheritable Class KdoEngine
             Dim oFile As OpenFile = Nothing
             If Not sm_oFiles.TryGetValue(strFile, oFile) Then
                 If Not File.Exists(strFile) Then
-                    If Not bCreate Then Throw New FileNotFoundException("The database does not exist.", strFile)
+                    If Not bCreate Then Throw New FileNotFoundException("The database " & strFile & " does not exist.", strFile)
                     CreateFile(strFile)
                 End If
                 oFile = New OpenFile()
@@ -129,6 +129,8 @@ Friend NotInheritable Class KdoEngine
     ''' <summary>A SQL literal of a value, as the data layer formats it for its XML engine.</summary>
     Friend Shared Function FormatLiteral(ByVal oConnection As XmlConnection, ByVal oValue As Object) As String
         If oValue Is Nothing Then oValue = DBNull.Value
+        ' An enumeration value is stored as its number.
+        If TypeOf oValue Is [Enum] Then oValue = Convert.ToInt32(oValue)
         Dim oHelper As Galtarix.IKfxDb.IKfxSQLFormatterHelper = DirectCast(oConnection, Galtarix.IKfxDb.IKfxConnection).FormatterHelper
         Return New Galtarix.ObroVia.KfxColumnValues().Format(Nothing, Nothing, oValue, oHelper)
     End Function

@@ -13,7 +13,7 @@ Public Class KdoSemaphoreClass
     Private m_strName As String
     Private m_strOwner As String
     ' Tells this holder apart from every other one: machine, process and a number of its own.
-    Private ReadOnly m_strToken As String = Environment.MachineName & "|" & Process.GetCurrentProcess().Id & "|" & Guid.NewGuid().ToString("N")
+    Private ReadOnly m_strToken As String = Environment.MachineName & "|" & Process.GetCurrentProcess().Id & "|" & Guid.NewGuid().ToString("B")
     Private m_bSeized As Boolean
     Private m_strLastOwner As String = ""
 
@@ -57,9 +57,9 @@ Public Class KdoSemaphoreClass
                 End If
             End If
             If bFree Then
-                m_oDatabase.Execute(String.Format("INSERT INTO Semaphore (SemaphoreName, SemaphoreType, Owner, OwnerToken, SeizedAt) VALUES ({0}, {1}, {2}, {3}, {4})",
+                m_oDatabase.Execute(String.Format("INSERT INTO Semaphore (SemaphoreName, SemaphoreType, Owner, OwnerToken, SeizedAt, LockID) VALUES ({0}, {1}, {2}, {3}, {4}, {5})",
                     strKey, CInt(m_eType), KdoEngine.FormatLiteral(oConnection, m_strOwner), KdoEngine.FormatLiteral(oConnection, m_strToken),
-                    KdoEngine.FormatLiteral(oConnection, DateTime.Now)), False)
+                    KdoEngine.FormatLiteral(oConnection, DateTime.Now), KdoEngine.FormatLiteral(oConnection, LockID)), False)
                 m_bSeized = True
                 m_strLastOwner = m_strOwner
                 Return

@@ -38,6 +38,9 @@ Public Class WorkflowAgentTests
         Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 3, "ProcessID", 4, "Name", "Validation", "UniqueID", "Index")
         Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 4, "ProcessID", 7, "Name", "Export", "UniqueID", "Release")
         Insert("BatchCatalog", "ExternalBatchID", 5, "BatchName", "Monday", "BatchDefID", 7, "BatchGUID", "{B5}")
+        Insert("Batch", "BatchID", 5, "Name", "Monday", "BatchDefID", 7, "BatchGUID", "{B5}")
+        ' The agents run on the database of batch 5.
+        m_oDatabase.OpenBatch(5)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

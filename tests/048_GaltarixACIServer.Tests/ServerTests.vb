@@ -3,29 +3,143 @@ Imports Galtarix.ACIServer
 Imports Galtarix.DBCopy
 Imports Galtarix.IKdoLib
 Imports Galtarix.RENLETEC.Configuration
+Imports Microsoft.Win32
 Imports Xunit
 
-' The central site's server on the system database of a server folder that the registry names (HKCU ServerPath).
+' A workflow agent of the central site's batch class: notes the module the batch goes to next.
+<Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.AciNextModuleAgent")>
+Public Class AciNextModuleAgent
+    Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As Galtarix.Capture.SDK.Workflow.IACWorkflowData) Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent.ProcessWorkflow
+        oWorkflowData.BatchCustomStorageString("NextModule") = oWorkflowData.NextModule.Name
+    End Sub
+End Class
+
+' The central site's server on the system database of a server folder that the registry names; the tests set
+' ServerPath, LocalPath (HKCU) and ExePath (HKLM, the folder of absdb.dll) and put them back.
 Public Class ServerTests
     Implements IDisposable
 
-    Private ReadOnly m_strServer As String = Path.Combine(Path.GetTempPath(), "aciserver-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_strRoot As String = Path.Combine(Path.GetTempPath(), "aciserver-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_strServer As String = Path.Combine(m_strRoot, "Server")
+    Private ReadOnly m_strRemote As String = Path.Combine(m_strRoot, "Remote")
     Private ReadOnly m_strUpload As String
-    Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_oPrevious As New List(Of Object())
     Private ReadOnly m_oDatabase As KdoDatabase
 
     Public Sub New()
-        AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
+        SetSetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
+        SetSetting("LocalPath", Path.Combine(m_strRoot, "Local"), True)
+        SetSetting("ServerPath", m_strServer, True)
         m_oDatabase = New KdoDatabaseClass()
         m_oDatabase.Create()
-        m_strUpload = Path.Combine(m_strServer, "Upload") & Path.DirectorySeparatorChar
+        m_strUpload = Path.Combine(m_strRoot, "Upload") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(m_strUpload)
+    End Sub
+
+    Private Shared Function Key(ByVal bUser As Boolean) As RegistryKey
+        Return If(bUser, Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture"),
+                  Registry.LocalMachine.CreateSubKey("Software\Galtarix Image Products\Ascent Capture\3.0"))
+    End Function
+
+    Private Sub SetSetting(ByVal strName As String, ByVal strValue As String, ByVal bUser As Boolean)
+        Using oKey As RegistryKey = Key(bUser)
+            m_oPrevious.Add(New Object() {strName, oKey.GetValue(strName), bUser})
+        End Using
+        AscentInfo.SetRegistrySetting(strName, strValue, bUser)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_oDatabase.Close()
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
-        Directory.Delete(m_strServer, True)
+        m_oPrevious.Reverse()
+        For Each oSetting As Object() In m_oPrevious
+            AscentInfo.SetRegistrySetting(CStr(oSetting(0)), If(oSetting(1), ""), CBool(oSetting(2)))
+            If oSetting(1) Is Nothing Then
+                Using oKey As RegistryKey = Key(CBool(oSetting(2)))
+                    oKey.DeleteValue(CStr(oSetting(0)), False)
+                End Using
+            End If
+        Next
+        Directory.Delete(m_strRoot, True)
+    End Sub
+
+    Private Shared Sub Insert(ByVal oDatabase As KdoDatabase, ByVal strTable As String, ParamArray aNamesAndValues() As Object)
+        Dim oRecordset As KdoRecordset = oDatabase.OpenTable(strTable)
+        oRecordset.AddNew()
+        For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
+            oRecordset.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
+        Next
+        oRecordset.Update()
+        oRecordset.Close()
+    End Sub
+
+    ''' <summary>
+    ''' What a remote site uploads for its batch 5 of class Invoices (GUID {BC1}): the batch exported from its
+    ''' own suite database (two documents with an invoice number each, a page image each), its images and
+    ''' the batch properties; the class is published at the central site with its queues.
+    ''' </summary>
+    Private Sub UploadRemoteBatch()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        Dim oRemote As KdoDatabase = New KdoDatabaseClass()
+        oRemote.Create()
+        Insert(oRemote, "Batch", "BatchID", 5, "Name", "Monday", "ExternalBatchID", 5, "PublishedBatchDefID", 3, "BatchDefID", 3,
+               "Description", "Invoices of Monday", "CreateDateTime", New Date(2026, 12, 14, 9, 0, 0), "BatchGUID", "{B5}",
+               "CreationSiteGUID", "{R}", "CreationSiteName", "Remote", "ImageDir", Path.Combine(m_strRemote, "Images"),
+               "NextSiteProcessID", 4, "NextSiteState", 2, "QueueID", 2)
+        For nDoc As Integer = 1 To 2
+            Insert(oRemote, "BatchDocument", "DocID", nDoc, "BatchID", 5, "OrderNumber", nDoc)
+            Insert(oRemote, "BatchPage", "ImageID", nDoc, "BatchID", 5, "DocID", nDoc, "OrderNumber", 1, "ImageFile", "Invoice_000" & nDoc & ".tif")
+            Insert(oRemote, "BatchField", "BatchID", 5, "DocID", nDoc, "Name", "Invoice Number", "Value", "471" & nDoc)
+        Next
+        Insert(oRemote, "BatchCatalog", "ExternalBatchID", 5, "BatchName", "Monday", "ClassName", "Invoices", "BatchDefID", 3, "BatchGUID", "{B5}", "ActualDocs", 2, "ActualPages", 2)
+        Insert(oRemote, "BatchCustomStorage", "BatchID", 5, "Name", "Checked", "Value", "yes")
+        oRemote.ExportAcisXml(m_strUpload & "Batch.xml", "5", KdoAcisXmlType.kd_ACIS_XML_BATCH, "{BC1}")
+        oRemote.Close()
+        Using oRemoteServer As New Server()
+            Assert.True(oRemoteServer.ExportBatchCustomStringStorage(5, m_strUpload))
+        End Using
+        Directory.CreateDirectory(m_strUpload & "Images")
+        For nDoc As Integer = 1 To 2
+            File.WriteAllText(m_strUpload & "Images" & Path.DirectorySeparatorChar & "Invoice_000" & nDoc & ".tif", "page " & nDoc)
+        Next
+        WriteBatchProperties(AscentInfo.FileVersionMajor, AscentInfo.FileVersionMinor)
+        AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
+
+        Insert(m_oDatabase, "BatchDef", "BatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", "{R}", "ImageDirectory", Path.Combine(m_strServer, "Images"))
+        Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 1, "Name", "Scan", "UniqueID", "Scan")
+        Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 4, "Name", "Validation", "UniqueID", "Index")
+        Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 3, "ProcessID", 7, "Name", "Export", "UniqueID", "Release")
+        Insert(m_oDatabase, "AsnWorkflowAgent", "BatchDefID", 1, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
+        ' The class's published copy of the Validation process.
+        Insert(m_oDatabase, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
+    End Sub
+
+    <Fact>
+    Public Sub DoAction_InsertsTheUploadedBatch()
+        UploadRemoteBatch()
+        Using oServer As New Server()
+            Assert.Equal("3", oServer.DoAction("Remote", "{R}", 2, "11.1", "ST1", "TID1", 1, m_strUpload))
+            Assert.Equal("", oServer.ErrorMsg)
+            Assert.Equal("Monday", oServer.BatchName)
+            Dim nBatchID As Integer = oServer.ExternalBatchID
+            Assert.NotEqual(0, nBatchID)
+            ' In the catalog under a new ID, in the queue of its next module (Validation).
+            Dim oCatalog As KdoRecordset = m_oDatabase.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B5}'")
+            Assert.Equal(nBatchID, oCatalog.FieldValueLong("ExternalBatchID"))
+            Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
+            Assert.Equal(2, oCatalog.FieldValueLong("State"))
+            ' The batch class's workflow agent ran, and the batch's own storage strings came along.
+            Assert.Equal("Validation", m_oDatabase.OpenRecordset("SELECT Value FROM BatchCustomStorage WHERE BatchID = " & nBatchID & " AND Name = 'NextModule'").FieldValueString("Value"))
+            Assert.Equal("yes", m_oDatabase.OpenRecordset("SELECT Value FROM BatchCustomStorage WHERE BatchID = " & nBatchID & " AND Name = 'Checked'").FieldValueString("Value"))
+            Assert.Equal(2, oCatalog.FieldValueLong("ActualDocs"))
+            ' Its documents, index values and pages with new IDs, its images in the central image folder.
+            Dim oValues As KdoRecordset = m_oDatabase.OpenRecordset("SELECT Value FROM BatchField WHERE BatchID = " & nBatchID & " ORDER BY Value")
+            Assert.Equal(2, oValues.RowCount)
+            Assert.Equal("4711", oValues.FieldValueString("Value"))
+            Assert.Equal(2, m_oDatabase.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+            Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strServer, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
+        End Using
     End Sub
 
     <Fact>

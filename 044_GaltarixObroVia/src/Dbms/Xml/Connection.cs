@@ -1088,6 +1088,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     get { return m_bOrderByEncountered; }
                     set { m_bOrderByEncountered = value;}
                     }
+                    // The column of COUNT(column); null for COUNT(*).
+                    public String CountColumn;
                     // COUNT(*) was selected: the result is the number of the rows.
                     public Boolean CountRows
                     {
@@ -1720,12 +1722,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 // the column name is stored.
                                 tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
                             }
-                            // COUNT(*) selects the number of the rows instead of a column.
+                            // COUNT(*) selects the number of the rows instead of a column; COUNT(column)
+                            // the number of the rows where the column is not null.
                             else if (tokenNext.TokenID == Token.TokenEnum.TLeftParen &&
                                 String.Compare(tokenLookAheadOneToken.Lexeme, "COUNT", StringComparison.OrdinalIgnoreCase) == 0)
                             {
                                 Match(Token.TokenEnum.TLeftParen);
-                                Match(Token.TokenEnum.TAsterisk);
+                                if (m_oScanner.LookAheadOneToken().TokenID == Token.TokenEnum.TIdentifier)
+                                    m_oSymbolTable.SelectStmtAttributes.CountColumn = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                                else
+                                    Match(Token.TokenEnum.TAsterisk);
                                 Match(Token.TokenEnum.TRightParen);
                                 m_oSymbolTable.SelectStmtAttributes.CountRows = true;
                                 tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "COUNT(*)");
@@ -2943,7 +2949,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         m_oDataSetSelectResults = new DataSet();
                         DataTable oCountTable = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
                         oCountTable.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases["COUNT(*)"] ?? "Count", typeof(int));
-                        oCountTable.Rows.Add(arrDataRows.Length);
+                        String strCountColumn = m_oSymbolTable.SelectStmtAttributes.CountColumn;
+                        oCountTable.Rows.Add(strCountColumn == null ? arrDataRows.Length : Array.FindAll(arrDataRows, r => !r.IsNull(strCountColumn)).Length);
                         m_oSelectListColumns = oCountTable.Columns;
                         return oCountTable.Select();
                     }
