@@ -78,7 +78,9 @@ namespace Galtarix.KfxFileSys
                 File.Delete(strPath);
         }
 
-        public void GetFiles(string strPath, string strPattern, out string[] astrFiles) => astrFiles = Directory.GetFiles(strPath, strPattern);
+        // The names of the files (as the native call, which joins the folder and the pattern, so a pattern may start with a separator).
+        public void GetFiles(string strPath, string strPattern, out string[] astrFiles) =>
+            astrFiles = Array.ConvertAll(Directory.GetFiles(strPath, strPattern.TrimStart('\\', '/')), Path.GetFileName);
         public void GetSubdirectories(string strPath, string strPattern, out string[] astrFolders) => astrFolders = Directory.GetDirectories(strPath, strPattern);
         public DateTime GetLastWriteTime(string strPath) => Directory.Exists(strPath) ? Directory.GetLastWriteTime(strPath) : File.GetLastWriteTime(strPath);
         public string ReadFile(string strPath) => File.ReadAllText(strPath);

@@ -143,6 +143,21 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub RemoteClient_InsertsADownloadedBatch()
+        UploadRemoteBatch()
+        ' The remote site's record of the batch it downloads from its central site {C}.
+        Insert(m_oDatabase, "AcisRTransfer", "TID", "{B5}", "CentralSiteGUID", "{C}")
+        Dim oClient As New RemoteClient()
+        Dim nBatchID As Integer = oClient.InsertBatchIntoSystem("{B5}", "ST1", m_strUpload, "{C}", "Central")
+        Assert.NotEqual(0, nBatchID)
+        Assert.Equal("", oClient.ErrorMsg)
+        Assert.Equal("Monday", oClient.BatchName)
+        Assert.Equal(4, m_oDatabase.OpenRecordset("SELECT ProcessID FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID).FieldValueLong("ProcessID"))
+        Assert.Equal(2, m_oDatabase.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+        Assert.Equal(nBatchID, m_oDatabase.OpenRecordset("SELECT RemoteSiteExternalBatchID FROM AcisRTransfer WHERE TID = '{B5}'").FieldValueLong("RemoteSiteExternalBatchID"))
+    End Sub
+
+    <Fact>
     Public Sub DoAction_OfAnUnknownAction_ReportsTheError()
         Using oServer As New Server()
             ' The error is logged, kept in ErrorMsg and raised to the caller.
