@@ -12,5 +12,10 @@ namespace Galtarix.ObroVia
 		{ }
 
 		internal const int ERR_KDB_SYNTAX_ERROR = 100;
+		internal const int ERR_KDB_NO_TABLE = 101;
+		internal const int ERR_KDB_NO_VALUE = 102;
+		internal const int ERR_KDB_VALUE_COUNT = 103;
+		internal const int ERR_KDB_INSERT_FAILED = 104;
+		internal const int ERR_KDB_NO_COLUMN = 105;
 	}
 }

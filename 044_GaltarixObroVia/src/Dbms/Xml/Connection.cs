@@ -253,6 +253,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
         public void CommitTransaction()
         {
+            // The held statements run before the commit lets go of the data as it stood at the
+            // begin, so that one that fails leaves the transaction to be rolled back whole.
+            if (IsInTransaction())
+            {
+                TransactionCache.FlushTransactionCache();
+            }
             TransactionCache.CommitTransaction();
         }
 
@@ -291,7 +297,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
         /// <summary>
         /// One INSERT, UPDATE or DELETE statement is run against the in-memory tables. The return
-        /// value is always 0, whatever the number of rows affected.
+        /// value is the number of the rows inserted, updated or deleted.
         /// </summary>
         public int ConnectionExecute(String strSQL, Boolean bWantReturn)
         {
@@ -318,21 +324,18 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     sqlStmtTranslator.Symbols.StatementType)
                 {
                     // Changes go to the DataSet. They are saved only when Close is called.
-                    sqlStmtTranslator.Exec.UpdateDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.UpdateDataSet();
                 }
                 else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtDelete ==
                     sqlStmtTranslator.Symbols.StatementType)
                 {
                     // A deleted row stays marked until Close writes the file.
-                    sqlStmtTranslator.Exec.DeleteFromDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.DeleteFromDataSet();
                 }
                 else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtInsert ==
                     sqlStmtTranslator.Symbols.StatementType)
                 {
-                    sqlStmtTranslator.Exec.InsertRowIntoDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.InsertRowIntoDataSet();
                 }
                 else
                 {
@@ -665,6 +668,34 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 m_oParser.ParseSqlStmt();
             }
 
+            /// <summary>
+            /// The index of the parenthesis that closes one opened just before iStart; parentheses
+            /// in quoted literals are skipped. Without one the statement is a syntax error.
+            /// </summary>
+            internal static int ClosingParenthesis(String strText, int iStart)
+            {
+                Boolean bInLiteral = false;
+                for (int iDepth = 1, iIndex = iStart; iIndex < strText.Length; iIndex++)
+                {
+                    char chCurrent = strText[iIndex];
+                    if ('\'' == chCurrent)
+                    {
+                        bInLiteral = !bInLiteral;
+                    }
+                    else if (!bInLiteral && '(' == chCurrent)
+                    {
+                        iDepth++;
+                    }
+                    else if (!bInLiteral && ')' == chCurrent && --iDepth == 0)
+                    {
+                        return iIndex;
+                    }
+                }
+                Exception e = new Exception();
+                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
+                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+            }
+
             // *****************************************************************
             // class Token
             // *****************************************************************
@@ -864,6 +895,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 private AttrUpdateStmt m_oAttrUpdateStmt;
                 private AttrDeleteStmt m_oAttrDeleteStmt;
                 private TopRowCount m_oTopRowCount;
+                private String m_strInsertSelect;
 
                 public SymbolTable()
                 {
@@ -940,6 +972,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 {
                     get { return m_oTopRowCount; }
                     set { m_oTopRowCount = value; }
+                }
+
+                // The SELECT of an INSERT ... SELECT, or null.
+                public String InsertSelect
+                {
+                    get { return m_strInsertSelect; }
+                    set { m_strInsertSelect = value; }
                 }
 
                 /// <summary>
@@ -1037,7 +1076,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     private Boolean m_bDescEncountered;
                     private Boolean m_bFilterExprEncountered;
                     private Boolean m_bOrderByEncountered;
-                    private Boolean m_bCountRows;
+                    private ArrayList m_oAggregates;
+                    private Hashtable m_oLiterals;
+                    private Boolean m_bDistinct;
                     private Hashtable m_oColumnAliases;
 
                     public AttrSelectStmt(SymbolTable oSymbolTable)
@@ -1050,7 +1091,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         m_bDescEncountered = false;
                         m_bFilterExprEncountered = false;
                         m_bOrderByEncountered = false;
-                        m_bCountRows = false;
+                        m_oAggregates = new ArrayList();
+                        m_oLiterals = new Hashtable(StringComparer.OrdinalIgnoreCase);
+                        m_bDistinct = false;
                         m_oColumnAliases = new Hashtable(StringComparer.OrdinalIgnoreCase);
                     }
                     public String FilterExpression
@@ -1088,11 +1131,22 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     get { return m_bOrderByEncountered; }
                     set { m_bOrderByEncountered = value;}
                     }
-                    // COUNT(*) was selected: the result is the number of the rows.
-                    public Boolean CountRows
+                    // COUNT, MAX or MIN was selected, each as { function, qualifier or null, column or "*" }:
+                    // the result is one row of these values over the rows.
+                    public ArrayList Aggregates
                     {
-                    get { return m_bCountRows; }
-                    set { m_bCountRows = value;}
+                    get { return m_oAggregates; }
+                    }
+                    // The constants of the select list, by their column name: the literal as written.
+                    public Hashtable Literals
+                    {
+                    get { return m_oLiterals; }
+                    }
+                    // SELECT DISTINCT: a row equal to one before it is left out.
+                    public Boolean Distinct
+                    {
+                    get { return m_bDistinct; }
+                    set { m_bDistinct = value;}
                     }
                     // The "AS" names of the select list, by the column ("COUNT(*)" for the count).
                     public Hashtable ColumnAliases
@@ -1354,6 +1408,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
 
+                // The character after the current one, or c_chEOS.
+                char NextChar()
+                {
+                    int iNext = m_oInput.InputIndex + 1;
+                    return iNext < m_oInput.InputString.Length ? m_oInput.InputString[iNext] : Input.c_chEOS;
+                }
+
                 /// <summary>
                 /// An ad-hoc coded state machine that recognizes a limited set of 
                 /// very simple SQL Statements.
@@ -1378,6 +1439,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         SkipWhiteSpace();
 
                         char chLeastRecentChar = m_oInput.GetCurrentChar();
+
+                        // N'text' is a string literal of national characters: the N is dropped.
+                        if (('N' == chLeastRecentChar || 'n' == chLeastRecentChar) && '\'' == NextChar())
+                        {
+                            chLeastRecentChar = m_oInput.GetChar();
+                        }
 
                         while (!bDone)
                         {
@@ -1456,7 +1523,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             //
                             // Scan NumericLiterals
                             //
-                            else if (Char.IsDigit(chLeastRecentChar))
+                            else if (Char.IsDigit(chLeastRecentChar) ||
+                                     ('-' == chLeastRecentChar && Char.IsDigit(NextChar())))
                             {
                                 do
                                 {
@@ -1717,18 +1785,39 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 strQualifier = tokenLookAheadOneToken.Lexeme;
 
                                 // The identifier after the period replaces the qualifier, so only
-                                // the column name is stored.
-                                tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
+                                // the column name is stored; "table.*" is all the columns of the table.
+                                if (Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
+                                {
+                                    Match(Token.TokenEnum.TAsterisk);
+                                    tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "*");
+                                    m_oSymbolTable.SelectStmtAttributes.SelectAllColumns = true;
+                                }
+                                else
+                                {
+                                    tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
+                                }
                             }
-                            // COUNT(*) selects the number of the rows instead of a column.
+                            // COUNT(*), COUNT(col), MAX(col) and MIN(col) select a value over the rows
+                            // instead of a column.
                             else if (tokenNext.TokenID == Token.TokenEnum.TLeftParen &&
-                                String.Compare(tokenLookAheadOneToken.Lexeme, "COUNT", StringComparison.OrdinalIgnoreCase) == 0)
+                                Array.IndexOf(new String[] { "COUNT", "MAX", "MIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
                             {
+                                String strFunction = tokenLookAheadOneToken.Lexeme.ToUpperInvariant();
                                 Match(Token.TokenEnum.TLeftParen);
-                                Match(Token.TokenEnum.TAsterisk);
+                                String strArgument = "*";
+                                if (Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
+                                {
+                                    Match(Token.TokenEnum.TAsterisk);
+                                }
+                                else
+                                {
+                                    strArgument = ParseQualifiedName();
+                                }
                                 Match(Token.TokenEnum.TRightParen);
-                                m_oSymbolTable.SelectStmtAttributes.CountRows = true;
-                                tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "COUNT(*)");
+                                int iPeriod = strArgument.LastIndexOf('.');
+                                m_oSymbolTable.SelectStmtAttributes.Aggregates.Add(new String[] { strFunction,
+                                    iPeriod < 0 ? null : strArgument.Substring(0, iPeriod), strArgument.Substring(iPeriod + 1) });
+                                tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, strFunction + "(" + strArgument + ")");
                             }
 
                             // This is the unqualified column name.
@@ -1744,6 +1833,24 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 m_oSymbolTable.SelectStmtAttributes.ColumnAliases[tokenLookAheadOneToken.Lexeme.Trim('[', ']')] =
                                     Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
                             }
+                            break;
+
+                        // A constant is a column of the result with that value in every row; it is
+                        // named by its "AS" name or by its place in the select list.
+                        case Token.TokenEnum.TNumericLiteral:
+                        case Token.TokenEnum.TStringLiteral:
+                            Match(tokenLookAheadOneToken.TokenID);
+                            String strLiteralName = "Expr" + m_oSymbolTable.ColumnNames.Count;
+                            Token tokenAs = m_oScanner.LookAheadOneToken();
+                            if (tokenAs.TokenID == Token.TokenEnum.TIdentifier &&
+                                String.Compare(tokenAs.Lexeme, "AS", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                Match(Token.TokenEnum.TIdentifier);
+                                strLiteralName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                            }
+                            m_oSymbolTable.ColumnNames.Add(strLiteralName);
+                            m_oSymbolTable.ColumnQualifiers.Add(null);
+                            m_oSymbolTable.SelectStmtAttributes.Literals[strLiteralName] = tokenLookAheadOneToken.Lexeme;
                             break;
 
                         // TOP is not consumed here. ParseSelectList sees it next and reads the row
@@ -1835,49 +1942,42 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
                 /// <summary>
-                /// Exactly one ORDER BY column is allowed, optionally qualified and optionally
-                /// followed by ASC or DESC. Only the unqualified name is kept for DataTable.Select.
+                /// ORDER BY takes one or more columns, separated by commas, each optionally qualified
+                /// and optionally followed by ASC or DESC. They are kept as the sort string of
+                /// DataTable.Select, for example "OrderNumber, RelSetupID DESC"; the qualifier is
+                /// kept only where tables are joined, whose columns are named "table.column".
                 /// </summary>
                 private void ParseOrderByClause()
                 {
-                    Token tokenIdentifier = null;
-
                     Match(Token.TokenEnum.TOrder);
 
                     Match(Token.TokenEnum.TBy);
 
-                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
-
-                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-
-                    if (tokenLookAheadOneToken.TokenID == Token.TokenEnum.TPeriod)
+                    ArrayList arrSortColumns = new ArrayList();
+                    do
                     {
-                        Match(Token.TokenEnum.TPeriod);
+                        String strColumn = ParseQualifiedName();
+                        if (m_oSymbolTable.TableNames.Count < 2)
+                        {
+                            strColumn = strColumn.Substring(strColumn.LastIndexOf('.') + 1);
+                        }
 
-                        // As in the select list, only the part after the period is kept.
-                        tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                        Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                        if (Token.TokenEnum.TAsc == tokenLookAheadOneToken.TokenID ||
+                            Token.TokenEnum.TDesc == tokenLookAheadOneToken.TokenID)
+                        {
+                            strColumn += " " + Match(tokenLookAheadOneToken.TokenID).Lexeme.ToUpperInvariant();
+                        }
+                        arrSortColumns.Add(strColumn);
                     }
+                    while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                           Match(Token.TokenEnum.TComma) != null);
 
                     m_oSymbolTable.SelectStmtAttributes.OrderByColumnName =
-                        tokenIdentifier.Lexeme;
+                        String.Join(", ", (String[])arrSortColumns.ToArray(typeof(String)));
                     // SortExpression returns text only when this flag is set as well as the column
                     // name.
                     m_oSymbolTable.SelectStmtAttributes.OrderByEncountered = true;
-
-                    tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-
-                    if (Token.TokenEnum.TAsc == tokenLookAheadOneToken.TokenID)
-                    {
-                        Match(Token.TokenEnum.TAsc);
-                        // ASC and DESC are mutually exclusive because only the first one present
-                        // is consumed.
-                        m_oSymbolTable.SelectStmtAttributes.AscEncountered = true;
-                    }
-                    else if (Token.TokenEnum.TDesc == tokenLookAheadOneToken.TokenID)
-                    {
-                        Match(Token.TokenEnum.TDesc);
-                        m_oSymbolTable.SelectStmtAttributes.DescEncountered = true;
-                    }
                 }
                 /// <summary>
                 /// The WHERE text is never tokenized. The filter is cut straight out of the raw
@@ -1987,6 +2087,14 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 {
                     Token tokenIdentifier = null;
 
+                    Token tokenDistinct = m_oScanner.LookAheadOneToken();
+                    if (Token.TokenEnum.TIdentifier == tokenDistinct.TokenID &&
+                        String.Compare(tokenDistinct.Lexeme, "DISTINCT", StringComparison.OrdinalIgnoreCase) == 0)
+                    {
+                        Match(Token.TokenEnum.TIdentifier);
+                        m_oSymbolTable.SelectStmtAttributes.Distinct = true;
+                    }
+
                     ParseSelectList();
 
                     Match(Token.TokenEnum.TFrom);
@@ -2003,11 +2111,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    // More tables follow "INNER JOIN t ON a = b" or a comma (their condition then
+                    // More tables follow "[INNER] JOIN t ON a = b" or a comma (their condition then
                     // stands in the WHERE).
                     while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
                         Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0 ||
+                        String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) == 0)
                     {
                         if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
                         {
@@ -2016,7 +2125,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
                         {
-                            Match(Token.TokenEnum.TIdentifier);     // JOIN
+                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                Match(Token.TokenEnum.TIdentifier);     // JOIN
+                            }
                             m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
                             Match(Token.TokenEnum.TIdentifier);     // ON
                             String strLeft = ParseQualifiedName();
@@ -2252,6 +2364,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     Token tokenIdentifier;
 
                     tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // "table.column": only the column is kept.
+                    if (Token.TokenEnum.TPeriod == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TPeriod);
+                        tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    }
                     if (bAttrPriKeyAssignExpr)
                     {
                         if (SymbolTable.StmtTypeEnum.StmtDelete ==
@@ -2284,7 +2402,28 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TEqual);
 
-                    ParseValueLiteral(bAttrPriKeyAssignExpr);
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+                    if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
+                        String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                    {
+                        // SET a = b: the value of the column b of the same row, kept by its name.
+                        String strColumn = ParseQualifiedName();
+                        m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
+                    }
+                    else if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TLeftParen == tokenValue.TokenID)
+                    {
+                        // SET a = (SELECT ...): the first value the sub-select gives for the row, kept
+                        // as its text.
+                        String strInput = m_oScanner.m_oInput.InputString;
+                        int iStart = strInput.IndexOf('(', m_oScanner.m_oInput.InputIndex);
+                        int iEnd = ClosingParenthesis(strInput, iStart + 1);
+                        m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
+                        m_oScanner.m_oInput.InputIndex = iEnd + 1;
+                    }
+                    else
+                    {
+                        ParseValueLiteral(bAttrPriKeyAssignExpr);
+                    }
                 }
                 /// <summary>
                 /// SET assignments are parsed recursively, separated by commas. The list may end at
@@ -2423,6 +2562,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
                                Match(Token.TokenEnum.TComma) != null);
                         Match(Token.TokenEnum.TRightParen);
+                    }
+
+                    // INSERT INTO tableName [ ( columns ) ] SELECT ...: the rows of the SELECT, kept
+                    // as its text.
+                    if (Token.TokenEnum.TSelect == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        String strInput = m_oScanner.m_oInput.InputString;
+                        m_oSymbolTable.InsertSelect = strInput.Substring(m_oScanner.m_oInput.InputIndex).Trim().TrimEnd(';');
+                        m_oScanner.m_oInput.InputIndex = strInput.Length;
+                        return;
                     }
 
                     Match(Token.TokenEnum.TValues);
@@ -2624,6 +2773,29 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             oDataColumns.Remove((String)arrColumnsToRemove[iIndex]);
                         }
                     }
+                    // The columns stand in the order of the select list; a constant of it is a column
+                    // with its value in every row.
+                    int iOrdinal = 0;
+                    foreach (String strSelected in m_oSymbolTable.ColumnNames)
+                    {
+                        String strName = strSelected.Trim('[', ']');
+                        if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
+                        {
+                            object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strName]);
+                            if (!oDataColumns.Contains(strName))
+                            {
+                                oDataColumns.Add(strName, oValue.GetType());
+                            }
+                            foreach (DataRow oRow in oDataColumns[strName].Table.Rows)
+                            {
+                                oRow[strName] = oValue;
+                            }
+                        }
+                        if (oDataColumns.Contains(strName) && oDataColumns[strName].Ordinal >= iOrdinal)
+                        {
+                            oDataColumns[strName].SetOrdinal(iOrdinal++);
+                        }
+                    }
                     // A column named with "AS" takes that name in the result.
                     foreach (DictionaryEntry oAlias in m_oSymbolTable.SelectStmtAttributes.ColumnAliases)
                     {
@@ -2696,54 +2868,45 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// Each "IN (SELECT ...)" of a filter is run on the same data and replaced by the list
                 /// of the values of its first column, the form DataTable.Select reads. A sub-select
-                /// that returns no rows becomes "IN (NULL)", which no row matches.
+                /// that returns no rows becomes "IN (NULL)", which no row matches. "EXISTS (SELECT
+                /// ...)" becomes a condition that is true when the sub-select gives rows. N'text'
+                /// loses its N, and a LIKE whose pattern holds the one-character wildcard _ becomes
+                /// the comparisons of its length and of its other characters.
                 /// </summary>
                 private String ExpandSubSelects(String strFilter)
                 {
-                    Match oMatch;
-                    while (null != strFilter &&
-                        (oMatch = Regex.Match(strFilter, @"\bIN\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
+                    if (null == strFilter)
                     {
-                        // The sub-select ends at the parenthesis that closes the one after IN;
-                        // parentheses in quoted literals are skipped.
+                        return null;
+                    }
+                    strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|(?<![\w\]])[Nn](?=')",
+                        m => m.Value.Length == 1 ? "" : m.Value);
+                    strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|(\[?[\w.]+\]?)\s+LIKE\s+'([^'%*\[]*_[^'%*\[]*)'",
+                        m => m.Groups[2].Success ? LikeComparisons(m.Groups[1].Value, m.Groups[2].Value) : m.Value,
+                        RegexOptions.IgnoreCase);
+
+                    Match oMatch;
+                    while ((oMatch = Regex.Match(strFilter, @"\b(IN|EXISTS)\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
+                    {
+                        // The sub-select ends at the parenthesis that closes the one after IN.
                         int iStart = strFilter.IndexOf('(', oMatch.Index) + 1;
-                        int iEnd = iStart;
-                        Boolean bInLiteral = false;
-                        for (int iDepth = 1; iDepth > 0; iEnd++)
-                        {
-                            if (iEnd >= strFilter.Length)
-                            {
-                                Exception e = new Exception();
-                                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
-                                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
-                            }
-                            char chCurrent = strFilter[iEnd];
-                            if ('\'' == chCurrent)
-                            {
-                                bInLiteral = !bInLiteral;
-                            }
-                            else if (!bInLiteral && '(' == chCurrent)
-                            {
-                                iDepth++;
-                            }
-                            else if (!bInLiteral && ')' == chCurrent)
-                            {
-                                iDepth--;
-                            }
-                        }
+                        int iEnd = ClosingParenthesis(strFilter, iStart) + 1;
                         SqlStmtTranslator oSubSelect =
                             new SqlStmtTranslator(strFilter.Substring(iStart, iEnd - 1 - iStart), m_oDataSet);
                         oSubSelect.Parse();
-                        ArrayList arrValues = new ArrayList();
-                        foreach (DataRow dataRow in oSubSelect.Exec.GetSelectedDataRows())
+                        DataRow[] arrRows = oSubSelect.Exec.GetSelectedDataRows();
+                        if (String.Compare(oMatch.Groups[1].Value, "EXISTS", StringComparison.OrdinalIgnoreCase) == 0)
                         {
-                            if (dataRow[0] is String)
+                            strFilter = strFilter.Substring(0, oMatch.Index) + (arrRows.Length > 0 ? "(1 = 1)" : "(1 = 0)") +
+                                strFilter.Substring(iEnd);
+                            continue;
+                        }
+                        ArrayList arrValues = new ArrayList();
+                        foreach (DataRow dataRow in arrRows)
+                        {
+                            if (DBNull.Value != dataRow[0])
                             {
-                                arrValues.Add("'" + ((String)dataRow[0]).Replace("'", "''") + "'");
-                            }
-                            else if (DBNull.Value != dataRow[0])
-                            {
-                                arrValues.Add(Convert.ToString(dataRow[0], System.Globalization.CultureInfo.InvariantCulture));
+                                arrValues.Add(Literal(dataRow[0]));
                             }
                         }
                         strFilter = strFilter.Substring(0, iStart) +
@@ -2751,6 +2914,37 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             strFilter.Substring(iEnd - 1);
                     }
                     return strFilter;
+                }
+
+                // "column LIKE 'a_c'" as "(LEN(column) = 3 AND SUBSTRING(column, 1, 1) = 'a' AND ...)".
+                private static String LikeComparisons(String strColumn, String strPattern)
+                {
+                    String strPatternText = strPattern.Replace("''", "'");
+                    StringBuilder sb = new StringBuilder("(LEN(" + strColumn + ") = " + strPatternText.Length);
+                    foreach (Match oRun in Regex.Matches(strPatternText, "[^_]+"))
+                    {
+                        sb.Append(" AND SUBSTRING(" + strColumn + ", " + (oRun.Index + 1) + ", " + oRun.Length + ") = '" +
+                            oRun.Value.Replace("'", "''") + "'");
+                    }
+                    return sb.Append(")").ToString();
+                }
+
+                // A value as a literal of a filter or statement.
+                private static String Literal(object oValue)
+                {
+                    if (DBNull.Value == oValue || null == oValue)
+                    {
+                        return "NULL";
+                    }
+                    if (oValue is String)
+                    {
+                        return "'" + ((String)oValue).Replace("'", "''") + "'";
+                    }
+                    if (oValue is DateTime)
+                    {
+                        return "#" + ((DateTime)oValue).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#";
+                    }
+                    return Convert.ToString(oValue, System.Globalization.CultureInfo.InvariantCulture);
                 }
 
                 /// <summary>
@@ -2807,7 +3001,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     for (int iTable = 0; iTable < m_oSymbolTable.TableNames.Count; iTable++)
                     {
                         String strTable = ((String)m_oSymbolTable.TableNames[iTable]).Trim('[', ']');
-                        DataTable oTable = m_oDataSet.Tables[strTable];
+                        DataTable oTable = Table(strTable);
                         foreach (DataColumn oColumn in oTable.Columns)
                         {
                             oJoined.Columns.Add(strTable + "." + oColumn.ColumnName, oColumn.DataType);
@@ -2847,48 +3041,194 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
 
                 /// <summary>
+                /// The table of the name, brackets or none; a name the database does not hold is
+                /// the engine's error.
+                /// </summary>
+                private DataTable Table(String strName)
+                {
+                    DataTable oTable = m_oDataSet.Tables[strName.Trim('[', ']')];
+                    if (null == oTable)
+                    {
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_TABLE), strName), e.Source, e.StackTrace);
+                    }
+                    return oTable;
+                }
+
+                /// <summary>
+                /// The column "qualifier.column" of joined tables, or the first one named "column"
+                /// when unqualified; of a single table, its column of that name. Null if none.
+                /// </summary>
+                private static DataColumn FindColumn(DataTable oTable, String strQualifier, String strColumn)
+                {
+                    strColumn = strColumn.Trim('[', ']');
+                    foreach (DataColumn oColumn in oTable.Columns)
+                    {
+                        if (null == strQualifier ?
+                            String.Compare(oColumn.ColumnName, strColumn, StringComparison.OrdinalIgnoreCase) == 0 ||
+                            oColumn.ColumnName.EndsWith("." + strColumn, StringComparison.OrdinalIgnoreCase) :
+                            String.Compare(oColumn.ColumnName, strQualifier.Trim('[', ']') + "." + strColumn, StringComparison.OrdinalIgnoreCase) == 0 ||
+                            String.Compare(oColumn.Table.TableName, strQualifier.Trim('[', ']'), StringComparison.OrdinalIgnoreCase) == 0 &&
+                            String.Compare(oColumn.ColumnName, strColumn, StringComparison.OrdinalIgnoreCase) == 0)
+                        {
+                            return oColumn;
+                        }
+                    }
+                    return null;
+                }
+
+                // The value of a constant of the select list: a string or a number.
+                private static object LiteralValue(String strLexeme)
+                {
+                    if (strLexeme.StartsWith("'"))
+                    {
+                        return ElideSingleQuotes(strLexeme);
+                    }
+                    long lValue = Int64.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
+                    return lValue >= Int32.MinValue && lValue <= Int32.MaxValue ? (object)(int)lValue : lValue;
+                }
+
+                /// <summary>
                 /// The select list of a join: each column is taken from its table, or from the first
-                /// table that has it when unqualified, and is named without the table.
+                /// table that has it when unqualified, and is named without the table; "table.*"
+                /// takes all the columns of the table, and a constant is the same in every row.
                 /// </summary>
                 private DataRow[] SelectJoinedColumns(DataTable oJoined, DataRow[] arrDataRows)
                 {
                     m_oDataSetSelectResults = new DataSet();
                     DataTable oResult = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
-                    ArrayList arrIndexes = new ArrayList();
-                    Boolean bAll = m_oSymbolTable.SelectStmtAttributes.SelectAllColumns;
-                    for (int iIndex = 0; iIndex < (bAll ? oJoined.Columns.Count : m_oSymbolTable.ColumnNames.Count); iIndex++)
+                    // For each result column the index of its joined column, or its constant value.
+                    ArrayList arrSources = new ArrayList();
+                    Boolean bAll = m_oSymbolTable.ColumnNames.Count == 0;
+                    for (int iIndex = 0; iIndex < (bAll ? 1 : m_oSymbolTable.ColumnNames.Count); iIndex++)
                     {
-                        DataColumn oFound = bAll ? oJoined.Columns[iIndex] : null;
-                        String strColumn = bAll ? oFound.ColumnName : ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
+                        String strColumn = bAll ? "*" : ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
                         String strQualifier = bAll ? null : (String)m_oSymbolTable.ColumnQualifiers[iIndex];
-                        foreach (DataColumn oColumn in oJoined.Columns)
+                        if ("*" == strColumn)
                         {
-                            if (null == oFound && (null == strQualifier ?
-                                oColumn.ColumnName.EndsWith("." + strColumn, StringComparison.OrdinalIgnoreCase) :
-                                String.Compare(oColumn.ColumnName, strQualifier.Trim('[', ']') + "." + strColumn, StringComparison.OrdinalIgnoreCase) == 0))
+                            foreach (DataColumn oColumn in oJoined.Columns)
                             {
-                                oFound = oColumn;
+                                if (null == strQualifier || oColumn.ColumnName.StartsWith(strQualifier.Trim('[', ']') + ".", StringComparison.OrdinalIgnoreCase))
+                                {
+                                    arrSources.Add(oColumn.Ordinal);
+                                    oResult.Columns.Add(oColumn.ColumnName.Substring(oColumn.ColumnName.IndexOf('.') + 1), oColumn.DataType);
+                                }
                             }
+                            continue;
                         }
+                        if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strColumn))
+                        {
+                            object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strColumn]);
+                            arrSources.Add(new object[] { oValue });
+                            oResult.Columns.Add(strColumn, oValue.GetType());
+                            continue;
+                        }
+                        DataColumn oFound = FindColumn(oJoined, strQualifier, strColumn);
                         if (null == oFound)
                         {
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
                         }
-                        arrIndexes.Add(oFound.Ordinal);
+                        arrSources.Add(oFound.Ordinal);
                         oResult.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn, oFound.DataType);
                     }
                     foreach (DataRow oRow in arrDataRows)
                     {
-                        object[] arrValues = new object[arrIndexes.Count];
-                        for (int iIndex = 0; iIndex < arrIndexes.Count; iIndex++)
+                        object[] arrValues = new object[arrSources.Count];
+                        for (int iIndex = 0; iIndex < arrSources.Count; iIndex++)
                         {
-                            arrValues[iIndex] = oRow[(int)arrIndexes[iIndex]];
+                            arrValues[iIndex] = arrSources[iIndex] is int ? oRow[(int)arrSources[iIndex]] : ((object[])arrSources[iIndex])[0];
                         }
                         oResult.Rows.Add(arrValues);
                     }
                     m_oSelectListColumns = oResult.Columns;
                     return oResult.Select();
+                }
+
+                /// <summary>
+                /// The one row of the aggregates of the select list over the rows: COUNT(*) counts
+                /// them, COUNT(column) its values that are not NULL, MAX and MIN give the largest and
+                /// the smallest value, NULL when there is none.
+                /// </summary>
+                private DataRow[] SelectAggregates(DataTable oFromTable, DataRow[] arrDataRows)
+                {
+                    m_oDataSetSelectResults = new DataSet();
+                    DataTable oResult = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
+                    ArrayList arrValues = new ArrayList();
+                    foreach (String[] arrAggregate in m_oSymbolTable.SelectStmtAttributes.Aggregates)
+                    {
+                        String strFunction = arrAggregate[0];
+                        DataColumn oColumn = "*" == arrAggregate[2] ? null : FindColumn(oFromTable, arrAggregate[1], arrAggregate[2]);
+                        if ("*" != arrAggregate[2] && null == oColumn)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                        }
+                        int iCount = 0;
+                        object oExtreme = DBNull.Value;
+                        foreach (DataRow oRow in arrDataRows)
+                        {
+                            object oValue = null == oColumn ? 1 : oRow[oColumn.Ordinal];
+                            if (DBNull.Value == oValue)
+                            {
+                                continue;
+                            }
+                            iCount++;
+                            int iCompare = DBNull.Value == oExtreme ? 0 : Comparer.Default.Compare(oValue, oExtreme);
+                            if (DBNull.Value == oExtreme || ("MAX" == strFunction ? iCompare > 0 : iCompare < 0))
+                            {
+                                oExtreme = oValue;
+                            }
+                        }
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strFunction + "(" +
+                            (null == arrAggregate[1] ? "" : arrAggregate[1] + ".") + arrAggregate[2] + ")"];
+                        if (null == strName)
+                        {
+                            strName = strFunction.Substring(0, 1) + strFunction.Substring(1).ToLowerInvariant();
+                        }
+                        oResult.Columns.Add(oResult.Columns.Contains(strName) ? null : strName,
+                            "COUNT" == strFunction ? typeof(int) : oColumn.DataType);
+                        arrValues.Add("COUNT" == strFunction ? (object)iCount : oExtreme);
+                    }
+                    oResult.Rows.Add(arrValues.ToArray());
+                    m_oSelectListColumns = oResult.Columns;
+                    return oResult.Select();
+                }
+
+                /// <summary>
+                /// The rows of the result as DISTINCT and TOP ask: the first of equal rows, and the
+                /// first N rows.
+                /// </summary>
+                private DataRow[] LimitRows(DataRow[] arrDataRows)
+                {
+                    if (m_oSymbolTable.SelectStmtAttributes.Distinct)
+                    {
+                        ArrayList arrDistinct = new ArrayList();
+                        System.Collections.Generic.HashSet<String> oSeen = new System.Collections.Generic.HashSet<String>();
+                        foreach (DataRow oRow in arrDataRows)
+                        {
+                            StringBuilder sbKey = new StringBuilder();
+                            foreach (object oValue in oRow.ItemArray)
+                            {
+                                sbKey.Append(Literal(oValue)).Append('\u0001');
+                            }
+                            if (oSeen.Add(sbKey.ToString()))
+                            {
+                                arrDistinct.Add(oRow);
+                            }
+                        }
+                        arrDataRows = (DataRow[])arrDistinct.ToArray(typeof(DataRow));
+                    }
+                    // RowCount is compared with the row count after filtering, not with the size of
+                    // the whole table; the array is truncated only when there are more rows.
+                    if (m_oSymbolTable.TopRowCount.HasTopRowCount && m_oSymbolTable.TopRowCount.RowCount < arrDataRows.Length)
+                    {
+                        DataRow[] arrTopRowDataRows = new DataRow[m_oSymbolTable.TopRowCount.RowCount];
+                        Array.Copy(arrDataRows, arrTopRowDataRows, m_oSymbolTable.TopRowCount.RowCount);
+                        arrDataRows = arrTopRowDataRows;
+                    }
+                    return arrDataRows;
                 }
 
                 //
@@ -2923,52 +3263,36 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     Boolean bJoin = m_oSymbolTable.TableNames.Count > 1;
                     String strFilter = ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression);
+                    DataTable oFromTable = bJoin ? JoinTables() : Table(m_oSymbolTable.TableName);
+                    String strSort = m_oSymbolTable.SelectStmtAttributes.SortExpression;
                     if (bJoin && null != strFilter)
                     {
                         // A column of the joined rows is named "table.column", which the filter brackets.
                         strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
                             m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
                     }
-                    DataTable oFromTable = bJoin ? JoinTables() : m_oDataSet.Tables[m_oSymbolTable.TableName];
-                    DataRow[] arrDataRows =
-                        oFromTable.Select(
-                            strFilter,
-                        m_oSymbolTable.SelectStmtAttributes.SortExpression
-                        );
-                    //
-                    // COUNT(*) gives one row with one column: the number of the rows ...
-                    //
-                    if (m_oSymbolTable.SelectStmtAttributes.CountRows)
+                    if (bJoin && strSort.Length > 0)
                     {
-                        m_oDataSetSelectResults = new DataSet();
-                        DataTable oCountTable = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
-                        oCountTable.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases["COUNT(*)"] ?? "Count", typeof(int));
-                        oCountTable.Rows.Add(arrDataRows.Length);
-                        m_oSelectListColumns = oCountTable.Columns;
-                        return oCountTable.Select();
-                    }
-                    //
-                    // Limit array of DataRows to the requested N num
-                    // of rows if TOP N rows were requested ...
-                    //
-                    if (m_oSymbolTable.TopRowCount.HasTopRowCount)
-                    {
-                        // RowCount is compared with the row count after filtering, not with the
-                        // size of the whole table.
-                        if (m_oSymbolTable.TopRowCount.RowCount < arrDataRows.Length)
+                        // So does the sort string, each of its columns found as the select list's.
+                        strSort = Regex.Replace(strSort, @"[^,\s]+(?=(\s+(ASC|DESC))?(,|$))", m =>
                         {
-                            // The array is truncated only when there are more rows than the TOP
-                            // count. Otherwise the selected array is kept as it is.
-                            DataRow[] arrTopRowDataRows = new DataRow[m_oSymbolTable.TopRowCount.RowCount];
-                            Array.Copy(arrDataRows, arrTopRowDataRows,
-                                m_oSymbolTable.TopRowCount.RowCount);
-                            arrDataRows = arrTopRowDataRows;
-                        }
+                            int iPeriod = m.Value.LastIndexOf('.');
+                            DataColumn oColumn = FindColumn(oFromTable, iPeriod < 0 ? null : m.Value.Substring(0, iPeriod), m.Value.Substring(iPeriod + 1));
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
+                    }
+                    DataRow[] arrDataRows = oFromTable.Select(strFilter, strSort);
+                    //
+                    // COUNT, MAX and MIN give one row with one column each ...
+                    //
+                    if (m_oSymbolTable.SelectStmtAttributes.Aggregates.Count > 0)
+                    {
+                        return SelectAggregates(oFromTable, arrDataRows);
                     }
 
                     if (bJoin)
                     {
-                        return SelectJoinedColumns(oFromTable, arrDataRows);
+                        return LimitRows(SelectJoinedColumns(oFromTable, arrDataRows));
                     }
                     //
                     // The result of an SQL Select statement is conceptually
@@ -3014,7 +3338,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // the values of these data rows types can be copied to 
                     // seamlessly.
                     //
-                    return m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Select();
+                    // The rows are taken in the order of the merge, the sorted order: Select() would
+                    // give the order of the key the table had.
+                    DataRowCollection oResultRows = m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Rows;
+                    DataRow[] arrResultRows = new DataRow[oResultRows.Count];
+                    oResultRows.CopyTo(arrResultRows, 0);
+                    return LimitRows(arrResultRows);
                 }
 
                 /// <summary>
@@ -3024,7 +3353,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// values. ColumnNames and Values must have equal counts because they are paired by
                 /// index.
                 /// </summary>
-                public void UpdateDataSet()
+                public int UpdateDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3058,9 +3387,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
 
-                    // An unknown table name gives a null DataTable here. The following accesses
-                    // then throw NullReferenceException, not ObroViaException.
-                    DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+                    DataTable dataTable = Table(m_oSymbolTable.TableName);
 
                     //
                     // Here's how we do the update string interpretation in terms 
@@ -3156,27 +3483,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // If no row has that key, the update does nothing and no error is raised.
                         if (null != dataRow)
                         {
-                            char[] chBrackets = {'[', ']'}; 
-
-                            //
-                            // Update the indicted columns with the new values ...
-                            //
-                            for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++)
-                            {
-                                // SET column names are stored with their brackets, so the brackets
-                                // are stripped before the column lookup. Qualified names were
-                                // already reduced by the parser.
-                                String strColumnName =
-                                    ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
-
-                                // The column is looked up to get its data type.
-                                DataColumn dataColumn =
-                                    (DataColumn)dataTable.Columns[strColumnName];
-
-                                // FormatValue chooses conversion from the column's data type.
-                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
-                            }
+                            SetValues(dataTable, dataRow);
+                            return 1;
                         }
+                        return 0;
                     }
                     else
                     {
@@ -3187,28 +3497,57 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         //
                         DataRow[] arrDataRows = dataTable.Select(m_oSymbolTable.UpdateStmtAttributes.WhereEncountered ?
                             ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
-                        for (int iIndexRow = 0; iIndexRow < arrDataRows.Length; iIndexRow++)
+                        foreach (DataRow dataRow in arrDataRows)
                         {
-                            // The same SET values are written to every row. The bracket set is
-                            // rebuilt on each pass, but it is the same every time.
-                            DataRow dataRow = arrDataRows[iIndexRow];
-                            char[] chBrackets = {'[', ']'}; 
-
-                            //
-                            // Update the indicted columns with the new values ...
-                            //
-                            for (int iIndexCol = 0; iIndexCol < m_oSymbolTable.ColumnNames.Count; iIndexCol++)
-                            {
-                                String strColumnName =
-                                    ((String)m_oSymbolTable.ColumnNames[iIndexCol]).Trim(chBrackets);
-
-                                DataColumn dataColumn =
-                                    (DataColumn)dataTable.Columns[strColumnName];
-
-                                // Every row gets the same converted values.
-                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndexCol]);
-                            }
+                            SetValues(dataTable, dataRow);
                         }
+                        return arrDataRows.Length;
+                    }
+                }
+
+                /// <summary>
+                /// The SET values of the row, each computed from the row as it was before: a literal
+                /// converted by FormatValue, the value of another column of the row, or the first
+                /// value of a sub-select in which the row's "table.column" stand for its values.
+                /// </summary>
+                private void SetValues(DataTable dataTable, DataRow dataRow)
+                {
+                    object[] arrValues = new object[m_oSymbolTable.ColumnNames.Count];
+                    for (int iIndex = 0; iIndex < arrValues.Length; iIndex++)
+                    {
+                        // SET column names are stored with their brackets, so the brackets are
+                        // stripped before the column lookup.
+                        DataColumn dataColumn = dataTable.Columns[((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']')];
+                        String strValue = (String)m_oSymbolTable.Values[iIndex];
+                        if (null == dataColumn)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        }
+                        if (strValue.StartsWith("("))
+                        {
+                            String strSubSelect = Regex.Replace(strValue.Substring(1, strValue.Length - 2),
+                                @"(?<![\w\[.])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.\[?(\w+)\]?",
+                                m => Literal(dataRow[m.Groups[1].Value]), RegexOptions.IgnoreCase);
+                            SqlStmtTranslator oSubSelect = new SqlStmtTranslator(strSubSelect, m_oDataSet);
+                            oSubSelect.Parse();
+                            DataRow[] arrRows = oSubSelect.Exec.GetSelectedDataRows();
+                            arrValues[iIndex] = arrRows.Length > 0 ? arrRows[0][0] : DBNull.Value;
+                        }
+                        else if (Char.IsLetter(strValue[0]) || '_' == strValue[0] || '[' == strValue[0])
+                        {
+                            arrValues[iIndex] = Array.IndexOf(new String[] { "NULL", "TRUE", "FALSE" }, strValue.ToUpperInvariant()) >= 0 ?
+                                FormatValue(dataColumn.DataType, strValue) : dataRow[strValue.Trim('[', ']')];
+                        }
+                        else
+                        {
+                            // FormatValue chooses conversion from the column's data type.
+                            arrValues[iIndex] = FormatValue(dataColumn.DataType, strValue);
+                        }
+                    }
+                    for (int iIndex = 0; iIndex < arrValues.Length; iIndex++)
+                    {
+                        dataRow[((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']')] = arrValues[iIndex];
                     }
                 }
                 /// <summary>
@@ -3217,7 +3556,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// Clear empties the table. The key rules and the side effect
                 /// of setting PrimaryKey are the same as in UpdateDataSet.
                 /// </summary>
-                public void DeleteFromDataSet()
+                public int DeleteFromDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3247,7 +3586,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     int iPrimaryKeyColumnCount;
 
                     if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered &&
-                        IsKeyCondition(m_oDataSet.Tables[m_oSymbolTable.TableName], m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames))
+                        IsKeyCondition(Table(m_oSymbolTable.TableName), m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames))
                     {
                         iPrimaryKeyColumnCount =
                             m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames.Count;
@@ -3260,8 +3599,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                         }
 
-                        // As with UPDATE, an unknown table name gives a null DataTable here.
-                        DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+                        DataTable dataTable = Table(m_oSymbolTable.TableName);
 
                         //
                         // XML DataSet requires primary key to be explicitly
@@ -3324,35 +3662,33 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                         // Delete only marks the row, so HasChanges reports it and Close writes the
                         // file without it.
-                        if (null != dataRow)
-                            //
-                            // Delete the indicted rows ...
-                            //
-                            dataRow.Delete();
-                    }
-                    else if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered)
-                    {
-                        // Any other WHERE deletes the rows its filter selects, as a SELECT does.
-                        foreach (DataRow dataRow in m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
-                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression)))
+                        if (null == dataRow)
                         {
-                            dataRow.Delete();
+                            return 0;
                         }
+                        //
+                        // Delete the indicted rows ...
+                        //
+                        dataRow.Delete();
+                        return 1;
                     }
-                    else
+                    // Any other WHERE deletes the rows its filter selects, as a SELECT does; without
+                    // a WHERE clause all rows in the table are deleted. Each is marked deleted, so
+                    // that Close writes the file without it.
+                    DataRow[] arrDataRows = Table(m_oSymbolTable.TableName).Select(
+                        m_oSymbolTable.DeleteStmtAttributes.WhereEncountered ? ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
+                    foreach (DataRow dataRow in arrDataRows)
                     {
-                        //
-                        // No where clause encountered, delete all rows in table:
-                        //
-                        m_oDataSet.Tables[m_oSymbolTable.TableName].Clear();
+                        dataRow.Delete();
                     }
+                    return arrDataRows.Length;
                 }
    
                 /// <summary>
                 /// A value must be given for every column of the table that has no auto number or
                 /// default value, in the same order as ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
                 /// </summary>
-                public void InsertRowIntoDataSet()
+                public int InsertRowIntoDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3370,93 +3706,124 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // An insert without a table name is rejected.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
+                    DataTable dataTable = Table(m_oSymbolTable.TableName);
                     // Without a column list the values follow the order of the table's columns.
-                    if (m_oSymbolTable.ColumnNames.Count == 0 && null != m_oDataSet.Tables[m_oSymbolTable.TableName])
+                    if (m_oSymbolTable.ColumnNames.Count == 0)
                     {
-                        foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
+                        foreach (DataColumn dataTableColumn in dataTable.Columns)
                         {
                             m_oSymbolTable.ColumnNames.Add(dataTableColumn.ColumnName);
                         }
                     }
-                    if (m_oSymbolTable.ColumnNames.Count != m_oSymbolTable.Values.Count)
+                    // The rows to insert: the values of the VALUES list, or the rows of the SELECT.
+                    ArrayList arrRows = new ArrayList();
+                    int iValueCount = m_oSymbolTable.Values.Count;
+                    if (null != m_oSymbolTable.InsertSelect)
+                    {
+                        SqlStmtTranslator oSelect = new SqlStmtTranslator(m_oSymbolTable.InsertSelect, m_oDataSet);
+                        oSelect.Parse();
+                        foreach (DataRow oRow in oSelect.Exec.GetSelectedDataRows())
+                        {
+                            arrRows.Add(oRow.ItemArray);
+                        }
+                        iValueCount = oSelect.Exec.SelectListColumns.Count;
+                    }
+                    else
+                    {
+                        arrRows.Add(null);
+                    }
+                    if (m_oSymbolTable.ColumnNames.Count != iValueCount)
                     {
                         Exception e = new Exception();
                         // The column and value counts must be equal.
-                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_VALUE_COUNT), iValueCount, m_oSymbolTable.ColumnNames.Count),
+                            e.Source, e.StackTrace);
                     }
                     // An INSERT must list every column of the table that has no value of its own:
                     // an auto number or a default value.
-                    foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
+                    foreach (DataColumn dataTableColumn in dataTable.Columns)
                     {
                         if (!dataTableColumn.AutoIncrement && DBNull.Value == dataTableColumn.DefaultValue &&
                             !m_oSymbolTable.IsColumnInColumns(dataTableColumn.ColumnName))
                         {
                             Exception e = new Exception();
                             // The insert must supply every other column of the table.
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_VALUE), dataTableColumn.ColumnName, dataTable.TableName),
+                                e.Source, e.StackTrace);
                         }
                     }
 
-                    DataTable dataTable = 
-                        m_oDataSet.Tables[m_oSymbolTable.TableName];
-                    //
-                    // Here's how we do the insert string interpretation in terms 
-                    // of the XML¥DataSet direct object model interface ...
-                    //
-                    // 1.  Insert the indicated row at the end of the table
-                    //
-                    DataRow dataRow = dataTable.NewRow();
-
-                    // 2.  Insert values indicated in the column / value list 
-                    //     provided in insert statement.
-                    //
-                    char[] chBrackets = {'[', ']'}; 
-
-                    for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++ )
+                    foreach (object[] arrValues in arrRows)
                     {
-                        String strColumnName = 
-                            ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
+                        //
+                        // Here's how we do the insert string interpretation in terms 
+                        // of the XML¥DataSet direct object model interface ...
+                        //
+                        // 1.  Insert the indicated row at the end of the table
+                        //
+                        DataRow dataRow = dataTable.NewRow();
+                        try
+                        {
+                            // 2.  Insert values indicated in the column / value list 
+                            //     provided in insert statement.
+                            //
+                            for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++)
+                            {
+                                String strColumnName = ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
 
-                        DataColumn dataColumn =
-                            (DataColumn)dataTable.Columns[strColumnName];
+                                DataColumn dataColumn = dataTable.Columns[strColumnName];
+                                if (null == dataColumn)
+                                {
+                                    throw new ArgumentException(String.Format(
+                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), strColumnName, dataTable.TableName));
+                                }
 
-                        // Each value is converted to text for the column type. The DataRow then
-                        // converts it to that type.
-                        dataRow[strColumnName] =
-                            FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
+                                // A literal is converted to text for the column type, a value of a
+                                // selected row is taken as it is; the DataRow then converts it to
+                                // that type.
+                                dataRow[strColumnName] = null == arrValues ?
+                                    FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]) : arrValues[iIndex];
+                            }
+
+                            // Rows.Add checks constraints and may throw on a duplicate primary key.
+                            dataTable.Rows.Add(dataRow);
+                        }
+                        catch (Exception oError)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_INSERT_FAILED), dataTable.TableName, oError.Message),
+                                e.Source, e.StackTrace);
+                        }
                     }
-
-                    // Rows.Add checks constraints and may throw on a duplicate primary key.
-                    dataTable.Rows.Add(dataRow);
+                    return arrRows.Count;
                 }
 
                 /// <summary>
-                /// This does the same dispatch as Connection.Execute and always returns 0 rather
-                /// than a row count.
+                /// This does the same dispatch as Connection.Execute and returns the number of the
+                /// rows inserted, updated or deleted.
                 /// </summary>
                 public int ExecuteNonQuery()
                 {
-                    int       iReturn = 0;
                     //
                     // Execute the DML SQL statement ...
                     //
                     if (SymbolTable.StmtTypeEnum.StmtUpdate ==
                         m_oSymbolTable.StatementType)
                     {
-                        UpdateDataSet();
-                        iReturn = 0;
+                        return UpdateDataSet();
                     }
                     else if (SymbolTable.StmtTypeEnum.StmtDelete ==
                         m_oSymbolTable.StatementType)
                     {
-                        DeleteFromDataSet();
-                        iReturn = 0;
+                        return DeleteFromDataSet();
                     }
                     else if (SymbolTable.StmtTypeEnum.StmtInsert ==
                             m_oSymbolTable.StatementType)
                     {
-                        InsertRowIntoDataSet();
-                        iReturn = 0;
+                        return InsertRowIntoDataSet();
                     }
                     else
                     {
@@ -3464,7 +3831,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // Any other statement type is an error.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
-                    return iReturn;
                 }
 
                 /// <summary>
