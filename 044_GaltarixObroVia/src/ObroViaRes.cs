@@ -17,5 +17,6 @@ namespace Galtarix.ObroVia
 		internal const int ERR_KDB_VALUE_COUNT = 103;
 		internal const int ERR_KDB_INSERT_FAILED = 104;
 		internal const int ERR_KDB_NO_COLUMN = 105;
+		internal const int ERR_KDB_DEFINITION_FAILED = 106;
 	}
 }

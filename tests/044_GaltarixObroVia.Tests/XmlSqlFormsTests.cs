@@ -95,6 +95,31 @@ public class XmlSqlFormsTests : IDisposable
     }
 
     [Fact]
+    public void Definitions_MakeChangeAndDropTables_AndAreWrittenWithTheFile()
+    {
+        // the 11.1 upgrader's insert of a missing key, a SELECT of constants alone
+        Assert.Equal(1, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditKeyID, AuditText) SELECT 120,N'batch class: disabled' WHERE NOT EXISTS(SELECT * FROM StatsAuditKey WHERE AuditKeyID=120)", false));
+        Assert.Equal(0, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditKeyID, AuditText) SELECT 120,'again' WHERE NOT EXISTS(SELECT * FROM StatsAuditKey WHERE AuditKeyID=120)", false));
+        // as the upgraders change the shape of tables
+        m_oConnection.Execute("CREATE TABLE Users (ProfilePrimaryKey INT NOT NULL, USERPWD NVARCHAR(40) DEFAULT '', CONSTRAINT PK_Users PRIMARY KEY (ProfilePrimaryKey))", false);
+        m_oConnection.Execute("INSERT INTO Users (ProfilePrimaryKey) VALUES (1)", false);
+        m_oConnection.Execute("ALTER TABLE USERS ALTER COLUMN USERPWD nvarchar(80)", false);
+        m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
+        m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);
+        m_oConnection.Execute("DROP TABLE BatchFilter", false);
+        m_oConnection.Close();
+
+        var oReopened = new Connection(Path.Combine(m_strFolder, "db.xml"), null);
+        var oReader = oReopened.GetDataReader("SELECT * FROM Users");
+        Assert.Equal("", oReader.GetFieldValue(1));
+        Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (1, 'x')", false));
+        Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (2, '" + new string('x', 81) + "')", false));
+        oReader = oReopened.GetDataReader("SELECT AuditKeyID, Area, Note FROM StatsAuditKey WHERE AuditKeyID = 120");
+        Assert.Equal(new object[] { 120, -1, DBNull.Value }, new[] { oReader.GetFieldValue(0), oReader.GetFieldValue(1), oReader.GetFieldValue(2) });
+        Assert.Contains("BatchFilter", Assert.Throws<ObroViaException>(() => oReopened.GetDataReader("SELECT * FROM BatchFilter")).Message);
+    }
+
+    [Fact]
     public void Errors_NameTheTableOrColumn_AndAFailedInsertRollsBackItsTransaction()
     {
         var oNoTable = Assert.Throws<ObroViaException>(() => m_oConnection.GetDataReader("SELECT * FROM BatchFilters"));

@@ -24,6 +24,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
         // The data as it stood when the current DBMS-level transaction began; null outside one.
         private DataSet m_oDataSetAtBeginTransaction;
         private ObroViaMultiTransactionCache m_oTransactionCache;
+        // A table was made, changed or dropped since the file was read or written.
+        private Boolean m_bDefinitionsChanged;
 
         // **********************************************************************
         // public Connection - constructor
@@ -199,7 +201,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
         }
 
         /// <summary>
-        /// The file is written only if rows changed, and it is written with its schema so it can be
+        /// The file is written only if rows or tables changed, and it is written with its schema so it can be
         /// reopened with ReadSchema. Without any change the file is left untouched.
         /// </summary>
         public void Close()
@@ -208,9 +210,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(m_strXmlFile != null, "DorvolinXmlConnection Close method precondition\"m_strXmlFile != null\" not satisfied.");
 
-                if (m_oDataSet.HasChanges())
+                if (m_oDataSet.HasChanges() || m_bDefinitionsChanged)
                 {
                     m_oDataSet.WriteXml(m_strXmlFile, XmlWriteMode.WriteSchema);
+                    m_bDefinitionsChanged = false;
                 }
             }
         }
@@ -336,6 +339,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     sqlStmtTranslator.Symbols.StatementType)
                 {
                     iReturn = sqlStmtTranslator.Exec.InsertRowIntoDataSet();
+                }
+                else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtDefinition ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    // The file is written with the new definitions even when no row changed.
+                    sqlStmtTranslator.Exec.ChangeDefinitions();
+                    m_bDefinitionsChanged = true;
                 }
                 else
                 {
@@ -879,7 +889,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     StmtSelect  = 1, 
                     StmtUpdate  = 2, 
                     StmtInsert  = 3, 
-                    StmtDelete  = 4};
+                    StmtDelete  = 4,
+                    StmtDefinition = 5};
 
                 //
                 // Member variables
@@ -896,6 +907,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 private AttrDeleteStmt m_oAttrDeleteStmt;
                 private TopRowCount m_oTopRowCount;
                 private String m_strInsertSelect;
+                private ArrayList m_oDefinitions = new ArrayList();
 
                 public SymbolTable()
                 {
@@ -972,6 +984,28 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 {
                     get { return m_oTopRowCount; }
                     set { m_oTopRowCount = value; }
+                }
+
+                // The changes of a CREATE, ALTER or DROP TABLE to the table TableName, in order: a
+                // ColumnDefinition to add ("ADD") or to change ("ALTER"), a column to drop ("DROP"),
+                // a key ("KEY": name, columns, primary) to add, a constraint to drop ("DROPKEY"),
+                // the table to make ("CREATE") or to drop ("DROPTABLE"); each as { action, argument }.
+                public ArrayList Definitions
+                {
+                    get { return m_oDefinitions; }
+                }
+
+                // A column of a CREATE or ALTER TABLE.
+                public class ColumnDefinition
+                {
+                    public String Name;
+                    public Type DataType;
+                    public int MaxLength = -1;
+                    public Boolean NotNull;
+                    public Boolean AutoNumber;
+                    public Boolean PrimaryKey;
+                    // The DEFAULT literal as written, or null.
+                    public String Default;
                 }
 
                 // The SELECT of an INSERT ... SELECT, or null.
@@ -1930,6 +1964,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         case Token.TokenEnum.TFrom:
+                        case Token.TokenEnum.TWhere:
+                        case Token.TokenEnum.TSemicolon:
+                        case Token.TokenEnum.TEOS:
                             // FROM is left for ParseSelectStmt to match.
                             break;
 
@@ -2085,8 +2122,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// </summary>
                 private void ParseSelectStmt()
                 {
-                    Token tokenIdentifier = null;
-
                     Token tokenDistinct = m_oScanner.LookAheadOneToken();
                     if (Token.TokenEnum.TIdentifier == tokenDistinct.TokenID &&
                         String.Compare(tokenDistinct.Lexeme, "DISTINCT", StringComparison.OrdinalIgnoreCase) == 0)
@@ -2097,7 +2132,41 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     ParseSelectList();
 
-                    Match(Token.TokenEnum.TFrom);
+                    // A SELECT of constants alone needs no FROM: it gives one row.
+                    if (Token.TokenEnum.TFrom == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TFrom);
+                        ParseFromClause();
+                    }
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+
+                    // WHERE and ORDER BY are optional, but when both are present they must come in
+                    // that order.
+                    if (Token.TokenEnum.TWhere == tokenLookAheadOneToken.TokenID)
+                    {
+                        Match(Token.TokenEnum.TWhere);
+                        ParseFilterExpression();
+                        // A fresh look-ahead is needed because ParseFilterExpression moved the
+                        // input index directly.
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    }
+                    if (Token.TokenEnum.TOrder == tokenLookAheadOneToken.TokenID)
+                    {
+                        ParseOrderByClause();
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    }
+                    // A trailing semicolon is optional, so "select * from t" and "select * from
+                    // t;" parse the same way.
+                    if (Token.TokenEnum.TSemicolon == tokenLookAheadOneToken.TokenID)
+                    {
+                        // The semicolon is consumed so that the TEOS match follows.
+                        Match(Token.TokenEnum.TSemicolon);
+                    }
+                }
+                // The FROM tables: one, or joined.
+                private void ParseFromClause()
+                {
+                    Token tokenIdentifier = null;
 
                     // Parentheses around joins are skipped.
                     while (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
@@ -2136,29 +2205,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
                         }
                         tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    }
-
-                    // WHERE and ORDER BY are optional, but when both are present they must come in
-                    // that order.
-                    if (Token.TokenEnum.TWhere == tokenLookAheadOneToken.TokenID)
-                    {
-                        Match(Token.TokenEnum.TWhere);
-                        ParseFilterExpression();
-                        // A fresh look-ahead is needed because ParseFilterExpression moved the
-                        // input index directly.
-                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    }
-                    if (Token.TokenEnum.TOrder == tokenLookAheadOneToken.TokenID)
-                    {
-                        ParseOrderByClause();
-                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    }
-                    // A trailing semicolon is optional, so "select * from t" and "select * from
-                    // t;" parse the same way.
-                    if (Token.TokenEnum.TSemicolon == tokenLookAheadOneToken.TokenID)
-                    {
-                        // The semicolon is consumed so that the TEOS match follows.
-                        Match(Token.TokenEnum.TSemicolon);
                     }
                 }
                 // "table.column" or "column", as written.
@@ -2606,6 +2652,219 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     );
                 }
 
+                // The next token when it is the word, which is consumed; else null.
+                private Token MatchWord(String strWord)
+                {
+                    Token token = m_oScanner.LookAheadOneToken();
+                    if (Token.TokenEnum.TIdentifier != token.TokenID ||
+                        String.Compare(token.Lexeme, strWord, StringComparison.OrdinalIgnoreCase) != 0)
+                    {
+                        return null;
+                    }
+                    return Match(Token.TokenEnum.TIdentifier);
+                }
+
+                // The word must come next.
+                private void RequireWord(String strWord)
+                {
+                    if (null == MatchWord(strWord))
+                    {
+                        Match(Token.TokenEnum.TError);
+                    }
+                }
+
+                /// <summary>
+                /// The table definitions the engine keeps: CREATE TABLE t (column definitions and
+                /// keys), DROP TABLE t, ALTER TABLE t ADD [COLUMN] definitions or a key, ALTER TABLE t
+                /// ALTER COLUMN definition, ALTER TABLE t DROP COLUMN c, DROP CONSTRAINT name or DROP
+                /// PRIMARY KEY.
+                /// </summary>
+                private void ParseDefinitionStmt()
+                {
+                    String strVerb = Match(Token.TokenEnum.TIdentifier).Lexeme.ToUpperInvariant();
+                    RequireWord("TABLE");
+                    m_oSymbolTable.TableName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    ArrayList arrDefinitions = m_oSymbolTable.Definitions;
+                    if ("DROP" == strVerb)
+                    {
+                        arrDefinitions.Add(new object[] { "DROPTABLE", null });
+                        return;
+                    }
+                    if ("CREATE" == strVerb)
+                    {
+                        arrDefinitions.Add(new object[] { "CREATE", null });
+                        Match(Token.TokenEnum.TLeftParen);
+                        do
+                        {
+                            ParseColumnOrKey();
+                        }
+                        while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                               Match(Token.TokenEnum.TComma) != null);
+                        Match(Token.TokenEnum.TRightParen);
+                        return;
+                    }
+                    if (null != MatchWord("ADD"))
+                    {
+                        MatchWord("COLUMN");
+                        do
+                        {
+                            ParseColumnOrKey();
+                        }
+                        while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                               Match(Token.TokenEnum.TComma) != null);
+                    }
+                    else if (null != MatchWord("ALTER"))
+                    {
+                        RequireWord("COLUMN");
+                        arrDefinitions.Add(new object[] { "ALTER", ParseColumnDefinition() });
+                    }
+                    else
+                    {
+                        RequireWord("DROP");
+                        if (null != MatchWord("CONSTRAINT"))
+                        {
+                            arrDefinitions.Add(new object[] { "DROPKEY", Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']') });
+                        }
+                        else if (null != MatchWord("PRIMARY"))
+                        {
+                            RequireWord("KEY");
+                            arrDefinitions.Add(new object[] { "DROPKEY", null });
+                        }
+                        else
+                        {
+                            MatchWord("COLUMN");
+                            arrDefinitions.Add(new object[] { "DROP", Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']') });
+                        }
+                    }
+                }
+
+                // A column definition, or a key: [CONSTRAINT name] PRIMARY KEY | UNIQUE (columns).
+                private void ParseColumnOrKey()
+                {
+                    String strName = null;
+                    if (null != MatchWord("CONSTRAINT"))
+                    {
+                        strName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    }
+                    Boolean bPrimary = null != MatchWord("PRIMARY");
+                    if (bPrimary)
+                    {
+                        RequireWord("KEY");
+                    }
+                    else if (null == MatchWord("UNIQUE"))
+                    {
+                        if (null != strName)
+                        {
+                            Match(Token.TokenEnum.TError);
+                        }
+                        m_oSymbolTable.Definitions.Add(new object[] { "ADD", ParseColumnDefinition() });
+                        return;
+                    }
+                    ArrayList arrColumns = new ArrayList();
+                    Match(Token.TokenEnum.TLeftParen);
+                    do
+                    {
+                        arrColumns.Add(Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']'));
+                    }
+                    while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                           Match(Token.TokenEnum.TComma) != null);
+                    Match(Token.TokenEnum.TRightParen);
+                    m_oSymbolTable.Definitions.Add(new object[] { "KEY",
+                        new object[] { strName, (String[])arrColumns.ToArray(typeof(String)), bPrimary } });
+                }
+
+                /// <summary>
+                /// "name type[(length)] [NOT NULL | NULL] [DEFAULT literal] [IDENTITY[(seed, step)]]
+                /// [PRIMARY KEY]". The type names of the DBMSs map to the types of the columns:
+                /// BIT, BOOLEAN; TINYINT, BYTE; SMALLINT, SHORT; INT, INTEGER, LONG; REAL, SINGLE;
+                /// FLOAT, DOUBLE; DATETIME, DATE, TIMESTAMP; any other, such as NVARCHAR(n) or CLOB, is
+                /// text, of at most n characters where n is given.
+                /// </summary>
+                private SymbolTable.ColumnDefinition ParseColumnDefinition()
+                {
+                    SymbolTable.ColumnDefinition oColumn = new SymbolTable.ColumnDefinition();
+                    oColumn.Name = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    switch (Match(Token.TokenEnum.TIdentifier).Lexeme.ToUpperInvariant())
+                    {
+                        case "BIT": case "BOOLEAN": oColumn.DataType = typeof(Boolean); break;
+                        case "TINYINT": case "BYTE": oColumn.DataType = typeof(Byte); break;
+                        case "SMALLINT": case "SHORT": oColumn.DataType = typeof(Int16); break;
+                        case "INT": case "INTEGER": case "LONG": oColumn.DataType = typeof(Int32); break;
+                        case "REAL": case "SINGLE": oColumn.DataType = typeof(Single); break;
+                        case "FLOAT": case "DOUBLE": oColumn.DataType = typeof(Double); break;
+                        case "DATETIME": case "DATE": case "TIMESTAMP": oColumn.DataType = typeof(DateTime); break;
+                        default: oColumn.DataType = typeof(String); break;
+                    }
+                    if (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TLeftParen);
+                        Token tokenLength = m_oScanner.GetNextToken();
+                        if (Token.TokenEnum.TNumericLiteral == tokenLength.TokenID && typeof(String) == oColumn.DataType)
+                        {
+                            oColumn.MaxLength = Int32.Parse(tokenLength.Lexeme);
+                        }
+                        while (Token.TokenEnum.TRightParen != m_oScanner.LookAheadOneToken().TokenID)
+                        {
+                            Match(Token.TokenEnum.TComma);
+                            Match(Token.TokenEnum.TNumericLiteral);
+                        }
+                        Match(Token.TokenEnum.TRightParen);
+                    }
+                    while (true)
+                    {
+                        if (null != MatchWord("NOT"))
+                        {
+                            RequireWord("NULL");
+                            oColumn.NotNull = true;
+                        }
+                        else if (null != MatchWord("NULL"))
+                        {
+                            oColumn.NotNull = false;
+                        }
+                        else if (null != MatchWord("DEFAULT"))
+                        {
+                            Boolean bParenthesized = Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID;
+                            if (bParenthesized)
+                            {
+                                Match(Token.TokenEnum.TLeftParen);
+                            }
+                            Token tokenDefault = m_oScanner.GetNextToken();
+                            if (Token.TokenEnum.TStringLiteral != tokenDefault.TokenID && Token.TokenEnum.TNumericLiteral != tokenDefault.TokenID &&
+                                Token.TokenEnum.TTrue != tokenDefault.TokenID && Token.TokenEnum.TFalse != tokenDefault.TokenID &&
+                                String.Compare(tokenDefault.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                Match(Token.TokenEnum.TError);
+                            }
+                            oColumn.Default = tokenDefault.Lexeme;
+                            if (bParenthesized)
+                            {
+                                Match(Token.TokenEnum.TRightParen);
+                            }
+                        }
+                        else if (null != MatchWord("IDENTITY"))
+                        {
+                            oColumn.AutoNumber = true;
+                            if (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                            {
+                                Match(Token.TokenEnum.TLeftParen);
+                                Match(Token.TokenEnum.TNumericLiteral);
+                                Match(Token.TokenEnum.TComma);
+                                Match(Token.TokenEnum.TNumericLiteral);
+                                Match(Token.TokenEnum.TRightParen);
+                            }
+                        }
+                        else if (null != MatchWord("PRIMARY"))
+                        {
+                            RequireWord("KEY");
+                            oColumn.PrimaryKey = true;
+                        }
+                        else
+                        {
+                            return oColumn;
+                        }
+                    }
+                }
+
                 /// <summary>
                 /// The statement type is set before the body is parsed because ParseColumnRef and
                 /// ParseAssignmentExpr branch on it. Each statement must be followed by end of
@@ -2642,6 +2901,20 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtInsert;
                             Match(Token.TokenEnum.TInsert);
                             ParseInsertStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
+
+                        case Token.TokenEnum.TIdentifier:
+                            if (Array.IndexOf(new String[] { "CREATE", "ALTER", "DROP" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) < 0)
+                            {
+                                goto default;
+                            }
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtDefinition;
+                            ParseDefinitionStmt();
+                            if (Token.TokenEnum.TSemicolon == m_oScanner.LookAheadOneToken().TokenID)
+                            {
+                                Match(Token.TokenEnum.TSemicolon);
+                            }
                             Match(Token.TokenEnum.TEOS);
                             break;
 
@@ -3248,7 +3521,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     // Tests for pathological cases that throw exceptions ...
                     //
-                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    if (m_oSymbolTable.TableNames.Count > 0 && (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1))
                     {
                         // This check must come first because the filter below indexes Tables by
                         // this name.
@@ -3261,7 +3534,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // SELECT clause wherein is encoded the WHERE and ORDER BY
                     // expressions from equivelant SQL SELECT statement.
                     //
-                    Boolean bJoin = m_oSymbolTable.TableNames.Count > 1;
+                    // Tables joined, or none (constants alone): their rows are joined, one row of no
+                    // columns for none.
+                    Boolean bJoin = m_oSymbolTable.TableNames.Count != 1;
                     String strFilter = ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression);
                     DataTable oFromTable = bJoin ? JoinTables() : Table(m_oSymbolTable.TableName);
                     String strSort = m_oSymbolTable.SelectStmtAttributes.SortExpression;
@@ -3799,6 +4074,155 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                     }
                     return arrRows.Count;
+                }
+
+                // The unique constraint of the table on these columns, or null.
+                private static Constraint KeyOf(DataTable dataTable, DataColumn[] arrColumns)
+                {
+                    foreach (Constraint oConstraint in dataTable.Constraints)
+                    {
+                        if (arrColumns.Length > 0 && oConstraint is UniqueConstraint &&
+                            System.Linq.Enumerable.SequenceEqual(((UniqueConstraint)oConstraint).Columns, arrColumns))
+                        {
+                            return oConstraint;
+                        }
+                    }
+                    return null;
+                }
+
+                /// <summary>
+                /// The changes of a CREATE, ALTER or DROP TABLE, made to the tables of the data set.
+                /// A column added NOT NULL takes its default in the rows there are, one added without
+                /// takes NULL; a column whose type changes keeps its values, converted.
+                /// </summary>
+                public void ChangeDefinitions()
+                {
+                    String strTable = m_oSymbolTable.TableName;
+                    try
+                    {
+                        foreach (object[] arrDefinition in m_oSymbolTable.Definitions)
+                        {
+                            String strAction = (String)arrDefinition[0];
+                            if ("CREATE" == strAction)
+                            {
+                                if (m_oDataSet.Tables.Contains(strTable))
+                                {
+                                    throw new ArgumentException(strTable);
+                                }
+                                m_oDataSet.Tables.Add(strTable);
+                                continue;
+                            }
+                            DataTable dataTable = Table(strTable);
+                            if ("DROPTABLE" == strAction)
+                            {
+                                for (int iIndex = m_oDataSet.Relations.Count - 1; iIndex >= 0; iIndex--)
+                                {
+                                    DataRelation oRelation = m_oDataSet.Relations[iIndex];
+                                    if (oRelation.ParentTable == dataTable || oRelation.ChildTable == dataTable)
+                                    {
+                                        oRelation.ChildTable.Constraints.Remove(oRelation.RelationName);
+                                        m_oDataSet.Relations.Remove(oRelation);
+                                    }
+                                }
+                                dataTable.Constraints.Clear();
+                                m_oDataSet.Tables.Remove(dataTable);
+                            }
+                            else if ("ADD" == strAction || "ALTER" == strAction)
+                            {
+                                SymbolTable.ColumnDefinition oDefinition = (SymbolTable.ColumnDefinition)arrDefinition[1];
+                                DataColumn oOld = "ALTER" == strAction ? dataTable.Columns[oDefinition.Name] : null;
+                                if ("ALTER" == strAction && null == oOld)
+                                {
+                                    throw new ArgumentException(String.Format(
+                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), oDefinition.Name, strTable));
+                                }
+                                DataColumn oColumn = new DataColumn(null == oOld ? oDefinition.Name : oDefinition.Name + "\u0001", oDefinition.DataType);
+                                oColumn.AutoIncrement = oDefinition.AutoNumber;
+                                oColumn.AutoIncrementSeed = 1;
+                                if (null != oDefinition.Default)
+                                {
+                                    oColumn.DefaultValue = FormatValue(oDefinition.DataType, oDefinition.Default);
+                                }
+                                dataTable.Columns.Add(oColumn);
+                                foreach (DataRow dataRow in dataTable.Rows)
+                                {
+                                    if (DataRowState.Deleted != dataRow.RowState)
+                                    {
+                                        dataRow[oColumn] = null != oOld ? dataRow[oOld] : oDefinition.NotNull ? oColumn.DefaultValue : DBNull.Value;
+                                    }
+                                }
+                                if (null != oOld)
+                                {
+                                    int iOrdinal = oOld.Ordinal;
+                                    dataTable.Columns.Remove(oOld);
+                                    oColumn.ColumnName = oDefinition.Name;
+                                    oColumn.SetOrdinal(iOrdinal);
+                                }
+                                oColumn.AllowDBNull = !oDefinition.NotNull;
+                                oColumn.MaxLength = oDefinition.MaxLength;
+                                if (oDefinition.PrimaryKey)
+                                {
+                                    dataTable.PrimaryKey = new DataColumn[] { oColumn };
+                                }
+                            }
+                            else if ("DROP" == strAction)
+                            {
+                                dataTable.Columns.Remove((String)arrDefinition[1]);
+                            }
+                            else if ("KEY" == strAction)
+                            {
+                                object[] arrKey = (object[])arrDefinition[1];
+                                String[] arrNames = (String[])arrKey[1];
+                                DataColumn[] arrColumns = new DataColumn[arrNames.Length];
+                                for (int iIndex = 0; iIndex < arrNames.Length; iIndex++)
+                                {
+                                    arrColumns[iIndex] = dataTable.Columns[arrNames[iIndex]];
+                                }
+                                if ((Boolean)arrKey[2])
+                                {
+                                    dataTable.PrimaryKey = arrColumns;
+                                }
+                                else
+                                {
+                                    dataTable.Constraints.Add(new UniqueConstraint(arrColumns));
+                                }
+                                if (null != arrKey[0])
+                                {
+                                    KeyOf(dataTable, arrColumns).ConstraintName = (String)arrKey[0];
+                                }
+                            }
+                            else
+                            {
+                                // DROP CONSTRAINT name, or DROP PRIMARY KEY.
+                                Constraint oKey = null == arrDefinition[1] ?
+                                    KeyOf(dataTable, dataTable.PrimaryKey) :
+                                    dataTable.Constraints[(String)arrDefinition[1]];
+                                if (null == oKey)
+                                {
+                                    throw new ArgumentException((String)arrDefinition[1]);
+                                }
+                                if (oKey is UniqueConstraint && ((UniqueConstraint)oKey).IsPrimaryKey)
+                                {
+                                    dataTable.PrimaryKey = null;
+                                }
+                                else
+                                {
+                                    dataTable.Constraints.Remove(oKey);
+                                }
+                            }
+                        }
+                    }
+                    catch (Exception oError)
+                    {
+                        if (oError is ObroViaException)
+                        {
+                            throw;
+                        }
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_DEFINITION_FAILED), strTable, oError.Message),
+                            e.Source, e.StackTrace);
+                    }
                 }
 
                 /// <summary>
