@@ -72,6 +72,9 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal("20000,2;20000,1;20000,4;100,3;",
             Rows("SELECT ProcessID, FilterID FROM BatchFilter Order By BatchFilter.ProcessID DESC, UserID ASC"));
         Assert.Equal("0,successful logon;0,failed logon;", Rows("SELECT 0 as ReadOnly, AuditText FROM StatsAuditKey ORDER BY AuditKeyID"));
+        // as the copy tool exports the users: all columns of one table, one of them taken from another
+        Assert.Equal("2,failed logon,,20000;1,successful logon,,20000;",
+            Rows("SELECT DISTINCT BatchFilter.*, StatsAuditKey.AuditText AS UserID FROM BatchFilter JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID DESC"));
     }
 
     [Fact]

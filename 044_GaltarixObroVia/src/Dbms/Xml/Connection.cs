@@ -3403,8 +3403,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
                         }
+                        // A name that "table.*" gave already ("SELECT t.*, u.Name AS DomainID") is
+                        // the column named last.
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn;
+                        if (oResult.Columns.Contains(strName))
+                        {
+                            arrSources[oResult.Columns[strName].Ordinal] = oFound.Ordinal;
+                            oResult.Columns[strName].DataType = oFound.DataType;
+                            continue;
+                        }
                         arrSources.Add(oFound.Ordinal);
-                        oResult.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn, oFound.DataType);
+                        oResult.Columns.Add(strName, oFound.DataType);
                     }
                     foreach (DataRow oRow in arrDataRows)
                     {
