@@ -1778,9 +1778,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     return tokenLookAheadOneToken;
                 }
                 /// <summary>
-                /// This accepts "*", "col" or "qualifier.col". For the qualified form only the part
-                /// after the period is stored. "*" is accepted only in a SELECT, where it sets
-                /// SelectAllColumns instead of adding a name.
+                /// This accepts "*", "col", "qualifier.col", "qualifier.*", COUNT, MAX or MIN of a
+                /// column, and a constant. For the qualified form only the part after the period is
+                /// stored. "*" is accepted only in a SELECT, where it sets SelectAllColumns instead of
+                /// adding a name.
                 /// </summary>
                 private void ParseColumnRef()
                 {
@@ -1910,7 +1911,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The select list is parsed recursively, one column per call, separated by commas.
-                /// It stops at FROM without consuming it. After TOP n, parsing continues with the
+                /// It stops at FROM, or at WHERE or the end where there is no FROM, without consuming
+                /// it. After TOP n, parsing continues with the
                 /// next column reference, so "select top 5 a, b from t" is accepted.
                 /// </summary>
                 private void ParseSelectList()
@@ -1922,8 +1924,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
 
-                    // Only a comma, TOP or FROM may follow a column reference. Anything else, such
-                    // as an alias, is rejected.
+                    // Only a comma, TOP, FROM, or WHERE or the end of a SELECT without FROM may follow
+                    // a column reference. Anything else, such as an alias, is rejected.
                     switch (tokenLookAheadOneToken.TokenID)
                     {
                         case Token.TokenEnum.TComma:
@@ -1973,7 +1975,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         default:
                             int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
-                            // A column reference must be followed by a comma, TOP or FROM.
+                            // A column reference must be followed by a comma, TOP, FROM, WHERE or the end.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
                                 new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
                     }
@@ -2116,7 +2118,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oScanner.m_oInput.InputIndex = iIndexFilterStartChar + iFilterExpressionLength;
                 }
                 /// <summary>
-                /// Order of clauses: select list, FROM table (or joined tables), optional WHERE, optional ORDER BY,
+                /// Order of clauses: optional DISTINCT, select list, FROM table (or joined tables; none for
+                /// constants alone), optional WHERE, optional ORDER BY,
                 /// optional ';'. The caller then requires TEOS, so any other trailing text fails
                 /// the parse.
                 /// </summary>
@@ -2584,7 +2587,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// The column list is optional; without it the values are taken in the order of the
                 /// table's columns. Column names go to ColumnNames and literals to Values, paired by
-                /// index.
+                /// index; in place of VALUES a SELECT gives the rows.
                 /// </summary>
                 private void ParseInsertStmt()
                 {
@@ -3635,7 +3638,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// key equals the WHERE values; any other WHERE updates the rows its filter selects.
                 /// Without one, every row in the table gets the SET
                 /// values. ColumnNames and Values must have equal counts because they are paired by
-                /// index.
+                /// index. The number of the rows updated is returned.
                 /// </summary>
                 public int UpdateDataSet()
                 {
@@ -3837,8 +3840,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// With a WHERE clause of key terms, at most the single row found by primary key is
                 /// marked deleted; any other WHERE deletes the rows its filter selects. Without one,
-                /// Clear empties the table. The key rules and the side effect
-                /// of setting PrimaryKey are the same as in UpdateDataSet.
+                /// every row is. The key rules and the side effect of setting PrimaryKey are the same
+                /// as in UpdateDataSet. The number of the rows deleted is returned.
                 /// </summary>
                 public int DeleteFromDataSet()
                 {
@@ -3971,6 +3974,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// A value must be given for every column of the table that has no auto number or
                 /// default value, in the same order as ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
+                /// The number of the rows inserted is returned.
                 /// </summary>
                 public int InsertRowIntoDataSet()
                 {
