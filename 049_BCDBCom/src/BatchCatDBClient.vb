@@ -271,33 +271,33 @@ Partial Public Class BatchCatDBClient
         Using oCommand As New KcCommand(InitCommand("procAddBatch"))
             ' The name stored is the result of GetUniqueBatchName, not strBatchName, and it is
             ' passed at the m_lBatchNameWidth of 128 characters.
-            Using pStr As KcParameter = AddStringParameter(oCommand, "strBatchName", strFinalBatchName, m_lBatchNameWidth)
-                Using pCreateTimeZone As KcParameter = AddIntegerParameter(oCommand, "lBatchDefID", lBatchDefID)
-                    Using pCreate As KcParameter = AddDateParameter(oCommand, "dateCreate", dateCreate)
-                        Using pProcessID As KcParameter = AddIntegerParameter(oCommand, "lProcessID", lProcessID)
-                            Using pState As KcParameter = AddIntegerParameter(oCommand, "lState", lState)
-                                Using pPrty As KcParameter = AddIntegerParameter(oCommand, "lPriority", lPriority)
-                                    Using pStr2 As KcParameter = AddStringParameter(oCommand, "strStationID", strStationID, 32)
-                                        Using pCont As KcParameter = AddBooleanParameter(oCommand, "bContainsErrors", bContainsErrors)
+            Using pStr As New KcParameter(AddStringParameter(oCommand, "strBatchName", strFinalBatchName, m_lBatchNameWidth))
+                Using pCreateTimeZone As New KcParameter(AddIntegerParameter(oCommand, "lBatchDefID", lBatchDefID))
+                    Using pCreate As New KcParameter(AddDateParameter(oCommand, "dateCreate", dateCreate))
+                        Using pProcessID As New KcParameter(AddIntegerParameter(oCommand, "lProcessID", lProcessID))
+                            Using pState As New KcParameter(AddIntegerParameter(oCommand, "lState", lState))
+                                Using pPrty As New KcParameter(AddIntegerParameter(oCommand, "lPriority", lPriority))
+                                    Using pStr2 As New KcParameter(AddStringParameter(oCommand, "strStationID", strStationID, 32))
+                                        Using pCont As New KcParameter(AddBooleanParameter(oCommand, "bContainsErrors", bContainsErrors))
                                             ' 38 characters fits a GUID in braces: 32 hex digits,
                                             ' 4 hyphens and 2 braces.
-                                            Using pGuid As KcParameter = AddStringParameter(oCommand, "strBatchGUID", strBatchGuid, 38)
-                                                Using pCTz As KcParameter = AddIntegerParameter(oCommand, "lCreationTimeZone", lCreationTimeZone)
-                                                    Using pCSiteGuid As KcParameter = AddStringParameter(oCommand, "strCreationSiteGUID", strCreationSiteGUID, 38)
-                                                        Using pCSiteName As KcParameter = AddStringParameter(oCommand, "strCreationSiteName", strCreationSiteName, 32)
-                                                            Using pCSiteTzName As KcParameter = AddStringParameter(oCommand, "strCreationSiteTZName", strCreationSiteTZName, 254)
-                                                                Using pRDate As KcParameter = AddDateParameter(oCommand, "dtReceivedDate", dateReceived)
-                                                                    Using pRTz As KcParameter = AddIntegerParameter(oCommand, "lReceivedTimeZone", lReceivedTimeZone)
-                                                                        Using pRSiteGuid As KcParameter = AddStringParameter(oCommand, "strReceivedSiteGUID", strReceivedSiteGUID, 38)
-                                                                            Using pRSiteName As KcParameter = AddStringParameter(oCommand, "strReceivedSiteName", strReceivedSiteName, 32)
-                                                                                Using pRSiteTzName As KcParameter = AddStringParameter(oCommand, "strReceivedSiteTZName", strReceivedSiteTZName, 254)
-                                                                                    Using pValKey As KcParameter = AddIntegerParameter(oCommand, "lValProfileKey", lValProfileKey)
+                                            Using pGuid As New KcParameter(AddStringParameter(oCommand, "strBatchGUID", strBatchGuid, 38))
+                                                Using pCTz As New KcParameter(AddIntegerParameter(oCommand, "lCreationTimeZone", lCreationTimeZone))
+                                                    Using pCSiteGuid As New KcParameter(AddStringParameter(oCommand, "strCreationSiteGUID", strCreationSiteGUID, 38))
+                                                        Using pCSiteName As New KcParameter(AddStringParameter(oCommand, "strCreationSiteName", strCreationSiteName, 32))
+                                                            Using pCSiteTzName As New KcParameter(AddStringParameter(oCommand, "strCreationSiteTZName", strCreationSiteTZName, 254))
+                                                                Using pRDate As New KcParameter(AddDateParameter(oCommand, "dtReceivedDate", dateReceived))
+                                                                    Using pRTz As New KcParameter(AddIntegerParameter(oCommand, "lReceivedTimeZone", lReceivedTimeZone))
+                                                                        Using pRSiteGuid As New KcParameter(AddStringParameter(oCommand, "strReceivedSiteGUID", strReceivedSiteGUID, 38))
+                                                                            Using pRSiteName As New KcParameter(AddStringParameter(oCommand, "strReceivedSiteName", strReceivedSiteName, 32))
+                                                                                Using pRSiteTzName As New KcParameter(AddStringParameter(oCommand, "strReceivedSiteTZName", strReceivedSiteTZName, 254))
+                                                                                    Using pValKey As New KcParameter(AddIntegerParameter(oCommand, "lValProfileKey", lValProfileKey))
                                                                                         Dim lExternalBatchID As Integer = 0
                                                                                         ' The new external batch ID comes back in this
                                                                                         ' parameter and is only valid after Execute(True).
                                                                                         ' The nested Using blocks keep every parameter alive
                                                                                         ' until then.
-                                                                                        Using pExternalBatchID As KcParameter = oCommand.AddParameter("lExternalBatchID", 0, 0, 2)
+                                                                                        Using pExternalBatchID As New KcParameter(oCommand.AddParameter("lExternalBatchID", 0, 0, 2))
                                                                                             oCommand.Execute(True)
 
                                                                                             lExternalBatchID = pExternalBatchID.Value
@@ -331,7 +331,7 @@ Partial Public Class BatchCatDBClient
         Dim lCount As Integer = 0
 
         Using oCommand As New KcCommand(InitCommand("procGetBatchCount"))
-            Using oRecordset As KcRecordset = oCommand.OpenRecordset()
+            Using oRecordset As New KcRecordset(oCommand.OpenRecordset())
                 ' The count is read from the BatchCount field of the recordset's current row.
                 lCount = oRecordset.get_FieldValueLong("BatchCount")
             End Using
@@ -342,7 +342,7 @@ Partial Public Class BatchCatDBClient
 
     Public Sub DeleteBatchExported(ByVal lExternalBatchID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteBatchExported
         Using oCommand As New KcCommand(InitCommand("procDeleteBatchExported2"))
-            Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
+            Using pExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
                 oCommand.Execute(True)
             End Using
         End Using
@@ -350,7 +350,7 @@ Partial Public Class BatchCatDBClient
 
     Public Sub DeleteBatch(ByVal lExternalBatchID As Integer) Implements BCDBCom.IBatchCatDBClient.DeleteBatch
         Using oCommand As New KcCommand(InitCommand("procDeleteBatch"))
-            Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
+            Using pExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
                 oCommand.Execute(True)
             End Using
         End Using
@@ -360,7 +360,7 @@ Partial Public Class BatchCatDBClient
         Dim oBatchCollection As Galtarix.Collection.IKfxCollection
 
         Using oCommand As New KcCommand(InitCommand("procGetBatches"))
-            Using oRecordset As KcRecordset = oCommand.OpenRecordset()
+            Using oRecordset As New KcRecordset(oCommand.OpenRecordset())
                 oBatchCollection = MakeBatchCatalogCollection(oRecordset)
             End Using
         End Using
@@ -370,8 +370,8 @@ Partial Public Class BatchCatDBClient
     Public Function GetBatchName(ByVal lExternalBatchID As Integer) As String Implements BCDBCom.IBatchCatDBClient.GetBatchName
 
         Using oCommand As New KcCommand(InitCommand("procGetBatchName"))
-            Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
-                Using oRecordset As KcRecordset = oCommand.OpenRecordset()
+            Using pExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
+                Using oRecordset As New KcRecordset(oCommand.OpenRecordset())
                     ' Returning inside the Using blocks still disposes the recordset, the
                     ' parameter and the command.
                     Return oRecordset.get_FieldValueString("BatchName")
@@ -384,12 +384,12 @@ Partial Public Class BatchCatDBClient
         Dim lCount As Integer
         Dim lLockCount As Integer
         Using oCommand As New KcCommand(InitCommand("procCheckBatchExistance"))
-            Using pExternalBatchID As KcParameter = AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID)
-                Using pLockID As KcParameter = AddStringParameter(oCommand, "strLockID", strLockID, 38)
+            Using pExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
+                Using pLockID As New KcParameter(AddStringParameter(oCommand, "strLockID", strLockID, 38))
                     ' Both counts are outputs read after Execute(True), while their parameters are
                     ' still alive.
-                    Using pCount As KcParameter = oCommand.AddParameter("lBatchCount", 0, 0, 2)
-                        Using pLockCount As KcParameter = oCommand.AddParameter("lLockCount", 0, 0, 2)
+                    Using pCount As New KcParameter(oCommand.AddParameter("lBatchCount", 0, 0, 2))
+                        Using pLockCount As New KcParameter(oCommand.AddParameter("lLockCount", 0, 0, 2))
                             oCommand.Execute(True)
 
                             lCount = pCount.Value

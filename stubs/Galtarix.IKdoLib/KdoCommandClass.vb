@@ -12,6 +12,8 @@ Public Class KdoCommandClass
     Private m_strCommand As String = ""
     Private m_eType As CommandType = CommandType.Text
     Private ReadOnly m_oParameters As New List(Of KdoParameterClass)
+    ' The values that the columns of a procedure's SELECT give the statements after it.
+    Private ReadOnly m_oValues As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
     Public Property Database As KdoDatabase Implements IKdoCommand.Database
         Get
@@ -78,19 +80,29 @@ Public Class KdoCommandClass
         Return oProcedure.Statements
     End Function
 
-    ''' <summary>@Name in a statement becomes the value of the parameter Name, as a SQL literal.</summary>
+    ''' <summary>
+    ''' @Name in a statement becomes the value of the parameter Name, or else of the column Name of
+    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it.
+    ''' </summary>
     Private Function Bind(ByVal strStatement As String) As String
-        Return Regex.Replace(strStatement, "@(\w+)",
+        Return Regex.Replace(strStatement, "@(\w+)(?:\s*\+\s*(\d+))?",
             Function(m As Match)
+                Dim oValue As Object = Nothing
                 Dim oParameter As KdoParameterClass = m_oParameters.Find(Function(p) String.Compare(p.Name, m.Groups(1).Value, True) = 0)
-                If oParameter Is Nothing Then Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
-                Return KdoEngine.FormatLiteral(m_oDatabase.Connection, oParameter.Value)
+                If oParameter IsNot Nothing Then
+                    oValue = oParameter.Value
+                ElseIf Not m_oValues.TryGetValue(m.Groups(1).Value, oValue) Then
+                    Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
+                End If
+                If m.Groups(2).Success Then oValue = CInt(oValue) + CInt(m.Groups(2).Value)
+                Return KdoEngine.FormatLiteral(m_oDatabase.Connection, oValue)
             End Function)
     End Function
 
     ''' <summary>
     ''' Runs the statements in order. A SELECT fills the output parameters named like its columns
-    ''' from its first row; its rows are the result of the command.
+    ''' from its first row (and the values of those names for the later statements); its rows are
+    ''' the result of the command.
     ''' </summary>
     Private Function Run() As KdoRecordsetClass
         Dim oResult As KdoRecordsetClass = Nothing
@@ -106,6 +118,9 @@ Public Class KdoCommandClass
                             If String.Compare(oResult.FieldName(nField), oParameter.Name, True) = 0 Then oParameter.Value = oResult.FieldValue(nField)
                         Next
                     End If
+                Next
+                For nField As Integer = 0 To oResult.FieldCount - 1
+                    m_oValues(oResult.FieldName(nField)) = If(oResult.EOF, DBNull.Value, oResult.FieldValue(nField))
                 Next
             Else
                 m_oDatabase.Execute(strSQL, False)

@@ -62,4 +62,68 @@ Public Class BatchCatDBClientTests
         m_oClient.DeleteUser(lUser)
         Assert.True(m_oClient.UsersCheck(3, "Invoices"))
     End Sub
+    Private Function AddBatch(ByVal strName As String, ByVal lBatchDefID As Integer) As Integer
+        Return m_oClient.AddBatch(strName, "", lBatchDefID, 1, 2, 5, "ST1", False, "{" & Guid.NewGuid().ToString() & "}", Date.Now, 0, "", "Central Site", "", Date.Now, 0, "", "", "", 0)
+    End Function
+
+    <Fact>
+    Public Sub AddBatch_OfANameInUse_ListsBothUnderTheirOwnNamesAndTheClassName()
+        m_oClient.AddBatchDefID(3, 3, "Invoices")
+        Dim lFirst As Integer = AddBatch("Monday", 3)
+        Dim lSecond As Integer = AddBatch("Monday", 3)
+        Assert.NotEqual(lFirst, lSecond)
+        Dim astrRows As New List(Of String)
+        For Each oRow As IBatchCatalogRow In m_oClient.GetBatches()
+            astrRows.Add(oRow.ExternalBatchID & " " & oRow.BatchName & " " & oRow.ClassName)
+        Next
+        Assert.Equal(New String() {lFirst & " Monday Invoices", lSecond & " Monday~0 Invoices"}, astrRows.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub GetBatchCount_CountsTheBatchesUntilDeleteBatch()
+        Assert.Equal(0, m_oClient.GetBatchCount())
+        Dim lBatch As Integer = AddBatch("Monday", 0)
+        AddBatch("Tuesday", 0)
+        Assert.Equal(2, m_oClient.GetBatchCount())
+        m_oClient.DeleteBatch(lBatch)
+        Assert.Equal(1, m_oClient.GetBatchCount())
+        Assert.Equal("Tuesday", DirectCast(m_oClient.GetBatches()(1), IBatchCatalogRow).BatchName)
+    End Sub
+
+    <Fact>
+    Public Sub GetNextExternalBatchID_HandsOutEachIDOnce()
+        Assert.Equal(1, m_oClient.GetNextExternalBatchID())
+        Assert.Equal(2, m_oClient.GetNextExternalBatchID())
+        m_oClient.UpdateNextExternalBatchID(10)
+        Assert.Equal(10, m_oClient.GetNextExternalBatchID())
+    End Sub
+
+    <Fact>
+    Public Sub AProcessAddedIsFoundByItsUniqueIDAndTakesItsUpdate()
+        m_oClient.AddProcess3(0, "Stamp", 1, "Stamps pages", "", "Stamp.Module", "", "", "", 0, "Stamp.Module", "1.0", "", 0, 0, True, "", False, False, "", 0, False)
+        Dim lProcessID As Integer = m_oClient.GetProcessID("Stamp.Module")
+        Assert.True(lProcessID > 7)
+        m_oClient.UpdateProcess3(lProcessID, "Stamp", 2, "Stamps every page", "", "Stamp.Module", "", "", "", 0, "Stamp.Module", "2.0", "", 0, 0, True, "", False, False, "", 0, False, False, True)
+        Dim oProcess As IProcessRow = m_oClient.GetProcess(lProcessID)
+        Assert.Equal("Stamps every page", oProcess.Description)
+        Assert.Equal(2, oProcess.VersionNumber)
+        Assert.True(oProcess.Custom)
+        Assert.True(oProcess.SupportsNonImageFiles)
+        Assert.True(oProcess.Managed)
+    End Sub
+
+    <Fact>
+    Public Sub TheFunctionsAreListedInOrderAndByTheProcessThatDoesThem()
+        Dim astrNames As New List(Of String)
+        For Each oRow As IFunctionRow In m_oClient.GetFunctions()
+            astrNames.Add(oRow.Name)
+        Next
+        Assert.Equal(New String() {"Scan", "Quality Control", "Validation", "Export"}, astrNames.ToArray())
+        m_oClient.AddProcessReplaces(4, 2)
+        astrNames.Clear()
+        For Each oRow As IFunctionRow In m_oClient.GetProcessFunctions(4)
+            astrNames.Add(oRow.Name)
+        Next
+        Assert.Equal(New String() {"Quality Control", "Validation"}, astrNames.ToArray())
+    End Sub
 End Class
