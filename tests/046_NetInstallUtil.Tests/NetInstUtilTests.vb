@@ -204,4 +204,29 @@ Public Class NetInstUtilTests
         Assert.Equal(0, Run("-RemoteSiteBatchCountCheck"))
         Assert.DoesNotContain("IsDatabaseInstalled", File.ReadAllText(acConfig))
     End Sub
+
+    <Fact>
+    Public Sub RemoteSiteBatchCountCheck_OnARemoteStandardSite_IsTheNumberOfBatches()
+        Dim server As String = Path.Combine(m_root, "server")
+        SetKCValue("ServerPath", server)
+        SetKCValue("CurrentVersion", "11.0")
+        MakeFile("server/Config/ACConfig.xml", "<ACConfig><Database><DataArchitecture>Standard</DataArchitecture></Database><ACIServer RemoteSite=""1""/></ACConfig>")
+
+        ' Two batches in the site's batch catalog, added through this process's own HKCU server folder.
+        Dim previous As String = Galtarix.RENLETEC.Configuration.AscentInfo.GetRegistrySetting("ServerPath", True)
+        Galtarix.RENLETEC.Configuration.AscentInfo.SetRegistrySetting("ServerPath", server, True)
+        Try
+            Using client As New BCDBCom.BatchCatDBClient()
+                client.OpenDatabase()
+                For Each name As String In New String() {"Monday", "Tuesday"}
+                    client.AddBatch(name, "", 0, 1, 2, 5, "", False, "", Date.Now, 0, "", "", "", Date.Now, 0, "", "", "", 0)
+                Next
+                client.CloseDatabase()
+            End Using
+        Finally
+            Galtarix.RENLETEC.Configuration.AscentInfo.SetRegistrySetting("ServerPath", If(previous, ""), True)
+            If previous Is Nothing Then Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture").DeleteValue("ServerPath", False)
+        End Try
+        Assert.Equal(2, Run("-RemoteSiteBatchCountCheck"))
+    End Sub
 End Class
