@@ -111,7 +111,7 @@ Public Class KdoCommandClass
             If strSQL.TrimStart().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then
                 oResult = New KdoRecordsetClass(m_oDatabase, m_oDatabase.Connection.GetDataReader(strSQL), KdoRecordsetClass.TableOf(strSQL), strSQL)
                 ' The engine hands out the rows of a named procedure indexed on the table's indexed parent key.
-                If m_eType = CommandType.NamedProcedure Then oResult.IndexBySchema()
+                If KfxSchemaClass.Default.Procedure(m_strCommand) IsNot Nothing Then oResult.IndexBySchema()
                 For Each oParameter As KdoParameterClass In m_oParameters
                     If oParameter.Direction <> ParameterType.Input AndAlso Not oResult.EOF Then
                         For nField As Integer = 0 To oResult.FieldCount - 1

@@ -259,9 +259,12 @@ Public Class KdoDatabaseClass
         End Get
     End Property
 
+    ''' <summary>The database version of the data under a root: the DatabaseVersion that the schema gives the root.</summary>
     Public ReadOnly Property SchemaVersion(ByVal bstrRootTable As String) As Integer Implements IKdoDatabase.SchemaVersion
         Get
-            Return 0
+            Dim oTable As KfxTable = KfxSchemaClass.Default.Table(bstrRootTable)
+            Dim oField As KfxField = If(oTable Is Nothing, Nothing, oTable.Field("DatabaseVersion"))
+            Return If(oField Is Nothing OrElse IsDBNull(oField.DefaultValue), 0, CInt(oField.DefaultValue))
         End Get
     End Property
 

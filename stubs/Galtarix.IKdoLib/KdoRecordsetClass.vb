@@ -183,6 +183,9 @@ Public Class KdoRecordsetClass
         Set(ByVal value As Object)
             ' Setting a field of the current row starts its edit, as the engine's recordset does.
             If m_eMode = EditMode.None Then Edit()
+            ' An empty string in a field of another type is no value.
+            Dim oField As KfxField = If(SchemaTable Is Nothing, Nothing, SchemaTable.Field(m_oColumns(ColumnIndex(varField))))
+            If "".Equals(value) AndAlso oField IsNot Nothing AndAlso oField.DataType <> KfxDataType.kdtString Then value = Nothing
             m_oBuffer(ColumnIndex(varField)) = If(value, DBNull.Value)
         End Set
     End Property
