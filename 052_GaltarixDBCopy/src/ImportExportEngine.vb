@@ -1264,7 +1264,7 @@ Partial Friend Class ImportExportEngine
                     ' A CaptureUserProfiles document must carry a numeric DatabaseVersion
                     ' attribute, which is converted to Integer here.
                     If oXmlDocument1.FirstChild.Name = "CaptureUserProfiles" Then
-                        m_lXMlImportDbVersion = oXmlDocument1.FirstChild.Attributes.Item("DatabaseVersion").Value.ToString()
+                        m_lXMlImportDbVersion = oXmlDocument1.FirstChild.Attributes.ItemOf("DatabaseVersion").Value.ToString()
                     End If
                     CopyAutomaticTable(oXmlReadTable, oDb, strRoot)
                     ' This must come before ClearMembers, which zeroes m_lDestPubBatchDefID.

@@ -420,7 +420,8 @@ Public Class KfxFieldClass
 
     Public ReadOnly Property Flag(ByVal eFlag As KfxFieldFlag) As Boolean Implements IKfxField.Flag
         Get
-            If eFlag = KfxFieldFlag.KFX_FIELD_PRIMARY_KEY Then Return m_bKey
+            ' The key fields of a link table (several key fields) are no primary key column.
+            If eFlag = KfxFieldFlag.KFX_FIELD_PRIMARY_KEY Then Return m_bKey AndAlso m_oTable.KeyFields.Count = 1
             If eFlag = KfxFieldFlag.KFX_FIELD_AUTONUMBER Then Return m_bAutoNumber
             Return HasFlag(m_oElement, eFlag.ToString())
         End Get

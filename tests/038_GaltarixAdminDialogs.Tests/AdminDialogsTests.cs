@@ -138,6 +138,50 @@ public class AdminDialogsTests : IDisposable
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
     }
 
+    /// <summary>The export dialog keeps its ticks per user (DialogPersist); without them it shows its defaults.</summary>
+    static void ForgetExportDialogTicks()
+    {
+        using (RegistryKey oKey = Registry.CurrentUser.OpenSubKey(@"Software\Galtarix Image Products\Ascent Capture", true))
+            if (oKey != null)
+                foreach (string strApp in oKey.GetSubKeyNames().Where(s => s.EndsWith(" Administration", StringComparison.OrdinalIgnoreCase)))
+                    oKey.DeleteSubKeyTree(strApp + @"\BatchExportDialog", false);
+    }
+
+    [Fact]
+    public void BatchClasses_ExportedWithTheDefaultTicks_WriteTheCabWithTheProfiles()
+    {
+        ForgetExportDialogTicks();
+        KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
+        AddBatchClass(oDb, "Invoices");
+        oDb.Close();
+        string strCab = Path.Combine(m_strRoot, "Classes.cab");
+        IAdminDialogCom oCom = new AdminDialogCom();
+
+        int nResult, nCount;
+        int[] nIDs;
+        string[] strNames;
+        bool bSiteProfiles = false, bUserProfiles = false;
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            bSiteProfiles = Find<CheckBox>(oDialog, "chkExportKCNSProfiles").Checked;
+            bUserProfiles = Find<CheckBox>(oDialog, "chkExportUserProfiles").Checked;
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<TextBox>(oDialog, "txtSaveAs").Text = strCab;
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            nResult = oCom.ShowBatchExportDialog(new AbsAdminSession(), out nIDs, out strNames, out nCount);
+        Assert.True(bSiteProfiles && bUserProfiles);
+        Assert.Equal((int)DialogResult.OK, nResult);
+        oCom.CloseExportDialog(false, out string[] strUsers, out string[] strGroups, out string strCabName);
+        ForgetExportDialogTicks();
+        Assert.True(File.Exists(strCab), string.Join(" | ", m_oMessages));
+        // The cabinet is stored uncompressed: the profile files and their rows are in it as written.
+        string strContent = File.ReadAllText(strCab, System.Text.Encoding.GetEncoding("iso-8859-1"));
+        Assert.Contains("KCNSProfiles.xml", strContent);
+        Assert.Contains("<SiteProfile Name=\"Default\"", strContent);
+        Assert.Contains("<Profile Name=\"Administrator\"", strContent);
+    }
+
     [Fact]
     public void ExternalFieldDialog_ListsTheRegisteredPlugins()
     {

@@ -180,4 +180,95 @@ Public Class DBCopyTests
             Threading.Thread.CurrentThread.CurrentCulture = oPrevious
         End Try
     End Sub
+    <Fact>
+    Public Sub SiteProfiles_ExportedToXml_ImportIntoAnotherDatabase()
+        ' The new database is made before the source holds the rows.
+        Dim oNew As KdoDatabase = NewDatabase("siteprofiles")
+        m_oDb.Execute("INSERT INTO AcisCProfile (Name, Description, PollingInterval) VALUES ('Branches', 'Branch offices', 15)", False)
+        Dim strXml As String = Path.Combine(sm_strServer, "siteprofiles.xml")
+        Using oConverter As New AcisDbXmlConverter()
+            oConverter.ExportAcisSiteProfilesToXml(m_oDb, strXml)
+        End Using
+        Try
+            Using oConverter As New AcisDbXmlConverter()
+                oConverter.TransferMode = DbXmlConverter.KfxAcTransferModes.UpdateDuplicates
+                oConverter.ImportAcisSiteProfilesFromXml(oNew, strXml)
+            End Using
+            Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM AcisCProfile WHERE Name = 'Branches'")
+            Assert.Equal(15, oRs.FieldValueLong("PollingInterval"))
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM AcisCProfile WHERE Name = 'Default'").RowCount)
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserProfiles_ExportedToXml_ImportIntoAnotherDatabase()
+        ' The new database is made before the source holds the rows.
+        Dim oNew As KdoDatabase = NewDatabase("userprofiles")
+        m_oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name, Description) VALUES (false, 'jdoe', 'John Doe', 'Clerk')", False)
+        Dim nUser As Integer = m_oDb.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'").FieldValueLong("ProfilePrimaryKey")
+        m_oDb.Execute("INSERT INTO UserGroups (UserProfilePrimaryKey, GroupProfilePrimaryKey) VALUES (" & nUser & ", 2)", False)
+        m_oDb.Execute("INSERT INTO ProfileRights (ProfilePrimaryKey, RightID, TableType) VALUES (" & nUser & ", '4', 1)", False)
+        Dim strXml As String = Path.Combine(sm_strServer, "userprofiles.xml")
+        Using oConverter As New AcisDbXmlConverter()
+            oConverter.ExportUserProfilesToXml(m_oDb, strXml)
+        End Using
+        Try
+            Using oConverter As New AcisDbXmlConverter()
+                oConverter.TransferMode = DbXmlConverter.KfxAcTransferModes.UpdateDuplicates
+                oConverter.ImportUserProfilesFromXml(oNew, strXml)
+            End Using
+            Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'")
+            Assert.Equal("Clerk", oRs.FieldValueString("Description"))
+            Dim nNew As Integer = oRs.FieldValueLong("ProfilePrimaryKey")
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM UserGroups WHERE UserProfilePrimaryKey = " & nNew & " AND GroupProfilePrimaryKey = 2").RowCount)
+            Assert.Equal("4", oNew.OpenRecordset("SELECT * FROM ProfileRights WHERE ProfilePrimaryKey = " & nNew).FieldValueString("RightID"))
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM Profiles WHERE Name = 'Administrator'").RowCount)
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    Private Sub AddRow(ByVal oDb As KdoDatabase, ByVal strTable As String, ByVal ParamArray aoValues As Object())
+        Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
+        oRs.AddNew()
+        For nIndex As Integer = 0 To aoValues.Length - 1 Step 2
+            oRs.FieldValue(aoValues(nIndex)) = aoValues(nIndex + 1)
+        Next
+        oRs.Update()
+    End Sub
+
+    <Fact>
+    Public Sub TrackingStatistics_OfATransfer_ExportedToXml_ImportIntoAnotherDatabase()
+        ' The new database is made before the source holds the rows.
+        Dim oNew As KdoDatabase = NewDatabase("tracking")
+        Dim strTid As String = Guid.NewGuid().ToString("B")
+        Dim strLaunch As String = Guid.NewGuid().ToString("B")
+        AddRow(m_oDb, "StatsModuleLaunch", "ModuleLaunchID", strLaunch, "ModuleName", "Scan", "StationID", "ST1", "CompletedTID", strTid)
+        AddRow(m_oDb, "StatsModuleLaunch", "ModuleLaunchID", Guid.NewGuid().ToString("B"), "ModuleName", "Scan", "StationID", "ST2")
+        AddRow(m_oDb, "StatsBatch", "ExternalBatchID", 7, "BatchName", "Monday", "TransferID", strTid)
+        AddRow(m_oDb, "StatsBatchModule", "BatchModuleID", Guid.NewGuid().ToString("B"), "ExternalBatchID", 7, "ModuleLaunchID", strLaunch, "TransferID", strTid)
+        Dim strML As String = Path.Combine(sm_strServer, "ml.xml")
+        Dim strBatch As String = Path.Combine(sm_strServer, "batchstats.xml")
+        Using oConverter As New AcisDbXmlConverter()
+            oConverter.ExportMLTrackingToXml(strTid, m_oDb, strML)
+            oConverter.ExportBatchTrackingToXml(strTid, m_oDb, strBatch)
+        End Using
+        Try
+            Using oConverter As New AcisDbXmlConverter()
+                oConverter.ImportMLTrackingFromXml(oNew, strML)
+            End Using
+            Using oConverter As New AcisDbXmlConverter()
+                oConverter.ImportBatchTrackingFromXml(Date.Now, 1, 2, "", 5, 0, 0, 0, 0, "", 9, "Monday", oNew, strBatch)
+            End Using
+            Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM StatsModuleLaunch")
+            Assert.Equal(1, oRs.RowCount)
+            Assert.Equal("ST1", oRs.FieldValueString("StationID"))
+            Assert.Equal("Monday", oNew.OpenRecordset("SELECT * FROM StatsBatch WHERE ExternalBatchID = 9").FieldValueString("BatchName"))
+            Assert.Equal(strLaunch, oNew.OpenRecordset("SELECT * FROM StatsBatchModule").FieldValueString("ModuleLaunchID"))
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
 End Class
