@@ -426,8 +426,11 @@ L0:
         ' lCSiteID is ByRef, but only its current value is read here.
         oTrackingRoutines.CSiteID = lCSiteID
         ' This changes the stats schema before ImportFromXml builds the table map from db.Schema.
+        ' The version 5 changes are made to the table map, so the map and engine are set up first.
+        SetupTableMap(db.Schema, oTrackingRoutines)
+        InitializeEngine(oTrackingRoutines)
         oTrackingRoutines.ModifyStatsSchemaForV5()
-        ImportFromXml(db, strXmlFile, oTrackingRoutines)
+        m_oImportExportEngine.ImportFromXml(db, strXmlFile, oTrackingRoutines.RootTable, 0)
         Cleanup()
         Exit Sub
 L0:

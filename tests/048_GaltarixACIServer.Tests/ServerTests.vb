@@ -158,6 +158,85 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub CleanupAction_RemovesAnInsertedBatch()
+        UploadRemoteBatch()
+        Using oServer As New Server()
+            ' The transfer of a batch is named by the batch's GUID.
+            Assert.Equal("3", oServer.DoAction("Remote", "{R}", 2, "11.1", "ST1", "{B5}", 1, m_strUpload))
+            Dim nBatchID As Integer = oServer.ExternalBatchID
+            Assert.Equal(1, m_oDatabase.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID).RowCount)
+
+            oServer.CleanupAction("{B5}", 1, "11.1.0", m_strUpload)
+            Assert.Equal("", oServer.ErrorMsg)
+            Assert.Equal(0, m_oDatabase.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID).RowCount)
+            Assert.Equal(0, m_oDatabase.OpenRecordset("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A remote site's statistics of transfer strTid (a module launch, and batch 5 with its module stage), exported
+    ''' from its own suite database into the upload folder as strFile: the module launches, or with bBatch the batches.
+    ''' </summary>
+    Private Sub UploadTracking(ByVal strTid As String, ByVal strFile As String, ByVal bBatch As Boolean)
+        AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        Dim oRemote As KdoDatabase = New KdoDatabaseClass()
+        oRemote.Create()
+        Dim strLaunch As String = Guid.NewGuid().ToString("B")
+        Insert(oRemote, "StatsModuleLaunch", "ModuleLaunchID", strLaunch, "ModuleName", "Scan", "StationID", "RS1", "CompletedTID", strTid)
+        Insert(oRemote, "StatsBatch", "ExternalBatchID", 5, "BatchName", "Monday", "TransferID", strTid)
+        Insert(oRemote, "StatsBatchModule", "BatchModuleID", Guid.NewGuid().ToString("B"), "ExternalBatchID", 5, "ModuleLaunchID", strLaunch, "ModuleName", "Scan", "TransferID", strTid)
+        Using oConverter As New AcisDbXmlConverter()
+            If bBatch Then
+                oConverter.ExportBatchTrackingToXml(strTid, oRemote, m_strUpload & strFile)
+            Else
+                oConverter.ExportMLTrackingToXml(strTid, oRemote, m_strUpload & strFile)
+            End If
+        End Using
+        oRemote.Close()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
+    End Sub
+
+    <Fact>
+    Public Sub DoAction_ImportsTheModuleLaunchStatistics()
+        Dim strTid As String = Guid.NewGuid().ToString("B")
+        UploadTracking(strTid, "Tracking.xml", False)
+        Using oServer As New Server()
+            Assert.Equal("3", oServer.DoAction("Remote", "{R}", 2, "11.1", "ST1", strTid, 7, m_strUpload))
+        End Using
+        Dim oLaunch As KdoRecordset = m_oDatabase.OpenRecordset("SELECT * FROM StatsModuleLaunch")
+        Assert.Equal(1, oLaunch.RowCount)
+        Assert.Equal("RS1", oLaunch.FieldValueString("StationID"))
+        Assert.Equal(strTid, oLaunch.FieldValueString("CompletedTID"))
+    End Sub
+
+    <Fact>
+    Public Sub DoAction_ImportsTheStatisticsOfADeletedBatchUnderANewID()
+        Dim strTid As String = Guid.NewGuid().ToString("B")
+        UploadTracking(strTid, "Tracking.xml", True)
+        File.WriteAllText(m_strUpload & "BatchGUID.txt", "{B5}" & Environment.NewLine)
+        Using oServer As New Server()
+            Assert.Equal("3", oServer.DoAction("Remote", "{R}", 2, "11.1", "ST1", strTid, 6, m_strUpload))
+        End Using
+        ' The batch is known neither in the catalog nor in the statistics: it takes the next external batch ID.
+        Dim oBatch As KdoRecordset = m_oDatabase.OpenRecordset("SELECT * FROM StatsBatch")
+        Assert.Equal(1, oBatch.RowCount)
+        Assert.Equal("Monday", oBatch.FieldValueString("BatchName"))
+        Assert.Equal(1, oBatch.FieldValueLong("ExternalBatchID"))
+        Assert.Equal(1, m_oDatabase.OpenRecordset("SELECT * FROM StatsBatchModule WHERE ExternalBatchID = 1").RowCount)
+        Assert.Equal(2, m_oDatabase.OpenRecordset("SELECT NextExternalBatchID FROM KGlobal").FieldValueLong("NextExternalBatchID"))
+    End Sub
+
+    <Fact>
+    Public Sub DoAction_ImportsTheTrackingFilesOfAnOlderRemoteSite()
+        Dim strTid As String = Guid.NewGuid().ToString("B")
+        UploadTracking(strTid, "Track1.xml", False)
+        Using oServer As New Server()
+            Assert.Equal("3", oServer.DoAction("Remote", "{R}", 2, "5.5", "ST1", strTid, 4, m_strUpload))
+        End Using
+        Assert.Equal("RS1", m_oDatabase.OpenRecordset("SELECT * FROM StatsModuleLaunch").FieldValueString("StationID"))
+    End Sub
+
+    <Fact>
     Public Sub DoAction_OfAnUnknownAction_ReportsTheError()
         Using oServer As New Server()
             ' The error is logged, kept in ErrorMsg and raised to the caller.
