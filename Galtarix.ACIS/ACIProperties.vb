@@ -9,6 +9,8 @@ Namespace ACISInterface
         eXBS_None = 0
         eXBS_Local = 1
         eXBS_Remote = 2
+        BatchUploaded = 3
+        BatchDownloading = 4
     End Enum
 
     ''' <summary>Named values, in the order they were added; a value is a string or another ACIProperties.</summary>
@@ -25,6 +27,30 @@ Namespace ACISInterface
 
         Public Sub AddString(ByVal strName As String, ByVal strValue As String)
             Add(strName, strValue)
+        End Sub
+
+        Public Sub AddInt32(ByVal strName As String, ByVal nValue As Integer)
+            Add(strName, nValue)
+        End Sub
+
+        Public Sub AddAciProperties(ByVal strName As String, ByVal oValue As ACIProperties)
+            Add(strName, oValue)
+        End Sub
+
+        Public Function ContainsKey(ByVal strName As String) As Boolean
+            Return Exists(strName)
+        End Function
+
+        ''' <summary>The names, in the order they were added.</summary>
+        Public ReadOnly Property Keys As List(Of String)
+            Get
+                Return New List(Of String)(m_oKeys)
+            End Get
+        End Property
+
+        Public Sub Clear()
+            m_oKeys.Clear()
+            m_oValues.Clear()
         End Sub
 
         Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As Object

@@ -43,7 +43,7 @@ Module ACIClientGlobal
     ' Determines how many batches can be sent to Rsn
     Public Function RSATaskNumBatches() As Integer
         If (m_lRSATaskNumBatches = 0) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_lRSATaskNumBatches = oAciConfig.RSATaskNumBatches(10)
         End If
@@ -53,7 +53,7 @@ Module ACIClientGlobal
     ' Determines how to timeout batch send operations
     Public Function BatchUploadTimeout() As Integer
         If (m_lBatchUploadTimeout = 0) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_lBatchUploadTimeout = oAciConfig.BatchUploadTimeout(270)
             oAciConfig = Nothing
@@ -65,7 +65,7 @@ Module ACIClientGlobal
         ' Nothing marks the value as not loaded; an empty string after Trim is cached and not read
         ' again.
         If (m_strAlwaysTransferCustomData Is Nothing) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
 
             m_strAlwaysTransferCustomData =
             oAciConfig.GetAlwaysTransferCustomData().Trim()
@@ -119,7 +119,7 @@ Module ACIClientGlobal
 
     Public Function RSABulkUpdateForCompletedBatches() As Boolean
         If Not (m_bBulkUpdateForCompletedBatches.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_bBulkUpdateForCompletedBatches = oAciConfig.RSABulkUpdateForCompletedBatches(True)
         End If
@@ -129,7 +129,7 @@ Module ACIClientGlobal
 
     Public Function RSAUpdateTransferThreshold() As Integer
         If Not (m_nUpdateTransferThreshold.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_nUpdateTransferThreshold = oAciConfig.RSAUpdateTransferThreshold(10)
         End If
@@ -139,7 +139,7 @@ Module ACIClientGlobal
 
     Public Function RSAPartitioningTransferCleanup() As Boolean
         If Not (m_bPartitioningTransferCleanup.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_bPartitioningTransferCleanup = oAciConfig.RSAPartitioningTransferCleanup(True)
         End If
@@ -149,7 +149,7 @@ Module ACIClientGlobal
 
     Public Function RSAMaxCleanupTransferRecords() As Integer
         If Not (m_nMaxCleanupTransferRecords.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_nMaxCleanupTransferRecords = oAciConfig.RSAMaxCleanupTransferRecords(100)
         End If
@@ -162,7 +162,7 @@ Module ACIClientGlobal
     ''' </summary>
     Public Function RSAMaxCleanupSeconds() As Long
         If Not (m_nMaxCleanupSeconds.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_nMaxCleanupSeconds = oAciConfig.RSAMaxCleanupSeconds(Integer.MaxValue)
         End If
@@ -172,7 +172,7 @@ Module ACIClientGlobal
 
     Public Function RSACheckingBatchStatusMode() As Integer
         If Not (m_nCheckingBatchStatusMode.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_nCheckingBatchStatusMode = oAciConfig.RSACheckingBatchStatusMode(1)
         End If
@@ -182,7 +182,7 @@ Module ACIClientGlobal
 
     Public Function RSANumBatchGroups() As Integer
         If Not (m_nNumBatchGroups.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             ' Used as the Mod divisor in CheckStatusForAllBatches3; a value of 0 makes that method
             ' return 0 at once.
@@ -194,7 +194,7 @@ Module ACIClientGlobal
 
     Public Function RSACopyClassFilesToLocal() As Boolean
         If Not (m_bCopyClassFilesToLocal.HasValue) Then
-            Dim oAciConfig As New ACConfiguration.ACConfig
+            Dim oAciConfig As New ACConfig
             oAciConfig.Init("", "")
             m_bCopyClassFilesToLocal = oAciConfig.RSACopyClassFilesToLocal(False)
         End If

@@ -29,7 +29,7 @@ Friend Class ACIClientSettings
 
     Dim m_oUrl As URL
 
-    Dim m_oRSAStations As Collection
+    Dim m_oRSAStations As Microsoft.VisualBasic.Collection
 
     Dim m_strStationID As String
 
@@ -119,7 +119,7 @@ Friend Class ACIClientSettings
 
                 Dim oSetFolder As New Folder
                 Dim oSemaphore As New KdoSemaphoreFile
-                Dim oXmlDoc As New Galtarix.MsXml.Interop.DOMDocument
+                Dim oXmlDoc As New Galtarix.MsXml.Interop.DOMDocumentClass
                 Using oAutoDispose As New RENLETEC.Interop.ComDisposer(oXmlDoc)
                     If oRFS.FileExists(strFileName, False) = True Then
                         'Retrieve Settings
@@ -128,7 +128,7 @@ Friend Class ACIClientSettings
                         ' the settings file.
                         oSetFolder.PopDir()
                         oSemaphore.Owner = m_strStationID
-                        oSemaphore(True) = oSetFolder.Path & SEMAPHORE_NAME
+                        oSemaphore.File(True) = oSetFolder.Path & SEMAPHORE_NAME
                         ' Passes a count of 10 and a delay of 1000 so other holders can
                         ' release it before this call fails.
                         oSemaphore.Sieze(oDb, SEMAPHORE_COUNT, SEMAPHORE_DELAY)
@@ -217,7 +217,7 @@ Friend Class ACIClientSettings
 
         ' Replaces any earlier list. A repeated StationID raises on Add because it is also the
         ' key, and a RSAStation without StationID fails in getNamedItem(...).text.
-        m_oRSAStations = New Collection
+        m_oRSAStations = New Microsoft.VisualBasic.Collection
         If Not oXmlRSAStations Is Nothing Then
             For Each i In oXmlRSAStations
                 With i
@@ -255,7 +255,7 @@ Friend Class ACIClientSettings
         End Try
     End Sub
 
-    Private Function in_Collection(ByRef oColl As Collection, ByRef strKey As String) As Boolean
+    Private Function in_Collection(ByRef oColl As Microsoft.VisualBasic.Collection, ByRef strKey As String) As Boolean
         in_Collection = oColl.Contains(strKey)
     End Function
 
@@ -311,7 +311,7 @@ Friend Class ACIClientSettings
             Dim i As Integer
 
             If m_oRSAStations Is Nothing Then
-                m_oRSAStations = New Collection
+                m_oRSAStations = New Microsoft.VisualBasic.Collection
             End If
 
             ' The same ID twice raises on the key and is logged. Every station in the list,

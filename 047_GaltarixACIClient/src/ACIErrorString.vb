@@ -81,12 +81,12 @@ Friend Module ACIErrorString
     End Function
 
     Public Sub LogError(ByVal lErrCode1 As Integer, _
-                  ByVal lErrCode2 As Integer, _
-                  ByVal lErrCode3 As Integer, _
-                  ByVal strSource As String, _
-                  ByVal lLineNum As Integer, _
-                  ByVal strDesc As String, _
-                  ByVal bRaise As Boolean)
+                  Optional ByVal lErrCode2 As Integer = 0, _
+                  Optional ByVal lErrCode3 As Integer = 0, _
+                  Optional ByVal strSource As String = "", _
+                  Optional ByVal lLineNum As Integer = 0, _
+                  Optional ByVal strDesc As String = "", _
+                  Optional ByVal bRaise As Boolean = False)
 
         Dim bInitializeLogin As Boolean
         Dim oFVI As FileVersionInfo
@@ -129,12 +129,12 @@ Friend Module ACIErrorString
     Public Sub HandleError(ByVal ex As Exception, _
                             ByVal bDisposed As Boolean, _
                             ByVal lErrCode1 As Integer, _
-                            ByVal lErrCode2 As Integer, _
-                            ByVal lErrCode3 As Integer, _
-                            ByVal strSource As String, _
-                            ByVal lLineNum As Integer, _
-                            ByVal strDesc As String, _
-                            ByVal bRaiseError As Boolean)
+                            Optional ByVal lErrCode2 As Integer = 0, _
+                            Optional ByVal lErrCode3 As Integer = 0, _
+                            Optional ByVal strSource As String = "", _
+                            Optional ByVal lLineNum As Integer = 0, _
+                            Optional ByVal strDesc As String = "", _
+                            Optional ByVal bRaiseError As Boolean = False)
 
         Dim exExceptionType As Type
 
@@ -157,9 +157,9 @@ Friend Module ACIErrorString
                            strSource, lLineNum, strDesc, bRaiseError)
     End Sub
     Public Sub LogException(ByRef oEx As Exception,
-                            ByVal strSource As String,
-                            ByVal lLineNum As Integer, _
-                            ByVal bRaise As Boolean)
+                            Optional ByVal strSource As String = "",
+                            Optional ByVal lLineNum As Integer = 0, _
+                            Optional ByVal bRaise As Boolean = False)
         Dim lErrCode1 As Integer = 0
         ' Only a COMException supplies a code, its HRESULT. Other exceptions log code 0, so
         ' raising throws a plain Exception instead of Err.Raise.
@@ -173,7 +173,7 @@ Friend Module ACIErrorString
         End If
         LogError(lErrCode1, 0, 0, strErrSource, lLineNum, oEx.Message, bRaise)
     End Sub
-    Public Sub HandleException(ByRef oEx As Exception, ByVal bDisposed As Boolean, ByVal strSource As String, ByVal lLineNum As Integer, ByVal bRaise As Boolean)
+    Public Sub HandleException(ByRef oEx As Exception, ByVal bDisposed As Boolean, ByVal strSource As String, Optional ByVal lLineNum As Integer = 0, Optional ByVal bRaise As Boolean = False)
         Dim lErrCode1 As Integer = 0
         If TypeOf oEx Is System.Runtime.InteropServices.COMException Then
             lErrCode1 = DirectCast(oEx, System.Runtime.InteropServices.COMException).ErrorCode

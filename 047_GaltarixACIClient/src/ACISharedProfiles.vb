@@ -67,8 +67,8 @@ Friend Class ACISharedProfiles
                                       ByVal oInetClient As Galtarix.ACIS.Remote.ACINetClient) As Boolean
         Dim strProfileName As String
         Dim strSharedProfileName As String
-        Dim oWorkingFolderPath As Galtarix.ACIServer.Folder
-        Dim oSharedProfileFolderPath As Galtarix.ACIServer.Folder
+        Dim oWorkingFolderPath As Galtarix.KfxFileSys.Folder
+        Dim oSharedProfileFolderPath As Galtarix.KfxFileSys.Folder
         Dim lStatus As Integer
         Dim strErrorDesc As String
         Dim bGotProfiles As Boolean = False
@@ -80,8 +80,8 @@ Friend Class ACISharedProfiles
                 Exit Try
             End If
             oActivity.LogWrite(30034, 0, "", GetCurrentAciNetClientSiteName(oInetClient))
-            oWorkingFolderPath = New Galtarix.ACIServer.Folder
-            oSharedProfileFolderPath = New Galtarix.ACIServer.Folder
+            oWorkingFolderPath = New Galtarix.KfxFileSys.Folder
+            oSharedProfileFolderPath = New Galtarix.KfxFileSys.Folder
             oWorkingFolderPath.Path = strWorkingPathFolder
             oWorkingFolderPath.PushDir(cm_strProfileParentFolder)
             ' Remove an existing profile folder first so files from an earlier run do not mix with
@@ -145,7 +145,7 @@ Friend Class ACISharedProfiles
 
     Public Sub UpdateTransferredProfiles(ByVal strWorkingFolder As String, _
                                          ByVal oActivity As clsACIActivityLog)
-        Dim oSharedProfilesFolder As New Galtarix.ACIServer.Folder
+        Dim oSharedProfilesFolder As New Galtarix.KfxFileSys.Folder
         Try
             oSharedProfilesFolder.Path = strWorkingFolder
             oSharedProfilesFolder.PushDir(cm_strProfileParentFolder)
@@ -332,10 +332,10 @@ Friend Class ACISharedProfiles
     End Function
 
     Private Sub DeleteFolder(ByRef strPath As String)
-        Dim oFolder As Galtarix.ACIServer.Folder
+        Dim oFolder As Galtarix.KfxFileSys.Folder
         Dim lStatus As Integer
         Dim strError As String = ""
-        oFolder = New Galtarix.ACIServer.Folder
+        oFolder = New Galtarix.KfxFileSys.Folder
         oFolder.Path = strPath
         ' Cleanup failures are ignored; status and error text are discarded.
         oFolder.PruneNoThrow(lStatus, strError)
@@ -371,9 +371,9 @@ Friend Class ACISharedProfiles
         GetBaseName = ""
 
         Try
-            Dim oFolder As Galtarix.ACIServer.Folder
+            Dim oFolder As Galtarix.KfxFileSys.Folder
 
-            oFolder = New Galtarix.ACIServer.Folder
+            oFolder = New Galtarix.KfxFileSys.Folder
 
             oFolder.Path = strPath
             With oFolder

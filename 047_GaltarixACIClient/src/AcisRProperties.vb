@@ -35,12 +35,12 @@ Friend Class AcisRProperties
     ''' True once CentralControl has any stored value, including "0". A failed read looks the same
     ''' as absent settings.
     ''' </summary>
-    Public ReadOnly Property PollingSettingsPresent(ByVal oDb As IKdoLib.KdoDatabase) As Boolean
+    Public ReadOnly Property PropertiesExist(ByVal oDb As IKdoLib.KdoDatabase) As Boolean
         Get
             Dim strValue As String
 
             strValue = GetAcisRProperty(oDb, cm_strPropertyCentralControl)
-            PollingSettingsPresent = (strValue <> "")
+            PropertiesExist = (strValue <> "")
         End Get
     End Property
 
@@ -98,11 +98,11 @@ Friend Class AcisRProperties
         End Set
     End Property
 
-    Public Property RSAStations(ByVal oDb As IKdoLib.KdoDatabase) As Collection
+    Public Property RSAStations(ByVal oDb As IKdoLib.KdoDatabase) As Microsoft.VisualBasic.Collection
         Get
             RSAStations = GetAcisRPropertyCollection(oDb, cm_strPropertyRsaStation)
         End Get
-        Set(ByVal Value As Collection)
+        Set(ByVal Value As Microsoft.VisualBasic.Collection)
             SetAcisRPropertyCollection(oDb, cm_strPropertyRsaStation, Value)
         End Set
     End Property
@@ -356,8 +356,8 @@ Friend Class AcisRProperties
     ''' even if RSAStation3 exists. An empty item passed to the setter therefore cuts the list short
     ''' on the next read. On error, the items read so far are returned.
     ''' </summary>
-    Private Function GetAcisRPropertyCollection(ByRef oDb As IKdoLib.KdoDatabase, ByVal strPropertyName As String) As Collection
-        Dim oReturnCollection As New Collection
+    Private Function GetAcisRPropertyCollection(ByRef oDb As IKdoLib.KdoDatabase, ByVal strPropertyName As String) As Microsoft.VisualBasic.Collection
+        Dim oReturnCollection As New Microsoft.VisualBasic.Collection
         Dim strItem As String
         Dim i As Integer
 
@@ -382,7 +382,7 @@ Friend Class AcisRProperties
     ''' cleared afterwards. Example: an old list of 5 and a new list of 3 writes indexes 0-2 and
     ''' blanks indexes 3 and 4.
     ''' </summary>
-    Private Sub SetAcisRPropertyCollection(ByRef oDb As IKdoLib.KdoDatabase, ByVal strPropertyName As String, ByVal oPropertyValues As Collection)
+    Private Sub SetAcisRPropertyCollection(ByRef oDb As IKdoLib.KdoDatabase, ByVal strPropertyName As String, ByVal oPropertyValues As Microsoft.VisualBasic.Collection)
         Dim oItem As Object
         Dim lIndex As Integer
         Dim lOldCollCount As Integer

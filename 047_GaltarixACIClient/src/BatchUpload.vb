@@ -955,7 +955,7 @@ Public Class BatchUpload
          Dim strImageDir As String = GetImagePath() + HexBatchNumber(m_oAbsBatch.ExternalBatchID)
          ' One collection is passed to every copy step and accumulates the files copied across all
          ' six calls.
-         Dim cFilesCopied As Collection = New Collection
+         Dim cFilesCopied As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
          Dim strXMLFile As String = m_strAscentPath + "batchdb\" + m_oAbsBatch.BatchGUID & "\BatchProperties.xml"
          Dim oBatchPropertyXML As BatchPropertiesXML = New BatchPropertiesXML
          Dim bOriginalXMLFileExistAtUpload As Boolean

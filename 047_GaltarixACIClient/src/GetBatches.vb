@@ -102,7 +102,7 @@ Friend Class GetBatches
             ' URLs against it.
             m_strCurrentPrimaryURL = LCase(oNetWorkController.PrimaryURL)
 
-            Dim oTimeoutContacts As New Collection 'To keep track of timeout contacts and the first time timeout occurred.
+            Dim oTimeoutContacts As New Microsoft.VisualBasic.Collection 'To keep track of timeout contacts and the first time timeout occurred.
             Dim oSitesWithErrors As New ACIProperties ' This list maintains the list of CentralSites that has failed to connect.
             Dim oAciNetClient As ACINetClient
 
@@ -174,7 +174,7 @@ Friend Class GetBatches
 
     'This function asks every Central Site that has not answered yet for its list of batches to download.
     'The sites that answered are removed from the collection, the sites that failed are added to the error list.
-    Private Sub InitBatchesToDownloadIfNeeded(ByRef oIncompleteConnections As Collection, ByRef oCSsWithConnErrors As ACIProperties)
+    Private Sub InitBatchesToDownloadIfNeeded(ByRef oIncompleteConnections As Microsoft.VisualBasic.Collection, ByRef oCSsWithConnErrors As ACIProperties)
         Dim strCentralSiteName As String = ""
 
         ' A site is removed only when it returns a non-Nothing list. A Nothing result without

@@ -77,7 +77,7 @@ Public Class URL
 				If CInt(strPort) >= 0 And CInt(strPort) <= 65535 Then
 					m_lPort = CInt(strPort)
 				Else
-					Err.Raise(ErrorCodes.absErrorInvalidURL, "clsURL.Host Let", ACIErrorString.ReplaceString(ErrorCodes.absErrorInvalidURL, URL))
+					Err.Raise(ErrorCodes.absErrorInvalidURL, "clsURL.Host Let", ACIErrorString.ReplaceString(ErrorCodes.absErrorInvalidURL, Str))
 				End If
 			End If
 
@@ -126,7 +126,7 @@ Public Class URL
 		End Set
 	End Property
 
-	Property URL() As String
+	Property Str() As String
 		Get
 			Dim strURL As String
 
@@ -142,7 +142,7 @@ Public Class URL
 				End If
 				strURL = strURL & Me.Path
 			End If
-			URL = strURL
+			Str = strURL
 		End Get
 		Set(ByVal strInput As String)
 			Dim lIndex As Integer
@@ -179,7 +179,7 @@ Public Class URL
 				End If
 
 				Using objLog As New KDBLog
-					objLog.ReturnValue = Me.URL
+					objLog.ReturnValue = Me.Str
 				End Using
 
 			Catch ex As Exception

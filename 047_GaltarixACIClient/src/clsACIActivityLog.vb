@@ -76,15 +76,15 @@ Public Class clsACIActivityLog
     Sub New()
 
         Dim nMaxLogFileSize As Int32
-        Dim oConfig As New Galtarix.ACIServer.ACConfig
+        Dim oConfig As New ACConfig
         'Service Pack 2 UNI-407 
         oConfig.Init()
         nMaxLogFileSize = oConfig.MaxLogFileSize
         m_oUserLogger = New Logger
 
         ' The base paths are joined to "Logs\" directly, so they must end with a backslash.
-        m_oUserLogger.LogFilePath = Galtarix.ACIServer.Registry.GetAscentDefaultPath + "Logs\"
-        m_oUserLogger.LogFileAltPath = Galtarix.ACIServer.Registry.GetAscentLocalPath + "Logs\"
+        m_oUserLogger.LogFilePath = Registry.GetAscentDefaultPath + "Logs\"
+        m_oUserLogger.LogFileAltPath = Registry.GetAscentLocalPath + "Logs\"
         m_oUserLogger.MaxLogFileSize = nMaxLogFileSize
         'CHC-COMP
         m_strStationID = Galtarix.RENLETEC.Configuration.AscentInfo.StationID

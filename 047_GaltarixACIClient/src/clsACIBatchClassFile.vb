@@ -11,8 +11,8 @@ Friend Class clsACIBatchClassFile
     Private m_nVersionMajor As Integer
     Private m_nVersionMinor As Integer
 
-    Private m_oClasses As Collection
-    Private m_oAddnlFiles As Collection
+    Private m_oClasses As Microsoft.VisualBasic.Collection
+    Private m_oAddnlFiles As Microsoft.VisualBasic.Collection
 
 
     ''' <summary>
@@ -46,20 +46,20 @@ Friend Class clsACIBatchClassFile
     End Property
 
 
-    Public Property AdditionalFiles() As Collection
+    Public Property AdditionalFiles() As Microsoft.VisualBasic.Collection
         Get
             AdditionalFiles = m_oAddnlFiles
         End Get
-        Set(ByVal value As Collection)
+        Set(ByVal value As Microsoft.VisualBasic.Collection)
             m_oAddnlFiles = value
         End Set
     End Property
 
-    Public Property BatchClasses() As Collection
+    Public Property BatchClasses() As Microsoft.VisualBasic.Collection
         Get
             BatchClasses = m_oClasses
         End Get
-        Set(ByVal value As Collection)
+        Set(ByVal value As Microsoft.VisualBasic.Collection)
             m_oClasses = value
         End Set
     End Property
@@ -68,7 +68,7 @@ Friend Class clsACIBatchClassFile
     Public Sub ReadSettings(ByVal strFilename As String)
 
         Try
-            Dim oDoc As MSXML.Interop.DOMDocument = New MSXML.Interop.DOMDocument
+            Dim oDoc As MSXML.Interop.DOMDocument = New MSXML.Interop.DOMDocumentClass
             oDoc.load(strFilename)
             ' A failed load leaves the document without children. The parse error code, reason and
             ' line number are then raised.
@@ -107,7 +107,7 @@ Friend Class clsACIBatchClassFile
         ' old file survives, so the saved content comes only from the fields of this object.
         oFilesystem.WriteFile(strFilename, strDefault)
 
-        Dim oDoc As New MSXML.Interop.DOMDocument
+        Dim oDoc As MSXML.Interop.DOMDocument = New MSXML.Interop.DOMDocumentClass
 
         Using oDispose As ComDisposer = New ComDisposer(oDoc)
 
@@ -215,7 +215,7 @@ Friend Class clsACIBatchClassFile
 
     Private Sub parse_Classes(ByVal oXmlClasses As MSXML.Interop.IXMLDOMNodeList)
 
-        m_oClasses = New Collection
+        m_oClasses = New Microsoft.VisualBasic.Collection
         Dim oElement As MSXML.Interop.IXMLDOMElement
         Dim oBclassXml As clsBatchClassXml
 
@@ -246,10 +246,10 @@ Friend Class clsACIBatchClassFile
 
     End Sub
 
-    Private Function parse_Files(ByVal oXmlFiles As MSXML.Interop.IXMLDOMNodeList) As Collection
+    Private Function parse_Files(ByVal oXmlFiles As MSXML.Interop.IXMLDOMNodeList) As Microsoft.VisualBasic.Collection
 
         Dim oElement As MSXML.Interop.IXMLDOMElement
-        Dim oFileList As New Collection
+        Dim oFileList As New Microsoft.VisualBasic.Collection
         Dim oAscentFile As clsAscentFile
         For Each oElement In oXmlFiles
             Select Case oElement.tagName

@@ -134,7 +134,7 @@ Public Class clsACIBatches
                                 ByVal oKdoDbACSystem As Galtarix.IKdoLib.KdoDatabase, _
                                 ByVal oActivity As clsACIActivityLog, _
                                 ByVal oNetWorkController As Galtarix.ACIS.Remote.ACINetClientController, _
-                                ByVal oAbsBatchInfoCheckStatusCol As Collection, _
+                                ByVal oAbsBatchInfoCheckStatusCol As Microsoft.VisualBasic.Collection, _
                                 Optional ByVal bDialogsVisible As Boolean = True) As Boolean
 
 
@@ -514,7 +514,7 @@ Public Class clsACIBatches
     Public Function CheckStatusForAllBatches(ByVal oOpsSession As Galtarix.AbsDB.AbsOpsSession, _
                                             ByVal oActivityLog As clsACIActivityLog, _
                                             ByVal oNetWorkController As Galtarix.ACIS.Remote.ACINetClientController, _
-                                            ByVal oAbsBatchInfoCheckStatusCol As Collection, _
+                                            ByVal oAbsBatchInfoCheckStatusCol As Microsoft.VisualBasic.Collection, _
                                             ByVal oKdoDb As Galtarix.IKdoLib.KdoDatabase, _
                                             Optional ByVal bApplyRSATaskLimit As Boolean = True) As Integer
 
@@ -648,7 +648,7 @@ Public Class clsACIBatches
                     ByVal oOpsSession As Galtarix.AbsDB.AbsOpsSession, _
                     ByVal oActivityLog As clsACIActivityLog, _
                     ByVal oNetWorkController As Galtarix.ACIS.Remote.ACINetClientController, _
-                    ByVal oAbsBatchInfoCheckStatusCol As Collection, _
+                    ByVal oAbsBatchInfoCheckStatusCol As Microsoft.VisualBasic.Collection, _
                     ByVal oKdoDb As Galtarix.IKdoLib.KdoDatabase, _
                     Optional ByVal bApplyRSATaskLimit As Boolean = True
                     ) As Integer

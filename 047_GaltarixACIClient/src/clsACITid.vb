@@ -46,6 +46,8 @@ Friend Class clsACITid
         SharedScanProfile
         StatsAdminAudit
         DownloadFiles
+        giTRANS_BATCHXML = Batch
+        giTRANS_BATCHCLASS = BatchClass
     End Enum
 
 
@@ -282,7 +284,7 @@ Friend Class clsACITid
     ''' Only BatchComplete changes. For a Batch row this flag alone decides whether GetCompletedTIDs
     ''' returns it.
     ''' </summary>
-    Public Sub SetBatchCompleted(strTID As String, bBatchCompleted As Boolean)
+    Public Sub SetBatchCompleted(strTID As String, Optional bBatchCompleted As Boolean = True)
         Try
             Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
             Dim oKDC As IKdoLib.KdoCommand = oKDB.GetNewCommand("#", 10)
@@ -322,7 +324,7 @@ Friend Class clsACITid
     ''' <param name="oTIDs">TID collection</param>
     ''' <param name="bBatchCompleted">Value of batch completed flag</param>
     ''' <remarks></remarks>
-    Public Sub SetBatchCompleted(oTIDs As ICollection, bBatchCompleted As Boolean)
+    Public Sub SetBatchCompleted(oTIDs As ICollection, Optional bBatchCompleted As Boolean = True)
         Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
 
         Try
@@ -578,7 +580,7 @@ Friend Class clsACITid
     ''' Incomplete here means a Stats row with Uploaded = 0. Returns Nothing on error, so callers
     ''' must check before iterating.
     ''' </summary>
-    Public Function GetIncompleteModuleLaunchStatsTIDs() As Collection
+    Public Function GetIncompleteModuleLaunchStatsTIDs() As Microsoft.VisualBasic.Collection
         Try
             Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
             Dim oKDC As IKdoLib.KdoCommand = oKDB.GetNewCommand("#", 10)
@@ -610,7 +612,7 @@ Friend Class clsACITid
     ''' <summary>
     ''' Incomplete here means a StatsAdminAudit row with Uploaded = 0. Returns Nothing on error.
     ''' </summary>
-    Public Function GetIncompleteStatsAdminAuditTIDs() As Collection
+    Public Function GetIncompleteStatsAdminAuditTIDs() As Microsoft.VisualBasic.Collection
         Try
             Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
             Dim oKDC As IKdoLib.KdoCommand = oKDB.GetNewCommand("#", 10)
@@ -642,7 +644,7 @@ Friend Class clsACITid
     ''' <summary>
     ''' Incomplete here means a DeleteBatchStats row with Uploaded = 0. Returns Nothing on error.
     ''' </summary>
-    Public Function GetIncompleteDeletedBatchStatsTIDs() As Collection
+    Public Function GetIncompleteDeletedBatchStatsTIDs() As Microsoft.VisualBasic.Collection
         Try
             Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
             Dim oKDC As IKdoLib.KdoCommand = oKDB.GetNewCommand("#", 10)
@@ -676,7 +678,7 @@ Friend Class clsACITid
     ''' bExported and that belong to the given central site. Any TID already present as a BatchGUID
     ''' in BatchCatalog is skipped. Returns Nothing on error.
     ''' </summary>
-    Public Function GetRemoteSiteBatches(strCentralSiteGUID As String, bExported As Boolean) As Collection
+    Public Function GetRemoteSiteBatches(strCentralSiteGUID As String, bExported As Boolean) As Microsoft.VisualBasic.Collection
         Try
             ' Get batches that need to be uploaded, but exclude those that are
             ' already in the BatchCatalog table.
@@ -852,7 +854,7 @@ Friend Class clsACITid
     ''' Returns every SharedScanProfile row regardless of upload state. On error an empty collection
     ''' is returned and nothing is logged, unlike the other lookups.
     ''' </summary>
-    Public Function GetSharedScanProfileTid() As Collection
+    Public Function GetSharedScanProfileTid() As Microsoft.VisualBasic.Collection
 
         Try
 
@@ -864,7 +866,7 @@ Friend Class clsACITid
             End Using
 
         Catch ex As Exception
-            GetSharedScanProfileTid = New Collection
+            GetSharedScanProfileTid = New Microsoft.VisualBasic.Collection
         End Try
 
     End Function
@@ -903,9 +905,9 @@ Friend Class clsACITid
     ''' afterwards. The result is a one-based Visual Basic Collection; on error it holds the values
     ''' read so far.
     ''' </summary>
-    Private Function createCollectionOfValues(ByVal oRS As IKdoLib.KdoRecordset, strFieldValue As String) As Collection
+    Private Function createCollectionOfValues(ByVal oRS As IKdoLib.KdoRecordset, strFieldValue As String) As Microsoft.VisualBasic.Collection
 
-        Dim coll = New Collection()
+        Dim coll = New Microsoft.VisualBasic.Collection()
 
         Try
 

@@ -87,7 +87,7 @@ Friend Class clsACITracking
 
             ' Batches from the first query are sent action 13 and those from the second action 9.
             ' Any result other than geError marks the TID uploaded and completed.
-            Dim oCollection As Collection = m_oTID.GetRemoteSiteBatches(oInetClient.CentralSiteGUID, True)
+            Dim oCollection As Microsoft.VisualBasic.Collection = m_oTID.GetRemoteSiteBatches(oInetClient.CentralSiteGUID, True)
             For Each strTID As String In oCollection
                 If oInetClient.Action(13, strTID, 5, False) <> Galtarix.ACIS.ACISInterface.ACITransferStatusEnum.geError Then
                     m_oTID.SetTidUploadedAndCompleted(strTID, True, True)
@@ -481,7 +481,7 @@ Friend Class clsACITracking
 		End Using
 	End Function
 
-	Private Function ProcessIncompleteStats(oInetClient As Remote.ACINetClient, oColStatsTID As Collection, eStatsType As StatsTypeEnum, bDlgVisible As Boolean) As Boolean
+	Private Function ProcessIncompleteStats(oInetClient As Remote.ACINetClient, oColStatsTID As Microsoft.VisualBasic.Collection, eStatsType As StatsTypeEnum, bDlgVisible As Boolean) As Boolean
 		' strUploadSourceFolder points to temp folder, need to be removed if it exists
 		Dim strStatsGUID As String
 		Dim strUploadSourceFolder As String = ""
@@ -584,7 +584,7 @@ Friend Class clsACITracking
 	Private Sub XMLExport(eStatsType As StatsTypeEnum, strTID As String, strPath As String)
 		Try
 			m_oActivityLog.StatusWrite(30013)
-			Dim oFolder As New Galtarix.ACIServer.Folder
+			Dim oFolder As New Galtarix.KfxFileSys.Folder
 			oFolder.Path = strPath
 			oFolder.CreatePath()
 
@@ -700,7 +700,7 @@ Friend Class clsACITracking
                     ' keyed by TID.
                     If nTransferType = 1 Then
 
-                        tempCMD = KdoStats.GetNewCommand(Command:="#", CommandType:=CommandType.comSQL)
+                        tempCMD = KdoStats.GetNewCommand("#", CommandType.comSQL)
                         'Delete module launch transfer information
                         Using cmdDeleteRemoteSiteStats = New ComDisposer(tempCMD)
                             Dim SQLdeleteStmt As String
@@ -712,7 +712,7 @@ Friend Class clsACITracking
                         End Using
 
                     ElseIf nTransferType = clsACITid.TransferType.StatsAdminAudit Then
-                        tempCMD = KdoStats.GetNewCommand(Command:="#", CommandType:=CommandType.comSQL)
+                        tempCMD = KdoStats.GetNewCommand("#", CommandType.comSQL)
                         'Delete administrative audit transfer information
                         Using cmdDeleteRemoteSiteStats = New ComDisposer(tempCMD)
                             Dim SQLdeleteStmt As String
@@ -904,7 +904,7 @@ Friend Class clsACITracking
         Dim nErrID As Integer
         Dim strErrMsg As String = ""
 
-        Dim oFolder As New Galtarix.ACIServer.Folder
+        Dim oFolder As New Galtarix.KfxFileSys.Folder
         oFolder.Path = strPath
         ' Pruning errors are collected and discarded, so a missing or locked folder never stops
         ' the caller.

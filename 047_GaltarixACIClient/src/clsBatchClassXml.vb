@@ -12,7 +12,7 @@ Friend Class clsBatchClassXml
     ''' Each instance creates its own empty Collection, so files added for one batch definition
     ''' never show in another. Items are held as Object and indexed from 1.
     ''' </summary>
-    Private m_oAscentFiles As New Collection
+    Private m_oAscentFiles As New Microsoft.VisualBasic.Collection
     Private m_bNeedsUpdate As Boolean
     Private m_bAdminDataChanged As Boolean
     Private m_bBatchClassChanged As Boolean
@@ -46,12 +46,12 @@ Friend Class clsBatchClassXml
         End Set
     End Property
 
-    Public Property AscentFiles() As Collection
+    Public Property AscentFiles() As Microsoft.VisualBasic.Collection
 
         Get
             Return m_oAscentFiles
         End Get
-        Set(ByVal Value As Collection)
+        Set(ByVal Value As Microsoft.VisualBasic.Collection)
             ' This keeps the caller's Collection rather than a copy, so later changes on either
             ' side show in both.
             m_oAscentFiles = Value

@@ -264,13 +264,13 @@ Public Class clsPollingSettings
 
                 oKdoCommand = oDb.GetNewCommand(SP_GET_ACIS_R_POLLING, _
                                                 Galtarix.IKdoLib.CommandType.CMD_TYPE_STORED_PROC)
-                Using oCommand As KcCommand = New KcCommand(direct_New:=oKdoCommand)
+                Using oCommand As KcCommand = New KcCommand(oKdoCommand)
                     ' Add the parameters
-                    Using oStationIDParm As KcParameter = New KcParameter(direct_New:= _
+                    Using oStationIDParm As KcParameter = New KcParameter(
                                                                 oKdoCommand.AddParameter( _
                                                                 POLL_STATION_ID, strStationID, POLL_STATION_ID_LENGTH))
                         Dim oKdoRS As KdoRecordset = oKdoCommand.OpenRecordset
-                        Using oRS As KcRecordset = New KcRecordset(direct_New:=oKdoRS)
+                        Using oRS As KcRecordset = New KcRecordset(oKdoRS)
                             If Not (oKdoRS.EOF) Then
                                 ' Set polling parameters for an existing ACIS_R or the entire system for
                                 ' central control
@@ -285,12 +285,12 @@ Public Class clsPollingSettings
                                                 Galtarix.IKdoLib.CommandType.CMD_TYPE_STORED_PROC)
                 ' Same procedure and parameter as above. This pass reads only the interactive
                 ' interval, which loadPollingSettings does not read.
-                Using oCommand As KcCommand = New KcCommand(direct_New:=oKdoCommand)
+                Using oCommand As KcCommand = New KcCommand(oKdoCommand)
                     oKdoCommand.AddParameter( _
                                                                POLL_STATION_ID, strStationID, POLL_STATION_ID_LENGTH)
 
                     Dim oKdoIntervalRS As KdoRecordset = oKdoCommand.OpenRecordset
-                    Using oRS As KcRecordset = New KcRecordset(direct_New:=oKdoIntervalRS)
+                    Using oRS As KcRecordset = New KcRecordset(oKdoIntervalRS)
                         If Not (oKdoIntervalRS.EOF) Then
                             InteractivePollingInterval = CLng(oKdoIntervalRS.FieldValueLong(POLL_INTERACTIVE_POLL_INTERVAL))
                         End If
@@ -320,18 +320,18 @@ Public Class clsPollingSettings
             Dim oKdoCommand As KdoCommand = oDb.GetNewCommand( _
                                                         SP_SET_ACIS_R_POLLING, _
                                                         Galtarix.IKdoLib.CommandType.CMD_TYPE_STORED_PROC)
-            Using oCommand As KcCommand = New KcCommand(direct_New:=oKdoCommand)
+            Using oCommand As KcCommand = New KcCommand(oKdoCommand)
                 ' Add the parameters
-                Using oStationIDParm As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_STATION_ID, strStationID, POLL_STATION_ID_LENGTH))
-                    Using oRSAPollingParm As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_RSA_POLLING_START, CDate(RSAPollingStart), 0))
-                        Using oRSAPollingInterval As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_RSA_POLLING_INTERVAL, RSAPollingInterval, 0))
-                            Using oRSARetryInterval As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_RSA_RETRY_INTERVAL, RSARetryInterval, 0))
-                                Using oRSARetryMax As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_RSA_RETRY_MAX, RSARetryMax, 0))
-                                    Using oRSAStatusPollingInterval As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_RSA_STATUS_POLL_INTERVAL, RSAStatusPollingInterval, 0))
-                                        Using oInteractivePollingInterval As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_INTERACTIVE_POLL_INTERVAL, InteractivePollingInterval, 0))
+                Using oStationIDParm As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_STATION_ID, strStationID, POLL_STATION_ID_LENGTH))
+                    Using oRSAPollingParm As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_POLLING_START, CDate(RSAPollingStart), 0))
+                        Using oRSAPollingInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_POLLING_INTERVAL, RSAPollingInterval, 0))
+                            Using oRSARetryInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_RETRY_INTERVAL, RSARetryInterval, 0))
+                                Using oRSARetryMax As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_RETRY_MAX, RSARetryMax, 0))
+                                    Using oRSAStatusPollingInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_STATUS_POLL_INTERVAL, RSAStatusPollingInterval, 0))
+                                        Using oInteractivePollingInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_INTERACTIVE_POLL_INTERVAL, InteractivePollingInterval, 0))
                                             ' Convert.ToInt32 turns True into 1. CInt would give
                                             ' -1.
-                                            Using oStartTimeDisabled As KcParameter = New KcParameter(direct_New:=oKdoCommand.AddParameter(POLL_START_TIME_DISABLED, Convert.ToInt32(StartTimeDisabled), 0))
+                                            Using oStartTimeDisabled As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_START_TIME_DISABLED, Convert.ToInt32(StartTimeDisabled), 0))
                                                 oKdoCommand.Execute(False)
                                             End Using
                                         End Using

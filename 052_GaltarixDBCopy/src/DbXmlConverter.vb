@@ -243,6 +243,7 @@ Public Class DbXmlConverter
         KfxAcHtmlDoc = 2
         KfxAcNone = 3
         kfxAcXmlDataDefTypeAcisServer = KfxAcXmlSchema
+        comCentralSiteDataDef = KfxAcXmlSchema
     End Enum
 
     ' ********** Member Functions **********

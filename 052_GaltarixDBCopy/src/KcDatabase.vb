@@ -345,7 +345,7 @@ Public Class KcDatabase
     ''' The returned semaphore is the raw library object and is not released when this wrapper is
     ''' disposed.
     ''' </summary>
-    Public Function GetSemaphore(ByVal eType As IKdoLib.SemaphoreType, ByVal varID As Object) As IKdoLib.KdoSemaphore Implements IKdoLib.IKdoDatabase.GetSemaphore
+    Public Function GetSemaphore(ByVal eType As IKdoLib.SemaphoreType, Optional ByVal varID As Object = Nothing) As IKdoLib.KdoSemaphore Implements IKdoLib.IKdoDatabase.GetSemaphore
         GetSemaphore = m_oKdoDatabase.GetSemaphore(eType, varID)
     End Function
 

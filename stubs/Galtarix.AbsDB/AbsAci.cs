@@ -24,7 +24,17 @@ namespace Galtarix.AbsDB
         absError = eError,
         Completed = eCompleted,
         Reserved = eReserved,
-        absExport = 16
+        absExport = 16,
+        // Waiting at a central site, as the remote site's status check looks for them.
+        absBS_WAITING_RECO = eInProgress2,
+        absBS_WAITING_VERIFY = 1024,
+        absBS_WAITING_UI_RENAME = 2048
+    }
+
+    public enum absSortProbablyInUse
+    {
+        absNOT_IN_USE = 0,
+        absIN_USE = 1
     }
 
     /// <summary>The modules (processes) a batch goes through.</summary>

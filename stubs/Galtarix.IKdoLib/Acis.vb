@@ -47,3 +47,8 @@ Partial Public Class KdoSemaphoreClass
         End Get
     End Property
 End Class
+
+''' <summary>Lengths of command parameters by type.</summary>
+Public Enum Constants
+    comInteger = 4
+End Enum

@@ -48,7 +48,7 @@ Public Interface IKdoDatabase
     Function GetNewCommand(ByVal pszCommand As String, Optional ByVal eType As CommandType = 0) As KdoCommand
     Function GetNextSharedAutoNumber(ByVal eType As AutoNumberType) As Integer
     Function GetSchemaDump() As Object
-    Function GetSemaphore(ByVal eType As SemaphoreType, ByVal varID As Object) As KdoSemaphore
+    Function GetSemaphore(ByVal eType As SemaphoreType, Optional ByVal varID As Object = Nothing) As KdoSemaphore
     Sub ImportAcisXml(ByVal bstrFilename As String, ByVal bstrNewID As String, ByVal eType As KdoAcisXmlType, Optional ByVal bstrBatchDefGUID As String = "")
     Function IncrementNextSharedAutoNumber(ByVal eType As AutoNumberType, ByVal lIncrementBy As Integer) As Integer
     Sub InitDefaultValues()

@@ -277,7 +277,7 @@ Public Class KdoDatabaseClass
 #End Region
 
 #Region "Semaphores and auto numbers"
-    Public Function GetSemaphore(ByVal eType As SemaphoreType, ByVal varID As Object) As KdoSemaphore Implements IKdoDatabase.GetSemaphore
+    Public Function GetSemaphore(ByVal eType As SemaphoreType, Optional ByVal varID As Object = Nothing) As KdoSemaphore Implements IKdoDatabase.GetSemaphore
         Dim oSemaphore As New KdoSemaphoreClass()
         oSemaphore.Create(Me, eType, varID, "")
         Return oSemaphore

@@ -47,6 +47,58 @@ namespace Galtarix.KfxFileSys
             return true;
         }
 
+        /// <summary>Whether the path names an existing folder; lStatus 0 when it does, else an error with its text.</summary>
+        public bool IsValidNoThrow(ref int lStatus, ref string strErrorDesc)
+        {
+            lStatus = Directory.Exists(m_strPath) ? 0 : 76;
+            strErrorDesc = lStatus == 0 ? "" : "Path not found: " + m_strPath;
+            return lStatus == 0;
+        }
+
+        /// <summary>Makes the folder and any missing parents (bForce: also when the path names no folder yet).</summary>
+        public void CreatePath(bool bForce = false)
+        {
+            Directory.CreateDirectory(m_strPath);
+        }
+
+        /// <summary>Deletes the folder with everything in it; a folder that is not there is nothing to delete.</summary>
+        public void Prune(bool bForce = false)
+        {
+            if (Directory.Exists(m_strPath))
+                Directory.Delete(m_strPath, true);
+        }
+
+        /// <summary>Prune that reports a failure in lStatus/strError instead of raising it.</summary>
+        public void PruneNoThrow(ref int lStatus, ref string strError)
+        {
+            try { Prune(); lStatus = 0; strError = ""; }
+            catch (System.Exception ex) { lStatus = ex.HResult; strError = ex.Message; }
+        }
+
+        public void PruneNoThrow()
+        {
+            int lStatus = 0; string strError = "";
+            PruneNoThrow(ref lStatus, ref strError);
+        }
+
+        /// <summary>Copies the folder with everything in it to strDestination.</summary>
+        public void Copy(string strDestination)
+        {
+            string strSource = m_strPath.TrimEnd('\\', '/');
+            foreach (string strDir in Directory.GetDirectories(strSource, "*", SearchOption.AllDirectories))
+                Directory.CreateDirectory(System.IO.Path.Combine(strDestination, strDir.Substring(strSource.Length + 1)));
+            Directory.CreateDirectory(strDestination);
+            foreach (string strFile in Directory.GetFiles(strSource, "*", SearchOption.AllDirectories))
+                File.Copy(strFile, System.IO.Path.Combine(strDestination, strFile.Substring(strSource.Length + 1)), true);
+        }
+
+        /// <summary>strPath relative to this folder.</summary>
+        public string GetRelativePath(string strPath)
+        {
+            string strBase = m_strPath.TrimEnd('\\', '/');
+            return strPath.StartsWith(strBase, System.StringComparison.OrdinalIgnoreCase) ? strPath.Substring(strBase.Length).TrimStart('\\', '/') : strPath;
+        }
+
         /// <summary>The kind of drive of the path (0 unknown, 1 no root folder, 3 fixed).</summary>
         public int DriveType
         {

@@ -40,9 +40,16 @@ namespace Galtarix.MSXML.Interop
         IXMLDOMNamedNodeMap attributes { get; }
         IXMLDOMNodeList childNodes { get; }
         bool hasChildNodes { get; }
+        IXMLDOMNode nextSibling { get; }
         IXMLDOMNode appendChild(IXMLDOMNode newChild);
         IXMLDOMNodeList selectNodes(string queryString);
         IXMLDOMNode selectSingleNode(string queryString);
+    }
+
+    public interface IXMLDOMAttribute : IXMLDOMNode
+    {
+        string name { get; }
+        object value { get; set; }
     }
 
     public interface IXMLDOMElement : IXMLDOMNode
@@ -67,10 +74,12 @@ namespace Galtarix.MSXML.Interop
         bool loadXML(string bstrXML);
         void save(object destination);
         string xml { get; }
+        IXMLDOMNodeList getElementsByTagName(string tagName);
+        IXMLDOMNode firstChild { get; }
     }
 
     /// <summary>A node of the document, over the System.Xml node it stands for.</summary>
-    public class XMLDOMNode : IXMLDOMElement
+    public class XMLDOMNode : IXMLDOMElement, IXMLDOMAttribute
     {
         internal readonly XmlNode Node;
 
@@ -84,10 +93,14 @@ namespace Galtarix.MSXML.Interop
         public IXMLDOMNamedNodeMap attributes => Node.Attributes == null ? null : new XMLDOMNamedNodeMap(Node.Attributes);
         public IXMLDOMNodeList childNodes => new XMLDOMNodeList(Node.ChildNodes);
         public bool hasChildNodes => Node.HasChildNodes;
+        public IXMLDOMNode nextSibling => Wrap(Node.NextSibling);
         public IXMLDOMNode appendChild(IXMLDOMNode newChild) { Node.AppendChild(((XMLDOMNode)newChild).Node); return newChild; }
         public IXMLDOMNodeList selectNodes(string queryString) => new XMLDOMNodeList(Node.SelectNodes(queryString));
         public IXMLDOMNode selectSingleNode(string queryString) => Wrap(Node.SelectSingleNode(queryString));
         public string tagName => Node.Name;
+        public string name => Node.Name;
+        public object value { get => Node.Value; set => Node.Value = Convert.ToString(value); }
+        public IXMLDOMNode firstChild => Wrap(Node.FirstChild);
         public object getAttribute(string name) => ((XmlElement)Node).HasAttribute(name) ? ((XmlElement)Node).GetAttribute(name) : null;
         public void setAttribute(string name, object value) => ((XmlElement)Node).SetAttribute(name, Convert.ToString(value));
     }
@@ -135,6 +148,7 @@ namespace Galtarix.MSXML.Interop
         public IXMLDOMParseError parseError => m_oParseError;
         public IXMLDOMElement documentElement => (IXMLDOMElement)Wrap(Document.DocumentElement);
         public string xml => Document.OuterXml;
+        public IXMLDOMNodeList getElementsByTagName(string tagName) => new XMLDOMNodeList(Document.GetElementsByTagName(tagName));
 
         public IXMLDOMNode createNode(object type, string name, string namespaceURI) =>
             Wrap(Document.CreateNode((XmlNodeType)Convert.ToInt32(type), name, namespaceURI));
