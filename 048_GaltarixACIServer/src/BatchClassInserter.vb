@@ -208,8 +208,10 @@ Friend Class BatchClassInserter
         Catch ex As Exception
             ' An ID of 0 means the copy produced no batch class, so there is nothing to
             ' remove.
+            ' The removal's own handler resets Err, so the failure's number, line and text are kept first.
+            Dim lErrNumber As Integer = Err.Number, lErl As Integer = Erl(), strErrDescription As String = Err.Description
             If lBatchClassId > 0 Then RemoveBatchClass(lBatchClassId)
-            LogAndReRaiseError("ImportOldBatchClassToOriginalSite", Err.Number, Erl(), Err.Description)
+            LogAndReRaiseError("ImportOldBatchClassToOriginalSite", lErrNumber, lErl, strErrDescription)
         Finally
             ReleaseKdoObject(m_oAdminDB)
         End Try
@@ -274,8 +276,10 @@ Friend Class BatchClassInserter
         Catch ex As Exception
             ' Removes the partly imported batch class so a failed import leaves no rows or
             ' .PUB folder.
+            ' The removal's own handler resets Err, so the failure's number, line and text are kept first.
+            Dim lErrNumber As Integer = Err.Number, lErl As Integer = Erl(), strErrDescription As String = Err.Description
             If lBatchClassId > 0 Then RemoveBatchClass(lBatchClassId)
-            LogAndReRaiseError("ImportWithDBCopy", Err.Number, Erl(), Err.Description)
+            LogAndReRaiseError("ImportWithDBCopy", lErrNumber, lErl, strErrDescription)
         Finally
 450:            ReleaseKdoObject(m_oAdminDB)
             ' Releases the source database only if this class opened it.

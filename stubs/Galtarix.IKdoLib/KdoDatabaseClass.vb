@@ -62,12 +62,6 @@ Public Class KdoDatabaseClass
         Open()
     End Sub
 
-    ''' <summary>Opens a database file of the XML engine that exists already.</summary>
-    Public Sub OpenXmlFile(ByVal bstrFilename As String) Implements IKdoDatabase.OpenXmlFile
-        OpenFile(bstrFilename, False)
-        m_strName = bstrFilename
-    End Sub
-
     ''' <summary>Creates the system database from the schema data file and opens it.</summary>
     Public Sub Create() Implements IKdoDatabase.Create
         CreateEmptyDb()
@@ -500,10 +494,6 @@ Public Class KdoDatabaseClass
     ''' <summary>An existing database of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
-    End Sub
-
-    Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
-        Throw KdoEngine.NotInStandIn("OpenAdminDatabaseForOldACISInsert")
     End Sub
 
     Public Sub OpenExistingConnection(ByVal eConnectionType As Galtarix.IKfxDb.KfxConnectionTypeEnum, ByVal varConnection As Object, Optional ByVal bInTransaction As Boolean = True) Implements IKdoDatabase.OpenExistingConnection

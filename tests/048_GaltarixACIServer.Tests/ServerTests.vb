@@ -237,6 +237,34 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub ImportBatchClassXml_PublishesAnExportedBatchClass()
+        ' A batch class with one document class and a workflow agent, exported by another site's suite database.
+        AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        Dim oRemote As KdoDatabase = New KdoDatabaseClass()
+        oRemote.Create()
+        Insert(oRemote, "BatchDef", "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Orders", "BatchDefGUID", "{BC2}")
+        Insert(oRemote, "DocumentDef", "DocumentDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
+        Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
+        Using oConverter As New DbXmlConverter()
+            oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
+        End Using
+        oRemote.Close()
+        Directory.CreateDirectory(m_strUpload & "OcrDict")
+        AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
+        ' The installation's configuration, which names the image folder of the published classes.
+        Directory.CreateDirectory(Path.Combine(m_strServer, "Config"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "setup", "Config", "ACConfig.xml"), Path.Combine(m_strServer, "Config", "ACConfig.xml"))
+
+        Using oServer As New Server()
+            Dim nBatchDefID As Integer = oServer.ImportBatchClassXml(m_strUpload & "BatchClass.xml", "{BC2}")
+            Assert.Equal("", oServer.ErrorMsg)
+            Assert.NotEqual(0, nBatchDefID)
+            Assert.Equal("Order", m_oDatabase.OpenRecordset("SELECT Name FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("Name"))
+            Assert.Equal("Galtarix.Tests.AciNextModuleAgent", m_oDatabase.OpenRecordset("SELECT WorkflowAgentProgID FROM AsnWorkflowAgent WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("WorkflowAgentProgID"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DoAction_OfAnUnknownAction_ReportsTheError()
         Using oServer As New Server()
             ' The error is logged, kept in ErrorMsg and raised to the caller.
