@@ -87,12 +87,15 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal(1, m_oConnection.Execute("UPDATE BatchFilter SET BatchFilter.UserProfile = " +
             "(SELECT TOP 1 StatsAuditKey.AuditText FROM StatsAuditKey WHERE BatchFilter.FilterID = StatsAuditKey.AuditKeyID) WHERE BatchFilter.FilterID = 2", false));
         Assert.Equal("failed logon;", Rows("SELECT UserProfile FROM BatchFilter WHERE FilterID = 2"));
+        // an expression of the row's columns, as a counter is moved on
+        Assert.Equal(2, m_oConnection.Execute("UPDATE BatchFilter SET ProcessID = BatchFilter.ProcessID + FilterID, UserProfile = 'n(' + UserID + ')' WHERE FilterID > 2", false));
+        Assert.Equal("20004,n(operator);", Rows("SELECT ProcessID, UserProfile FROM BatchFilter WHERE FilterID = 4"));
         // the 11.0 upgraders: a national literal, the _ wildcard, a negative number
         Assert.Equal(1, m_oConnection.Execute("DELETE FROM BatchFilter WHERE UserID LIKE N'________-____-____-____-____________' AND ProcessID > 15000", false));
         Assert.Equal(1, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditKeyID, AuditText) VALUES(-1, 'Not set')", false));
         // INSERT ... SELECT
         Assert.Equal(2, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditText, AuditKeyID) SELECT UserID, ProcessID FROM BatchFilter WHERE UserID <> 'admin'", false));
-        Assert.Equal("-1,Not set;1,successful logon;2,failed logon;100,0f8fad5b-d9cb-469f-a165-70867728950e;20000,operator;",
+        Assert.Equal("-1,Not set;1,successful logon;2,failed logon;103,0f8fad5b-d9cb-469f-a165-70867728950e;20004,operator;",
             Rows("SELECT AuditKeyID, AuditText FROM StatsAuditKey ORDER BY AuditKeyID"));
         Assert.Equal(3, m_oConnection.Execute("DELETE FROM BatchFilter", false));
     }

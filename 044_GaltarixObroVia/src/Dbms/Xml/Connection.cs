@@ -2451,27 +2451,56 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TEqual);
 
-                    Token tokenValue = m_oScanner.LookAheadOneToken();
-                    if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
-                        String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
-                    {
-                        // SET a = b: the value of the column b of the same row, kept by its name.
-                        String strColumn = ParseQualifiedName();
-                        m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
-                    }
-                    else if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TLeftParen == tokenValue.TokenID)
-                    {
-                        // SET a = (SELECT ...): the first value the sub-select gives for the row, kept
-                        // as its text.
-                        String strInput = m_oScanner.m_oInput.InputString;
-                        int iStart = strInput.IndexOf('(', m_oScanner.m_oInput.InputIndex);
-                        int iEnd = ClosingParenthesis(strInput, iStart + 1);
-                        m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
-                        m_oScanner.m_oInput.InputIndex = iEnd + 1;
-                    }
-                    else
+                    if (bAttrPriKeyAssignExpr)
                     {
                         ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        return;
+                    }
+                    String strInput = m_oScanner.m_oInput.InputString;
+                    int iValueStart = m_oScanner.m_oInput.InputIndex;
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+                    Boolean bOneValue;
+                    try
+                    {
+                        if (Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
+                            String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                        {
+                            // SET a = b: the value of the column b of the same row, kept by its name.
+                            String strColumn = ParseQualifiedName();
+                            m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
+                        }
+                        else if (Token.TokenEnum.TLeftParen == tokenValue.TokenID &&
+                            Regex.IsMatch(strInput.Substring(iValueStart), @"^\s*\(\s*SELECT\b", RegexOptions.IgnoreCase))
+                        {
+                            // SET a = (SELECT ...): the first value the sub-select gives for the row,
+                            // kept as its text.
+                            int iStart = strInput.IndexOf('(', iValueStart);
+                            int iEnd = ClosingParenthesis(strInput, iStart + 1);
+                            m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
+                            m_oScanner.m_oInput.InputIndex = iEnd + 1;
+                        }
+                        else
+                        {
+                            ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        }
+                        Token.TokenEnum eNext = m_oScanner.LookAheadOneToken().TokenID;
+                        bOneValue = Token.TokenEnum.TComma == eNext || Token.TokenEnum.TWhere == eNext ||
+                            Token.TokenEnum.TSemicolon == eNext || Token.TokenEnum.TEOS == eNext;
+                    }
+                    catch (ObroViaException)
+                    {
+                        bOneValue = false;
+                    }
+                    if (!bOneValue)
+                    {
+                        // SET a = an expression of the row's columns, such as "NextID + 1": kept as
+                        // "=" and its text, which runs to the next comma, WHERE or the end.
+                        m_oSymbolTable.Values.RemoveRange(m_oSymbolTable.ColumnNames.Count - 1,
+                            m_oSymbolTable.Values.Count - m_oSymbolTable.ColumnNames.Count + 1);
+                        Match oEnd = Regex.Match(strInput.Substring(iValueStart), @"^(?:'(?:[^']|'')*'|\((?:'(?:[^']|'')*'|[^'()])*\)|(?!\bWHERE\b)[^',;()])*",
+                            RegexOptions.IgnoreCase);
+                        m_oSymbolTable.Values.Add("=" + oEnd.Value.Trim());
+                        m_oScanner.m_oInput.InputIndex = iValueStart + oEnd.Length;
                     }
                 }
                 /// <summary>
@@ -3794,8 +3823,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                 /// <summary>
                 /// The SET values of the row, each computed from the row as it was before: a literal
-                /// converted by FormatValue, the value of another column of the row, or the first
-                /// value of a sub-select in which the row's "table.column" stand for its values.
+                /// converted by FormatValue, the value of another column of the row, an expression
+                /// of its columns, or the first value of a sub-select in which the row's
+                /// "table.column" stand for its values.
                 /// </summary>
                 private void SetValues(DataTable dataTable, DataRow dataRow)
                 {
@@ -3811,7 +3841,23 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                         }
-                        if (strValue.StartsWith("("))
+                        if (strValue.StartsWith("="))
+                        {
+                            // An expression: computed for the row by a column of that expression,
+                            // its columns named without the table.
+                            DataColumn oExpression = new DataColumn("\u0002", dataColumn.DataType, Regex.Replace(strValue.Substring(1),
+                                @"(?<![\w\]])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.", "", RegexOptions.IgnoreCase));
+                            dataTable.Columns.Add(oExpression);
+                            try
+                            {
+                                arrValues[iIndex] = dataRow[oExpression];
+                            }
+                            finally
+                            {
+                                dataTable.Columns.Remove(oExpression);
+                            }
+                        }
+                        else if (strValue.StartsWith("("))
                         {
                             String strSubSelect = Regex.Replace(strValue.Substring(1, strValue.Length - 2),
                                 @"(?<![\w\[.])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.\[?(\w+)\]?",
