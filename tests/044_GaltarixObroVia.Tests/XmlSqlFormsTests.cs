@@ -75,6 +75,9 @@ public class XmlSqlFormsTests : IDisposable
         // as the copy tool exports the users: all columns of one table, one of them taken from another
         Assert.Equal("2,failed logon,,20000;1,successful logon,,20000;",
             Rows("SELECT DISTINCT BatchFilter.*, StatsAuditKey.AuditText AS UserID FROM BatchFilter JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID DESC"));
+        m_oConnection.Execute("DELETE FROM StatsAuditKey WHERE AuditKeyID = 2", false);
+        Assert.Equal("1,successful logon;2,;3,;4,;",
+            Rows("SELECT BatchFilter.FilterID, StatsAuditKey.AuditText FROM BatchFilter LEFT OUTER JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID"));
     }
 
     [Fact]

@@ -2183,12 +2183,11 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    // More tables follow "[INNER] JOIN t ON a = b" or a comma (their condition then
-                    // stands in the WHERE).
+                    // More tables follow "[INNER | LEFT [OUTER]] JOIN t ON a = b" or a comma (their
+                    // condition then stands in the WHERE).
                     while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
                         Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0 ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) == 0)
+                        Array.IndexOf(new String[] { "INNER", "LEFT", "JOIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
                     {
                         if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
                         {
@@ -2197,15 +2196,22 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
                         {
-                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                            // A LEFT JOIN keeps a row that no row of the table matches, with NULL
+                            // in the table's columns.
+                            Boolean bLeft = String.Compare(tokenLookAheadOneToken.Lexeme, "LEFT", StringComparison.OrdinalIgnoreCase) == 0;
+                            if (bLeft)
                             {
-                                Match(Token.TokenEnum.TIdentifier);     // JOIN
+                                MatchWord("OUTER");
+                            }
+                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                RequireWord("JOIN");
                             }
                             m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
-                            Match(Token.TokenEnum.TIdentifier);     // ON
+                            RequireWord("ON");
                             String strLeft = ParseQualifiedName();
                             Match(Token.TokenEnum.TEqual);
-                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
+                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName(), bLeft ? "LEFT" : null });
                         }
                         tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
                     }
@@ -3323,7 +3329,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         ArrayList arrNext = new ArrayList();
                         foreach (object[] arrRow in arrRows)
                         {
-                            foreach (DataRow oRow in oTable.Rows)
+                            int iPairs = arrNext.Count;
+                            // Rows deleted and not yet written are no longer rows of the table.
+                            foreach (DataRow oRow in oTable.Select())
                             {
                                 object[] arrPair = new object[arrRow.Length + oTable.Columns.Count];
                                 arrRow.CopyTo(arrPair, 0);
@@ -3334,6 +3342,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 {
                                     arrNext.Add(arrPair);
                                 }
+                            }
+                            if (null != arrOn && "LEFT" == arrOn[2] && iPairs == arrNext.Count)
+                            {
+                                object[] arrAlone = new object[arrRow.Length + oTable.Columns.Count];
+                                arrRow.CopyTo(arrAlone, 0);
+                                for (int iIndex = arrRow.Length; iIndex < arrAlone.Length; iIndex++)
+                                {
+                                    arrAlone[iIndex] = DBNull.Value;
+                                }
+                                arrNext.Add(arrAlone);
                             }
                         }
                         arrRows = arrNext;
