@@ -156,7 +156,10 @@ Public Class KdoDatabaseClass
         Connection.FlushTransactionCache()
     End Sub
 
-    ''' <summary>Runs one INSERT, UPDATE or DELETE; outside a transaction the file is written at once.</summary>
+    ''' <summary>
+    ''' Runs one INSERT, UPDATE or DELETE and returns the number of the rows it changed (0 for one that a
+    ''' transaction holds until its commit); outside a transaction the file is written at once.
+    ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
