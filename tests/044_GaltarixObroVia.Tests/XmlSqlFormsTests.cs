@@ -116,6 +116,8 @@ public class XmlSqlFormsTests : IDisposable
         m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
         m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);
         m_oConnection.Execute("DROP TABLE BatchFilter", false);
+        // a definition the engine keeps none of (a view) is formatted as no statement
+        Assert.Equal(0, m_oConnection.Execute("", false));
         m_oConnection.Close();
 
         var oReopened = new Connection(Path.Combine(m_strFolder, "db.xml"), null);

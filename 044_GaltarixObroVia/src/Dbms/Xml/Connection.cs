@@ -310,6 +310,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
 
+                // An empty statement, which the transaction cache drops as well, runs nothing.
+                if (strSQL.Trim().Length == 0)
+                {
+                    return 0;
+                }
+
                 //
                 // Call translator class to handle Update, Insert and
                 // Delete SQL statements ...
