@@ -78,6 +78,9 @@ public class XmlSqlFormsTests : IDisposable
         m_oConnection.Execute("DELETE FROM StatsAuditKey WHERE AuditKeyID = 2", false);
         Assert.Equal("1,successful logon;2,;3,;4,;",
             Rows("SELECT BatchFilter.FilterID, StatsAuditKey.AuditText FROM BatchFilter LEFT OUTER JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID"));
+        // an unqualified column of the joined tables, as the 9.0 upgrader reads its profiles
+        Assert.Equal("1,0,successful logon;", Rows("SELECT BatchFilter.FilterID, 0 as ReadOnly, AuditText FROM BatchFilter, StatsAuditKey " +
+            "WHERE BatchFilter.FilterID = StatsAuditKey.AuditKeyID AND AuditText LIKE 'succ%' AND ProcessID > 100"));
     }
 
     [Fact]

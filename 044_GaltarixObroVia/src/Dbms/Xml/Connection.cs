@@ -3610,6 +3610,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // A column of the joined rows is named "table.column", which the filter brackets.
                         strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
                             m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
+                        // An unqualified column is that of the first table that has it.
+                        strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|\[[^\]]*\]|(?<![\w.#])[A-Za-z_]\w*(?![\w.(])", m =>
+                        {
+                            DataColumn oColumn = Char.IsLetter(m.Value[0]) || '_' == m.Value[0] ? FindColumn(oFromTable, null, m.Value) : null;
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
                     }
                     if (bJoin && strSort.Length > 0)
                     {
