@@ -719,7 +719,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                     {
                         scriptingApi.PostRecognitionEventArgs args = (scriptingApi.PostRecognitionEventArgs)InvokeScriptMethod(
                             typeof(scriptingApi.RecognitionScript), m_oScriptObject,
-                            "RaiseRecognitionPostProcessinggEvent", oParams);
+                            "RaiseRecognitionPostProcessingEvent", oParams);
                         nConfidence = args.Confidence;
                         nRegistrationHorizBMU = args.RegistrationHorizBMU;
                         nRegistrationVertBMU = args.RegistrationVertBMU;
@@ -729,7 +729,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                     {
                         netScriptingApi.PostRecognitionEventArgs args = (netScriptingApi.PostRecognitionEventArgs)InvokeScriptMethod(
                             typeof(netScriptingApi.RecognitionScript), m_oScriptObject,
-                            "RaiseRecognitionPostProcessinggEvent", oParams);
+                            "RaiseRecognitionPostProcessingEvent", oParams);
                         nConfidence = args.Confidence;
                         nRegistrationHorizBMU = args.RegistrationHorizBMU;
                         nRegistrationVertBMU = args.RegistrationVertBMU;
@@ -1189,8 +1189,8 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
                 oField = GetFieldFromType(oBaseType, typeof(scriptingApi.ApplicationEnum));
             }
             // Throws a NullReferenceException if the base type has no private field of the
-            // ApplicationEnum type.
-            oField.SetValue(oScriptObject, eApplication);
+            // ApplicationEnum type. The value is converted to the field's enum, which Mono's reflection does not do.
+            oField.SetValue(oScriptObject, Enum.ToObject(oField.FieldType, eApplication));
         }
 
         private void SetUserIDField(object oScriptObject, System.Type oBaseType, string strUserID)
