@@ -115,6 +115,10 @@ public class XmlSqlFormsTests : IDisposable
         // as the upgraders change the shape of tables
         m_oConnection.Execute("CREATE TABLE Users (ProfilePrimaryKey INT NOT NULL, USERPWD NVARCHAR(40) DEFAULT '', CONSTRAINT PK_Users PRIMARY KEY (ProfilePrimaryKey))", false);
         m_oConnection.Execute("INSERT INTO Users (ProfilePrimaryKey) VALUES (1)", false);
+        m_oConnection.Execute("CREATE TABLE AuditKey (AuditKeyID INT)", false);
+        m_oConnection.Execute("INSERT INTO AuditKey VALUES (2)", false);
+        // a table whose name ends another's leaves that other's columns in a sub-select
+        Assert.Equal("2;", Rows("SELECT AuditKeyID FROM AuditKey WHERE AuditKeyID IN (SELECT StatsAuditKey.AuditKeyID FROM StatsAuditKey WHERE StatsAuditKey.AuditText = 'failed logon')"));
         m_oConnection.Execute("ALTER TABLE USERS ALTER COLUMN USERPWD nvarchar(80)", false);
         m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
         m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);

@@ -2681,14 +2681,15 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The pattern is escaped so that characters such as '.' in "t." match literally
-                /// and are not read as regex wildcards.
+                /// and are not read as regex wildcards. It matches only where no letter, digit or
+                /// period stands before it, so that "RecogOpt." is not taken out of "AbbyyRecogOpt.".
                 /// </summary>
                 private string ReplaceNoCase(String strInput, String strPattern, String strReplacement)
                 {
                     // String.Replace() is case-sensitive, so Regex.Replace
                     // is used for a case-insensitive replacement.
 
-                    string strCompare = System.Text.RegularExpressions.Regex.Escape(strPattern);
+                    string strCompare = @"(?<![\w.])" + System.Text.RegularExpressions.Regex.Escape(strPattern);
                     return System.Text.RegularExpressions.Regex.Replace(
                         strInput,
                         strCompare, strReplacement,
