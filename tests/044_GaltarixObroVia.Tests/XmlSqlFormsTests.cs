@@ -120,7 +120,7 @@ public class XmlSqlFormsTests : IDisposable
         // a table whose name ends another's leaves that other's columns in a sub-select
         Assert.Equal("2;", Rows("SELECT AuditKeyID FROM AuditKey WHERE AuditKeyID IN (SELECT StatsAuditKey.AuditKeyID FROM StatsAuditKey WHERE StatsAuditKey.AuditText = 'failed logon')"));
         m_oConnection.Execute("ALTER TABLE USERS ALTER COLUMN USERPWD nvarchar(80)", false);
-        m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
+        m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT '', Rate FLOAT NOT NULL DEFAULT 1.5", false);
         m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);
         m_oConnection.Execute("DROP TABLE BatchFilter", false);
         // a definition the engine keeps none of (a view) is formatted as no statement
@@ -132,8 +132,8 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal("", oReader.GetFieldValue(1));
         Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (1, 'x')", false));
         Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (2, '" + new string('x', 81) + "')", false));
-        oReader = oReopened.GetDataReader("SELECT AuditKeyID, Area, Note FROM StatsAuditKey WHERE AuditKeyID = 120");
-        Assert.Equal(new object[] { 120, -1, DBNull.Value }, new[] { oReader.GetFieldValue(0), oReader.GetFieldValue(1), oReader.GetFieldValue(2) });
+        oReader = oReopened.GetDataReader("SELECT AuditKeyID, Area, Note, Rate FROM StatsAuditKey WHERE AuditKeyID = 120");
+        Assert.Equal(new object[] { 120, -1, DBNull.Value, 1.5 }, new[] { oReader.GetFieldValue(0), oReader.GetFieldValue(1), oReader.GetFieldValue(2), oReader.GetFieldValue(3) });
         Assert.Contains("BatchFilter", Assert.Throws<ObroViaException>(() => oReopened.GetDataReader("SELECT * FROM BatchFilter")).Message);
     }
 

@@ -1571,7 +1571,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                     sbToken.Append((char)chLeastRecentChar);
                                     chLeastRecentChar = m_oInput.GetChar();
                                 }
-                                while (Char.IsDigit(chLeastRecentChar));
+                                // A period between digits makes a decimal number, such as 1.5.
+                                while (Char.IsDigit(chLeastRecentChar) ||
+                                       ('.' == chLeastRecentChar && Char.IsDigit(NextChar()) && sbToken.ToString().IndexOf('.') < 0));
 
                                 token.Lexeme = sbToken.ToString();
                                 // The value is kept as text and parsed by the consumer.
@@ -3414,6 +3416,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     if (strLexeme.StartsWith("'"))
                     {
                         return ElideSingleQuotes(strLexeme);
+                    }
+                    if (strLexeme.IndexOf('.') >= 0)
+                    {
+                        return Double.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
                     }
                     long lValue = Int64.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
                     return lValue >= Int32.MinValue && lValue <= Int32.MaxValue ? (object)(int)lValue : lValue;
