@@ -145,6 +145,7 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Contains("BatchFilters", oNoTable.Message);
         var oNoValue = Assert.Throws<ObroViaException>(() => m_oConnection.Execute("INSERT INTO StatsAuditKey (AuditText) VALUES ('x')", false));
         Assert.Contains("AuditKeyID", oNoValue.Message);
+        Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.Execute("UPDATE StatsAuditKey SET AuditName = 'x'", false)).Message);
 
         // as a batch import runs its statements: the second row is refused, and neither stays
         m_oConnection.BeginTransaction();

@@ -3876,7 +3876,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == dataColumn)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                m_oSymbolTable.ColumnNames[iIndex], dataTable.TableName), e.Source, e.StackTrace);
                         }
                         if (strValue.StartsWith("="))
                         {
