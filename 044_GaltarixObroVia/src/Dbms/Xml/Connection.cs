@@ -24,6 +24,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
         // The data as it stood when the current DBMS-level transaction began; null outside one.
         private DataSet m_oDataSetAtBeginTransaction;
         private ObroViaMultiTransactionCache m_oTransactionCache;
+        // A table was made, changed or dropped since the file was read or written.
+        private Boolean m_bDefinitionsChanged;
 
         // **********************************************************************
         // public Connection - constructor
@@ -199,7 +201,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
         }
 
         /// <summary>
-        /// The file is written only if rows changed, and it is written with its schema so it can be
+        /// The file is written only if rows or tables changed, and it is written with its schema so it can be
         /// reopened with ReadSchema. Without any change the file is left untouched.
         /// </summary>
         public void Close()
@@ -208,9 +210,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(m_strXmlFile != null, "DorvolinXmlConnection Close method precondition\"m_strXmlFile != null\" not satisfied.");
 
-                if (m_oDataSet.HasChanges())
+                if (m_oDataSet.HasChanges() || m_bDefinitionsChanged)
                 {
                     m_oDataSet.WriteXml(m_strXmlFile, XmlWriteMode.WriteSchema);
+                    m_bDefinitionsChanged = false;
                 }
             }
         }
@@ -253,6 +256,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
         public void CommitTransaction()
         {
+            // The held statements run before the commit lets go of the data as it stood at the
+            // begin, so that one that fails leaves the transaction to be rolled back whole.
+            if (IsInTransaction())
+            {
+                TransactionCache.FlushTransactionCache();
+            }
             TransactionCache.CommitTransaction();
         }
 
@@ -291,7 +300,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
         /// <summary>
         /// One INSERT, UPDATE or DELETE statement is run against the in-memory tables. The return
-        /// value is always 0, whatever the number of rows affected.
+        /// value is the number of the rows inserted, updated or deleted.
         /// </summary>
         public int ConnectionExecute(String strSQL, Boolean bWantReturn)
         {
@@ -300,6 +309,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
             using (KdbLog log = new KdbLog())
             {
                 log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
+
+                // An empty statement, which the transaction cache drops as well, runs nothing.
+                if (strSQL.Trim().Length == 0)
+                {
+                    return 0;
+                }
 
                 //
                 // Call translator class to handle Update, Insert and
@@ -318,21 +333,25 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     sqlStmtTranslator.Symbols.StatementType)
                 {
                     // Changes go to the DataSet. They are saved only when Close is called.
-                    sqlStmtTranslator.Exec.UpdateDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.UpdateDataSet();
                 }
                 else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtDelete ==
                     sqlStmtTranslator.Symbols.StatementType)
                 {
                     // A deleted row stays marked until Close writes the file.
-                    sqlStmtTranslator.Exec.DeleteFromDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.DeleteFromDataSet();
                 }
                 else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtInsert ==
                     sqlStmtTranslator.Symbols.StatementType)
                 {
-                    sqlStmtTranslator.Exec.InsertRowIntoDataSet();
-                    iReturn = 0;
+                    iReturn = sqlStmtTranslator.Exec.InsertRowIntoDataSet();
+                }
+                else if (SqlStmtTranslator.SymbolTable.StmtTypeEnum.StmtDefinition ==
+                    sqlStmtTranslator.Symbols.StatementType)
+                {
+                    // The file is written with the new definitions even when no row changed.
+                    sqlStmtTranslator.Exec.ChangeDefinitions();
+                    m_bDefinitionsChanged = true;
                 }
                 else
                 {
@@ -665,6 +684,34 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 m_oParser.ParseSqlStmt();
             }
 
+            /// <summary>
+            /// The index of the parenthesis that closes one opened just before iStart; parentheses
+            /// in quoted literals are skipped. Without one the statement is a syntax error.
+            /// </summary>
+            internal static int ClosingParenthesis(String strText, int iStart)
+            {
+                Boolean bInLiteral = false;
+                for (int iDepth = 1, iIndex = iStart; iIndex < strText.Length; iIndex++)
+                {
+                    char chCurrent = strText[iIndex];
+                    if ('\'' == chCurrent)
+                    {
+                        bInLiteral = !bInLiteral;
+                    }
+                    else if (!bInLiteral && '(' == chCurrent)
+                    {
+                        iDepth++;
+                    }
+                    else if (!bInLiteral && ')' == chCurrent && --iDepth == 0)
+                    {
+                        return iIndex;
+                    }
+                }
+                Exception e = new Exception();
+                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
+                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+            }
+
             // *****************************************************************
             // class Token
             // *****************************************************************
@@ -848,7 +895,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     StmtSelect  = 1, 
                     StmtUpdate  = 2, 
                     StmtInsert  = 3, 
-                    StmtDelete  = 4};
+                    StmtDelete  = 4,
+                    StmtDefinition = 5};
 
                 //
                 // Member variables
@@ -864,6 +912,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 private AttrUpdateStmt m_oAttrUpdateStmt;
                 private AttrDeleteStmt m_oAttrDeleteStmt;
                 private TopRowCount m_oTopRowCount;
+                private String m_strInsertSelect;
+                private ArrayList m_oDefinitions = new ArrayList();
 
                 public SymbolTable()
                 {
@@ -940,6 +990,35 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 {
                     get { return m_oTopRowCount; }
                     set { m_oTopRowCount = value; }
+                }
+
+                // The changes of a CREATE, ALTER or DROP TABLE to the table TableName, in order: a
+                // ColumnDefinition to add ("ADD") or to change ("ALTER"), a column to drop ("DROP"),
+                // a key ("KEY": name, columns, primary) to add, a constraint to drop ("DROPKEY"),
+                // the table to make ("CREATE") or to drop ("DROPTABLE"); each as { action, argument }.
+                public ArrayList Definitions
+                {
+                    get { return m_oDefinitions; }
+                }
+
+                // A column of a CREATE or ALTER TABLE.
+                public class ColumnDefinition
+                {
+                    public String Name;
+                    public Type DataType;
+                    public int MaxLength = -1;
+                    public Boolean NotNull;
+                    public Boolean AutoNumber;
+                    public Boolean PrimaryKey;
+                    // The DEFAULT literal as written, or null.
+                    public String Default;
+                }
+
+                // The SELECT of an INSERT ... SELECT, or null.
+                public String InsertSelect
+                {
+                    get { return m_strInsertSelect; }
+                    set { m_strInsertSelect = value; }
                 }
 
                 /// <summary>
@@ -1037,7 +1116,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     private Boolean m_bDescEncountered;
                     private Boolean m_bFilterExprEncountered;
                     private Boolean m_bOrderByEncountered;
-                    private Boolean m_bCountRows;
+                    private ArrayList m_oAggregates;
+                    private Hashtable m_oLiterals;
+                    private Boolean m_bDistinct;
                     private Hashtable m_oColumnAliases;
 
                     public AttrSelectStmt(SymbolTable oSymbolTable)
@@ -1050,7 +1131,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         m_bDescEncountered = false;
                         m_bFilterExprEncountered = false;
                         m_bOrderByEncountered = false;
-                        m_bCountRows = false;
+                        m_oAggregates = new ArrayList();
+                        m_oLiterals = new Hashtable(StringComparer.OrdinalIgnoreCase);
+                        m_bDistinct = false;
                         m_oColumnAliases = new Hashtable(StringComparer.OrdinalIgnoreCase);
                     }
                     public String FilterExpression
@@ -1088,11 +1171,22 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     get { return m_bOrderByEncountered; }
                     set { m_bOrderByEncountered = value;}
                     }
-                    // COUNT(*) was selected: the result is the number of the rows.
-                    public Boolean CountRows
+                    // COUNT, MAX or MIN was selected, each as { function, qualifier or null, column or "*" }:
+                    // the result is one row of these values over the rows.
+                    public ArrayList Aggregates
                     {
-                    get { return m_bCountRows; }
-                    set { m_bCountRows = value;}
+                    get { return m_oAggregates; }
+                    }
+                    // The constants of the select list, by their column name: the literal as written.
+                    public Hashtable Literals
+                    {
+                    get { return m_oLiterals; }
+                    }
+                    // SELECT DISTINCT: a row equal to one before it is left out.
+                    public Boolean Distinct
+                    {
+                    get { return m_bDistinct; }
+                    set { m_bDistinct = value;}
                     }
                     // The "AS" names of the select list, by the column ("COUNT(*)" for the count).
                     public Hashtable ColumnAliases
@@ -1354,6 +1448,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     }
                 }
 
+                // The character after the current one, or c_chEOS.
+                char NextChar()
+                {
+                    int iNext = m_oInput.InputIndex + 1;
+                    return iNext < m_oInput.InputString.Length ? m_oInput.InputString[iNext] : Input.c_chEOS;
+                }
+
                 /// <summary>
                 /// An ad-hoc coded state machine that recognizes a limited set of 
                 /// very simple SQL Statements.
@@ -1378,6 +1479,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         SkipWhiteSpace();
 
                         char chLeastRecentChar = m_oInput.GetCurrentChar();
+
+                        // N'text' is a string literal of national characters: the N is dropped.
+                        if (('N' == chLeastRecentChar || 'n' == chLeastRecentChar) && '\'' == NextChar())
+                        {
+                            chLeastRecentChar = m_oInput.GetChar();
+                        }
 
                         while (!bDone)
                         {
@@ -1456,14 +1563,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             //
                             // Scan NumericLiterals
                             //
-                            else if (Char.IsDigit(chLeastRecentChar))
+                            else if (Char.IsDigit(chLeastRecentChar) ||
+                                     ('-' == chLeastRecentChar && Char.IsDigit(NextChar())))
                             {
                                 do
                                 {
                                     sbToken.Append((char)chLeastRecentChar);
                                     chLeastRecentChar = m_oInput.GetChar();
                                 }
-                                while (Char.IsDigit(chLeastRecentChar));
+                                // A period between digits makes a decimal number, such as 1.5.
+                                while (Char.IsDigit(chLeastRecentChar) ||
+                                       ('.' == chLeastRecentChar && Char.IsDigit(NextChar()) && sbToken.ToString().IndexOf('.') < 0));
 
                                 token.Lexeme = sbToken.ToString();
                                 // The value is kept as text and parsed by the consumer.
@@ -1676,9 +1786,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     return tokenLookAheadOneToken;
                 }
                 /// <summary>
-                /// This accepts "*", "col" or "qualifier.col". For the qualified form only the part
-                /// after the period is stored. "*" is accepted only in a SELECT, where it sets
-                /// SelectAllColumns instead of adding a name.
+                /// This accepts "*", "col", "qualifier.col", "qualifier.*", COUNT, MAX or MIN of a
+                /// column, and a constant. For the qualified form only the part after the period is
+                /// stored. "*" is accepted only in a SELECT, where it sets SelectAllColumns instead of
+                /// adding a name.
                 /// </summary>
                 private void ParseColumnRef()
                 {
@@ -1717,18 +1828,39 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 strQualifier = tokenLookAheadOneToken.Lexeme;
 
                                 // The identifier after the period replaces the qualifier, so only
-                                // the column name is stored.
-                                tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
+                                // the column name is stored; "table.*" is all the columns of the table.
+                                if (Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
+                                {
+                                    Match(Token.TokenEnum.TAsterisk);
+                                    tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "*");
+                                    m_oSymbolTable.SelectStmtAttributes.SelectAllColumns = true;
+                                }
+                                else
+                                {
+                                    tokenLookAheadOneToken = Match(Token.TokenEnum.TIdentifier);
+                                }
                             }
-                            // COUNT(*) selects the number of the rows instead of a column.
+                            // COUNT(*), COUNT(col), MAX(col) and MIN(col) select a value over the rows
+                            // instead of a column.
                             else if (tokenNext.TokenID == Token.TokenEnum.TLeftParen &&
-                                String.Compare(tokenLookAheadOneToken.Lexeme, "COUNT", StringComparison.OrdinalIgnoreCase) == 0)
+                                Array.IndexOf(new String[] { "COUNT", "MAX", "MIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
                             {
+                                String strFunction = tokenLookAheadOneToken.Lexeme.ToUpperInvariant();
                                 Match(Token.TokenEnum.TLeftParen);
-                                Match(Token.TokenEnum.TAsterisk);
+                                String strArgument = "*";
+                                if (Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
+                                {
+                                    Match(Token.TokenEnum.TAsterisk);
+                                }
+                                else
+                                {
+                                    strArgument = ParseQualifiedName();
+                                }
                                 Match(Token.TokenEnum.TRightParen);
-                                m_oSymbolTable.SelectStmtAttributes.CountRows = true;
-                                tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, "COUNT(*)");
+                                int iPeriod = strArgument.LastIndexOf('.');
+                                m_oSymbolTable.SelectStmtAttributes.Aggregates.Add(new String[] { strFunction,
+                                    iPeriod < 0 ? null : strArgument.Substring(0, iPeriod), strArgument.Substring(iPeriod + 1) });
+                                tokenLookAheadOneToken = new Token(Token.TokenEnum.TIdentifier, strFunction + "(" + strArgument + ")");
                             }
 
                             // This is the unqualified column name.
@@ -1744,6 +1876,24 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 m_oSymbolTable.SelectStmtAttributes.ColumnAliases[tokenLookAheadOneToken.Lexeme.Trim('[', ']')] =
                                     Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
                             }
+                            break;
+
+                        // A constant is a column of the result with that value in every row; it is
+                        // named by its "AS" name or by its place in the select list.
+                        case Token.TokenEnum.TNumericLiteral:
+                        case Token.TokenEnum.TStringLiteral:
+                            Match(tokenLookAheadOneToken.TokenID);
+                            String strLiteralName = "Expr" + m_oSymbolTable.ColumnNames.Count;
+                            Token tokenAs = m_oScanner.LookAheadOneToken();
+                            if (tokenAs.TokenID == Token.TokenEnum.TIdentifier &&
+                                String.Compare(tokenAs.Lexeme, "AS", StringComparison.OrdinalIgnoreCase) == 0)
+                            {
+                                Match(Token.TokenEnum.TIdentifier);
+                                strLiteralName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                            }
+                            m_oSymbolTable.ColumnNames.Add(strLiteralName);
+                            m_oSymbolTable.ColumnQualifiers.Add(null);
+                            m_oSymbolTable.SelectStmtAttributes.Literals[strLiteralName] = tokenLookAheadOneToken.Lexeme;
                             break;
 
                         // TOP is not consumed here. ParseSelectList sees it next and reads the row
@@ -1769,7 +1919,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The select list is parsed recursively, one column per call, separated by commas.
-                /// It stops at FROM without consuming it. After TOP n, parsing continues with the
+                /// It stops at FROM, or at WHERE or the end where there is no FROM, without consuming
+                /// it. After TOP n, parsing continues with the
                 /// next column reference, so "select top 5 a, b from t" is accepted.
                 /// </summary>
                 private void ParseSelectList()
@@ -1781,8 +1932,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
 
-                    // Only a comma, TOP or FROM may follow a column reference. Anything else, such
-                    // as an alias, is rejected.
+                    // Only a comma, TOP, FROM, or WHERE or the end of a SELECT without FROM may follow
+                    // a column reference. Anything else, such as an alias, is rejected.
                     switch (tokenLookAheadOneToken.TokenID)
                     {
                         case Token.TokenEnum.TComma:
@@ -1823,61 +1974,57 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         case Token.TokenEnum.TFrom:
+                        case Token.TokenEnum.TWhere:
+                        case Token.TokenEnum.TSemicolon:
+                        case Token.TokenEnum.TEOS:
                             // FROM is left for ParseSelectStmt to match.
                             break;
 
                         default:
                             int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
-                            // A column reference must be followed by a comma, TOP or FROM.
+                            // A column reference must be followed by a comma, TOP, FROM, WHERE or the end.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
                                 new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
                     }
                 }
                 /// <summary>
-                /// Exactly one ORDER BY column is allowed, optionally qualified and optionally
-                /// followed by ASC or DESC. Only the unqualified name is kept for DataTable.Select.
+                /// ORDER BY takes one or more columns, separated by commas, each optionally qualified
+                /// and optionally followed by ASC or DESC. They are kept as the sort string of
+                /// DataTable.Select, for example "OrderNumber, RelSetupID DESC"; the qualifier is
+                /// kept only where tables are joined, whose columns are named "table.column".
                 /// </summary>
                 private void ParseOrderByClause()
                 {
-                    Token tokenIdentifier = null;
-
                     Match(Token.TokenEnum.TOrder);
 
                     Match(Token.TokenEnum.TBy);
 
-                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
-
-                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-
-                    if (tokenLookAheadOneToken.TokenID == Token.TokenEnum.TPeriod)
+                    ArrayList arrSortColumns = new ArrayList();
+                    do
                     {
-                        Match(Token.TokenEnum.TPeriod);
+                        String strColumn = ParseQualifiedName();
+                        if (m_oSymbolTable.TableNames.Count < 2)
+                        {
+                            strColumn = strColumn.Substring(strColumn.LastIndexOf('.') + 1);
+                        }
 
-                        // As in the select list, only the part after the period is kept.
-                        tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                        Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                        if (Token.TokenEnum.TAsc == tokenLookAheadOneToken.TokenID ||
+                            Token.TokenEnum.TDesc == tokenLookAheadOneToken.TokenID)
+                        {
+                            strColumn += " " + Match(tokenLookAheadOneToken.TokenID).Lexeme.ToUpperInvariant();
+                        }
+                        arrSortColumns.Add(strColumn);
                     }
+                    while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                           Match(Token.TokenEnum.TComma) != null);
 
                     m_oSymbolTable.SelectStmtAttributes.OrderByColumnName =
-                        tokenIdentifier.Lexeme;
+                        String.Join(", ", (String[])arrSortColumns.ToArray(typeof(String)));
                     // SortExpression returns text only when this flag is set as well as the column
                     // name.
                     m_oSymbolTable.SelectStmtAttributes.OrderByEncountered = true;
-
-                    tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-
-                    if (Token.TokenEnum.TAsc == tokenLookAheadOneToken.TokenID)
-                    {
-                        Match(Token.TokenEnum.TAsc);
-                        // ASC and DESC are mutually exclusive because only the first one present
-                        // is consumed.
-                        m_oSymbolTable.SelectStmtAttributes.AscEncountered = true;
-                    }
-                    else if (Token.TokenEnum.TDesc == tokenLookAheadOneToken.TokenID)
-                    {
-                        Match(Token.TokenEnum.TDesc);
-                        m_oSymbolTable.SelectStmtAttributes.DescEncountered = true;
-                    }
                 }
                 /// <summary>
                 /// The WHERE text is never tokenized. The filter is cut straight out of the raw
@@ -1979,52 +2126,30 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oScanner.m_oInput.InputIndex = iIndexFilterStartChar + iFilterExpressionLength;
                 }
                 /// <summary>
-                /// Order of clauses: select list, FROM table (or joined tables), optional WHERE, optional ORDER BY,
+                /// Order of clauses: optional DISTINCT, select list, FROM table (or joined tables; none for
+                /// constants alone), optional WHERE, optional ORDER BY,
                 /// optional ';'. The caller then requires TEOS, so any other trailing text fails
                 /// the parse.
                 /// </summary>
                 private void ParseSelectStmt()
                 {
-                    Token tokenIdentifier = null;
+                    Token tokenDistinct = m_oScanner.LookAheadOneToken();
+                    if (Token.TokenEnum.TIdentifier == tokenDistinct.TokenID &&
+                        String.Compare(tokenDistinct.Lexeme, "DISTINCT", StringComparison.OrdinalIgnoreCase) == 0)
+                    {
+                        Match(Token.TokenEnum.TIdentifier);
+                        m_oSymbolTable.SelectStmtAttributes.Distinct = true;
+                    }
 
                     ParseSelectList();
 
-                    Match(Token.TokenEnum.TFrom);
-
-                    // Parentheses around joins are skipped.
-                    while (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    // A SELECT of constants alone needs no FROM: it gives one row.
+                    if (Token.TokenEnum.TFrom == m_oScanner.LookAheadOneToken().TokenID)
                     {
-                        Match(Token.TokenEnum.TLeftParen);
+                        Match(Token.TokenEnum.TFrom);
+                        ParseFromClause();
                     }
-                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
-                    // The table name keeps any brackets here. It is used both as a DataSet table
-                    // key and to strip qualifiers from the filter.
-                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
-                    m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
-
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    // More tables follow "INNER JOIN t ON a = b" or a comma (their condition then
-                    // stands in the WHERE).
-                    while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
-                        Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
-                    {
-                        if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
-                        {
-                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
-                            m_oSymbolTable.JoinConditions.Add(null);
-                        }
-                        else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
-                        {
-                            Match(Token.TokenEnum.TIdentifier);     // JOIN
-                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
-                            Match(Token.TokenEnum.TIdentifier);     // ON
-                            String strLeft = ParseQualifiedName();
-                            Match(Token.TokenEnum.TEqual);
-                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
-                        }
-                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    }
 
                     // WHERE and ORDER BY are optional, but when both are present they must come in
                     // that order.
@@ -2047,6 +2172,56 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     {
                         // The semicolon is consumed so that the TEOS match follows.
                         Match(Token.TokenEnum.TSemicolon);
+                    }
+                }
+                // The FROM tables: one, or joined.
+                private void ParseFromClause()
+                {
+                    Token tokenIdentifier = null;
+
+                    // Parentheses around joins are skipped.
+                    while (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TLeftParen);
+                    }
+                    tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // The table name keeps any brackets here. It is used both as a DataSet table
+                    // key and to strip qualifiers from the filter.
+                    m_oSymbolTable.TableName = tokenIdentifier.Lexeme;
+                    m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
+
+                    Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
+                    // More tables follow "[INNER | LEFT [OUTER]] JOIN t ON a = b" or a comma (their
+                    // condition then stands in the WHERE).
+                    while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
+                        Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
+                        Array.IndexOf(new String[] { "INNER", "LEFT", "JOIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
+                    {
+                        if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
+                        {
+                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
+                            m_oSymbolTable.JoinConditions.Add(null);
+                        }
+                        else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
+                        {
+                            // A LEFT JOIN keeps a row that no row of the table matches, with NULL
+                            // in the table's columns.
+                            Boolean bLeft = String.Compare(tokenLookAheadOneToken.Lexeme, "LEFT", StringComparison.OrdinalIgnoreCase) == 0;
+                            if (bLeft)
+                            {
+                                MatchWord("OUTER");
+                            }
+                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                RequireWord("JOIN");
+                            }
+                            m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
+                            RequireWord("ON");
+                            String strLeft = ParseQualifiedName();
+                            Match(Token.TokenEnum.TEqual);
+                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName(), bLeft ? "LEFT" : null });
+                        }
+                        tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
                     }
                 }
                 // "table.column" or "column", as written.
@@ -2252,6 +2427,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     Token tokenIdentifier;
 
                     tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    // "table.column": only the column is kept.
+                    if (Token.TokenEnum.TPeriod == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TPeriod);
+                        tokenIdentifier = Match(Token.TokenEnum.TIdentifier);
+                    }
                     if (bAttrPriKeyAssignExpr)
                     {
                         if (SymbolTable.StmtTypeEnum.StmtDelete ==
@@ -2284,7 +2465,57 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TEqual);
 
-                    ParseValueLiteral(bAttrPriKeyAssignExpr);
+                    if (bAttrPriKeyAssignExpr)
+                    {
+                        ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        return;
+                    }
+                    String strInput = m_oScanner.m_oInput.InputString;
+                    int iValueStart = m_oScanner.m_oInput.InputIndex;
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+                    Boolean bOneValue;
+                    try
+                    {
+                        if (Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
+                            String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                        {
+                            // SET a = b: the value of the column b of the same row, kept by its name.
+                            String strColumn = ParseQualifiedName();
+                            m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
+                        }
+                        else if (Token.TokenEnum.TLeftParen == tokenValue.TokenID &&
+                            Regex.IsMatch(strInput.Substring(iValueStart), @"^\s*\(\s*SELECT\b", RegexOptions.IgnoreCase))
+                        {
+                            // SET a = (SELECT ...): the first value the sub-select gives for the row,
+                            // kept as its text.
+                            int iStart = strInput.IndexOf('(', iValueStart);
+                            int iEnd = ClosingParenthesis(strInput, iStart + 1);
+                            m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
+                            m_oScanner.m_oInput.InputIndex = iEnd + 1;
+                        }
+                        else
+                        {
+                            ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        }
+                        Token.TokenEnum eNext = m_oScanner.LookAheadOneToken().TokenID;
+                        bOneValue = Token.TokenEnum.TComma == eNext || Token.TokenEnum.TWhere == eNext ||
+                            Token.TokenEnum.TSemicolon == eNext || Token.TokenEnum.TEOS == eNext;
+                    }
+                    catch (ObroViaException)
+                    {
+                        bOneValue = false;
+                    }
+                    if (!bOneValue)
+                    {
+                        // SET a = an expression of the row's columns, such as "NextID + 1": kept as
+                        // "=" and its text, which runs to the next comma, WHERE or the end.
+                        m_oSymbolTable.Values.RemoveRange(m_oSymbolTable.ColumnNames.Count - 1,
+                            m_oSymbolTable.Values.Count - m_oSymbolTable.ColumnNames.Count + 1);
+                        Match oEnd = Regex.Match(strInput.Substring(iValueStart), @"^(?:'(?:[^']|'')*'|\((?:'(?:[^']|'')*'|[^'()])*\)|(?!\bWHERE\b)[^',;()])*",
+                            RegexOptions.IgnoreCase);
+                        m_oSymbolTable.Values.Add("=" + oEnd.Value.Trim());
+                        m_oScanner.m_oInput.InputIndex = iValueStart + oEnd.Length;
+                    }
                 }
                 /// <summary>
                 /// SET assignments are parsed recursively, separated by commas. The list may end at
@@ -2399,7 +2630,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// The column list is optional; without it the values are taken in the order of the
                 /// table's columns. Column names go to ColumnNames and literals to Values, paired by
-                /// index.
+                /// index; in place of VALUES a SELECT gives the rows.
                 /// </summary>
                 private void ParseInsertStmt()
                 {
@@ -2425,6 +2656,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         Match(Token.TokenEnum.TRightParen);
                     }
 
+                    // INSERT INTO tableName [ ( columns ) ] SELECT ...: the rows of the SELECT, kept
+                    // as its text.
+                    if (Token.TokenEnum.TSelect == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        String strInput = m_oScanner.m_oInput.InputString;
+                        m_oSymbolTable.InsertSelect = strInput.Substring(m_oScanner.m_oInput.InputIndex).Trim().TrimEnd(';');
+                        m_oScanner.m_oInput.InputIndex = strInput.Length;
+                        return;
+                    }
+
                     Match(Token.TokenEnum.TValues);
                     Match(Token.TokenEnum.TLeftParen);
                     do
@@ -2442,19 +2683,233 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The pattern is escaped so that characters such as '.' in "t." match literally
-                /// and are not read as regex wildcards.
+                /// and are not read as regex wildcards. It matches only where no letter, digit or
+                /// period stands before it, so that "RecogOpt." is not taken out of "AbbyyRecogOpt.".
                 /// </summary>
                 private string ReplaceNoCase(String strInput, String strPattern, String strReplacement)
                 {
                     // String.Replace() is case-sensitive, so Regex.Replace
                     // is used for a case-insensitive replacement.
 
-                    string strCompare = System.Text.RegularExpressions.Regex.Escape(strPattern);
+                    string strCompare = @"(?<![\w.])" + System.Text.RegularExpressions.Regex.Escape(strPattern);
                     return System.Text.RegularExpressions.Regex.Replace(
                         strInput,
                         strCompare, strReplacement,
                         System.Text.RegularExpressions.RegexOptions.IgnoreCase
                     );
+                }
+
+                // The next token when it is the word, which is consumed; else null.
+                private Token MatchWord(String strWord)
+                {
+                    Token token = m_oScanner.LookAheadOneToken();
+                    if (Token.TokenEnum.TIdentifier != token.TokenID ||
+                        String.Compare(token.Lexeme, strWord, StringComparison.OrdinalIgnoreCase) != 0)
+                    {
+                        return null;
+                    }
+                    return Match(Token.TokenEnum.TIdentifier);
+                }
+
+                // The word must come next.
+                private void RequireWord(String strWord)
+                {
+                    if (null == MatchWord(strWord))
+                    {
+                        Match(Token.TokenEnum.TError);
+                    }
+                }
+
+                /// <summary>
+                /// The table definitions the engine keeps: CREATE TABLE t (column definitions and
+                /// keys), DROP TABLE t, ALTER TABLE t ADD [COLUMN] definitions or a key, ALTER TABLE t
+                /// ALTER COLUMN definition, ALTER TABLE t DROP COLUMN c, DROP CONSTRAINT name or DROP
+                /// PRIMARY KEY.
+                /// </summary>
+                private void ParseDefinitionStmt()
+                {
+                    String strVerb = Match(Token.TokenEnum.TIdentifier).Lexeme.ToUpperInvariant();
+                    RequireWord("TABLE");
+                    m_oSymbolTable.TableName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    ArrayList arrDefinitions = m_oSymbolTable.Definitions;
+                    if ("DROP" == strVerb)
+                    {
+                        arrDefinitions.Add(new object[] { "DROPTABLE", null });
+                        return;
+                    }
+                    if ("CREATE" == strVerb)
+                    {
+                        arrDefinitions.Add(new object[] { "CREATE", null });
+                        Match(Token.TokenEnum.TLeftParen);
+                        do
+                        {
+                            ParseColumnOrKey();
+                        }
+                        while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                               Match(Token.TokenEnum.TComma) != null);
+                        Match(Token.TokenEnum.TRightParen);
+                        return;
+                    }
+                    if (null != MatchWord("ADD"))
+                    {
+                        MatchWord("COLUMN");
+                        do
+                        {
+                            ParseColumnOrKey();
+                        }
+                        while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                               Match(Token.TokenEnum.TComma) != null);
+                    }
+                    else if (null != MatchWord("ALTER"))
+                    {
+                        RequireWord("COLUMN");
+                        arrDefinitions.Add(new object[] { "ALTER", ParseColumnDefinition() });
+                    }
+                    else
+                    {
+                        RequireWord("DROP");
+                        if (null != MatchWord("CONSTRAINT"))
+                        {
+                            arrDefinitions.Add(new object[] { "DROPKEY", Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']') });
+                        }
+                        else if (null != MatchWord("PRIMARY"))
+                        {
+                            RequireWord("KEY");
+                            arrDefinitions.Add(new object[] { "DROPKEY", null });
+                        }
+                        else
+                        {
+                            MatchWord("COLUMN");
+                            arrDefinitions.Add(new object[] { "DROP", Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']') });
+                        }
+                    }
+                }
+
+                // A column definition, or a key: [CONSTRAINT name] PRIMARY KEY | UNIQUE (columns).
+                private void ParseColumnOrKey()
+                {
+                    String strName = null;
+                    if (null != MatchWord("CONSTRAINT"))
+                    {
+                        strName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    }
+                    Boolean bPrimary = null != MatchWord("PRIMARY");
+                    if (bPrimary)
+                    {
+                        RequireWord("KEY");
+                    }
+                    else if (null == MatchWord("UNIQUE"))
+                    {
+                        if (null != strName)
+                        {
+                            Match(Token.TokenEnum.TError);
+                        }
+                        m_oSymbolTable.Definitions.Add(new object[] { "ADD", ParseColumnDefinition() });
+                        return;
+                    }
+                    ArrayList arrColumns = new ArrayList();
+                    Match(Token.TokenEnum.TLeftParen);
+                    do
+                    {
+                        arrColumns.Add(Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']'));
+                    }
+                    while (Token.TokenEnum.TComma == m_oScanner.LookAheadOneToken().TokenID &&
+                           Match(Token.TokenEnum.TComma) != null);
+                    Match(Token.TokenEnum.TRightParen);
+                    m_oSymbolTable.Definitions.Add(new object[] { "KEY",
+                        new object[] { strName, (String[])arrColumns.ToArray(typeof(String)), bPrimary } });
+                }
+
+                /// <summary>
+                /// "name type[(length)] [NOT NULL | NULL] [DEFAULT literal] [IDENTITY[(seed, step)]]
+                /// [PRIMARY KEY]". The type names of the DBMSs map to the types of the columns:
+                /// BIT, BOOLEAN; TINYINT, BYTE; SMALLINT, SHORT; INT, INTEGER, LONG; REAL, SINGLE;
+                /// FLOAT, DOUBLE; DATETIME, DATE, TIMESTAMP; any other, such as NVARCHAR(n) or CLOB, is
+                /// text, of at most n characters where n is given.
+                /// </summary>
+                private SymbolTable.ColumnDefinition ParseColumnDefinition()
+                {
+                    SymbolTable.ColumnDefinition oColumn = new SymbolTable.ColumnDefinition();
+                    oColumn.Name = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
+                    switch (Match(Token.TokenEnum.TIdentifier).Lexeme.ToUpperInvariant())
+                    {
+                        case "BIT": case "BOOLEAN": oColumn.DataType = typeof(Boolean); break;
+                        case "TINYINT": case "BYTE": oColumn.DataType = typeof(Byte); break;
+                        case "SMALLINT": case "SHORT": oColumn.DataType = typeof(Int16); break;
+                        case "INT": case "INTEGER": case "LONG": oColumn.DataType = typeof(Int32); break;
+                        case "REAL": case "SINGLE": oColumn.DataType = typeof(Single); break;
+                        case "FLOAT": case "DOUBLE": oColumn.DataType = typeof(Double); break;
+                        case "DATETIME": case "DATE": case "TIMESTAMP": oColumn.DataType = typeof(DateTime); break;
+                        default: oColumn.DataType = typeof(String); break;
+                    }
+                    if (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                    {
+                        Match(Token.TokenEnum.TLeftParen);
+                        Token tokenLength = m_oScanner.GetNextToken();
+                        if (Token.TokenEnum.TNumericLiteral == tokenLength.TokenID && typeof(String) == oColumn.DataType)
+                        {
+                            oColumn.MaxLength = Int32.Parse(tokenLength.Lexeme);
+                        }
+                        while (Token.TokenEnum.TRightParen != m_oScanner.LookAheadOneToken().TokenID)
+                        {
+                            Match(Token.TokenEnum.TComma);
+                            Match(Token.TokenEnum.TNumericLiteral);
+                        }
+                        Match(Token.TokenEnum.TRightParen);
+                    }
+                    while (true)
+                    {
+                        if (null != MatchWord("NOT"))
+                        {
+                            RequireWord("NULL");
+                            oColumn.NotNull = true;
+                        }
+                        else if (null != MatchWord("NULL"))
+                        {
+                            oColumn.NotNull = false;
+                        }
+                        else if (null != MatchWord("DEFAULT"))
+                        {
+                            Boolean bParenthesized = Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID;
+                            if (bParenthesized)
+                            {
+                                Match(Token.TokenEnum.TLeftParen);
+                            }
+                            Token tokenDefault = m_oScanner.GetNextToken();
+                            if (Token.TokenEnum.TStringLiteral != tokenDefault.TokenID && Token.TokenEnum.TNumericLiteral != tokenDefault.TokenID &&
+                                Token.TokenEnum.TTrue != tokenDefault.TokenID && Token.TokenEnum.TFalse != tokenDefault.TokenID &&
+                                String.Compare(tokenDefault.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                Match(Token.TokenEnum.TError);
+                            }
+                            oColumn.Default = tokenDefault.Lexeme;
+                            if (bParenthesized)
+                            {
+                                Match(Token.TokenEnum.TRightParen);
+                            }
+                        }
+                        else if (null != MatchWord("IDENTITY"))
+                        {
+                            oColumn.AutoNumber = true;
+                            if (Token.TokenEnum.TLeftParen == m_oScanner.LookAheadOneToken().TokenID)
+                            {
+                                Match(Token.TokenEnum.TLeftParen);
+                                Match(Token.TokenEnum.TNumericLiteral);
+                                Match(Token.TokenEnum.TComma);
+                                Match(Token.TokenEnum.TNumericLiteral);
+                                Match(Token.TokenEnum.TRightParen);
+                            }
+                        }
+                        else if (null != MatchWord("PRIMARY"))
+                        {
+                            RequireWord("KEY");
+                            oColumn.PrimaryKey = true;
+                        }
+                        else
+                        {
+                            return oColumn;
+                        }
+                    }
                 }
 
                 /// <summary>
@@ -2493,6 +2948,20 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtInsert;
                             Match(Token.TokenEnum.TInsert);
                             ParseInsertStmt();
+                            Match(Token.TokenEnum.TEOS);
+                            break;
+
+                        case Token.TokenEnum.TIdentifier:
+                            if (Array.IndexOf(new String[] { "CREATE", "ALTER", "DROP" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) < 0)
+                            {
+                                goto default;
+                            }
+                            m_oSymbolTable.StatementType = SymbolTable.StmtTypeEnum.StmtDefinition;
+                            ParseDefinitionStmt();
+                            if (Token.TokenEnum.TSemicolon == m_oScanner.LookAheadOneToken().TokenID)
+                            {
+                                Match(Token.TokenEnum.TSemicolon);
+                            }
                             Match(Token.TokenEnum.TEOS);
                             break;
 
@@ -2624,6 +3093,29 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             oDataColumns.Remove((String)arrColumnsToRemove[iIndex]);
                         }
                     }
+                    // The columns stand in the order of the select list; a constant of it is a column
+                    // with its value in every row.
+                    int iOrdinal = 0;
+                    foreach (String strSelected in m_oSymbolTable.ColumnNames)
+                    {
+                        String strName = strSelected.Trim('[', ']');
+                        if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
+                        {
+                            object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strName]);
+                            if (!oDataColumns.Contains(strName))
+                            {
+                                oDataColumns.Add(strName, oValue.GetType());
+                            }
+                            foreach (DataRow oRow in oDataColumns[strName].Table.Rows)
+                            {
+                                oRow[strName] = oValue;
+                            }
+                        }
+                        if (oDataColumns.Contains(strName) && oDataColumns[strName].Ordinal >= iOrdinal)
+                        {
+                            oDataColumns[strName].SetOrdinal(iOrdinal++);
+                        }
+                    }
                     // A column named with "AS" takes that name in the result.
                     foreach (DictionaryEntry oAlias in m_oSymbolTable.SelectStmtAttributes.ColumnAliases)
                     {
@@ -2696,54 +3188,45 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// Each "IN (SELECT ...)" of a filter is run on the same data and replaced by the list
                 /// of the values of its first column, the form DataTable.Select reads. A sub-select
-                /// that returns no rows becomes "IN (NULL)", which no row matches.
+                /// that returns no rows becomes "IN (NULL)", which no row matches. "EXISTS (SELECT
+                /// ...)" becomes a condition that is true when the sub-select gives rows. N'text'
+                /// loses its N, and a LIKE whose pattern holds the one-character wildcard _ becomes
+                /// the comparisons of its length and of its other characters.
                 /// </summary>
                 private String ExpandSubSelects(String strFilter)
                 {
-                    Match oMatch;
-                    while (null != strFilter &&
-                        (oMatch = Regex.Match(strFilter, @"\bIN\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
+                    if (null == strFilter)
                     {
-                        // The sub-select ends at the parenthesis that closes the one after IN;
-                        // parentheses in quoted literals are skipped.
+                        return null;
+                    }
+                    strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|(?<![\w\]])[Nn](?=')",
+                        m => m.Value.Length == 1 ? "" : m.Value);
+                    strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|(\[?[\w.]+\]?)\s+LIKE\s+'([^'%*\[]*_[^'%*\[]*)'",
+                        m => m.Groups[2].Success ? LikeComparisons(m.Groups[1].Value, m.Groups[2].Value) : m.Value,
+                        RegexOptions.IgnoreCase);
+
+                    Match oMatch;
+                    while ((oMatch = Regex.Match(strFilter, @"\b(IN|EXISTS)\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
+                    {
+                        // The sub-select ends at the parenthesis that closes the one after IN.
                         int iStart = strFilter.IndexOf('(', oMatch.Index) + 1;
-                        int iEnd = iStart;
-                        Boolean bInLiteral = false;
-                        for (int iDepth = 1; iDepth > 0; iEnd++)
-                        {
-                            if (iEnd >= strFilter.Length)
-                            {
-                                Exception e = new Exception();
-                                throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
-                                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
-                            }
-                            char chCurrent = strFilter[iEnd];
-                            if ('\'' == chCurrent)
-                            {
-                                bInLiteral = !bInLiteral;
-                            }
-                            else if (!bInLiteral && '(' == chCurrent)
-                            {
-                                iDepth++;
-                            }
-                            else if (!bInLiteral && ')' == chCurrent)
-                            {
-                                iDepth--;
-                            }
-                        }
+                        int iEnd = ClosingParenthesis(strFilter, iStart) + 1;
                         SqlStmtTranslator oSubSelect =
                             new SqlStmtTranslator(strFilter.Substring(iStart, iEnd - 1 - iStart), m_oDataSet);
                         oSubSelect.Parse();
-                        ArrayList arrValues = new ArrayList();
-                        foreach (DataRow dataRow in oSubSelect.Exec.GetSelectedDataRows())
+                        DataRow[] arrRows = oSubSelect.Exec.GetSelectedDataRows();
+                        if (String.Compare(oMatch.Groups[1].Value, "EXISTS", StringComparison.OrdinalIgnoreCase) == 0)
                         {
-                            if (dataRow[0] is String)
+                            strFilter = strFilter.Substring(0, oMatch.Index) + (arrRows.Length > 0 ? "(1 = 1)" : "(1 = 0)") +
+                                strFilter.Substring(iEnd);
+                            continue;
+                        }
+                        ArrayList arrValues = new ArrayList();
+                        foreach (DataRow dataRow in arrRows)
+                        {
+                            if (DBNull.Value != dataRow[0])
                             {
-                                arrValues.Add("'" + ((String)dataRow[0]).Replace("'", "''") + "'");
-                            }
-                            else if (DBNull.Value != dataRow[0])
-                            {
-                                arrValues.Add(Convert.ToString(dataRow[0], System.Globalization.CultureInfo.InvariantCulture));
+                                arrValues.Add(Literal(dataRow[0]));
                             }
                         }
                         strFilter = strFilter.Substring(0, iStart) +
@@ -2751,6 +3234,37 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             strFilter.Substring(iEnd - 1);
                     }
                     return strFilter;
+                }
+
+                // "column LIKE 'a_c'" as "(LEN(column) = 3 AND SUBSTRING(column, 1, 1) = 'a' AND ...)".
+                private static String LikeComparisons(String strColumn, String strPattern)
+                {
+                    String strPatternText = strPattern.Replace("''", "'");
+                    StringBuilder sb = new StringBuilder("(LEN(" + strColumn + ") = " + strPatternText.Length);
+                    foreach (Match oRun in Regex.Matches(strPatternText, "[^_]+"))
+                    {
+                        sb.Append(" AND SUBSTRING(" + strColumn + ", " + (oRun.Index + 1) + ", " + oRun.Length + ") = '" +
+                            oRun.Value.Replace("'", "''") + "'");
+                    }
+                    return sb.Append(")").ToString();
+                }
+
+                // A value as a literal of a filter or statement.
+                private static String Literal(object oValue)
+                {
+                    if (DBNull.Value == oValue || null == oValue)
+                    {
+                        return "NULL";
+                    }
+                    if (oValue is String)
+                    {
+                        return "'" + ((String)oValue).Replace("'", "''") + "'";
+                    }
+                    if (oValue is DateTime)
+                    {
+                        return "#" + ((DateTime)oValue).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#";
+                    }
+                    return Convert.ToString(oValue, System.Globalization.CultureInfo.InvariantCulture);
                 }
 
                 /// <summary>
@@ -2807,7 +3321,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     for (int iTable = 0; iTable < m_oSymbolTable.TableNames.Count; iTable++)
                     {
                         String strTable = ((String)m_oSymbolTable.TableNames[iTable]).Trim('[', ']');
-                        DataTable oTable = m_oDataSet.Tables[strTable];
+                        DataTable oTable = Table(strTable);
                         foreach (DataColumn oColumn in oTable.Columns)
                         {
                             oJoined.Columns.Add(strTable + "." + oColumn.ColumnName, oColumn.DataType);
@@ -2824,7 +3338,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         ArrayList arrNext = new ArrayList();
                         foreach (object[] arrRow in arrRows)
                         {
-                            foreach (DataRow oRow in oTable.Rows)
+                            int iPairs = arrNext.Count;
+                            // Rows deleted and not yet written are no longer rows of the table.
+                            foreach (DataRow oRow in oTable.Select())
                             {
                                 object[] arrPair = new object[arrRow.Length + oTable.Columns.Count];
                                 arrRow.CopyTo(arrPair, 0);
@@ -2835,6 +3351,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 {
                                     arrNext.Add(arrPair);
                                 }
+                            }
+                            if (null != arrOn && "LEFT" == arrOn[2] && iPairs == arrNext.Count)
+                            {
+                                object[] arrAlone = new object[arrRow.Length + oTable.Columns.Count];
+                                arrRow.CopyTo(arrAlone, 0);
+                                for (int iIndex = arrRow.Length; iIndex < arrAlone.Length; iIndex++)
+                                {
+                                    arrAlone[iIndex] = DBNull.Value;
+                                }
+                                arrNext.Add(arrAlone);
                             }
                         }
                         arrRows = arrNext;
@@ -2847,48 +3373,207 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
 
                 /// <summary>
+                /// The table of the name, brackets or none; a name the database does not hold is
+                /// the engine's error.
+                /// </summary>
+                private DataTable Table(String strName)
+                {
+                    DataTable oTable = m_oDataSet.Tables[strName.Trim('[', ']')];
+                    if (null == oTable)
+                    {
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_TABLE), strName), e.Source, e.StackTrace);
+                    }
+                    return oTable;
+                }
+
+                /// <summary>
+                /// The column "qualifier.column" of joined tables, or the first one named "column"
+                /// when unqualified; of a single table, its column of that name. Null if none.
+                /// </summary>
+                private static DataColumn FindColumn(DataTable oTable, String strQualifier, String strColumn)
+                {
+                    strColumn = strColumn.Trim('[', ']');
+                    foreach (DataColumn oColumn in oTable.Columns)
+                    {
+                        if (null == strQualifier ?
+                            String.Compare(oColumn.ColumnName, strColumn, StringComparison.OrdinalIgnoreCase) == 0 ||
+                            oColumn.ColumnName.EndsWith("." + strColumn, StringComparison.OrdinalIgnoreCase) :
+                            String.Compare(oColumn.ColumnName, strQualifier.Trim('[', ']') + "." + strColumn, StringComparison.OrdinalIgnoreCase) == 0 ||
+                            String.Compare(oColumn.Table.TableName, strQualifier.Trim('[', ']'), StringComparison.OrdinalIgnoreCase) == 0 &&
+                            String.Compare(oColumn.ColumnName, strColumn, StringComparison.OrdinalIgnoreCase) == 0)
+                        {
+                            return oColumn;
+                        }
+                    }
+                    return null;
+                }
+
+                // The value of a constant of the select list: a string or a number.
+                private static object LiteralValue(String strLexeme)
+                {
+                    if (strLexeme.StartsWith("'"))
+                    {
+                        return ElideSingleQuotes(strLexeme);
+                    }
+                    if (strLexeme.IndexOf('.') >= 0)
+                    {
+                        return Double.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
+                    }
+                    long lValue = Int64.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
+                    return lValue >= Int32.MinValue && lValue <= Int32.MaxValue ? (object)(int)lValue : lValue;
+                }
+
+                /// <summary>
                 /// The select list of a join: each column is taken from its table, or from the first
-                /// table that has it when unqualified, and is named without the table.
+                /// table that has it when unqualified, and is named without the table; "table.*"
+                /// takes all the columns of the table, and a constant is the same in every row.
                 /// </summary>
                 private DataRow[] SelectJoinedColumns(DataTable oJoined, DataRow[] arrDataRows)
                 {
                     m_oDataSetSelectResults = new DataSet();
                     DataTable oResult = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
-                    ArrayList arrIndexes = new ArrayList();
-                    Boolean bAll = m_oSymbolTable.SelectStmtAttributes.SelectAllColumns;
-                    for (int iIndex = 0; iIndex < (bAll ? oJoined.Columns.Count : m_oSymbolTable.ColumnNames.Count); iIndex++)
+                    // For each result column the index of its joined column, or its constant value.
+                    ArrayList arrSources = new ArrayList();
+                    Boolean bAll = m_oSymbolTable.ColumnNames.Count == 0;
+                    for (int iIndex = 0; iIndex < (bAll ? 1 : m_oSymbolTable.ColumnNames.Count); iIndex++)
                     {
-                        DataColumn oFound = bAll ? oJoined.Columns[iIndex] : null;
-                        String strColumn = bAll ? oFound.ColumnName : ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
+                        String strColumn = bAll ? "*" : ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
                         String strQualifier = bAll ? null : (String)m_oSymbolTable.ColumnQualifiers[iIndex];
-                        foreach (DataColumn oColumn in oJoined.Columns)
+                        if ("*" == strColumn)
                         {
-                            if (null == oFound && (null == strQualifier ?
-                                oColumn.ColumnName.EndsWith("." + strColumn, StringComparison.OrdinalIgnoreCase) :
-                                String.Compare(oColumn.ColumnName, strQualifier.Trim('[', ']') + "." + strColumn, StringComparison.OrdinalIgnoreCase) == 0))
+                            foreach (DataColumn oColumn in oJoined.Columns)
                             {
-                                oFound = oColumn;
+                                if (null == strQualifier || oColumn.ColumnName.StartsWith(strQualifier.Trim('[', ']') + ".", StringComparison.OrdinalIgnoreCase))
+                                {
+                                    arrSources.Add(oColumn.Ordinal);
+                                    oResult.Columns.Add(oColumn.ColumnName.Substring(oColumn.ColumnName.IndexOf('.') + 1), oColumn.DataType);
+                                }
                             }
+                            continue;
                         }
+                        if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strColumn))
+                        {
+                            object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strColumn]);
+                            arrSources.Add(new object[] { oValue });
+                            oResult.Columns.Add(strColumn, oValue.GetType());
+                            continue;
+                        }
+                        DataColumn oFound = FindColumn(oJoined, strQualifier, strColumn);
                         if (null == oFound)
                         {
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
                         }
-                        arrIndexes.Add(oFound.Ordinal);
-                        oResult.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn, oFound.DataType);
+                        // A name that "table.*" gave already ("SELECT t.*, u.Name AS DomainID") is
+                        // the column named last.
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn;
+                        if (oResult.Columns.Contains(strName))
+                        {
+                            arrSources[oResult.Columns[strName].Ordinal] = oFound.Ordinal;
+                            oResult.Columns[strName].DataType = oFound.DataType;
+                            continue;
+                        }
+                        arrSources.Add(oFound.Ordinal);
+                        oResult.Columns.Add(strName, oFound.DataType);
                     }
                     foreach (DataRow oRow in arrDataRows)
                     {
-                        object[] arrValues = new object[arrIndexes.Count];
-                        for (int iIndex = 0; iIndex < arrIndexes.Count; iIndex++)
+                        object[] arrValues = new object[arrSources.Count];
+                        for (int iIndex = 0; iIndex < arrSources.Count; iIndex++)
                         {
-                            arrValues[iIndex] = oRow[(int)arrIndexes[iIndex]];
+                            arrValues[iIndex] = arrSources[iIndex] is int ? oRow[(int)arrSources[iIndex]] : ((object[])arrSources[iIndex])[0];
                         }
                         oResult.Rows.Add(arrValues);
                     }
                     m_oSelectListColumns = oResult.Columns;
                     return oResult.Select();
+                }
+
+                /// <summary>
+                /// The one row of the aggregates of the select list over the rows: COUNT(*) counts
+                /// them, COUNT(column) its values that are not NULL, MAX and MIN give the largest and
+                /// the smallest value, NULL when there is none.
+                /// </summary>
+                private DataRow[] SelectAggregates(DataTable oFromTable, DataRow[] arrDataRows)
+                {
+                    m_oDataSetSelectResults = new DataSet();
+                    DataTable oResult = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
+                    ArrayList arrValues = new ArrayList();
+                    foreach (String[] arrAggregate in m_oSymbolTable.SelectStmtAttributes.Aggregates)
+                    {
+                        String strFunction = arrAggregate[0];
+                        DataColumn oColumn = "*" == arrAggregate[2] ? null : FindColumn(oFromTable, arrAggregate[1], arrAggregate[2]);
+                        if ("*" != arrAggregate[2] && null == oColumn)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                        }
+                        int iCount = 0;
+                        object oExtreme = DBNull.Value;
+                        foreach (DataRow oRow in arrDataRows)
+                        {
+                            object oValue = null == oColumn ? 1 : oRow[oColumn.Ordinal];
+                            if (DBNull.Value == oValue)
+                            {
+                                continue;
+                            }
+                            iCount++;
+                            int iCompare = DBNull.Value == oExtreme ? 0 : Comparer.Default.Compare(oValue, oExtreme);
+                            if (DBNull.Value == oExtreme || ("MAX" == strFunction ? iCompare > 0 : iCompare < 0))
+                            {
+                                oExtreme = oValue;
+                            }
+                        }
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strFunction + "(" +
+                            (null == arrAggregate[1] ? "" : arrAggregate[1] + ".") + arrAggregate[2] + ")"];
+                        if (null == strName)
+                        {
+                            strName = strFunction.Substring(0, 1) + strFunction.Substring(1).ToLowerInvariant();
+                        }
+                        oResult.Columns.Add(oResult.Columns.Contains(strName) ? null : strName,
+                            "COUNT" == strFunction ? typeof(int) : oColumn.DataType);
+                        arrValues.Add("COUNT" == strFunction ? (object)iCount : oExtreme);
+                    }
+                    oResult.Rows.Add(arrValues.ToArray());
+                    m_oSelectListColumns = oResult.Columns;
+                    return oResult.Select();
+                }
+
+                /// <summary>
+                /// The rows of the result as DISTINCT and TOP ask: the first of equal rows, and the
+                /// first N rows.
+                /// </summary>
+                private DataRow[] LimitRows(DataRow[] arrDataRows)
+                {
+                    if (m_oSymbolTable.SelectStmtAttributes.Distinct)
+                    {
+                        ArrayList arrDistinct = new ArrayList();
+                        System.Collections.Generic.HashSet<String> oSeen = new System.Collections.Generic.HashSet<String>();
+                        foreach (DataRow oRow in arrDataRows)
+                        {
+                            StringBuilder sbKey = new StringBuilder();
+                            foreach (object oValue in oRow.ItemArray)
+                            {
+                                sbKey.Append(Literal(oValue)).Append('\u0001');
+                            }
+                            if (oSeen.Add(sbKey.ToString()))
+                            {
+                                arrDistinct.Add(oRow);
+                            }
+                        }
+                        arrDataRows = (DataRow[])arrDistinct.ToArray(typeof(DataRow));
+                    }
+                    // RowCount is compared with the row count after filtering, not with the size of
+                    // the whole table; the array is truncated only when there are more rows.
+                    if (m_oSymbolTable.TopRowCount.HasTopRowCount && m_oSymbolTable.TopRowCount.RowCount < arrDataRows.Length)
+                    {
+                        DataRow[] arrTopRowDataRows = new DataRow[m_oSymbolTable.TopRowCount.RowCount];
+                        Array.Copy(arrDataRows, arrTopRowDataRows, m_oSymbolTable.TopRowCount.RowCount);
+                        arrDataRows = arrTopRowDataRows;
+                    }
+                    return arrDataRows;
                 }
 
                 //
@@ -2908,7 +3593,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     //
                     // Tests for pathological cases that throw exceptions ...
                     //
-                    if (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1)
+                    if (m_oSymbolTable.TableNames.Count > 0 && (null == m_oSymbolTable.TableName || m_oSymbolTable.TableName.Length < 1))
                     {
                         // This check must come first because the filter below indexes Tables by
                         // this name.
@@ -2921,54 +3606,46 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // SELECT clause wherein is encoded the WHERE and ORDER BY
                     // expressions from equivelant SQL SELECT statement.
                     //
-                    Boolean bJoin = m_oSymbolTable.TableNames.Count > 1;
+                    // Tables joined, or none (constants alone): their rows are joined, one row of no
+                    // columns for none.
+                    Boolean bJoin = m_oSymbolTable.TableNames.Count != 1;
                     String strFilter = ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression);
+                    DataTable oFromTable = bJoin ? JoinTables() : Table(m_oSymbolTable.TableName);
+                    String strSort = m_oSymbolTable.SelectStmtAttributes.SortExpression;
                     if (bJoin && null != strFilter)
                     {
                         // A column of the joined rows is named "table.column", which the filter brackets.
                         strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
                             m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
-                    }
-                    DataTable oFromTable = bJoin ? JoinTables() : m_oDataSet.Tables[m_oSymbolTable.TableName];
-                    DataRow[] arrDataRows =
-                        oFromTable.Select(
-                            strFilter,
-                        m_oSymbolTable.SelectStmtAttributes.SortExpression
-                        );
-                    //
-                    // COUNT(*) gives one row with one column: the number of the rows ...
-                    //
-                    if (m_oSymbolTable.SelectStmtAttributes.CountRows)
-                    {
-                        m_oDataSetSelectResults = new DataSet();
-                        DataTable oCountTable = m_oDataSetSelectResults.Tables.Add(m_oSymbolTable.TableName);
-                        oCountTable.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases["COUNT(*)"] ?? "Count", typeof(int));
-                        oCountTable.Rows.Add(arrDataRows.Length);
-                        m_oSelectListColumns = oCountTable.Columns;
-                        return oCountTable.Select();
-                    }
-                    //
-                    // Limit array of DataRows to the requested N num
-                    // of rows if TOP N rows were requested ...
-                    //
-                    if (m_oSymbolTable.TopRowCount.HasTopRowCount)
-                    {
-                        // RowCount is compared with the row count after filtering, not with the
-                        // size of the whole table.
-                        if (m_oSymbolTable.TopRowCount.RowCount < arrDataRows.Length)
+                        // An unqualified column is that of the first table that has it.
+                        strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|\[[^\]]*\]|(?<![\w.#])[A-Za-z_]\w*(?![\w.(])", m =>
                         {
-                            // The array is truncated only when there are more rows than the TOP
-                            // count. Otherwise the selected array is kept as it is.
-                            DataRow[] arrTopRowDataRows = new DataRow[m_oSymbolTable.TopRowCount.RowCount];
-                            Array.Copy(arrDataRows, arrTopRowDataRows,
-                                m_oSymbolTable.TopRowCount.RowCount);
-                            arrDataRows = arrTopRowDataRows;
-                        }
+                            DataColumn oColumn = Char.IsLetter(m.Value[0]) || '_' == m.Value[0] ? FindColumn(oFromTable, null, m.Value) : null;
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
+                    }
+                    if (bJoin && strSort.Length > 0)
+                    {
+                        // So does the sort string, each of its columns found as the select list's.
+                        strSort = Regex.Replace(strSort, @"[^,\s]+(?=(\s+(ASC|DESC))?(,|$))", m =>
+                        {
+                            int iPeriod = m.Value.LastIndexOf('.');
+                            DataColumn oColumn = FindColumn(oFromTable, iPeriod < 0 ? null : m.Value.Substring(0, iPeriod), m.Value.Substring(iPeriod + 1));
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
+                    }
+                    DataRow[] arrDataRows = oFromTable.Select(strFilter, strSort);
+                    //
+                    // COUNT, MAX and MIN give one row with one column each ...
+                    //
+                    if (m_oSymbolTable.SelectStmtAttributes.Aggregates.Count > 0)
+                    {
+                        return SelectAggregates(oFromTable, arrDataRows);
                     }
 
                     if (bJoin)
                     {
-                        return SelectJoinedColumns(oFromTable, arrDataRows);
+                        return LimitRows(SelectJoinedColumns(oFromTable, arrDataRows));
                     }
                     //
                     // The result of an SQL Select statement is conceptually
@@ -3014,7 +3691,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // the values of these data rows types can be copied to 
                     // seamlessly.
                     //
-                    return m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Select();
+                    // The rows are taken in the order of the merge, the sorted order: Select() would
+                    // give the order of the key the table had.
+                    DataRowCollection oResultRows = m_oDataSetSelectResults.Tables[m_oSymbolTable.TableName].Rows;
+                    DataRow[] arrResultRows = new DataRow[oResultRows.Count];
+                    oResultRows.CopyTo(arrResultRows, 0);
+                    return LimitRows(arrResultRows);
                 }
 
                 /// <summary>
@@ -3022,9 +3704,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// key equals the WHERE values; any other WHERE updates the rows its filter selects.
                 /// Without one, every row in the table gets the SET
                 /// values. ColumnNames and Values must have equal counts because they are paired by
-                /// index.
+                /// index. The number of the rows updated is returned.
                 /// </summary>
-                public void UpdateDataSet()
+                public int UpdateDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3058,9 +3740,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
 
-                    // An unknown table name gives a null DataTable here. The following accesses
-                    // then throw NullReferenceException, not ObroViaException.
-                    DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+                    DataTable dataTable = Table(m_oSymbolTable.TableName);
 
                     //
                     // Here's how we do the update string interpretation in terms 
@@ -3156,27 +3836,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // If no row has that key, the update does nothing and no error is raised.
                         if (null != dataRow)
                         {
-                            char[] chBrackets = {'[', ']'}; 
-
-                            //
-                            // Update the indicted columns with the new values ...
-                            //
-                            for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++)
-                            {
-                                // SET column names are stored with their brackets, so the brackets
-                                // are stripped before the column lookup. Qualified names were
-                                // already reduced by the parser.
-                                String strColumnName =
-                                    ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
-
-                                // The column is looked up to get its data type.
-                                DataColumn dataColumn =
-                                    (DataColumn)dataTable.Columns[strColumnName];
-
-                                // FormatValue chooses conversion from the column's data type.
-                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
-                            }
+                            SetValues(dataTable, dataRow);
+                            return 1;
                         }
+                        return 0;
                     }
                     else
                     {
@@ -3187,37 +3850,84 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         //
                         DataRow[] arrDataRows = dataTable.Select(m_oSymbolTable.UpdateStmtAttributes.WhereEncountered ?
                             ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
-                        for (int iIndexRow = 0; iIndexRow < arrDataRows.Length; iIndexRow++)
+                        foreach (DataRow dataRow in arrDataRows)
                         {
-                            // The same SET values are written to every row. The bracket set is
-                            // rebuilt on each pass, but it is the same every time.
-                            DataRow dataRow = arrDataRows[iIndexRow];
-                            char[] chBrackets = {'[', ']'}; 
+                            SetValues(dataTable, dataRow);
+                        }
+                        return arrDataRows.Length;
+                    }
+                }
 
-                            //
-                            // Update the indicted columns with the new values ...
-                            //
-                            for (int iIndexCol = 0; iIndexCol < m_oSymbolTable.ColumnNames.Count; iIndexCol++)
+                /// <summary>
+                /// The SET values of the row, each computed from the row as it was before: a literal
+                /// converted by FormatValue, the value of another column of the row, an expression
+                /// of its columns, or the first value of a sub-select in which the row's
+                /// "table.column" stand for its values.
+                /// </summary>
+                private void SetValues(DataTable dataTable, DataRow dataRow)
+                {
+                    object[] arrValues = new object[m_oSymbolTable.ColumnNames.Count];
+                    for (int iIndex = 0; iIndex < arrValues.Length; iIndex++)
+                    {
+                        // SET column names are stored with their brackets, so the brackets are
+                        // stripped before the column lookup.
+                        DataColumn dataColumn = dataTable.Columns[((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']')];
+                        String strValue = (String)m_oSymbolTable.Values[iIndex];
+                        if (null == dataColumn)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                m_oSymbolTable.ColumnNames[iIndex], dataTable.TableName), e.Source, e.StackTrace);
+                        }
+                        if (strValue.StartsWith("="))
+                        {
+                            // An expression: computed for the row by a column of that expression,
+                            // its columns named without the table.
+                            DataColumn oExpression = new DataColumn("\u0002", dataColumn.DataType, Regex.Replace(strValue.Substring(1),
+                                @"(?<![\w\]])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.", "", RegexOptions.IgnoreCase));
+                            dataTable.Columns.Add(oExpression);
+                            try
                             {
-                                String strColumnName =
-                                    ((String)m_oSymbolTable.ColumnNames[iIndexCol]).Trim(chBrackets);
-
-                                DataColumn dataColumn =
-                                    (DataColumn)dataTable.Columns[strColumnName];
-
-                                // Every row gets the same converted values.
-                                dataRow[strColumnName] = FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndexCol]);
+                                arrValues[iIndex] = dataRow[oExpression];
+                            }
+                            finally
+                            {
+                                dataTable.Columns.Remove(oExpression);
                             }
                         }
+                        else if (strValue.StartsWith("("))
+                        {
+                            String strSubSelect = Regex.Replace(strValue.Substring(1, strValue.Length - 2),
+                                @"(?<![\w\[.])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.\[?(\w+)\]?",
+                                m => Literal(dataRow[m.Groups[1].Value]), RegexOptions.IgnoreCase);
+                            SqlStmtTranslator oSubSelect = new SqlStmtTranslator(strSubSelect, m_oDataSet);
+                            oSubSelect.Parse();
+                            DataRow[] arrRows = oSubSelect.Exec.GetSelectedDataRows();
+                            arrValues[iIndex] = arrRows.Length > 0 ? arrRows[0][0] : DBNull.Value;
+                        }
+                        else if (Char.IsLetter(strValue[0]) || '_' == strValue[0] || '[' == strValue[0])
+                        {
+                            arrValues[iIndex] = Array.IndexOf(new String[] { "NULL", "TRUE", "FALSE" }, strValue.ToUpperInvariant()) >= 0 ?
+                                FormatValue(dataColumn.DataType, strValue) : dataRow[strValue.Trim('[', ']')];
+                        }
+                        else
+                        {
+                            // FormatValue chooses conversion from the column's data type.
+                            arrValues[iIndex] = FormatValue(dataColumn.DataType, strValue);
+                        }
+                    }
+                    for (int iIndex = 0; iIndex < arrValues.Length; iIndex++)
+                    {
+                        dataRow[((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']')] = arrValues[iIndex];
                     }
                 }
                 /// <summary>
                 /// With a WHERE clause of key terms, at most the single row found by primary key is
                 /// marked deleted; any other WHERE deletes the rows its filter selects. Without one,
-                /// Clear empties the table. The key rules and the side effect
-                /// of setting PrimaryKey are the same as in UpdateDataSet.
+                /// every row is. The key rules and the side effect of setting PrimaryKey are the same
+                /// as in UpdateDataSet. The number of the rows deleted is returned.
                 /// </summary>
-                public void DeleteFromDataSet()
+                public int DeleteFromDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3247,7 +3957,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     int iPrimaryKeyColumnCount;
 
                     if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered &&
-                        IsKeyCondition(m_oDataSet.Tables[m_oSymbolTable.TableName], m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames))
+                        IsKeyCondition(Table(m_oSymbolTable.TableName), m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames))
                     {
                         iPrimaryKeyColumnCount =
                             m_oSymbolTable.DeleteStmtAttributes.PrimaryKeyColumnNames.Count;
@@ -3260,8 +3970,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                         }
 
-                        // As with UPDATE, an unknown table name gives a null DataTable here.
-                        DataTable dataTable = m_oDataSet.Tables[m_oSymbolTable.TableName];
+                        DataTable dataTable = Table(m_oSymbolTable.TableName);
 
                         //
                         // XML DataSet requires primary key to be explicitly
@@ -3324,35 +4033,34 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                         // Delete only marks the row, so HasChanges reports it and Close writes the
                         // file without it.
-                        if (null != dataRow)
-                            //
-                            // Delete the indicted rows ...
-                            //
-                            dataRow.Delete();
-                    }
-                    else if (m_oSymbolTable.DeleteStmtAttributes.WhereEncountered)
-                    {
-                        // Any other WHERE deletes the rows its filter selects, as a SELECT does.
-                        foreach (DataRow dataRow in m_oDataSet.Tables[m_oSymbolTable.TableName].Select(
-                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression)))
+                        if (null == dataRow)
                         {
-                            dataRow.Delete();
+                            return 0;
                         }
+                        //
+                        // Delete the indicted rows ...
+                        //
+                        dataRow.Delete();
+                        return 1;
                     }
-                    else
+                    // Any other WHERE deletes the rows its filter selects, as a SELECT does; without
+                    // a WHERE clause all rows in the table are deleted. Each is marked deleted, so
+                    // that Close writes the file without it.
+                    DataRow[] arrDataRows = Table(m_oSymbolTable.TableName).Select(
+                        m_oSymbolTable.DeleteStmtAttributes.WhereEncountered ? ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
+                    foreach (DataRow dataRow in arrDataRows)
                     {
-                        //
-                        // No where clause encountered, delete all rows in table:
-                        //
-                        m_oDataSet.Tables[m_oSymbolTable.TableName].Clear();
+                        dataRow.Delete();
                     }
+                    return arrDataRows.Length;
                 }
    
                 /// <summary>
                 /// A value must be given for every column of the table that has no auto number or
                 /// default value, in the same order as ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
+                /// The number of the rows inserted is returned.
                 /// </summary>
-                public void InsertRowIntoDataSet()
+                public int InsertRowIntoDataSet()
                 {
                     //
                     // Tests for various pathological cases indicating improper, 
@@ -3370,93 +4078,273 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // An insert without a table name is rejected.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
+                    DataTable dataTable = Table(m_oSymbolTable.TableName);
                     // Without a column list the values follow the order of the table's columns.
-                    if (m_oSymbolTable.ColumnNames.Count == 0 && null != m_oDataSet.Tables[m_oSymbolTable.TableName])
+                    if (m_oSymbolTable.ColumnNames.Count == 0)
                     {
-                        foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
+                        foreach (DataColumn dataTableColumn in dataTable.Columns)
                         {
                             m_oSymbolTable.ColumnNames.Add(dataTableColumn.ColumnName);
                         }
                     }
-                    if (m_oSymbolTable.ColumnNames.Count != m_oSymbolTable.Values.Count)
+                    // The rows to insert: the values of the VALUES list, or the rows of the SELECT.
+                    ArrayList arrRows = new ArrayList();
+                    int iValueCount = m_oSymbolTable.Values.Count;
+                    if (null != m_oSymbolTable.InsertSelect)
+                    {
+                        SqlStmtTranslator oSelect = new SqlStmtTranslator(m_oSymbolTable.InsertSelect, m_oDataSet);
+                        oSelect.Parse();
+                        foreach (DataRow oRow in oSelect.Exec.GetSelectedDataRows())
+                        {
+                            arrRows.Add(oRow.ItemArray);
+                        }
+                        iValueCount = oSelect.Exec.SelectListColumns.Count;
+                    }
+                    else
+                    {
+                        arrRows.Add(null);
+                    }
+                    if (m_oSymbolTable.ColumnNames.Count != iValueCount)
                     {
                         Exception e = new Exception();
                         // The column and value counts must be equal.
-                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_VALUE_COUNT), iValueCount, m_oSymbolTable.ColumnNames.Count),
+                            e.Source, e.StackTrace);
                     }
                     // An INSERT must list every column of the table that has no value of its own:
                     // an auto number or a default value.
-                    foreach (DataColumn dataTableColumn in m_oDataSet.Tables[m_oSymbolTable.TableName].Columns)
+                    foreach (DataColumn dataTableColumn in dataTable.Columns)
                     {
                         if (!dataTableColumn.AutoIncrement && DBNull.Value == dataTableColumn.DefaultValue &&
                             !m_oSymbolTable.IsColumnInColumns(dataTableColumn.ColumnName))
                         {
                             Exception e = new Exception();
                             // The insert must supply every other column of the table.
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_VALUE), dataTableColumn.ColumnName, dataTable.TableName),
+                                e.Source, e.StackTrace);
                         }
                     }
 
-                    DataTable dataTable = 
-                        m_oDataSet.Tables[m_oSymbolTable.TableName];
-                    //
-                    // Here's how we do the insert string interpretation in terms 
-                    // of the XML¥DataSet direct object model interface ...
-                    //
-                    // 1.  Insert the indicated row at the end of the table
-                    //
-                    DataRow dataRow = dataTable.NewRow();
-
-                    // 2.  Insert values indicated in the column / value list 
-                    //     provided in insert statement.
-                    //
-                    char[] chBrackets = {'[', ']'}; 
-
-                    for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++ )
+                    foreach (object[] arrValues in arrRows)
                     {
-                        String strColumnName = 
-                            ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim(chBrackets);
+                        //
+                        // Here's how we do the insert string interpretation in terms 
+                        // of the XML¥DataSet direct object model interface ...
+                        //
+                        // 1.  Insert the indicated row at the end of the table
+                        //
+                        DataRow dataRow = dataTable.NewRow();
+                        try
+                        {
+                            // 2.  Insert values indicated in the column / value list 
+                            //     provided in insert statement.
+                            //
+                            for (int iIndex = 0; iIndex < m_oSymbolTable.ColumnNames.Count; iIndex++)
+                            {
+                                String strColumnName = ((String)m_oSymbolTable.ColumnNames[iIndex]).Trim('[', ']');
 
-                        DataColumn dataColumn =
-                            (DataColumn)dataTable.Columns[strColumnName];
+                                DataColumn dataColumn = dataTable.Columns[strColumnName];
+                                if (null == dataColumn)
+                                {
+                                    throw new ArgumentException(String.Format(
+                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), strColumnName, dataTable.TableName));
+                                }
 
-                        // Each value is converted to text for the column type. The DataRow then
-                        // converts it to that type.
-                        dataRow[strColumnName] =
-                            FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]);
+                                // A literal is converted to text for the column type, a value of a
+                                // selected row is taken as it is; the DataRow then converts it to
+                                // that type.
+                                dataRow[strColumnName] = null == arrValues ?
+                                    FormatValue(dataColumn.DataType, (String)m_oSymbolTable.Values[iIndex]) : arrValues[iIndex];
+                            }
+
+                            // Rows.Add checks constraints and may throw on a duplicate primary key.
+                            dataTable.Rows.Add(dataRow);
+                        }
+                        catch (Exception oError)
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_INSERT_FAILED), dataTable.TableName, oError.Message),
+                                e.Source, e.StackTrace);
+                        }
                     }
+                    return arrRows.Count;
+                }
 
-                    // Rows.Add checks constraints and may throw on a duplicate primary key.
-                    dataTable.Rows.Add(dataRow);
+                // The unique constraint of the table on these columns, or null.
+                private static Constraint KeyOf(DataTable dataTable, DataColumn[] arrColumns)
+                {
+                    foreach (Constraint oConstraint in dataTable.Constraints)
+                    {
+                        if (arrColumns.Length > 0 && oConstraint is UniqueConstraint &&
+                            System.Linq.Enumerable.SequenceEqual(((UniqueConstraint)oConstraint).Columns, arrColumns))
+                        {
+                            return oConstraint;
+                        }
+                    }
+                    return null;
                 }
 
                 /// <summary>
-                /// This does the same dispatch as Connection.Execute and always returns 0 rather
-                /// than a row count.
+                /// The changes of a CREATE, ALTER or DROP TABLE, made to the tables of the data set.
+                /// A column added NOT NULL takes its default in the rows there are, one added without
+                /// takes NULL; a column whose type changes keeps its values, converted.
+                /// </summary>
+                public void ChangeDefinitions()
+                {
+                    String strTable = m_oSymbolTable.TableName;
+                    try
+                    {
+                        foreach (object[] arrDefinition in m_oSymbolTable.Definitions)
+                        {
+                            String strAction = (String)arrDefinition[0];
+                            if ("CREATE" == strAction)
+                            {
+                                if (m_oDataSet.Tables.Contains(strTable))
+                                {
+                                    throw new ArgumentException(strTable);
+                                }
+                                m_oDataSet.Tables.Add(strTable);
+                                continue;
+                            }
+                            DataTable dataTable = Table(strTable);
+                            if ("DROPTABLE" == strAction)
+                            {
+                                for (int iIndex = m_oDataSet.Relations.Count - 1; iIndex >= 0; iIndex--)
+                                {
+                                    DataRelation oRelation = m_oDataSet.Relations[iIndex];
+                                    if (oRelation.ParentTable == dataTable || oRelation.ChildTable == dataTable)
+                                    {
+                                        oRelation.ChildTable.Constraints.Remove(oRelation.RelationName);
+                                        m_oDataSet.Relations.Remove(oRelation);
+                                    }
+                                }
+                                dataTable.Constraints.Clear();
+                                m_oDataSet.Tables.Remove(dataTable);
+                            }
+                            else if ("ADD" == strAction || "ALTER" == strAction)
+                            {
+                                SymbolTable.ColumnDefinition oDefinition = (SymbolTable.ColumnDefinition)arrDefinition[1];
+                                DataColumn oOld = "ALTER" == strAction ? dataTable.Columns[oDefinition.Name] : null;
+                                if ("ALTER" == strAction && null == oOld)
+                                {
+                                    throw new ArgumentException(String.Format(
+                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), oDefinition.Name, strTable));
+                                }
+                                DataColumn oColumn = new DataColumn(null == oOld ? oDefinition.Name : oDefinition.Name + "\u0001", oDefinition.DataType);
+                                oColumn.AutoIncrement = oDefinition.AutoNumber;
+                                oColumn.AutoIncrementSeed = 1;
+                                if (null != oDefinition.Default)
+                                {
+                                    oColumn.DefaultValue = FormatValue(oDefinition.DataType, oDefinition.Default);
+                                }
+                                dataTable.Columns.Add(oColumn);
+                                foreach (DataRow dataRow in dataTable.Rows)
+                                {
+                                    if (DataRowState.Deleted != dataRow.RowState)
+                                    {
+                                        dataRow[oColumn] = null != oOld ? dataRow[oOld] : oDefinition.NotNull ? oColumn.DefaultValue : DBNull.Value;
+                                    }
+                                }
+                                if (null != oOld)
+                                {
+                                    int iOrdinal = oOld.Ordinal;
+                                    dataTable.Columns.Remove(oOld);
+                                    oColumn.ColumnName = oDefinition.Name;
+                                    oColumn.SetOrdinal(iOrdinal);
+                                }
+                                oColumn.AllowDBNull = !oDefinition.NotNull;
+                                oColumn.MaxLength = oDefinition.MaxLength;
+                                if (oDefinition.PrimaryKey)
+                                {
+                                    dataTable.PrimaryKey = new DataColumn[] { oColumn };
+                                }
+                            }
+                            else if ("DROP" == strAction)
+                            {
+                                dataTable.Columns.Remove((String)arrDefinition[1]);
+                            }
+                            else if ("KEY" == strAction)
+                            {
+                                object[] arrKey = (object[])arrDefinition[1];
+                                String[] arrNames = (String[])arrKey[1];
+                                DataColumn[] arrColumns = new DataColumn[arrNames.Length];
+                                for (int iIndex = 0; iIndex < arrNames.Length; iIndex++)
+                                {
+                                    arrColumns[iIndex] = dataTable.Columns[arrNames[iIndex]];
+                                }
+                                if ((Boolean)arrKey[2])
+                                {
+                                    dataTable.PrimaryKey = arrColumns;
+                                }
+                                else
+                                {
+                                    dataTable.Constraints.Add(new UniqueConstraint(arrColumns));
+                                }
+                                if (null != arrKey[0])
+                                {
+                                    KeyOf(dataTable, arrColumns).ConstraintName = (String)arrKey[0];
+                                }
+                            }
+                            else
+                            {
+                                // DROP CONSTRAINT name, or DROP PRIMARY KEY.
+                                Constraint oKey = null == arrDefinition[1] ?
+                                    KeyOf(dataTable, dataTable.PrimaryKey) :
+                                    dataTable.Constraints[(String)arrDefinition[1]];
+                                if (null == oKey)
+                                {
+                                    throw new ArgumentException((String)arrDefinition[1]);
+                                }
+                                if (oKey is UniqueConstraint && ((UniqueConstraint)oKey).IsPrimaryKey)
+                                {
+                                    dataTable.PrimaryKey = null;
+                                }
+                                else
+                                {
+                                    dataTable.Constraints.Remove(oKey);
+                                }
+                            }
+                        }
+                    }
+                    catch (Exception oError)
+                    {
+                        if (oError is ObroViaException)
+                        {
+                            throw;
+                        }
+                        Exception e = new Exception();
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_DEFINITION_FAILED), strTable, oError.Message),
+                            e.Source, e.StackTrace);
+                    }
+                }
+
+                /// <summary>
+                /// This does the same dispatch as Connection.Execute and returns the number of the
+                /// rows inserted, updated or deleted.
                 /// </summary>
                 public int ExecuteNonQuery()
                 {
-                    int       iReturn = 0;
                     //
                     // Execute the DML SQL statement ...
                     //
                     if (SymbolTable.StmtTypeEnum.StmtUpdate ==
                         m_oSymbolTable.StatementType)
                     {
-                        UpdateDataSet();
-                        iReturn = 0;
+                        return UpdateDataSet();
                     }
                     else if (SymbolTable.StmtTypeEnum.StmtDelete ==
                         m_oSymbolTable.StatementType)
                     {
-                        DeleteFromDataSet();
-                        iReturn = 0;
+                        return DeleteFromDataSet();
                     }
                     else if (SymbolTable.StmtTypeEnum.StmtInsert ==
                             m_oSymbolTable.StatementType)
                     {
-                        InsertRowIntoDataSet();
-                        iReturn = 0;
+                        return InsertRowIntoDataSet();
                     }
                     else
                     {
@@ -3464,7 +4352,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // Any other statement type is an error.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                     }
-                    return iReturn;
                 }
 
                 /// <summary>
