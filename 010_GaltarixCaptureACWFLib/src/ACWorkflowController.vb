@@ -307,12 +307,16 @@ Public Class ACWorkflowController
     End Function
 
     ''' <summary>
-    ''' Fills oBatchInfo from the current row of the returned recordset. lBatchID is only copied
-    ''' into BatchID.
+    ''' Fills oBatchInfo from the row of the batch lBatchID, or from the first row when the
+    ''' database holds one batch under another ID.
     ''' </summary>
     Private Sub GetBatchInformation(ByVal oBatchDatabase As KdoDatabase, ByVal lBatchID As Integer, ByRef oBatchInfo As BatchInfo)
         Using oSelBatch As New KcCommand(oBatchDatabase.GetNewCommand("qryBatch_FromID"))
             Using oBatchRS As New KcRecordset(oSelBatch.OpenRecordset())
+                Do Until oBatchRS.EOF OrElse oBatchRS.FieldValueLong("ExternalBatchID") = lBatchID
+                    oBatchRS.MoveNext()
+                Loop
+                If oBatchRS.EOF Then oBatchRS.MoveFirst()
                 oBatchInfo.BatchID = lBatchID
                 oBatchInfo.BatchDefID = oBatchRS.FieldValueLong("BatchDefID")
                 oBatchInfo.BatchName = oBatchRS.FieldValueString("Name")

@@ -38,7 +38,9 @@ namespace Galtarix.AbsDB
 
         public AbsPublishedBatchDefs GetPublishedBatchDefs(bool bRefresh)
         {
-            return AbsPublishedBatchDefs.Load();
+            AbsPublishedBatchDefs oDefs = AbsPublishedBatchDefs.Load();
+            AddPublished(oDefs);
+            return oDefs;
         }
 
         readonly AbsProcessColl m_oProcesses = new AbsProcessColl();

@@ -1,4 +1,5 @@
-// Stand-in for the native AbsDB COM library: the login and the published batch classes, read from the XML file that the AbsDBPublished environment setting names.
+// Stand-in for the native AbsDB COM library: the login and the published batch classes, read from the XML file that the AbsDBPublished environment setting names
+// and from the suite's database (AbsRuntime).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -113,6 +114,13 @@ namespace Galtarix.AbsDB
         public IEnumerator GetEnumerator()
         {
             return m_oBatchDefs.Keys.GetEnumerator();
+        }
+
+        /// <summary>Adds a batch class published in the suite's database unless the file has one of that name.</summary>
+        internal void Add(AbsBatchDef oBatchDef)
+        {
+            if (!m_oBatchDefs.ContainsKey(oBatchDef.Name))
+                m_oBatchDefs[oBatchDef.Name] = oBatchDef;
         }
 
         static XmlDocument LoadDocument()

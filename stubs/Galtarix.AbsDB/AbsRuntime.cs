@@ -407,7 +407,7 @@ namespace Galtarix.AbsDB
         /// <summary>
         /// Releases the batch in a new state, with its document and page counts, and moves it: to the next queue of its batch class
         /// (none left: the batch is completed), to the quality-control queue on an exception, or
-        /// leaves it in its queue.
+        /// leaves it in its queue. On the way to the next queue the batch class's workflow agents choose the state, queue and error.
         /// </summary>
         public void UnlockBatch(AbsBatch oBatch, int nState, int nQueue, int nErrorCode, string strErrorText)
         {
@@ -415,9 +415,12 @@ namespace Galtarix.AbsDB
             int nProcessID = oRow.get_FieldValueLong("ProcessID");
             if (nQueue == cm_nQueueNext)
             {
+                int nCurrentProcess = nProcessID;
                 nProcessID = NextProcess(oBatch.BatchDef.BatchDefID, nProcessID);
                 if (nProcessID == 0)
                     nState = cm_nStateCompleted;
+                else
+                    RunWorkflowAgents(oBatch, nCurrentProcess, ref nState, ref nProcessID, ref nErrorCode, ref strErrorText);
             }
             else if (nQueue == cm_nQueueException || nQueue == cm_nQueueForcedException)
                 nProcessID = cm_nQualityControlProcess;
@@ -442,6 +445,60 @@ namespace Galtarix.AbsDB
             int nBatchID = oBatch.ExternalBatchID;
             foreach (string strTable in new[] { "BatchField", "BatchPage", "BatchDocument", "UserField", "BatchCustomStorage", "Batch", "BatchCatalog" })
                 Database.Execute("DELETE FROM " + strTable + " WHERE " + (strTable == "BatchCatalog" ? "ExternalBatchID" : "BatchID") + " = " + nBatchID, false);
+        }
+
+        /// <summary>
+        /// Hands the state change to 010's workflow controller, as the native engine does. 010 reaches this library through
+        /// 042, 052 and 008, so it is found by name, in the program's folder; without it no agents run.
+        /// </summary>
+        void RunWorkflowAgents(AbsBatch oBatch, int nCurrentProcess, ref int nState, ref int nProcessID, ref int nErrorCode, ref string strErrorText)
+        {
+            Type oType = Type.GetType("Galtarix.Capture.ACWFLib.ACWorkflowController, Galtarix.Capture.ACWFLib", false);
+            if (oType == null)
+                return;
+            KdoRecordset oQueue = Database.OpenRecordset("SELECT Sequence FROM BatchDefQueue WHERE BatchDefID = " + oBatch.BatchDef.BatchDefID + " AND ProcessID = " + nProcessID);
+            object[] aArgs = { Database, oBatch.ExternalBatchID, true, nCurrentProcess, false, nState, oQueue.EOF ? 0 : oQueue.get_FieldValueLong("Sequence"), nProcessID,
+                               "", "", 0, nErrorCode, strErrorText ?? "", oBatch.CachedRecordsets, oBatch.ReportingEditSession, null, null, null };
+            object oController = Activator.CreateInstance(oType);
+            using ((IDisposable)oController)
+                oType.GetMethod("InvokeWorkflowAgents_v3").Invoke(oController, aArgs);
+            nState = (int)aArgs[5];
+            nProcessID = (int)aArgs[7];
+            nErrorCode = (int)aArgs[11];
+            strErrorText = (string)aArgs[12];
+        }
+
+        /// <summary>The batch classes published in the suite's database (BatchDef), when the server has one.</summary>
+        void AddPublished(AbsPublishedBatchDefs oDefs)
+        {
+            if (string.IsNullOrEmpty(ServerPath) || !System.IO.File.Exists(System.IO.Path.Combine(ServerPath, "Database", "ACSystem.xml")))
+                return;
+            KdoRecordset oRows = Database.OpenRecordset("SELECT * FROM BatchDef ORDER BY BatchDefID");
+            for (oRows.MoveFirst(); !oRows.EOF; oRows.MoveNext())
+            {
+                int nID = oRows.get_FieldValueLong("BatchDefID");
+                AbsBatchDef oBatchDef = new AbsBatchDef { Name = oRows.get_FieldValueString("Name"), BatchDefID = nID, ImageDir = oRows.get_FieldValueString("ImageDirectory") };
+                KdoRecordset oPublished = Database.OpenRecordset("SELECT LastPublished FROM BatchDefPublished WHERE BatchDefID = " + nID);
+                if (!oPublished.EOF)
+                    oBatchDef.LastPublished = Convert.ToDateTime(oPublished.get_FieldValue("LastPublished"));
+                KdoRecordset oFields = Database.OpenRecordset("SELECT Name FROM UserFieldDef WHERE BatchDefID = " + nID);
+                for (oFields.MoveFirst(); !oFields.EOF; oFields.MoveNext())
+                    oBatchDef.GetUserFldDefColl(2, AbsCollType.ActiveColl).Add(new AbsUserFldDef { Name = oFields.get_FieldValueString("Name") });
+                KdoRecordset oDocs = Database.OpenRecordset("SELECT * FROM DocumentDef WHERE BatchDefID = " + nID);
+                for (oDocs.MoveFirst(); !oDocs.EOF; oDocs.MoveNext())
+                {
+                    AbsDocumentDef oDocDef = new AbsDocumentDef { Name = oDocs.get_FieldValueString("Name") };
+                    int nDocDefID = oDocs.get_FieldValueLong("DocumentDefID");
+                    KdoRecordset oForms = Database.OpenRecordset("SELECT * FROM FormDef WHERE DocumentDefID = " + nDocDefID);
+                    for (oForms.MoveFirst(); !oForms.EOF; oForms.MoveNext())
+                        oDocDef.GetFormDefColl(2, AbsCollType.ActiveColl).Add(new AbsFormDef { Name = oForms.get_FieldValueString("Name"), DocumentDef = oDocDef, FormDefID = oForms.get_FieldValueLong("FormDefID") });
+                    KdoRecordset oIndex = Database.OpenRecordset("SELECT Name FROM IndexFieldDef WHERE DocumentDefID = " + nDocDefID);
+                    for (oIndex.MoveFirst(); !oIndex.EOF; oIndex.MoveNext())
+                        oBatchDef.GetIndexFieldColl(3, AbsCollType.ActiveColl).Add(new AbsIndexFieldDef { Name = oIndex.get_FieldValueString("Name") });
+                    oBatchDef.GetDocumentDefColl(2, AbsCollType.ActiveColl).Add(oDocDef);
+                }
+                oDefs.Add(oBatchDef);
+            }
         }
 
         /// <summary>The process after nProcessID in the queues of the batch class; 0 after the last.</summary>

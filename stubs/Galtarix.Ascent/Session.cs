@@ -141,8 +141,18 @@ namespace Galtarix.Ascent
                 if (state == BatchCloseState.Done)
                 {
                     int next = NextProcess(db, row.get_FieldValueLong("BatchDefID"), pid);
+                    int nextState = next == 0 ? StateCompleted : StateReady, errorCode = 0;
+                    string errorText = "";
+                    if (next != 0)
+                        WorkflowAgents.Run(db, batch.ID, row.get_FieldValueLong("BatchDefID"), pid, ref nextState, ref next, ref errorCode, ref errorText);
                     row.set_FieldValue("ProcessID", next);
-                    row.set_FieldValue("State", next == 0 ? StateCompleted : StateReady);
+                    row.set_FieldValue("State", nextState);
+                    if (nextState == StateError)
+                    {
+                        state = BatchCloseState.Error;
+                        row.set_FieldValue("ErrorCode", errorCode);
+                        row.set_FieldValue("ErrorText", errorText);
+                    }
                 }
                 else
                 {

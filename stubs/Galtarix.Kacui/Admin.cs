@@ -1,5 +1,6 @@
 // Stand-in for the native Administration-module objects (batch classes, document classes, form types, index fields,
-// field types, users), numbered as the Administration-module interop reads and writes them.
+// field types, users, queues), numbered as the Administration-module interop reads and writes them. Each change is
+// written to the suite's database at once (Catalog).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -31,8 +32,12 @@ namespace Galtarix.Kacui
             {
                 case 5902:
                     User = Str(Arg(args, 2));
+                    Store.Current = Catalog.LoadStore();
                     if (Store.Find(Store.Current.Users, User) == null)
+                    {
                         Store.Current.Users.Add(new Node { Name = User });
+                        Catalog.SaveStore(Store.Current);
+                    }
                     return null;
                 case 5903: User = null; return null;
                 default: return base.Call(n, args);
@@ -40,7 +45,14 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminApplicationApi : OleApiBase
+    /// <summary>An Administration object: what a caller sets or calls on it is saved with the setup.</summary>
+    internal abstract class AdminApi : OleApiBase
+    {
+        internal AdminApi(Node node) : base(node) { }
+        protected override void Changed() => Catalog.SaveStore(Store.Current);
+    }
+
+    internal class AdminApplicationApi : AdminApi
     {
         internal AdminApplicationApi() : base(null) { }
 
@@ -56,7 +68,7 @@ namespace Galtarix.Kacui
                 case 1053: return new ListApi<FieldTypeDef>(() => S.FieldTypes, f => new AdminFieldTypeApi(f));
                 case 1057: return new ListApi<Node>(() => S.Groups, g => new NamedApi(g, 0x780));
                 case 1059: return new ListApi<Node>(() => S.Users, u => new NamedApi(u, 1940));
-                case 1054:
+                case 1054: return new ListApi<Node>(Catalog.Processes, q => new NamedApi(q, 1891));
                 case 1055:
                 case 1056:
                 case 1058: return new ListApi<Node>(() => new List<Node>(), x => null);
@@ -71,7 +83,12 @@ namespace Galtarix.Kacui
             switch (n)
             {
                 case 1070: Add(S.BatchClasses, new BatchClassDef { Name = name, ID = S.NextBatchClassID++ }); return null;
-                case 1071: S.BatchClasses.Remove(NodeOf<BatchClassDef>(Arg(args, 2))); return null;
+                case 1071:
+                    BatchClassDef deleted = NodeOf<BatchClassDef>(Arg(args, 2));
+                    S.BatchClasses.Remove(deleted);
+                    if (deleted != null)
+                        Catalog.Unpublish(deleted);
+                    return null;
                 case 1072: Add(S.DocumentClasses, new DocumentClassDef { Name = name }); return null;
                 case 1073:
                     DocumentClassDef doc = NodeOf<DocumentClassDef>(Arg(args, 2));
@@ -124,7 +141,7 @@ namespace Galtarix.Kacui
         protected override object Get(int n, object index) => n == m_nName ? Node.Name : base.Get(n, index);
     }
 
-    internal class AdminBatchClassApi : OleApiBase
+    internal class AdminBatchClassApi : AdminApi
     {
         private BatchClassDef C => (BatchClassDef)Node;
         internal AdminBatchClassApi(BatchClassDef c) : base(c) { }
@@ -143,7 +160,7 @@ namespace Galtarix.Kacui
                 case 1150: return new ListApi<IndexFieldDef>(() => C.BatchFields, f => new AdminBatchFieldApi(f));
                 case 1154: return new ListApi<Node>(() => C.Users, u => new NamedApi(u, 1940));
                 case 1155: return new ListApi<Node>(() => C.Groups, g => new NamedApi(g, 0x780));
-                case 1160: return new ListApi<Node>(() => new List<Node>(), x => null);
+                case 1160: return new ListApi<Node>(() => C.Queues, q => new NamedApi(q, 1891));
                 default: return base.Get(n, index);
             }
         }
@@ -175,8 +192,31 @@ namespace Galtarix.Kacui
                     AdminApplicationApi.Add(C.BatchFields, new IndexFieldDef { Name = Str(Arg(args, 2)), FieldType = FieldTypeOf(Arg(args, 3)) });
                     return null;
                 case 1142: C.BatchFields.Remove(NodeOf<IndexFieldDef>(Arg(args, 2))); return null;
-                case 1143: Publish(); return null;
-                case 1144: C.Published = false; return null;
+                case 1167:
+                    Node queue = Queue(Arg(args, 2));
+                    Node previous = NodeOf<Node>(Arg(args, 3));
+                    C.Queues.RemoveAll(q => q.Name == queue.Name);
+                    C.Queues.Insert(previous == null ? 0 : C.Queues.FindIndex(q => q.Name == previous.Name) + 1, queue);
+                    return null;
+                case 1168:
+                    Node added = Queue(Arg(args, 2));
+                    C.Queues.RemoveAll(q => q.Name == added.Name);
+                    int at = C.Queues.FindIndex(q => Int(q.Settings["ProcessID"]) > Int(added.Settings["ProcessID"]));
+                    C.Queues.Insert(at < 0 ? C.Queues.Count : at, added);
+                    return null;
+                case 1169:
+                    Node removed = Queue(Arg(args, 2));
+                    C.Queues.RemoveAll(q => q.Name == removed.Name);
+                    return null;
+                case 1143:
+                    Publish();
+                    if (C.Published)
+                        Catalog.Publish(C);
+                    return null;
+                case 1144:
+                    C.Published = false;
+                    Catalog.Unpublish(C);
+                    return null;
                 default: return base.Call(n, args);
             }
         }
@@ -198,6 +238,9 @@ namespace Galtarix.Kacui
             if (C.Published)
                 C.PublishTime = DateTime.Now;
         }
+
+        /// <summary>A module of the installation, as the application's queues give it.</summary>
+        private static Node Queue(object api) => NodeOf<Node>(api) ?? throw Error("A queue is required.");
 
         private static void Assign(List<Node> assigned, object names, bool add)
         {
@@ -225,7 +268,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminDocumentClassApi : OleApiBase
+    internal class AdminDocumentClassApi : AdminApi
     {
         private DocumentClassDef C => (DocumentClassDef)Node;
         internal AdminDocumentClassApi(DocumentClassDef c) : base(c) { }
@@ -271,7 +314,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminFormTypeApi : OleApiBase
+    internal class AdminFormTypeApi : AdminApi
     {
         internal AdminFormTypeApi(FormTypeDef f) : base(f) { }
 
@@ -295,7 +338,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminIndexFieldApi : OleApiBase
+    internal class AdminIndexFieldApi : AdminApi
     {
         private IndexFieldDef F => (IndexFieldDef)Node;
         internal AdminIndexFieldApi(IndexFieldDef f) : base(f) { }
@@ -319,7 +362,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminBatchFieldApi : OleApiBase
+    internal class AdminBatchFieldApi : AdminApi
     {
         private IndexFieldDef F => (IndexFieldDef)Node;
         internal AdminBatchFieldApi(IndexFieldDef f) : base(f) { }
@@ -343,7 +386,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminFieldTypeApi : OleApiBase
+    internal class AdminFieldTypeApi : AdminApi
     {
         private FieldTypeDef F => (FieldTypeDef)Node;
         internal AdminFieldTypeApi(FieldTypeDef f) : base(f) { }
@@ -382,7 +425,7 @@ namespace Galtarix.Kacui
         }
     }
 
-    internal class AdminFolderClassApi : OleApiBase
+    internal class AdminFolderClassApi : AdminApi
     {
         private FolderClassDef C => (FolderClassDef)Node;
         internal AdminFolderClassApi(FolderClassDef c) : base(c) { }

@@ -1,5 +1,6 @@
 // Stand-in for the Administration's batch class transfer file: the definitions of batch classes, with the document
-// classes, form types, folder classes, index and batch fields and field types they use, as XML.
+// classes, form types, folder classes, index and batch fields, queues and field types they use, as XML. The whole
+// setup (every definition, with the batch classes' IDs, users and groups) is kept in the same form.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -13,16 +14,35 @@ namespace Galtarix.Kacui
         private const int TransferModeIgnoreDuplicates = 1;
         private const int TransferModeRenameDuplicates = 2;
 
-        public static void Export(IEnumerable<BatchClassDef> classes, string file)
+        public static void Export(IEnumerable<BatchClassDef> classes, string file) => ToXml(classes, null).Save(file);
+
+        /// <summary>The whole setup of the store.</summary>
+        public static string Save(Store store) => ToXml(store.BatchClasses, store).OuterXml;
+
+        /// <summary>Reads the whole setup into an empty store, the batch classes under their IDs.</summary>
+        public static void Load(Store store, string setup)
+        {
+            var xml = new XmlDocument();
+            xml.LoadXml(setup);
+            Import(xml, store, new List<string>(), 0, true);
+            foreach (XmlElement u in xml.DocumentElement.SelectNodes("User"))
+                store.Users.Add(Read(u, new Node()));
+            foreach (XmlElement g in xml.DocumentElement.SelectNodes("Group"))
+                store.Groups.Add(Read(g, new Node()));
+        }
+
+        private static XmlDocument ToXml(IEnumerable<BatchClassDef> classes, Store all)
         {
             var xml = new XmlDocument();
             XmlElement root = xml.AppendChild(xml.CreateElement("BatchClasses")) as XmlElement;
-            var fieldTypes = new List<FieldTypeDef>();
-            var docs = new List<DocumentClassDef>();
-            var folders = new List<FolderClassDef>();
+            var fieldTypes = all == null ? new List<FieldTypeDef>() : new List<FieldTypeDef>(all.FieldTypes);
+            var docs = all == null ? new List<DocumentClassDef>() : new List<DocumentClassDef>(all.DocumentClasses);
+            var folders = all == null ? new List<FolderClassDef>() : new List<FolderClassDef>(all.FolderClasses);
             foreach (BatchClassDef c in classes)
             {
                 XmlElement e = Write(root, "BatchClass", c);
+                if (all != null)
+                    e.SetAttribute("ID", c.ID.ToString(CultureInfo.InvariantCulture));
                 foreach (DocumentClassDef d in c.DocumentClasses)
                 {
                     Write(e, "DocumentClass", d);
@@ -38,6 +58,12 @@ namespace Galtarix.Kacui
                 WriteFields(e, "BatchField", c.BatchFields, fieldTypes);
                 c.Users.ForEach(u => Write(e, "User", u));
                 c.Groups.ForEach(g => Write(e, "Group", g));
+                c.Queues.ForEach(q => Write(e, "Queue", q));
+            }
+            if (all != null)
+            {
+                all.Users.ForEach(u => Write(root, "User", u));
+                all.Groups.ForEach(g => Write(root, "Group", g));
             }
             foreach (DocumentClassDef d in docs)
             {
@@ -52,15 +78,19 @@ namespace Galtarix.Kacui
                 XmlElement e = Write(root, "FieldType", t, true);
                 t.SuggestedValues.ForEach(v => e.AppendChild(xml.CreateElement("SuggestedValue")).InnerText = v);
             }
-            xml.Save(file);
+            return xml;
         }
 
         /// <summary>Imports the named batch classes of the file (all of them when no name is given).</summary>
         public static void Import(string file, List<string> names, int transferMode)
         {
-            Store s = Store.Current;
             var xml = new XmlDocument();
             xml.Load(file);
+            Import(xml, Store.Current, names, transferMode, false);
+        }
+
+        private static void Import(XmlDocument xml, Store s, List<string> names, int transferMode, bool keepIDs)
+        {
             XmlElement root = xml.DocumentElement;
             var types = new Dictionary<string, FieldTypeDef>(StringComparer.OrdinalIgnoreCase);
             foreach (XmlElement e in root.SelectNodes("FieldType"))
@@ -90,7 +120,9 @@ namespace Galtarix.Kacui
             {
                 if (names.Count > 0 && !names.Contains(e.GetAttribute("Name"), StringComparer.OrdinalIgnoreCase))
                     continue;
-                var c = Read(e, new BatchClassDef { ID = s.NextBatchClassID++ });
+                var c = Read(e, new BatchClassDef());
+                c.ID = keepIDs ? int.Parse(e.GetAttribute("ID"), CultureInfo.InvariantCulture) : s.NextBatchClassID++;
+                s.NextBatchClassID = Math.Max(s.NextBatchClassID, c.ID + 1);
                 foreach (XmlElement d in e.SelectNodes("DocumentClass"))
                     c.DocumentClasses.Add(docs[d.GetAttribute("Name")]);
                 foreach (XmlElement f in e.SelectNodes("FolderClass"))
@@ -100,6 +132,8 @@ namespace Galtarix.Kacui
                     c.Users.Add(Read(u, new Node()));
                 foreach (XmlElement g in e.SelectNodes("Group"))
                     c.Groups.Add(Read(g, new Node()));
+                foreach (XmlElement q in e.SelectNodes("Queue"))
+                    c.Queues.Add(Read(q, new Node()));
                 Merge(s.BatchClasses, c, transferMode);
             }
         }

@@ -38,6 +38,12 @@ namespace Galtarix.Kacui
             {
                 Set(nSetting, Unwrap(vIndex), value);
             }
+            Changed();
+        }
+
+        /// <summary>Called after each setting or method; the objects whose changes are kept in the database save them.</summary>
+        protected virtual void Changed()
+        {
         }
 
         protected virtual object Get(int n, object index)

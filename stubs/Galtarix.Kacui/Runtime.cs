@@ -36,7 +36,9 @@ namespace Galtarix.Kacui
         {
             switch (n)
             {
-                case 72: return new ApplicationApi(Str(Arg(args, 2)));
+                case 72:
+                    Store.Current = Catalog.LoadStore();
+                    return new ApplicationApi(Str(Arg(args, 2)));
                 case 73: return null;
                 case 74: Store.LogError(args); return null;
                 default: return base.Call(n, args);
@@ -48,6 +50,7 @@ namespace Galtarix.Kacui
     internal class ApplicationApi : OleApiBase
     {
         private readonly string m_strUser;
+        private readonly string m_strLockID = Guid.NewGuid().ToString("B");
         private BatchData m_oActive;
 
         internal ApplicationApi(string user) : base(null)
@@ -65,7 +68,7 @@ namespace Galtarix.Kacui
                 case 106:
                     return new ListApi<BatchClassDef>(() => S.BatchClasses.Where(c => c.Published).ToList(), c => new BatchClassApi(c));
                 case 108:
-                    return new ListApi<BatchData>(() => S.Batches.Where(b => b.State != Store.StateInProgress).ToList(), b => new AvailableBatchApi(b));
+                    return new ListApi<BatchData>(() => Catalog.Available(S), b => new AvailableBatchApi(b));
                 default: return base.Get(n, index);
             }
         }
@@ -79,7 +82,7 @@ namespace Galtarix.Kacui
                     return CreateBatch(NodeOf<BatchClassDef>(Arg(args, 2)), Str(Arg(args, 3)), n == 127 ? Str(Arg(args, 4)) : null);
                 case 121: CloseActive(Store.StateReady, ""); return null;
                 case 122:
-                    S.Batches.Remove(ActiveBatch());
+                    Catalog.Delete(ActiveBatch());
                     m_oActive = null;
                     return null;
                 case 123: CloseActive(Store.StateSuspended, ""); return null;
@@ -87,10 +90,12 @@ namespace Galtarix.Kacui
                 case 125: return Open(NodeOf<BatchData>(Arg(args, 2)));
                 case 126:
                     int state = Int(Arg(args, 3));
-                    IEnumerable<BatchData> ready = S.Batches.Where(b => (b.State & state) != 0);
+                    IEnumerable<BatchData> ready = Catalog.Available(S).Where(b => (b.State & state) != 0);
                     IOrderedEnumerable<BatchData> sorted = Bool(Arg(args, 2)) ? ready.OrderByDescending(b => b.Priority) : ready.OrderBy(b => b.Priority);
-                    BatchData next = sorted.ThenBy(b => b.ID).FirstOrDefault();
-                    return next == null ? null : Open(next);
+                    if (m_oActive != null)
+                        throw Error("Batch '" + m_oActive.Name + "' is still open.");
+                    BatchData next = sorted.ThenBy(b => b.ID).FirstOrDefault(b => Catalog.Lock(b.ID, m_strLockID));
+                    return next == null ? null : Opened(next);
                 case 150: Store.LogError(args); return null;
                 default: return base.Call(n, args);
             }
@@ -109,11 +114,8 @@ namespace Galtarix.Kacui
                 throw new System.Runtime.InteropServices.COMException("The batch class does not exist or is not published.", unchecked((int)0x800A0839));
             if (m_oActive != null)
                 throw Error("Batch '" + m_oActive.Name + "' is still open.");
-            if (!string.IsNullOrEmpty(name) && Store.Find(S.Batches, name) != null)
-                throw new System.Runtime.InteropServices.COMException("Batch '" + name + "' already exists.", unchecked((int)0x800A0854));
             var batch = new BatchData
             {
-                ID = S.NextBatchID++,
                 BatchClass = batchClass,
                 State = Store.StateInProgress,
                 StationID = Environment.MachineName,
@@ -125,21 +127,31 @@ namespace Galtarix.Kacui
             batch.Settings["CreatedBy"] = m_strUser;
             foreach (IndexFieldDef def in batchClass.BatchFields)
                 batch.BatchFields.Add(Store.NewValue(def));
-            S.Batches.Add(batch);
+            Catalog.Create(batch, m_strUser, m_strLockID);
             m_oActive = batch;
             return new BatchApi(batch);
         }
 
         private object Open(BatchData batch)
         {
-            if (batch == null || !S.Batches.Contains(batch))
+            if (batch == null)
                 throw Error("The batch is not available.");
-            if (batch.State == Store.StateInProgress)
-                throw Error("Batch '" + batch.Name + "' is in use.");
             if (m_oActive != null)
                 throw Error("Batch '" + m_oActive.Name + "' is still open.");
-            batch.State = Store.StateInProgress;
-            batch.StationID = Environment.MachineName;
+            if (!Catalog.Lock(batch.ID, m_strLockID))
+                throw Error("Batch '" + batch.Name + "' is in use.");
+            return Opened(batch);
+        }
+
+        /// <summary>Reads the batch that this application has locked and makes it the active one.</summary>
+        private object Opened(BatchData available)
+        {
+            var batch = new BatchData
+            {
+                ID = available.ID, Name = available.Name, BatchClass = available.BatchClass, Priority = available.Priority,
+                CreateTime = available.CreateTime, Guid = available.Guid, State = Store.StateInProgress, StationID = Environment.MachineName
+            };
+            Catalog.Read(batch);
             m_oActive = batch;
             return new BatchApi(batch);
         }
@@ -147,8 +159,7 @@ namespace Galtarix.Kacui
         private void CloseActive(int state, string error)
         {
             BatchData batch = ActiveBatch();
-            batch.State = state;
-            batch.ErrorText = error;
+            Catalog.Close(batch, state, error);
             m_oActive = null;
         }
 
@@ -328,7 +339,7 @@ namespace Galtarix.Kacui
 
         /// <summary>
         /// Each file becomes a loose page; several files come as quoted names one after the other ("a.tif""b.tif").
-        /// The batch class's image folder, when set, gets a copy of each.
+        /// The batch's image folder gets a copy of each, under its own name unless the batch has a page of that name.
         /// </summary>
         private object ImportFile(string files)
         {
@@ -346,16 +357,14 @@ namespace Galtarix.Kacui
 
         private PageData ImportPage(string file)
         {
-            var page = new PageData { ID = B.NextObjectID++, Batch = B, FileName = file };
+            var page = new PageData { ID = B.NextObjectID++, Batch = B };
             page.Settings["412"] = file;
-            string folder = Str(ApplicationApi.Setting(B.BatchClass, 1161));
-            if (folder != "")
-            {
-                string target = Path.Combine(folder, B.ID.ToString("X8"));
-                Directory.CreateDirectory(target);
-                page.FileName = Path.Combine(target, page.ID.ToString("X8") + Path.GetExtension(file));
-                File.Copy(file, page.FileName, true);
-            }
+            string target = Catalog.ImageFolder(B);
+            Directory.CreateDirectory(target);
+            page.FileName = Path.Combine(target, Path.GetFileName(file));
+            if (B.AllPages.Any(p => p.FileName == page.FileName))
+                page.FileName = Path.Combine(target, page.ID.ToString("X8") + "_" + Path.GetFileName(file));
+            File.Copy(file, page.FileName, true);
             page.Settings["410"] = B.AllPages.Count() + 1;
             B.LoosePages.Add(page);
             return page;

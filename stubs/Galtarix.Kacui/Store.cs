@@ -1,5 +1,6 @@
 // Stand-in for the native engine's state: the batch classes set up in Administration and the batches that the modules
-// create and process, held in memory for the life of the process.
+// create and process. A process works on its copy of the setup, read from the suite's database at each login and written
+// back at each change; a batch is read when a module opens it and written when it closes (Catalog).
 using System;
 using System.Collections.Generic;
 
@@ -50,6 +51,8 @@ namespace Galtarix.Kacui
         public readonly List<Node> Users = new List<Node>();
         public readonly List<Node> Groups = new List<Node>();
         public readonly List<Node> PublishErrors = new List<Node>();
+        /// <summary>The queues (processes) that the batches go through, in order.</summary>
+        public readonly List<Node> Queues = new List<Node>();
 
         public IEnumerable<FormTypeDef> FormTypes
         {
@@ -72,6 +75,8 @@ namespace Galtarix.Kacui
     public class PageData : Node
     {
         public int ID;
+        /// <summary>The page's ImageID in the database; 0 until it is first written.</summary>
+        public int StoredID;
         public string FileName = "";
         public BatchData Batch;
         public DocumentData Document;
@@ -80,6 +85,8 @@ namespace Galtarix.Kacui
     public class DocumentData : Node
     {
         public int ID;
+        /// <summary>The document's DocID in the database; 0 until it is first written.</summary>
+        public int StoredID;
         public BatchData Batch;
         public FormTypeDef FormType;
         public FolderData Folder;
@@ -137,7 +144,7 @@ namespace Galtarix.Kacui
         public const int StateSuspended = 0x8;
         public const int StateError = 0x20;
 
-        public static readonly Store Current = new Store();
+        public static Store Current { get; internal set; } = new Store();
 
         public readonly List<BatchClassDef> BatchClasses = new List<BatchClassDef>();
         public readonly List<DocumentClassDef> DocumentClasses = new List<DocumentClassDef>();
@@ -145,11 +152,9 @@ namespace Galtarix.Kacui
         public readonly List<FieldTypeDef> FieldTypes = new List<FieldTypeDef>();
         public readonly List<Node> Users = new List<Node>();
         public readonly List<Node> Groups = new List<Node>();
-        public readonly List<BatchData> Batches = new List<BatchData>();
         /// <summary>The errors that the modules logged, as "module: message" lines.</summary>
         public readonly List<string> ErrorLog = new List<string>();
         public int NextBatchClassID = 1;
-        public int NextBatchID = 1;
 
         public static T Find<T>(IEnumerable<T> items, string name) where T : Node
         {

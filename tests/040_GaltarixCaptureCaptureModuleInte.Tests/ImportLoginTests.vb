@@ -1,10 +1,26 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Galtarix.Capture.CaptureModule.InteropServices
+Imports Galtarix.RENLETEC.Configuration
 Imports Admin = Galtarix.Capture.AdminModule.InteropServices
 Imports Xunit
 
+' The tests work on the suite's database of a server folder that the registry names (HKCU ServerPath).
 Public Class ImportLoginTests
+    Implements IDisposable
+
+    Private Shared ReadOnly sm_strServer As String = Path.Combine(Path.GetTempPath(), "importlogin-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+
+    Public Sub New()
+        AscentInfo.SetRegistrySetting("ServerPath", sm_strServer, True)
+        Directory.CreateDirectory(sm_strServer)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        Directory.Delete(sm_strServer, True)
+    End Sub
 
     ''' <summary>Publishes a batch class "Invoices" style: one document class with the index field Number.</summary>
     Private Shared Function PublishBatchClass() As String
@@ -52,7 +68,10 @@ Public Class ImportLoginTests
                 CType(oDoc.IndexFields, IndexFields)("Number").Value = "INV-42"
                 oApp.CloseBatch()
                 Assert.Null(oApp.ActiveBatch)
-
+            End Using
+            ' Another login (as another process would) reads the batch from the suite's database.
+            Using oLogin As New ImportLogin
+                Dim oApp As IApplication = oLogin.Login("Admin", "")
                 Dim oOpened As IBatch = oApp.OpenBatch(Available(oApp, "Batch 1"))
                 Assert.Equal(strClass, oOpened.ClassName)
                 Assert.Equal(0, oOpened.LoosePageCount)

@@ -1,0 +1,398 @@
+// Stand-in for the native engine's store: the Administration's setup, the published batch classes and the batches,
+// kept in the suite's database (IKdoLib stand-in) in the tables that the AbsDB and Ascent stand-ins use (BatchDef,
+// DocumentDef, FormDef, IndexFieldDef, BatchDefQueue; BatchCatalog, Batch, BatchDocument, BatchPage, BatchField,
+// UserField), plus what only the module API keeps (AdminSetup, BatchDefPublished, UserFieldDef, ApiSetting).
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using Galtarix.IKdoLib;
+using Galtarix.RENLETEC.Configuration;
+
+namespace Galtarix.Kacui
+{
+    internal static class Catalog
+    {
+        // Batch states of the catalog (KfxDbState) beyond those the module APIs share.
+        internal const int StateCompleted = 0x40;
+
+        private static readonly object s_lock = new object();
+
+        /// <summary>Works on the suite's database, opened for this call only, so that what other processes wrote is read.</summary>
+        internal static T Use<T>(Func<KdoDatabase, T> work)
+        {
+            lock (s_lock)
+            {
+                KdoDatabase db = new KdoDatabaseClass();
+                db.Open();
+                try
+                {
+                    return work(db);
+                }
+                finally
+                {
+                    db.Close();
+                }
+            }
+        }
+
+        private static void Use(Action<KdoDatabase> work) => Use(db => { work(db); return 0; });
+
+        /// <summary>A statement whose values are given as parameters (name, value, name, value, ...).</summary>
+        private static KdoCommand Command(KdoDatabase db, string sql, object[] values)
+        {
+            KdoCommand command = db.GetNewCommand(sql, CommandType.Text);
+            for (int i = 0; i < values.Length; i += 2)
+                command.AddParameter((string)values[i], values[i + 1]);
+            return command;
+        }
+
+        private static KdoRecordset Rows(KdoDatabase db, string sql, params object[] values) => Command(db, sql, values).OpenRecordset();
+
+        private static void Run(KdoDatabase db, string sql, params object[] values) => Command(db, sql, values).Execute(false);
+
+        private static IEnumerable<KdoRecordset> Each(KdoRecordset rows)
+        {
+            for (rows.MoveFirst(); !rows.EOF; rows.MoveNext())
+                yield return rows;
+        }
+
+        /// <summary>Adds a row; returns the value of its first (key) field, as the engine numbered it.</summary>
+        private static object Insert(KdoDatabase db, string table, params object[] values)
+        {
+            KdoRecordset rows = db.OpenTable(table);
+            rows.AddNew();
+            for (int i = 0; i < values.Length; i += 2)
+                rows.set_FieldValue(values[i], values[i + 1]);
+            rows.Update();
+            return rows.get_FieldValue(0);
+        }
+
+        private static int Key(object value) => Convert.ToInt32(value);
+
+        // ---- The Administration's setup and the published batch classes.
+
+        /// <summary>The setup as the Administration last saved it; new batch classes are numbered after every published one.</summary>
+        internal static Store LoadStore()
+        {
+            return Use(db =>
+            {
+                var store = new Store();
+                KdoRecordset row = Rows(db, "SELECT Definitions FROM AdminSetup WHERE SetupID = 1");
+                if (!row.EOF && row.get_FieldValueString("Definitions") != "")
+                    Definitions.Load(store, row.get_FieldValueString("Definitions"));
+                foreach (KdoRecordset def in Each(Rows(db, "SELECT BatchDefID FROM BatchDef")))
+                    store.NextBatchClassID = Math.Max(store.NextBatchClassID, def.get_FieldValueLong("BatchDefID") + 1);
+                return store;
+            });
+        }
+
+        internal static void SaveStore(Store store)
+        {
+            string xml = Definitions.Save(store);
+            Use(db =>
+            {
+                Run(db, "DELETE FROM AdminSetup WHERE SetupID = 1");
+                Insert(db, "AdminSetup", "SetupID", 1, "Definitions", xml);
+            });
+        }
+
+        /// <summary>The installation's modules (the queues a batch class can go through).</summary>
+        internal static List<Node> Processes()
+        {
+            return Use(db => Each(Rows(db, "SELECT * FROM Processes WHERE Deleted = false ORDER BY ProcessID")).Select(p =>
+            {
+                var node = new Node { Name = p.get_FieldValueString("Name"), Description = p.get_FieldValueString("Description") };
+                node.Settings["ProcessID"] = p.get_FieldValueLong("ProcessID");
+                node.Settings["UniqueID"] = p.get_FieldValueString("UniqueID");
+                return node;
+            }).ToList());
+        }
+
+        private static void DeletePublished(KdoDatabase db, int id)
+        {
+            Run(db, "DELETE FROM FormDef WHERE DocumentDefID IN (SELECT DocumentDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
+            Run(db, "DELETE FROM IndexFieldDef WHERE DocumentDefID IN (SELECT DocumentDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
+            foreach (string table in new[] { "DocumentDef", "UserFieldDef", "BatchDefQueue", "BatchDefPublished", "BatchDef" })
+                Run(db, "DELETE FROM " + table + " WHERE BatchDefID = @ID", "ID", id);
+        }
+
+        /// <summary>Writes the batch class as the runtime reads it: its document classes, form types, fields and queues.</summary>
+        internal static void Publish(BatchClassDef c)
+        {
+            Use(db =>
+            {
+                DeletePublished(db, c.ID);
+                Insert(db, "BatchDef", "BatchDefID", c.ID, "Name", c.Name, "PublishedBatchDefID", c.ID,
+                       "ImageDirectory", Convert.ToString(ApplicationApi.Setting(c, 1161) ?? ""));
+                Insert(db, "BatchDefPublished", "BatchDefID", c.ID, "LastPublished", c.PublishTime, "Priority", Convert.ToInt32(ApplicationApi.Setting(c, 1163) ?? 5));
+                foreach (DocumentClassDef d in c.DocumentClasses)
+                {
+                    int docDefID = Key(Insert(db, "DocumentDef", "PublishedBatchDefID", c.ID, "BatchDefID", c.ID, "Name", d.Name));
+                    foreach (IndexFieldDef f in d.IndexFields)
+                        Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocumentDefID", docDefID, "Name", f.Name);
+                    foreach (FormTypeDef f in d.FormTypes)
+                        Insert(db, "FormDef", "DocumentDefID", docDefID, "Name", f.Name);
+                }
+                foreach (IndexFieldDef f in c.BatchFields)
+                    Insert(db, "UserFieldDef", "BatchDefID", c.ID, "Name", f.Name);
+                for (int i = 0; i < c.Queues.Count; i++)
+                    Insert(db, "BatchDefQueue", "BatchDefID", c.ID, "Sequence", i + 1, "ProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
+                           "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]));
+            });
+        }
+
+        internal static void Unpublish(BatchClassDef c) => Use(db => DeletePublished(db, c.ID));
+
+        /// <summary>The form types of the published batch class by FormDefID.</summary>
+        private static Dictionary<int, FormTypeDef> FormDefs(KdoDatabase db, BatchClassDef c)
+        {
+            var forms = new Dictionary<int, FormTypeDef>();
+            foreach (KdoRecordset d in Each(Rows(db, "SELECT * FROM DocumentDef WHERE BatchDefID = @ID", "ID", c.ID)))
+            {
+                DocumentClassDef doc = Store.Find(c.DocumentClasses, d.get_FieldValueString("Name"));
+                foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM FormDef WHERE DocumentDefID = @ID", "ID", d.get_FieldValueLong("DocumentDefID"))))
+                {
+                    FormTypeDef form = doc == null ? null : Store.Find(doc.FormTypes, f.get_FieldValueString("Name"));
+                    if (form != null)
+                        forms[f.get_FieldValueLong("FormDefID")] = form;
+                }
+            }
+            return forms;
+        }
+
+        /// <summary>The process after pid in the queues of the batch class (the first for 0 when bFirst); 0 after the last.</summary>
+        private static int NextProcess(KdoDatabase db, int batchDefID, int pid, bool first)
+        {
+            bool found = first;
+            foreach (KdoRecordset q in Each(Rows(db, "SELECT ProcessID FROM BatchDefQueue WHERE BatchDefID = @ID ORDER BY Sequence", "ID", batchDefID)))
+            {
+                if (found)
+                    return q.get_FieldValueLong("ProcessID");
+                found = q.get_FieldValueLong("ProcessID") == pid;
+            }
+            return 0;
+        }
+
+        // ---- Batches.
+
+        /// <summary>The folder that takes the images of a batch: the batch class's image folder, else the server's.</summary>
+        internal static string ImageFolder(BatchData batch)
+        {
+            string folder = Convert.ToString(ApplicationApi.Setting(batch.BatchClass, 1161) ?? "");
+            return Path.Combine(folder != "" ? folder : Path.Combine(AscentInfo.ServerPath ?? "", "Images"), batch.ID.ToString("X8"));
+        }
+
+        /// <summary>Enters a new batch in the catalog, in the first queue of its batch class, held by the lock.</summary>
+        internal static void Create(BatchData batch, string user, string lockID)
+        {
+            Use(db =>
+            {
+                if (!Rows(db, "SELECT ExternalBatchID FROM BatchCatalog WHERE BatchName = @Name", "Name", batch.Name).EOF)
+                    throw new System.Runtime.InteropServices.COMException("Batch '" + batch.Name + "' already exists.", unchecked((int)0x800A0854));
+                batch.ID = Key(Insert(db, "BatchCatalog", "BatchName", batch.Name, "ClassName", batch.BatchClass.Name, "BatchDefID", batch.BatchClass.ID,
+                                  "ProcessID", NextProcess(db, batch.BatchClass.ID, 0, true), "State", batch.State, "Priority", batch.Priority,
+                                  "StationID", batch.StationID, "ScanStationID", batch.StationID, "ScanUserID", user ?? "",
+                                  "CreationDate", batch.CreateTime, "BatchGUID", batch.Guid, "LockID", lockID));
+                Insert(db, "Batch", "BatchID", batch.ID, "Name", batch.Name, "PublishedBatchDefID", batch.BatchClass.ID, "ImageDirectory", ImageFolder(batch));
+            });
+        }
+
+        /// <summary>The batches of the catalog that no module holds open; their contents are read when one is opened.</summary>
+        internal static List<BatchData> Available(Store store)
+        {
+            return Use(db => Each(Rows(db, "SELECT * FROM BatchCatalog WHERE LockID = '' ORDER BY ExternalBatchID")).Select(r => new BatchData
+            {
+                ID = r.get_FieldValueLong("ExternalBatchID"),
+                Name = r.get_FieldValueString("BatchName"),
+                BatchClass = ClassOf(store, r),
+                State = r.get_FieldValueLong("State"),
+                Priority = r.get_FieldValueLong("Priority"),
+                StationID = r.get_FieldValueString("StationID"),
+                CreateTime = Convert.ToDateTime(r.get_FieldValue("CreationDate")),
+                ErrorText = r.get_FieldValueString("ErrorText"),
+                Guid = r.get_FieldValueString("BatchGUID"),
+            }).ToList());
+        }
+
+        private static BatchClassDef ClassOf(Store store, KdoRecordset catalog)
+        {
+            int id = catalog.get_FieldValueLong("BatchDefID");
+            return store.BatchClasses.FirstOrDefault(c => c.ID == id) ?? new BatchClassDef { ID = id, Name = catalog.get_FieldValueString("ClassName") };
+        }
+
+        /// <summary>Takes the lock of a batch that no module holds; false when another holds it.</summary>
+        internal static bool Lock(int id, string lockID)
+        {
+            return Use(db =>
+            {
+                KdoRecordset row = Rows(db, "SELECT * FROM BatchCatalog WHERE ExternalBatchID = @ID", "ID", id);
+                if (row.EOF || row.get_FieldValueString("LockID") != "")
+                    return false;
+                row.set_FieldValue("LockID", lockID);
+                row.set_FieldValue("State", Store.StateInProgress);
+                row.set_FieldValue("StationID", Environment.MachineName);
+                row.Update();
+                return true;
+            });
+        }
+
+        /// <summary>Reads a batch with its batch fields, documents, index values, pages and settings.</summary>
+        internal static void Read(BatchData batch)
+        {
+            Use(db =>
+            {
+                BatchClassDef c = batch.BatchClass;
+                ReadSettings(db, "Batch", batch.ID, batch);
+                foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM UserField WHERE BatchID = @ID", "ID", batch.ID)))
+                    batch.BatchFields.Add(Value(c.BatchFields, f));
+                Dictionary<int, FormTypeDef> forms = FormDefs(db, c);
+                var docs = new Dictionary<int, DocumentData>();
+                foreach (KdoRecordset d in Each(Rows(db, "SELECT * FROM BatchDocument WHERE BatchID = @ID ORDER BY OrderNumber", "ID", batch.ID)))
+                {
+                    var doc = new DocumentData { ID = d.get_FieldValueLong("DocID"), Batch = batch };
+                    doc.StoredID = doc.ID;
+                    if (forms.TryGetValue(d.get_FieldValueLong("FormDefID"), out doc.FormType))
+                        doc.IndexFields.AddRange(doc.FormType.DocumentClass.IndexFields.Select(Store.NewValue));
+                    ReadSettings(db, "Document", doc.ID, doc);
+                    batch.Documents.Add(doc);
+                    docs[doc.ID] = doc;
+                }
+                foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM BatchField WHERE BatchID = @ID", "ID", batch.ID)))
+                {
+                    if (!docs.TryGetValue(f.get_FieldValueLong("DocID"), out DocumentData doc))
+                        continue;
+                    FieldValue value = Store.Find(doc.IndexFields, f.get_FieldValueString("Name"));
+                    if (value == null)
+                        doc.IndexFields.Add(value = Value(new List<IndexFieldDef>(), f));
+                    value.Value = f.get_FieldValueString("Value");
+                }
+                string folder = ImageFolder(batch);
+                foreach (KdoRecordset p in Each(Rows(db, "SELECT * FROM BatchPage WHERE BatchID = @ID ORDER BY OrderNumber", "ID", batch.ID)))
+                {
+                    docs.TryGetValue(p.get_FieldValueLong("DocID"), out DocumentData doc);
+                    var page = new PageData { ID = p.get_FieldValueLong("ImageID"), Batch = batch, Document = doc, FileName = Path.Combine(folder, p.get_FieldValueString("ImageFile")) };
+                    page.StoredID = page.ID;
+                    ReadSettings(db, "Page", page.ID, page);
+                    (doc == null ? batch.LoosePages : doc.Pages).Add(page);
+                }
+                batch.NextObjectID = 1 + batch.Documents.Select(d => d.ID).Concat(batch.AllPages.Select(p => p.ID)).DefaultIfEmpty(0).Max();
+            });
+        }
+
+        /// <summary>A batch field or index field value of a row, under its definition (one of the batch class's when it has it).</summary>
+        private static FieldValue Value(List<IndexFieldDef> defs, KdoRecordset row)
+        {
+            string name = row.get_FieldValueString("Name");
+            FieldValue value = Store.NewValue(Store.Find(defs, name) ?? new IndexFieldDef { Name = name });
+            value.Value = row.get_FieldValueString("Value");
+            return value;
+        }
+
+        private static void ReadSettings(KdoDatabase db, string table, int id, Node node)
+        {
+            foreach (KdoRecordset s in Each(Rows(db, "SELECT * FROM ApiSetting WHERE ObjectTable = @Table AND ObjectID = @ID", "Table", table, "ID", id)))
+            {
+                if (s.get_FieldValueString("Setting") == "Description")
+                    node.Description = s.get_FieldValueString("Value");
+                else
+                    node.Settings[s.get_FieldValueString("Setting")] = s.get_FieldValueString("Value");
+            }
+        }
+
+        private static void WriteSettings(KdoDatabase db, string table, int id, Node node)
+        {
+            Run(db, "DELETE FROM ApiSetting WHERE ObjectTable = @Table AND ObjectID = @ID", "Table", table, "ID", id);
+            var values = node.Settings.Where(s => s.Value is IConvertible).Select(s => new KeyValuePair<string, string>(s.Key, Convert.ToString(s.Value, System.Globalization.CultureInfo.InvariantCulture)));
+            if (node.Description != "")
+                values = values.Concat(new[] { new KeyValuePair<string, string>("Description", node.Description) });
+            foreach (KeyValuePair<string, string> s in values)
+                Insert(db, "ApiSetting", "ObjectTable", table, "ObjectID", id, "Setting", s.Key, "Value", s.Value);
+        }
+
+        /// <summary>
+        /// Writes the batch's contents and releases it in the new state: closed (Ready) it goes on to the next queue of its
+        /// batch class, completed after the last; suspended or rejected it stays in its queue.
+        /// </summary>
+        internal static void Close(BatchData batch, int state, string errorText)
+        {
+            Use(db =>
+            {
+                Write(db, batch);
+                KdoRecordset row = Rows(db, "SELECT * FROM BatchCatalog WHERE ExternalBatchID = @ID", "ID", batch.ID);
+                if (state == Store.StateReady)
+                {
+                    int next = NextProcess(db, batch.BatchClass.ID, row.get_FieldValueLong("ProcessID"), false);
+                    row.set_FieldValue("ProcessID", next);
+                    state = next == 0 ? StateCompleted : Store.StateReady;
+                }
+                row.set_FieldValue("BatchName", batch.Name);
+                row.set_FieldValue("State", state);
+                row.set_FieldValue("Priority", batch.Priority);
+                row.set_FieldValue("ContainsErrors", state == Store.StateError);
+                row.set_FieldValue("ErrorText", errorText);
+                row.set_FieldValue("ActualDocs", batch.Documents.Count);
+                row.set_FieldValue("ActualPages", batch.AllPages.Count());
+                row.set_FieldValue("LockID", "");
+                row.Update();
+            });
+        }
+
+        private static void Write(KdoDatabase db, BatchData batch)
+        {
+            foreach (int docID in Each(Rows(db, "SELECT DocID FROM BatchDocument WHERE BatchID = @ID", "ID", batch.ID)).Select(d => d.get_FieldValueLong("DocID")).ToList())
+                Run(db, "DELETE FROM ApiSetting WHERE ObjectTable = 'Document' AND ObjectID = @ID", "ID", docID);
+            foreach (int imageID in Each(Rows(db, "SELECT ImageID FROM BatchPage WHERE BatchID = @ID", "ID", batch.ID)).Select(p => p.get_FieldValueLong("ImageID")).ToList())
+                Run(db, "DELETE FROM ApiSetting WHERE ObjectTable = 'Page' AND ObjectID = @ID", "ID", imageID);
+            foreach (string table in new[] { "BatchField", "BatchPage", "BatchDocument", "UserField" })
+                Run(db, "DELETE FROM " + table + " WHERE BatchID = @ID", "ID", batch.ID);
+            Run(db, "UPDATE Batch SET Name = @Name WHERE BatchID = @ID", "Name", batch.Name, "ID", batch.ID);
+            WriteSettings(db, "Batch", batch.ID, batch);
+            foreach (FieldValue f in batch.BatchFields)
+                Insert(db, "UserField", "BatchID", batch.ID, "Name", f.Name, "Value", f.Value);
+            Dictionary<FormTypeDef, int> forms = FormDefs(db, batch.BatchClass).ToDictionary(f => f.Value, f => f.Key);
+            for (int i = 0; i < batch.Documents.Count; i++)
+            {
+                DocumentData doc = batch.Documents[i];
+                int formDefID = doc.FormType != null && forms.TryGetValue(doc.FormType, out int id) ? id : 0;
+                doc.StoredID = Key(doc.StoredID != 0
+                    ? Insert(db, "BatchDocument", "DocID", doc.StoredID, "BatchID", batch.ID, "OrderNumber", i + 1, "FormDefID", formDefID)
+                    : Insert(db, "BatchDocument", "BatchID", batch.ID, "OrderNumber", i + 1, "FormDefID", formDefID));
+                WriteSettings(db, "Document", doc.StoredID, doc);
+                foreach (FieldValue f in doc.IndexFields)
+                    Insert(db, "BatchField", "BatchID", batch.ID, "DocID", doc.StoredID, "Name", f.Name, "Value", f.Value);
+                WritePages(db, batch, doc.Pages, doc.StoredID);
+            }
+            WritePages(db, batch, batch.LoosePages, 0);
+        }
+
+        private static void WritePages(KdoDatabase db, BatchData batch, List<PageData> pages, int docID)
+        {
+            for (int i = 0; i < pages.Count; i++)
+            {
+                PageData page = pages[i];
+                string file = Path.GetFileName(page.FileName);
+                page.StoredID = Key(page.StoredID != 0
+                    ? Insert(db, "BatchPage", "ImageID", page.StoredID, "BatchID", batch.ID, "DocID", docID, "OrderNumber", i + 1, "ImageFile", file, "Extension", Path.GetExtension(file).TrimStart('.'))
+                    : Insert(db, "BatchPage", "BatchID", batch.ID, "DocID", docID, "OrderNumber", i + 1, "ImageFile", file, "Extension", Path.GetExtension(file).TrimStart('.')));
+                WriteSettings(db, "Page", page.StoredID, page);
+            }
+        }
+
+        /// <summary>Deletes the batch: its catalog row, its data and its settings.</summary>
+        internal static void Delete(BatchData batch)
+        {
+            batch.Documents.Clear();
+            batch.LoosePages.Clear();
+            batch.BatchFields.Clear();
+            batch.Settings.Clear();
+            batch.Description = "";
+            Use(db =>
+            {
+                Write(db, batch);
+                Run(db, "DELETE FROM Batch WHERE BatchID = @ID", "ID", batch.ID);
+                Run(db, "DELETE FROM BatchCatalog WHERE ExternalBatchID = @ID", "ID", batch.ID);
+            });
+        }
+    }
+}
