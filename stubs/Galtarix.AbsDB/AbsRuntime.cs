@@ -448,13 +448,13 @@ namespace Galtarix.AbsDB
         }
 
         /// <summary>
-        /// Hands the state change to 010's workflow controller, as the native engine does. 010 reaches this library through
-        /// 042, 052 and 008, so it is found by name, in the program's folder; without it no agents run.
+        /// Hands the state change of a batch whose class has workflow agents to 010's workflow controller, as the native engine
+        /// does. 010 reaches this library through 042, 052 and 008, so it is found by name, in the program's folder.
         /// </summary>
         void RunWorkflowAgents(AbsBatch oBatch, int nCurrentProcess, ref int nState, ref int nProcessID, ref int nErrorCode, ref string strErrorText)
         {
             Type oType = Type.GetType("Galtarix.Capture.ACWFLib.ACWorkflowController, Galtarix.Capture.ACWFLib", false);
-            if (oType == null)
+            if (oType == null || Database.OpenRecordset("SELECT BatchDefID FROM AsnWorkflowAgent WHERE BatchDefID = " + oBatch.BatchDef.BatchDefID).EOF)
                 return;
             KdoRecordset oQueue = Database.OpenRecordset("SELECT Sequence FROM BatchDefQueue WHERE BatchDefID = " + oBatch.BatchDef.BatchDefID + " AND ProcessID = " + nProcessID);
             object[] aArgs = { Database, oBatch.ExternalBatchID, true, nCurrentProcess, false, nState, oQueue.EOF ? 0 : oQueue.get_FieldValueLong("Sequence"), nProcessID,

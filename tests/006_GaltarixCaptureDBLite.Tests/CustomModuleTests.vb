@@ -3,7 +3,32 @@ Imports Galtarix.IKdoLib
 Imports Galtarix.Capture.SDK.CustomModule
 Imports Galtarix.Capture.DBLite
 Imports Galtarix.RENLETEC.Configuration
+Imports Galtarix.Capture.SDK.Workflow
+Imports Admin = Galtarix.Capture.AdminModule.InteropServices
 Imports Xunit
+
+''' <summary>A workflow agent that sends the batches bound for Export back to Scan.</summary>
+<Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.BackToScanAgent")>
+Public Class BackToScanAgent
+    Implements IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As IACWorkflowData) Implements IACWorkflowAgent.ProcessWorkflow
+        If oWorkflowData.NextModule.Name = "Export" Then oWorkflowData.NextModule = oWorkflowData.PossibleModules.Item("Scan")
+    End Sub
+End Class
+
+''' <summary>A workflow agent that puts the batches bound for Export in error.</summary>
+<Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.NoExportAgent")>
+Public Class NoExportAgent
+    Implements IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As IACWorkflowData) Implements IACWorkflowAgent.ProcessWorkflow
+        If oWorkflowData.NextModule.Name = "Export" Then
+            oWorkflowData.NextState = oWorkflowData.PossibleStates.Item("Error")
+            oWorkflowData.ErrorText = "No vendor number"
+        End If
+    End Sub
+End Class
 
 ' A custom module's calls through the SDK contracts, on the database of a server folder that the
 ' registry names (HKCU ServerPath) and the published batch classes that AbsDBPublished names; the
@@ -29,9 +54,9 @@ Public Class CustomModuleTests
         m_oDatabase.Create()
         Insert("Processes", "ProcessID", cm_nProcessID, "Name", "Invoice Checker", "UniqueID", "Invoice.Checker", "Custom", True)
         ' The batches of the class go from scan to the custom module and on to export.
-        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 0, "ProcessID", 1)
-        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 1, "ProcessID", cm_nProcessID)
-        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 2, "ProcessID", 7)
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 1, "ProcessID", 1, "Name", "Scan")
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 2, "ProcessID", cm_nProcessID, "Name", "Invoice Checker")
+        Insert("BatchDefQueue", "BatchDefID", 7, "Sequence", 3, "ProcessID", 7, "Name", "Export")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -176,6 +201,76 @@ Public Class CustomModuleTests
             ' Two batches went on to export, the one with the error to quality control.
             Assert.Equal(2, oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, 7).Count)
             Assert.Equal(strFirst, oSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, 2)(1).Name)
+        End Using
+    End Sub
+
+    ''' <summary>Scan makes a batch of Invoices and closes it on to the custom module, which takes it up and closes it on.</summary>
+    Private Function CheckOneBatch(ByVal strAgentProgId As String) As KdoRecordset
+        Insert("BatchDef", "BatchDefID", 7, "Name", "Invoices")
+        Insert("AsnWorkflowAgent", "BatchDefID", 7, "Sequence", 1, "Name", "Agent", "WorkflowAgentProgID", strAgentProgId)
+        Dim oScan As ILogin2 = New Login2()
+        oScan.Login()
+        oScan.ValidateUser("Scan", False)
+        oScan.RuntimeSession.BatchCreate("Invoices", "Monday", 1).BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        oScan.Logout()
+        Using oLogin As ILogin2 = LogIn()
+            Dim oBatch As IBatch = oLogin.RuntimeSession.NextBatchGet(cm_nProcessID)
+            Dim nBatchID As Integer = oBatch.BatchId
+            oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+            Return m_oDatabase.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub BatchClose_RunsTheWorkflowAgent_AndTheBatchGoesToTheQueueItChose()
+        Dim oRow As KdoRecordset = CheckOneBatch("Galtarix.Tests.BackToScanAgent")
+        Assert.Equal(1, oRow.FieldValueLong("ProcessID"))
+        Assert.Equal(CInt(KfxDbState.KfxDbBatchReady), oRow.FieldValueLong("State"))
+    End Sub
+
+    <Fact>
+    Public Sub BatchClose_WithAWorkflowAgentThatSetsAnError_PutsTheBatchInErrorWithTheAgentsText()
+        Dim oRow As KdoRecordset = CheckOneBatch("Galtarix.Tests.NoExportAgent")
+        Assert.Equal(CInt(KfxDbState.KfxDbBatchError), oRow.FieldValueLong("State"))
+        Assert.Equal("No vendor number", oRow.FieldValueString("ErrorText"))
+        ' A batch in error waits in Quality Control.
+        Assert.Equal(2, oRow.FieldValueLong("ProcessID"))
+    End Sub
+
+    <Fact>
+    Public Sub BatchClassPublishedThroughAdministration_IsListedAndItsBatchesGoThroughItsQueues()
+        Using oAdmin As New Admin.AdminLogin
+            Dim oApp As Admin.IAdminApplication = oAdmin.Login("Admin", "")
+            oApp.CreateFieldType("Text")
+            oApp.CreateDocumentClass("Letter")
+            Dim oDoc As Admin.DocumentClass = CType(CType(oApp.DocumentClasses, Admin.DocumentClasses)("Letter"), Admin.DocumentClass)
+            oDoc.CreateFormType("Letter Form")
+            oApp.CreateBatchClass("Letters")
+            Dim oClass As Admin.BatchClass = CType(CType(oApp.BatchClasses, Admin.BatchClasses)("Letters"), Admin.BatchClass)
+            oClass.InsertDocumentClass(CType(oDoc, Admin.IDocumentClass))
+            oClass.CreateBatchField("Sender", CType(oApp.FieldTypes, Admin.FieldTypes)("Text"))
+            oClass.AssignQueueDefaultOrder(CType(oApp.Queues, Admin.Queues)("Scan"))
+            oClass.AssignQueueDefaultOrder(CType(oApp.Queues, Admin.Queues)("Invoice Checker"))
+            oClass.Publish()
+        End Using
+
+        Dim oScan As ILogin2 = New Login2()
+        oScan.Login()
+        oScan.ValidateUser("Scan", False)
+        Dim oNames As New List(Of String)
+        For Each oClass As IPublishedBatchClass In oScan.RuntimeSession.PublishedBatchClassCollection(False)
+            oNames.Add(oClass.Name)
+        Next
+        Assert.Equal({"Invoices", "Letters"}, oNames.OrderBy(Function(n) n))
+        Dim oBatch As IBatch = oScan.RuntimeSession.BatchCreate("Letters", "Post", 1)
+        oBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").FindChildElementByName("BatchFields").FindChildElementByAttribute("BatchField", "Name", "Sender")("Value") = "Bank"
+        oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        oScan.Logout()
+
+        Using oLogin As ILogin2 = LogIn()
+            Assert.Equal("Post", oLogin.RuntimeSession.get_BatchCollection(KfxDbFilter.KfxDbFilterOnProcess, cm_nProcessID)(1).Name)
+            Assert.True(oLogin.RuntimeSession.SetBatchFilter("<Filter><BatchField Name=""Sender"" Value=""Bank"" /></Filter>"))
+            Assert.Equal("Post", oLogin.RuntimeSession.get_BatchCollectionFiltered()(1).Name)
         End Using
     End Sub
 End Class
