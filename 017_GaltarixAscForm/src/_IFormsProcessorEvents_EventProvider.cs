@@ -132,7 +132,7 @@ namespace Galtarix.AscForm
 									// The last sink is gone. The connection point is released and
 									// both fields go back to null, so the next add runs Init and
 									// looks the connection point up again.
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -212,7 +212,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -290,7 +290,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -368,7 +368,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -446,7 +446,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -524,7 +524,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -602,7 +602,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;
@@ -679,7 +679,7 @@ namespace Galtarix.AscForm
 									{
 										break;
 									}
-									System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+									if (System.Runtime.InteropServices.Marshal.IsComObject(m_ConnectionPoint)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
 									break;

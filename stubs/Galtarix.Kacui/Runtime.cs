@@ -266,6 +266,7 @@ namespace Galtarix.Kacui
             {
                 case 200: return B.Name;
                 case 201: return B.Description;
+                case 202: return B.ID;
                 case 203: return B.BatchClass.Name;
                 case 204: return B.BatchClass.ID;
                 case 205: return B.Documents.Count;

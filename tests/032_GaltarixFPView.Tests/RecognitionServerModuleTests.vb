@@ -4,6 +4,18 @@ Imports Galtarix.IKdoLib
 Imports Galtarix.RENLETEC.Configuration
 Imports Microsoft.Win32
 Imports Xunit
+Imports Admin = Galtarix.Capture.AdminModule.InteropServices
+Imports Capture = Galtarix.Capture.CaptureModule.InteropServices
+
+''' <summary>A workflow agent that sends the batches past OCR Full Text straight to Export.</summary>
+<Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.SkipOcrAgent")>
+Public Class SkipOcrAgent
+    Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As Galtarix.Capture.SDK.Workflow.IACWorkflowData) Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent.ProcessWorkflow
+        If oWorkflowData.NextModule.Name = "OCR Full Text" Then oWorkflowData.NextModule = oWorkflowData.PossibleModules.Item("Export")
+    End Sub
+End Class
 
 ''' <summary>
 ''' Runs the Recognition Server module as 028 hosts it (AppStateHolder.Init,
@@ -29,6 +41,9 @@ Public Class RecognitionServerModuleTests
         Insert("FormDef", "FormDefID", 2, "DocumentDefID", 1, "Name", "CreditNote", "RegisterAllPages", True)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 3)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 6)
+        ' The modules of the installation that are not in every new database.
+        Insert("Processes", "ProcessID", 3, "Name", "Recognition Server", "UniqueID", "Recognition Server")
+        Insert("Processes", "ProcessID", 6, "Name", "OCR Full Text", "UniqueID", "OCR Full Text")
     End Sub
 
     Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
@@ -92,5 +107,83 @@ Public Class RecognitionServerModuleTests
 
         Assert.Contains(log, Function(l) l.EndsWith("Error: Document #1: no form type identified."))
         Assert.Equal(32, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32", "State"))
+    End Sub
+
+    ''' <summary>Runs the module on the batch with this ID.</summary>
+    Private Shared Sub RunModule(ByVal id As Integer)
+        Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
+        Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
+        kc.Start()
+    End Sub
+
+    <Fact>
+    Public Sub ABatchThatACustomModuleMadeThroughTheCaptureModuleApi_IsIdentifiedAndGoesOnToOcr()
+        ' Administration sets up and publishes the batch class Post: Scan, Recognition Server, OCR Full Text.
+        Using oAdminLogin As New Admin.AdminLogin
+            Dim oAdmin As Admin.IAdminApplication = oAdminLogin.Login("Admin", "")
+            oAdmin.CreateFieldType("Text")
+            oAdmin.CreateDocumentClass("Letters")
+            Dim oDocClass As Admin.DocumentClass = CType(CType(oAdmin.DocumentClasses, Admin.DocumentClasses)("Letters"), Admin.DocumentClass)
+            oDocClass.CreateIndexField("Number", CType(oAdmin.FieldTypes, Admin.FieldTypes)("Text"))
+            oDocClass.CreateFormType("Invoice")
+            oDocClass.CreateFormType("CreditNote")
+            oAdmin.CreateBatchClass("Post")
+            Dim oClass As Admin.BatchClass = CType(CType(oAdmin.BatchClasses, Admin.BatchClasses)("Post"), Admin.BatchClass)
+            oClass.InsertDocumentClass(CType(oDocClass, Admin.IDocumentClass))
+            For Each strModule As String In {"Scan", "Recognition Server", "OCR Full Text"}
+                oClass.AssignQueueDefaultOrder(CType(oAdmin.Queues, Admin.Queues)(strModule))
+            Next
+            oClass.Publish()
+        End Using
+
+        ' A custom module imports two documents from image files, with an index value, and closes the batch.
+        Dim strImages As String = Path.Combine(s_strServer, "Incoming")
+        Directory.CreateDirectory(strImages)
+        Dim nBatchID As Integer
+        Using oLogin As New Capture.ImportLogin
+            Dim oApp As Capture.IApplication = oLogin.Login("Admin", "")
+            Dim oBatch As Capture.IBatch = oApp.CreateBatch(CType(oApp.BatchClasses, Capture.BatchClasses)("Post"), "Morning post")
+            nBatchID = oBatch.ExternalID
+            For Each strFile As String In {"invoice_1.tif", "CreditNote_2.tif"}
+                File.WriteAllText(Path.Combine(strImages, strFile), "II*")
+                Dim oDoc As Capture.IDocument = oBatch.CreateDocument()
+                For Each oPage As Capture.IPage In oBatch.ImportFile(Path.Combine(strImages, strFile))
+                    oPage.MoveToDocument(oDoc)
+                Next
+            Next
+            Dim oFirst As Capture.IDocument = CType(oBatch.Documents, Capture.Documents)(1)
+            oFirst.FormType = CType(oBatch.FormTypes, Capture.FormTypes)("Invoice")
+            CType(oFirst.IndexFields, Capture.IndexFields)("Number").Value = "N-1"
+            oApp.CloseBatch()
+        End Using
+        Assert.Equal(3, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID, "ProcessID"))
+
+        RunModule(nBatchID)
+        Assert.Equal(6, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID, "ProcessID"))
+        Assert.Equal(2, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = " & nBatchID, "State"))
+        ' The second document was identified as a credit note; the index value stays.
+        Dim nCreditNote As Integer = Value("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID & " AND OrderNumber = 2", "FormDefID")
+        Assert.Equal("CreditNote", Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM FormDef WHERE FormDefID = " & nCreditNote).FieldValueString("Name")))
+        Assert.Equal("N-1", Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM BatchField WHERE BatchID = " & nBatchID).FieldValueString("Value")))
+    End Sub
+
+    <Fact>
+    Public Sub AtTheClose_TheBatchClassWorkflowAgentChoosesTheNextQueue()
+        ' Batch class Parcels: Recognition Server, OCR Full Text, Export, with an agent that skips OCR.
+        Insert("BatchDef", "BatchDefID", 9, "Name", "Parcels")
+        Insert("DocumentDef", "DocumentDefID", 9, "BatchDefID", 9, "Name", "Parcels")
+        Insert("FormDef", "FormDefID", 9, "DocumentDefID", 9, "Name", "Invoice")
+        Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 1, "ProcessID", 3, "Name", "Recognition Server")
+        Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 2, "ProcessID", 6, "Name", "OCR Full Text")
+        Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 3, "ProcessID", 7, "Name", "Export")
+        Insert("AsnWorkflowAgent", "BatchDefID", 9, "Sequence", 1, "Name", "Skip OCR", "WorkflowAgentProgID", "Galtarix.Tests.SkipOcrAgent")
+        Insert("BatchCatalog", "ExternalBatchID", 90, "BatchName", "Batch 90", "ClassName", "Parcels", "BatchDefID", 9, "ProcessID", 3, "State", 2, "CreationDate", Now)
+        Insert("Batch", "BatchID", 90, "Name", "Batch 90")
+        Insert("BatchDocument", "DocID", 900, "BatchID", 90, "OrderNumber", 1)
+        Insert("BatchPage", "BatchID", 90, "DocID", 900, "OrderNumber", 1, "ImageFile", "invoice_1.tif")
+
+        RunModule(90)
+        Assert.Equal(7, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 90", "ProcessID"))
+        Assert.Equal(2, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 90", "State"))
     End Sub
 End Class
