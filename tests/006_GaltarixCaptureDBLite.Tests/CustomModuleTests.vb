@@ -17,6 +17,16 @@ Public Class BackToScanAgent
     End Sub
 End Class
 
+''' <summary>A COM workflow agent (given the workflow data late-bound) that sends the batches bound for Export back to Scan.</summary>
+<Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.ComBackToScanAgent")>
+Public Class ComBackToScanAgent
+    Implements Galtarix.Capture.ACWFLib.Interop._IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As Object) Implements Galtarix.Capture.ACWFLib.Interop._IACWorkflowAgent.ProcessWorkflow
+        If oWorkflowData.NextModule.Name = "Export" Then oWorkflowData.NextModule = oWorkflowData.PossibleModules.Item("Scan")
+    End Sub
+End Class
+
 ''' <summary>A workflow agent that puts the batches bound for Export in error.</summary>
 <Runtime.InteropServices.ComVisible(True), Runtime.InteropServices.ProgId("Galtarix.Tests.NoExportAgent")>
 Public Class NoExportAgent
@@ -41,10 +51,13 @@ Public Class CustomModuleTests
     ' The repository, whose setup step ships the configuration file.
     Private Shared ReadOnly sm_strRepository As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
     Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_oPreviousExePath As Object = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM)?.GetValue("ExePath")
     Private ReadOnly m_oDatabase As KdoDatabase
 
     Public Sub New()
         AscentInfo.SetRegistrySetting("ServerPath", sm_strServer, True)
+        ' The program folder, where 010 finds the COM agents' interop library.
+        If m_oPreviousExePath Is Nothing Then AscentInfo.SetRegistrySetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
         Directory.CreateDirectory(Path.Combine(sm_strServer, "Config"))
         File.Copy(Path.Combine(sm_strRepository, "setup", "Config", "ACConfig.xml"), Path.Combine(sm_strServer, "Config", "ACConfig.xml"))
         Dim strPublished As String = Path.Combine(sm_strServer, "Published.xml")
@@ -62,6 +75,7 @@ Public Class CustomModuleTests
     Public Sub Dispose() Implements IDisposable.Dispose
         m_oDatabase.Close()
         AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_oPreviousExePath Is Nothing Then Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM, True)?.DeleteValue("ExePath", False)
         Directory.Delete(sm_strServer, True)
     End Sub
 
@@ -221,9 +235,11 @@ Public Class CustomModuleTests
         End Using
     End Function
 
-    <Fact>
-    Public Sub BatchClose_RunsTheWorkflowAgent_AndTheBatchGoesToTheQueueItChose()
-        Dim oRow As KdoRecordset = CheckOneBatch("Galtarix.Tests.BackToScanAgent")
+    <Theory>
+    <InlineData("Galtarix.Tests.BackToScanAgent")>
+    <InlineData("Galtarix.Tests.ComBackToScanAgent")>
+    Public Sub BatchClose_RunsTheWorkflowAgent_AndTheBatchGoesToTheQueueItChose(ByVal strAgentProgId As String)
+        Dim oRow As KdoRecordset = CheckOneBatch(strAgentProgId)
         Assert.Equal(1, oRow.FieldValueLong("ProcessID"))
         Assert.Equal(CInt(KfxDbState.KfxDbBatchReady), oRow.FieldValueLong("State"))
     End Sub
