@@ -18,7 +18,7 @@ Public Class ImportLoginTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
         Directory.Delete(sm_strServer, True)
     End Sub
 
