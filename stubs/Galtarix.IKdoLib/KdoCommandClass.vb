@@ -77,7 +77,7 @@ Public Class KdoCommandClass
         If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure AndAlso KfxSchemaClass.Default.Procedure(m_strCommand) Is Nothing Then Return New List(Of String)(New String() {m_strCommand})
         Dim oProcedure As KfxProcedureClass = DirectCast(KfxSchemaClass.Default.Procedure(m_strCommand), KfxProcedureClass)
         If oProcedure Is Nothing Then Throw New ArgumentException("The schema has no procedure " & m_strCommand & ".")
-        Return oProcedure.Statements
+        Return If(m_oDatabase.BatchID <> 0 AndAlso oProcedure.BatchStatements.Count > 0, oProcedure.BatchStatements, oProcedure.Statements)
     End Function
 
     ''' <summary>

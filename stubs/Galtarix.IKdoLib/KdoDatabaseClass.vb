@@ -151,7 +151,10 @@ Public Class KdoDatabaseClass
         Connection.FlushTransactionCache()
     End Sub
 
-    ''' <summary>Runs one INSERT, UPDATE or DELETE; outside a transaction the file is written at once.</summary>
+    ''' <summary>
+    ''' Runs one INSERT, UPDATE or DELETE and returns the number of the rows it changed (0 for one that a
+    ''' transaction holds until its commit); outside a transaction the file is written at once.
+    ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
@@ -491,9 +494,9 @@ Public Class KdoDatabaseClass
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
     End Sub
 
-    ''' <summary>An existing database of the data layer needs no tables added: it was made from the schema data file.</summary>
+    ''' <summary>Opens the configured system database; one of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
-        If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
+        If Not IsOpen Then Open()
     End Sub
 
     Public Sub OpenExistingConnection(ByVal eConnectionType As Galtarix.IKfxDb.KfxConnectionTypeEnum, ByVal varConnection As Object, Optional ByVal bInTransaction As Boolean = True) Implements IKdoDatabase.OpenExistingConnection

@@ -604,17 +604,28 @@ Public Class KfxProcedureClass
 
     Private ReadOnly m_strName As String
     Private ReadOnly m_oStatements As New List(Of String)
+    Private ReadOnly m_oBatchStatements As New List(Of String)
 
     Friend Sub New(ByVal oElement As XmlElement)
         m_strName = oElement.GetAttribute("Name")
         For Each oStatement As XmlElement In oElement.SelectNodes("Statement")
             m_oStatements.Add(oStatement.InnerText.Trim())
         Next
+        For Each oStatement As XmlElement In oElement.SelectNodes("BatchStatement")
+            m_oBatchStatements.Add(oStatement.InnerText.Trim())
+        Next
     End Sub
 
     Friend ReadOnly Property Statements As List(Of String)
         Get
             Return m_oStatements
+        End Get
+    End Property
+
+    ''' <summary>The statements in a batch database, where they differ from those of the suite database.</summary>
+    Friend ReadOnly Property BatchStatements As List(Of String)
+        Get
+            Return m_oBatchStatements
         End Get
     End Property
 
