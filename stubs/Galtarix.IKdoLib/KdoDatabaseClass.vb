@@ -367,8 +367,9 @@ Public Class KdoDatabaseClass
         m_nTimeoutMinutes = nTimeoutMinutes
     End Sub
 
+    ''' <summary>Page licensing answers a licence challenge; like the licence stand-ins, this one refuses it.</summary>
     Public Function SetPUtil(ByVal x As Integer) As Boolean Implements IKdoDatabase.SetPUtil
-        Return True
+        Return False
     End Function
 
     Public Sub SetUtilityMode(ByVal bUtilityMode As Boolean) Implements IKdoDatabase.SetUtilityMode
