@@ -62,12 +62,6 @@ Public Class KdoDatabaseClass
         Open()
     End Sub
 
-    ''' <summary>Opens a database file of the XML engine that exists already.</summary>
-    Public Sub OpenXmlFile(ByVal bstrFilename As String) Implements IKdoDatabase.OpenXmlFile
-        OpenFile(bstrFilename, False)
-        m_strName = bstrFilename
-    End Sub
-
     ''' <summary>Creates the system database from the schema data file and opens it.</summary>
     Public Sub Create() Implements IKdoDatabase.Create
         CreateEmptyDb()
@@ -157,7 +151,10 @@ Public Class KdoDatabaseClass
         Connection.FlushTransactionCache()
     End Sub
 
-    ''' <summary>Runs one INSERT, UPDATE or DELETE; outside a transaction the file is written at once.</summary>
+    ''' <summary>
+    ''' Runs one INSERT, UPDATE or DELETE and returns the number of the rows it changed (0 for one that a
+    ''' transaction holds until its commit); outside a transaction the file is written at once.
+    ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
@@ -370,8 +367,9 @@ Public Class KdoDatabaseClass
         m_nTimeoutMinutes = nTimeoutMinutes
     End Sub
 
+    ''' <summary>Page licensing answers a licence challenge; like the licence stand-ins, this one refuses it.</summary>
     Public Function SetPUtil(ByVal x As Integer) As Boolean Implements IKdoDatabase.SetPUtil
-        Return True
+        Return False
     End Function
 
     Public Sub SetUtilityMode(ByVal bUtilityMode As Boolean) Implements IKdoDatabase.SetUtilityMode
@@ -500,10 +498,6 @@ Public Class KdoDatabaseClass
     ''' <summary>Opens the configured system database; one of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
         If Not IsOpen Then Open()
-    End Sub
-
-    Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
-        Throw KdoEngine.NotInStandIn("OpenAdminDatabaseForOldACISInsert")
     End Sub
 
     Public Sub OpenExistingConnection(ByVal eConnectionType As Galtarix.IKfxDb.KfxConnectionTypeEnum, ByVal varConnection As Object, Optional ByVal bInTransaction As Boolean = True) Implements IKdoDatabase.OpenExistingConnection

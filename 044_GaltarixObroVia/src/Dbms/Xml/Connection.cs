@@ -310,6 +310,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
 
+                // An empty statement, which the transaction cache drops as well, runs nothing.
+                if (strSQL.Trim().Length == 0)
+                {
+                    return 0;
+                }
+
                 //
                 // Call translator class to handle Update, Insert and
                 // Delete SQL statements ...
@@ -1565,7 +1571,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                     sbToken.Append((char)chLeastRecentChar);
                                     chLeastRecentChar = m_oInput.GetChar();
                                 }
-                                while (Char.IsDigit(chLeastRecentChar));
+                                // A period between digits makes a decimal number, such as 1.5.
+                                while (Char.IsDigit(chLeastRecentChar) ||
+                                       ('.' == chLeastRecentChar && Char.IsDigit(NextChar()) && sbToken.ToString().IndexOf('.') < 0));
 
                                 token.Lexeme = sbToken.ToString();
                                 // The value is kept as text and parsed by the consumer.
@@ -2183,12 +2191,11 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    // More tables follow "[INNER] JOIN t ON a = b" or a comma (their condition then
-                    // stands in the WHERE).
+                    // More tables follow "[INNER | LEFT [OUTER]] JOIN t ON a = b" or a comma (their
+                    // condition then stands in the WHERE).
                     while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
                         Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0 ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) == 0)
+                        Array.IndexOf(new String[] { "INNER", "LEFT", "JOIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
                     {
                         if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
                         {
@@ -2197,15 +2204,22 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
                         {
-                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                            // A LEFT JOIN keeps a row that no row of the table matches, with NULL
+                            // in the table's columns.
+                            Boolean bLeft = String.Compare(tokenLookAheadOneToken.Lexeme, "LEFT", StringComparison.OrdinalIgnoreCase) == 0;
+                            if (bLeft)
                             {
-                                Match(Token.TokenEnum.TIdentifier);     // JOIN
+                                MatchWord("OUTER");
+                            }
+                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                RequireWord("JOIN");
                             }
                             m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
-                            Match(Token.TokenEnum.TIdentifier);     // ON
+                            RequireWord("ON");
                             String strLeft = ParseQualifiedName();
                             Match(Token.TokenEnum.TEqual);
-                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
+                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName(), bLeft ? "LEFT" : null });
                         }
                         tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
                     }
@@ -2451,27 +2465,56 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TEqual);
 
-                    Token tokenValue = m_oScanner.LookAheadOneToken();
-                    if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
-                        String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
-                    {
-                        // SET a = b: the value of the column b of the same row, kept by its name.
-                        String strColumn = ParseQualifiedName();
-                        m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
-                    }
-                    else if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TLeftParen == tokenValue.TokenID)
-                    {
-                        // SET a = (SELECT ...): the first value the sub-select gives for the row, kept
-                        // as its text.
-                        String strInput = m_oScanner.m_oInput.InputString;
-                        int iStart = strInput.IndexOf('(', m_oScanner.m_oInput.InputIndex);
-                        int iEnd = ClosingParenthesis(strInput, iStart + 1);
-                        m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
-                        m_oScanner.m_oInput.InputIndex = iEnd + 1;
-                    }
-                    else
+                    if (bAttrPriKeyAssignExpr)
                     {
                         ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        return;
+                    }
+                    String strInput = m_oScanner.m_oInput.InputString;
+                    int iValueStart = m_oScanner.m_oInput.InputIndex;
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+                    Boolean bOneValue;
+                    try
+                    {
+                        if (Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
+                            String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                        {
+                            // SET a = b: the value of the column b of the same row, kept by its name.
+                            String strColumn = ParseQualifiedName();
+                            m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
+                        }
+                        else if (Token.TokenEnum.TLeftParen == tokenValue.TokenID &&
+                            Regex.IsMatch(strInput.Substring(iValueStart), @"^\s*\(\s*SELECT\b", RegexOptions.IgnoreCase))
+                        {
+                            // SET a = (SELECT ...): the first value the sub-select gives for the row,
+                            // kept as its text.
+                            int iStart = strInput.IndexOf('(', iValueStart);
+                            int iEnd = ClosingParenthesis(strInput, iStart + 1);
+                            m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
+                            m_oScanner.m_oInput.InputIndex = iEnd + 1;
+                        }
+                        else
+                        {
+                            ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        }
+                        Token.TokenEnum eNext = m_oScanner.LookAheadOneToken().TokenID;
+                        bOneValue = Token.TokenEnum.TComma == eNext || Token.TokenEnum.TWhere == eNext ||
+                            Token.TokenEnum.TSemicolon == eNext || Token.TokenEnum.TEOS == eNext;
+                    }
+                    catch (ObroViaException)
+                    {
+                        bOneValue = false;
+                    }
+                    if (!bOneValue)
+                    {
+                        // SET a = an expression of the row's columns, such as "NextID + 1": kept as
+                        // "=" and its text, which runs to the next comma, WHERE or the end.
+                        m_oSymbolTable.Values.RemoveRange(m_oSymbolTable.ColumnNames.Count - 1,
+                            m_oSymbolTable.Values.Count - m_oSymbolTable.ColumnNames.Count + 1);
+                        Match oEnd = Regex.Match(strInput.Substring(iValueStart), @"^(?:'(?:[^']|'')*'|\((?:'(?:[^']|'')*'|[^'()])*\)|(?!\bWHERE\b)[^',;()])*",
+                            RegexOptions.IgnoreCase);
+                        m_oSymbolTable.Values.Add("=" + oEnd.Value.Trim());
+                        m_oScanner.m_oInput.InputIndex = iValueStart + oEnd.Length;
                     }
                 }
                 /// <summary>
@@ -2640,14 +2683,15 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The pattern is escaped so that characters such as '.' in "t." match literally
-                /// and are not read as regex wildcards.
+                /// and are not read as regex wildcards. It matches only where no letter, digit or
+                /// period stands before it, so that "RecogOpt." is not taken out of "AbbyyRecogOpt.".
                 /// </summary>
                 private string ReplaceNoCase(String strInput, String strPattern, String strReplacement)
                 {
                     // String.Replace() is case-sensitive, so Regex.Replace
                     // is used for a case-insensitive replacement.
 
-                    string strCompare = System.Text.RegularExpressions.Regex.Escape(strPattern);
+                    string strCompare = @"(?<![\w.])" + System.Text.RegularExpressions.Regex.Escape(strPattern);
                     return System.Text.RegularExpressions.Regex.Replace(
                         strInput,
                         strCompare, strReplacement,
@@ -3294,7 +3338,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         ArrayList arrNext = new ArrayList();
                         foreach (object[] arrRow in arrRows)
                         {
-                            foreach (DataRow oRow in oTable.Rows)
+                            int iPairs = arrNext.Count;
+                            // Rows deleted and not yet written are no longer rows of the table.
+                            foreach (DataRow oRow in oTable.Select())
                             {
                                 object[] arrPair = new object[arrRow.Length + oTable.Columns.Count];
                                 arrRow.CopyTo(arrPair, 0);
@@ -3305,6 +3351,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 {
                                     arrNext.Add(arrPair);
                                 }
+                            }
+                            if (null != arrOn && "LEFT" == arrOn[2] && iPairs == arrNext.Count)
+                            {
+                                object[] arrAlone = new object[arrRow.Length + oTable.Columns.Count];
+                                arrRow.CopyTo(arrAlone, 0);
+                                for (int iIndex = arrRow.Length; iIndex < arrAlone.Length; iIndex++)
+                                {
+                                    arrAlone[iIndex] = DBNull.Value;
+                                }
+                                arrNext.Add(arrAlone);
                             }
                         }
                         arrRows = arrNext;
@@ -3360,6 +3416,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     if (strLexeme.StartsWith("'"))
                     {
                         return ElideSingleQuotes(strLexeme);
+                    }
+                    if (strLexeme.IndexOf('.') >= 0)
+                    {
+                        return Double.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
                     }
                     long lValue = Int64.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
                     return lValue >= Int32.MinValue && lValue <= Int32.MaxValue ? (object)(int)lValue : lValue;
@@ -3557,6 +3617,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // A column of the joined rows is named "table.column", which the filter brackets.
                         strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
                             m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
+                        // An unqualified column is that of the first table that has it.
+                        strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|\[[^\]]*\]|(?<![\w.#])[A-Za-z_]\w*(?![\w.(])", m =>
+                        {
+                            DataColumn oColumn = Char.IsLetter(m.Value[0]) || '_' == m.Value[0] ? FindColumn(oFromTable, null, m.Value) : null;
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
                     }
                     if (bJoin && strSort.Length > 0)
                     {
@@ -3794,8 +3860,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                 /// <summary>
                 /// The SET values of the row, each computed from the row as it was before: a literal
-                /// converted by FormatValue, the value of another column of the row, or the first
-                /// value of a sub-select in which the row's "table.column" stand for its values.
+                /// converted by FormatValue, the value of another column of the row, an expression
+                /// of its columns, or the first value of a sub-select in which the row's
+                /// "table.column" stand for its values.
                 /// </summary>
                 private void SetValues(DataTable dataTable, DataRow dataRow)
                 {
@@ -3809,9 +3876,26 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == dataColumn)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                m_oSymbolTable.ColumnNames[iIndex], dataTable.TableName), e.Source, e.StackTrace);
                         }
-                        if (strValue.StartsWith("("))
+                        if (strValue.StartsWith("="))
+                        {
+                            // An expression: computed for the row by a column of that expression,
+                            // its columns named without the table.
+                            DataColumn oExpression = new DataColumn("\u0002", dataColumn.DataType, Regex.Replace(strValue.Substring(1),
+                                @"(?<![\w\]])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.", "", RegexOptions.IgnoreCase));
+                            dataTable.Columns.Add(oExpression);
+                            try
+                            {
+                                arrValues[iIndex] = dataRow[oExpression];
+                            }
+                            finally
+                            {
+                                dataTable.Columns.Remove(oExpression);
+                            }
+                        }
+                        else if (strValue.StartsWith("("))
                         {
                             String strSubSelect = Regex.Replace(strValue.Substring(1, strValue.Length - 2),
                                 @"(?<![\w\[.])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.\[?(\w+)\]?",
