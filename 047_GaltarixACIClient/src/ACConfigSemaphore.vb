@@ -39,7 +39,7 @@ Friend Class ACConfigSemaphore
                 If m_oKdoSemaphore.IsSeized Then m_oKdoSemaphore.Relinquish()
                 ' Frees the COM reference now rather than at garbage collection; clearing the
                 ' field makes repeated calls no-ops.
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch

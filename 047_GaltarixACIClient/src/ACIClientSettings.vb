@@ -389,7 +389,7 @@ Friend Class ACIClientSettings
                 oKdoDb.Close()
             End If
             ' The reference is ByRef, so the caller's variable is cleared as well.
-            Marshal.ReleaseComObject(oKdoDb)
+            ACIServer.ACIGlobal.ReleaseComObject(oKdoDb)
             oKdoDb = Nothing
         End If
     End Sub
@@ -431,7 +431,7 @@ Friend Class BatchDefSemaphore
         Try
             If Not m_oKdoSemaphore Is Nothing Then
                 m_oKdoSemaphore.Relinquish()
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch ex As Exception

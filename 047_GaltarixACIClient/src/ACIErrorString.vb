@@ -109,7 +109,7 @@ Friend Module ACIErrorString
             ' Release only a login made by this call, so a caller's shared login stays usable.
             If bInitializeLogin Then
                 If Not g_oLoginOpsLogError Is Nothing Then
-                    Marshal.ReleaseComObject(g_oLoginOpsLogError)
+                    ACIServer.ACIGlobal.ReleaseComObject(g_oLoginOpsLogError)
                     g_oLoginOpsLogError = Nothing
                 End If
             End If

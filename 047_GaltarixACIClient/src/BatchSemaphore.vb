@@ -42,7 +42,7 @@ Friend Class BatchSemaphore
             ' Create or Seize may fail after the object exists, so it is released here to leave
             ' the field empty and return False instead of throwing.
             If Not m_oKdoSemaphore Is Nothing Then
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
             Return False
@@ -57,7 +57,7 @@ Friend Class BatchSemaphore
                 If CType(m_oKdoSemaphore, IKdoSemaphore).IsSeized Then
                     CType(m_oKdoSemaphore, IKdoSemaphore).Relinquish()
                 End If
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch ex As Exception

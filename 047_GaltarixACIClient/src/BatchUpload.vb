@@ -569,7 +569,7 @@ Public Class BatchUpload
          ' next does nothing. When RsaLeaveBatch is "1", the early return skips this, and that
          ' unlock releases the kept batch with state 512.
          If (Not m_oAbsBatch Is Nothing) Then
-            Marshal.ReleaseComObject(m_oAbsBatch)
+            ACIServer.ACIGlobal.ReleaseComObject(m_oAbsBatch)
             m_oAbsBatch = Nothing
          End If
 
@@ -911,7 +911,7 @@ Public Class BatchUpload
             ' The COM reference is released and cleared after unlocking. m_oAbsBatch must not be
             ' used after this call.
             If (Not m_oAbsBatch Is Nothing) Then
-               Marshal.ReleaseComObject(m_oAbsBatch)
+               ACIServer.ACIGlobal.ReleaseComObject(m_oAbsBatch)
                m_oAbsBatch = Nothing
             End If
          End If
@@ -1541,7 +1541,7 @@ Public Class BatchUpload
          If disposing Then
             ' Only the COM reference is released; a batch still locked is not unlocked here.
             If (Not m_oAbsBatch Is Nothing) Then
-               Marshal.ReleaseComObject(m_oAbsBatch)
+               ACIServer.ACIGlobal.ReleaseComObject(m_oAbsBatch)
                m_oAbsBatch = Nothing
             End If
          End If

@@ -62,7 +62,7 @@ Friend Class KdoSemaphoreFile
         Try
             If Not m_oSemaphore Is Nothing Then
                 If m_oSemaphore.IsSeized Then m_oSemaphore.Relinquish()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oSemaphore)
                 m_oSemaphore = Nothing
             End If
         Catch ex As Exception

@@ -74,7 +74,7 @@ Friend Class LicensePatch
                     oSemaphore.Relinquish()
                 End If
 
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(oSemaphore)
             End If
         End Try
 

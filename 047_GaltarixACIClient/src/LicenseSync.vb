@@ -247,7 +247,7 @@ Friend Class LicenseSync
             Me.LicenseClient.SetVolumeActivation(strNewActivation, lChallenge, lResponse)
 
             oSem.Relinquish()
-            Marshal.ReleaseComObject(oSem)
+            ACIServer.ACIGlobal.ReleaseComObject(oSem)
             oSem = Nothing
 
             SynchronizeVolume = True
@@ -275,7 +275,7 @@ Friend Class LicenseSync
 
                 If (oSem.IsSeized) Then
                     oSem.Relinquish()
-                    Marshal.ReleaseComObject(oSem)
+                    ACIServer.ACIGlobal.ReleaseComObject(oSem)
                 End If
 
                 oSem = Nothing

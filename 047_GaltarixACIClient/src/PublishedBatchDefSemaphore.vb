@@ -54,7 +54,7 @@ Friend Class PublishedBatchDefSemaphore
         Try
             If m_oKdoSemaphore IsNot Nothing Then
                 m_oKdoSemaphore.Relinquish()
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch ex As System.Exception

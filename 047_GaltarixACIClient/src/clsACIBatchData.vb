@@ -472,7 +472,7 @@ Friend Class clsACIBatchData
                                 End If
                             End If
                         End If
-                        Marshal.ReleaseComObject(m_dbBatch)
+                        ACIServer.ACIGlobal.ReleaseComObject(m_dbBatch)
                         m_dbBatch = Nothing
                     End If
                 Else
@@ -662,7 +662,7 @@ Friend Class clsACIBatchData
                 m_rsTable IsNot Nothing Then
 
                 m_rsTable.Close()
-                Marshal.ReleaseComObject(m_rsTable)
+                ACIServer.ACIGlobal.ReleaseComObject(m_rsTable)
                 m_rsTable = Nothing
             End If
         Catch ex As Exception
@@ -973,7 +973,7 @@ Friend Class clsACIBatchData
                 oKdoDatabase.Close()
             End If
 
-            Marshal.ReleaseComObject(oKdoDatabase)
+            ACIServer.ACIGlobal.ReleaseComObject(oKdoDatabase)
             oKdoDatabase = Nothing
         End If
     End Sub
@@ -1083,7 +1083,7 @@ Friend Class clsACIBatchData
                     m_rsTable IsNot Nothing Then
 
                     m_rsTable.Close()
-                    Marshal.ReleaseComObject(m_rsTable)
+                    ACIServer.ACIGlobal.ReleaseComObject(m_rsTable)
                     m_rsTable = Nothing
                 End If
                 m_dbBatch = Nothing

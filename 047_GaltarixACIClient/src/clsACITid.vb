@@ -959,7 +959,7 @@ Friend Class clsACITid
 
             ' Releasing here keeps a half-initialised object from being reused on the next call.
             If (m_oKdoDatabase Is Nothing = False) Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDatabase)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDatabase)
                 m_oKdoDatabase = Nothing
             End If
 
@@ -1021,7 +1021,7 @@ Friend Class clsACITid
                         If m_oKdoDatabase.IsOpen Then
                             m_oKdoDatabase.Close()
                         End If
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDatabase)
+                        ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDatabase)
                         m_oKdoDatabase = Nothing
 
                     End If

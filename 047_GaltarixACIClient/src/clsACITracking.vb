@@ -862,7 +862,7 @@ Friend Class clsACITracking
 				If m_oSystemDatabase.IsOpen Then
 					m_oSystemDatabase.Close()
 				End If
-				System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oSystemDatabase)
+				ACIServer.ACIGlobal.ReleaseComObject(m_oSystemDatabase)
 				m_oSystemDatabase = Nothing
 			End If
 			ACIErrorString.LogError(Err.Number, 0, 0, "clsACITracking.GetSystemDatabase", Erl(), Err.Description)
@@ -891,7 +891,7 @@ Friend Class clsACITracking
 				If m_oKdoDBStat.IsOpen Then
 					m_oKdoDBStat.Close()
 				End If
-				System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDBStat)
+				ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDBStat)
 				m_oKdoDBStat = Nothing
 			End If
 
@@ -1035,14 +1035,14 @@ Friend Class clsACITracking
 					If m_oKdoDBStat.IsOpen Then
 						m_oKdoDBStat.Close()
 					End If
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdoDBStat)
+					ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDBStat)
 					m_oKdoDBStat = Nothing
 				End If
 				If Not m_oSystemDatabase Is Nothing Then
 					If m_oSystemDatabase.IsOpen Then
 						m_oSystemDatabase.Close()
 					End If
-					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oSystemDatabase)
+					ACIServer.ACIGlobal.ReleaseComObject(m_oSystemDatabase)
 					m_oSystemDatabase = Nothing
 				End If
 			End If

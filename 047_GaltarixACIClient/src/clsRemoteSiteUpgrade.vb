@@ -99,7 +99,7 @@ Partial Public Class RemoteSiteUpgrade
                     m_oKdoDBStat.Close()
                 End If
 
-                Marshal.ReleaseComObject(m_oKdoDBStat)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDBStat)
                 m_oKdoDBStat = Nothing
             End If
 
@@ -332,7 +332,7 @@ Partial Public Class RemoteSiteUpgrade
                         m_oKdoDBStat.Close()
                     End If
 
-                    Marshal.ReleaseComObject(m_oKdoDBStat)
+                    ACIServer.ACIGlobal.ReleaseComObject(m_oKdoDBStat)
                     m_oKdoDBStat = Nothing
                 End If
             End If
@@ -417,7 +417,7 @@ Friend Class StatsSemaphore
                     m_oKdoSemaphore.Relinquish()
                 End If
 
-                Marshal.ReleaseComObject(m_oKdoSemaphore)
+                ACIServer.ACIGlobal.ReleaseComObject(m_oKdoSemaphore)
                 m_oKdoSemaphore = Nothing
             End If
         Catch ex As Exception

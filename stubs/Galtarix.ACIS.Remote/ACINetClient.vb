@@ -19,6 +19,12 @@ Public Class ACINetClient
     ''' <summary>The error text of the last request that failed.</summary>
     Public Property LastDllError As String = ""
 
+    ''' <summary>This remote site as the central site's actions name it, and its suite version.</summary>
+    Public Property RemoteSiteName As String = ""
+    Public Property RemoteSiteGUID As String = ""
+    Public Property RemoteSiteID As Integer
+    Public Property ACVersion As String = ""
+
     Public Sub New(ByVal strUrl As String, ByVal strStationID As String)
         m_strUrl = strUrl.TrimEnd("/"c) & "/"
         m_strStationID = strStationID
@@ -117,7 +123,8 @@ Public Class ACINetClient
     Public Function Action(ByVal lActionID As Integer, ByVal strTID As String, ByVal lPriority As Integer, ByVal bInteractive As Boolean,
                            Optional ByVal nCacheID As Integer = 0, Optional ByVal oRecord As ACIBatchRecord = Nothing) As ACITransferStatusEnum
         Dim oArgs As New Dictionary(Of String, String) From {
-            {"action", CStr(lActionID)}, {"tid", strTID}, {"priority", CStr(lPriority)}, {"cache", CStr(nCacheID)}}
+            {"action", CStr(lActionID)}, {"tid", strTID}, {"priority", CStr(lPriority)}, {"cache", CStr(nCacheID)},
+            {"site", RemoteSiteName}, {"siteguid", RemoteSiteGUID}, {"siteid", CStr(RemoteSiteID)}, {"version", ACVersion}}
         If oRecord IsNot Nothing Then oArgs("batchname") = oRecord.BatchName
         m_oTIDs.Add(strTID)
         Return CType(CInt(Request("action", oArgs)), ACITransferStatusEnum)

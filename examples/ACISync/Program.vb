@@ -1,0 +1,37 @@
+' The synchronization agent's part (the agent is not in the repository): opens the remote site's
+' suite database and session, builds the web-transfer controller for its central site and runs
+' one pass of 047: send the waiting batches, check the status of the sent ones (clsACIBatches).
+Imports Galtarix.ACIClient
+Imports Galtarix.ACIS.Remote
+
+Module Program
+
+    ''' <summary>ACISyncExample.exe &lt;central site URL&gt; [station ID]; prints what the pass logged.</summary>
+    Function Main(ByVal astrArgs As String()) As Integer
+        If astrArgs.Length < 1 Then
+            Console.WriteLine("usage: ACISyncExample <central site URL, e.g. http://127.0.0.1:18770/ACIS/> [station ID]")
+            Return 2
+        End If
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+        oDb.Open()
+        Dim oLogin As New Galtarix.AbsDB.CAbsLoginClass()
+        oLogin.Login("", "")
+        Dim oSite As Galtarix.AbsDB.AbsSiteInfo = oLogin.SiteInfo
+        Dim oSession As Galtarix.AbsDB.AbsOpsSession = oLogin.OpenOpsSession(oSite.SiteID)
+        oSession.ProcessID = Galtarix.AbsDB.AbsProcessID.eProcID_Ascent
+
+        Dim oController As New ACINetClientController()
+        oController.Add(New ACINetClient(astrArgs(0), If(astrArgs.Length > 1, astrArgs(1), Environment.MachineName)) With {
+            .RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
+
+        Dim oActivity As New clsACIActivityLog()
+        Dim oBatches As New clsACIBatches()
+        Dim colCheckStatus As New Microsoft.VisualBasic.Collection()
+        oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
+        oBatches.CheckStatusForAllBatches(oSession, oActivity, oController, colCheckStatus, oDb)
+        Console.WriteLine(oActivity.ReadUserLog(40))
+        oDb.Close()
+        Return 0
+    End Function
+
+End Module
