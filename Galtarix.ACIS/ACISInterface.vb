@@ -2,9 +2,15 @@
 ' central site's identity and the server-settings contract.
 Namespace ACISInterface
 
-    ''' <summary>Result of a transfer. The ge* values are the central site's TID status numbers
-    ''' (048's TIDStatus: 0 none, 1 not started, 2 in progress, 3 completed, 4 error); the ACIS_*
-    ''' values are the remote site's view of a batch upload.</summary>
+    ''' <summary>
+    ''' The status of a transfer (TID) at the central site: the ge* names are the central site's TID
+    ''' status numbers (048's TIDStatus: 0 none, 1 not started, 2 in progress, 3 completed, 4 error,
+    ''' 5 needs cleanup), the ACIS_* names the same numbers as a batch upload reads them (none: not
+    ''' started; not started: good, waiting for the insert; in progress: submitted; completed: the
+    ''' central site is done with it; needs cleanup: suspended there). ACIS_NO_CONNECTION and
+    ''' ACIS_USER_ABORT come from the remote side: the central site could not be reached, the user
+    ''' stopped the transfer.
+    ''' </summary>
     Public Enum ACITransferStatusEnum
         geIdle = 0
         gePending = 1
@@ -13,13 +19,13 @@ Namespace ACISInterface
         geError = 4
         geCanceling = 5
         geExists = 6
-        ACIS_TRANSFER_UNSTARTED = 100
-        ACIS_TRANSFER_SUBMITTED = 101
-        ACIS_TRANSFER_GOOD = 102
-        ACIS_TRANSFER_NOT_DONE = 103
-        ACIS_NO_CONNECTION = 104
-        ACIS_CENTRAL_SUSPENDED = 105
-        ACIS_USER_ABORT = 106
+        ACIS_TRANSFER_UNSTARTED = geIdle
+        ACIS_TRANSFER_GOOD = gePending
+        ACIS_TRANSFER_SUBMITTED = geActive
+        ACIS_TRANSFER_NOT_DONE = geCompleted
+        ACIS_CENTRAL_SUSPENDED = geCanceling
+        ACIS_NO_CONNECTION = -1
+        ACIS_USER_ABORT = -2
     End Enum
 
     ''' <summary>A central site as the remote site knows it.</summary>

@@ -956,7 +956,7 @@ Public Class BatchUpload
          ' One collection is passed to every copy step and accumulates the files copied across all
          ' six calls.
          Dim cFilesCopied As Microsoft.VisualBasic.Collection = New Microsoft.VisualBasic.Collection
-         Dim strXMLFile As String = m_strAscentPath + "batchdb\" + m_oAbsBatch.BatchGUID & "\BatchProperties.xml"
+         Dim strXMLFile As String = m_strAscentPath + "batchdb\" + m_oAbsBatch.BatchGUID & "\BatchProperties.XML"
          Dim oBatchPropertyXML As BatchPropertiesXML = New BatchPropertiesXML
          Dim bOriginalXMLFileExistAtUpload As Boolean
          Try

@@ -8,7 +8,7 @@ Partial Module ErrorCodes
 
     ''' <summary>Errors that carry a message of their own.</summary>
     Public Enum Cases
-        NoSuchFolder = 4930
+        NoSuchFolder = ErrorCodes.absErrorRestoringDictionaryBadPath
     End Enum
 
 End Module
@@ -27,7 +27,7 @@ End Enum
 
 ''' <summary>Status messages of a failed database access.</summary>
 Public Enum DatabaseErrorStringEnum
-    DatabaseAccessFailed = 4931
+    DatabaseAccessFailed = ErrorCodes.absErrorInternal
 End Enum
 
 ''' <summary>How the suite keeps batches: in their batch database or as XML.</summary>

@@ -27,7 +27,7 @@ Public Class BatchPropertiesXML
     Const absBatchImageFolder As String = "Images\"
     Const absBatchOCRsFolder As String = "OCR\"
     Const absBatchPDFsFolder As String = "PDF\"
-    Const absACISBatchPropertiesFile As String = "BatchProperties.xml"
+    Const absACISBatchPropertiesFile As String = "BatchProperties.XML"
     Const cm_strBatchPropertiesNode As String = "BatchProperties"
 #End Region
 

@@ -1,6 +1,7 @@
 ' The synchronization agent's part (the agent is not in the repository): opens the remote site's
 ' suite database and session, builds the web-transfer controller for its central site and runs
-' one pass of 047: send the waiting batches, check the status of the sent ones (clsACIBatches).
+' one pass of 047: send the waiting batches, check the status of the sent ones, send the
+' tracking data (clsACIBatches.SendBatches).
 Imports Galtarix.ACIClient
 Imports Galtarix.ACIS.Remote
 
@@ -27,8 +28,8 @@ Module Program
         Dim oActivity As New clsACIActivityLog()
         Dim oBatches As New clsACIBatches()
         Dim colCheckStatus As New Microsoft.VisualBasic.Collection()
+        ' SendBatches uploads, checks the status of the sent batches and sends the tracking data.
         oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
-        oBatches.CheckStatusForAllBatches(oSession, oActivity, oController, colCheckStatus, oDb)
         Console.WriteLine(oActivity.ReadUserLog(40))
         oDb.Close()
         Return 0

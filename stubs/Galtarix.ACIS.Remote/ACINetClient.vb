@@ -130,9 +130,13 @@ Public Class ACINetClient
         Return CType(CInt(Request("action", oArgs)), ACITransferStatusEnum)
     End Function
 
-    ''' <summary>The central site's status of the TID (048's TID status number).</summary>
+    ''' <summary>The central site's status of the TID (048's TID status number); ACIS_NO_CONNECTION when it cannot be reached.</summary>
     Public Function GetTidStatus(ByVal strTID As String) As Integer
-        Return CInt(Request("status", New Dictionary(Of String, String) From {{"tid", strTID}}))
+        Try
+            Return CInt(Request("status", New Dictionary(Of String, String) From {{"tid", strTID}}))
+        Catch oEx As WebException When oEx.Response Is Nothing
+            Return ACITransferStatusEnum.ACIS_NO_CONNECTION
+        End Try
     End Function
 
     ''' <summary>Whether the central site has the published batch class of this GUID.</summary>

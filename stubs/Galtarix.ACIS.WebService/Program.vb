@@ -13,19 +13,40 @@ Module Program
     ''' <summary>The TID statuses that actions gave, as 048's TIDStatus numbers.</summary>
     Private ReadOnly s_oStatus As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
 
-    ''' <summary>ACISWebService.exe [url]; the default URL is http://127.0.0.1:18770/ACIS/.</summary>
+    ''' <summary>
+    ''' ACISWebService.exe [url [server folder]]; the default URL is http://127.0.0.1:18770/ACIS/. A server
+    ''' folder given (&lt;folder&gt;/Server of the setup step) is written as this user's ServerPath, with
+    ''' LocalPath its sibling Local and ExePath this program's folder, as the central site's installer
+    ''' would: run it with its own registry (MONO_REGISTRY_PATH).
+    ''' </summary>
     Sub Main(ByVal astrArgs As String())
         Dim strUrl As String = If(astrArgs.Length > 0, astrArgs(0), "http://127.0.0.1:18770/ACIS/")
+        If astrArgs.Length > 1 Then
+            AscentInfo.SetRegistrySetting("ServerPath", astrArgs(1), True)
+            Dim strLocal As String = Path.Combine(Path.GetDirectoryName(astrArgs(1).TrimEnd("/"c)), "Local")
+            Directory.CreateDirectory(Path.Combine(strLocal, "Logs"))
+            AscentInfo.SetRegistrySetting("LocalPath", strLocal, True)
+            AscentInfo.SetRegistrySetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
+        End If
         Dim oListener As New HttpListener()
         oListener.Prefixes.Add(strUrl)
         oListener.Start()
         Console.WriteLine("Central site " & AscentInfo.ServerPath & " listening at " & strUrl)
         Do
             Dim oContext As HttpListenerContext = oListener.GetContext()
+            Dim nStatus As Integer = 200
+            Dim abBody As Byte()
             Try
-                Reply(oContext, 200, Handle(oContext.Request))
+                abBody = Handle(oContext.Request)
             Catch oEx As Exception
-                Reply(oContext, 500, Encoding.UTF8.GetBytes(oEx.Message))
+                nStatus = 500
+                abBody = Encoding.UTF8.GetBytes(oEx.Message)
+                Console.Error.WriteLine(oEx.ToString())
+            End Try
+            Try
+                Reply(oContext, nStatus, abBody)
+            Catch oEx As HttpListenerException
+                ' The client went away before the answer.
             End Try
         Loop
     End Sub
@@ -70,13 +91,18 @@ Module Program
                 strReply = ""
             Case "action"
                 Dim strTID As String = oArgs("tid")
+                ' An action that ends in an error leaves the TID in error (048's tidsError), with the error logged.
+                Dim nStatus As Integer = 4
                 Using oServer As New Server()
-                    Dim strStatus As String = oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), oArgs("version"), oArgs("station"), strTID,
-                                                               CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID))
-                    s_oStatus(strTID) = CInt(strStatus)
-                    If oServer.ErrorMsg <> "" Then Console.WriteLine(strTID & ": " & oServer.ErrorMsg)
-                    strReply = strStatus
+                    Try
+                        nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), oArgs("version"), oArgs("station"), strTID,
+                                                        CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID)))
+                    Finally
+                        s_oStatus(strTID) = nStatus
+                        If oServer.ErrorMsg <> "" Then Console.WriteLine(strTID & ": " & oServer.ErrorMsg)
+                    End Try
                 End Using
+                strReply = CStr(nStatus)
             Case "status"
                 Dim nStatus As Integer = 0
                 s_oStatus.TryGetValue(oArgs("tid"), nStatus)
@@ -85,9 +111,9 @@ Module Program
                 Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
                 oDb.Open()
                 Try
-                    Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("SELECT BatchDefID FROM BatchDef WHERE BatchDefGUID = @BatchDefGUID AND Published = 1", Galtarix.IKdoLib.CommandType.Text)
-                    oCmd.AddParameter("BatchDefGUID", oArgs("guid"))
-                    strReply = If(oCmd.OpenRecordset().EOF, "0", "1")
+                    Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("procHasPublishedBatchDef", Galtarix.IKdoLib.CommandType.StoredProcedure)
+                    oCmd.AddParameter("strBatchDefGUID", oArgs("guid"))
+                    strReply = If(oCmd.OpenRecordset().RowCount > 0, "1", "0")
                 Finally
                     oDb.Close()
                 End Try

@@ -36,7 +36,8 @@ namespace Galtarix.AbsDB
         public string CreationSiteTZName => Convert.ToString(Row.get_FieldValue("CreationSiteTZName"));
         public int CreationTimeZone => Convert.ToInt32(Row.get_FieldValue("CreationTimeZone") ?? 0);
         public string ValProfileKey => Convert.ToString(Row.get_FieldValue("ValProfileKey"));
-        public string ImageDir => BatchImageDir;
+        /// <summary>The folder of the batch image folders (the batch class's, else the server's Images).</summary>
+        public string ImageDir => string.IsNullOrEmpty(BatchDef?.ImageDir) ? System.IO.Path.Combine(Session.ServerPath, "Images") : BatchDef.ImageDir;
 
         /// <summary>The batch's process after the remote-site transfer in its class's queues (0 after the last).</summary>
         public int NextSiteProcessID

@@ -82,9 +82,11 @@ Public Class KdoCommandClass
 
     ''' <summary>
     ''' @Name in a statement becomes the value of the parameter Name, or else of the column Name of
-    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it.
+    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it. GETDATE() is
+    ''' the time now, as a literal (the XML engine has no functions).
     ''' </summary>
     Private Function Bind(ByVal strStatement As String) As String
+        strStatement = Regex.Replace(strStatement, "GETDATE\(\)", Function(m As Match) KdoEngine.FormatLiteral(m_oDatabase.Connection, DateTime.Now), RegexOptions.IgnoreCase)
         Return Regex.Replace(strStatement, "@(\w+)(?:\s*\+\s*(\d+))?",
             Function(m As Match)
                 Dim oValue As Object = Nothing

@@ -1,0 +1,171 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports Galtarix.ACIClient
+Imports Galtarix.ACIS.Remote
+Imports Galtarix.IKdoLib
+Imports Galtarix.RENLETEC.Configuration
+Imports Microsoft.Win32
+Imports Xunit
+
+' One synchronization pass of a remote site as the synchronization agent starts it (examples/ACISync): the
+' remote site's suite database and session, the web-transfer controller for its central site and
+' clsACIBatches.SendBatches. The central site is ACISWebService.exe on loopback, run with its own registry
+' and server folder. The tests set ServerPath, LocalPath (HKCU) and ExePath (HKLM) and put them back.
+Public Class SynchronizationTests
+    Implements IDisposable
+
+    Private ReadOnly m_strRoot As String = Path.Combine(Path.GetTempPath(), "aciclient-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_strRemote As String = Path.Combine(m_strRoot, "Remote")
+    Private ReadOnly m_strCentral As String = Path.Combine(Path.Combine(m_strRoot, "Central"), "Server")
+    Private ReadOnly m_strUrl As String = "http://127.0.0.1:" & New Random().Next(20000, 30000) & "/ACIS/"
+    Private ReadOnly m_oPrevious As New List(Of Object())
+    Private ReadOnly m_oRemote As KdoDatabase
+    Private m_oCentralSite As Process
+
+    Public Sub New()
+        SetSetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
+        SetSetting("LocalPath", Path.Combine(m_strRoot, "Local"), True)
+        SetSetting("ServerPath", m_strRemote, True)
+        Directory.CreateDirectory(Path.Combine(Path.Combine(m_strRoot, "Local"), "Logs"))
+        For Each strServer As String In {m_strRemote, m_strCentral}
+            Directory.CreateDirectory(Path.Combine(strServer, "Logs"))
+            Directory.CreateDirectory(Path.Combine(strServer, "Config"))
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "setup", "Config", "ACConfig.xml"), Path.Combine(strServer, "Config", "ACConfig.xml"))
+        Next
+        m_oRemote = New KdoDatabaseClass()
+        m_oRemote.Create()
+    End Sub
+
+    Private Shared Function Key(ByVal bUser As Boolean) As RegistryKey
+        Return If(bUser, Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture"),
+                  Registry.LocalMachine.CreateSubKey("Software\Galtarix Image Products\Ascent Capture\3.0"))
+    End Function
+
+    Private Sub SetSetting(ByVal strName As String, ByVal strValue As String, ByVal bUser As Boolean)
+        Using oKey As RegistryKey = Key(bUser)
+            m_oPrevious.Add(New Object() {strName, oKey.GetValue(strName), bUser})
+        End Using
+        AscentInfo.SetRegistrySetting(strName, strValue, bUser)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_oCentralSite IsNot Nothing Then
+            m_oCentralSite.Kill()
+            m_oCentralSite.WaitForExit()
+        End If
+        m_oRemote.Close()
+        m_oPrevious.Reverse()
+        For Each oSetting As Object() In m_oPrevious
+            AscentInfo.SetRegistrySetting(CStr(oSetting(0)), If(oSetting(1), ""), CBool(oSetting(2)))
+            If oSetting(1) Is Nothing Then
+                Using oKey As RegistryKey = Key(CBool(oSetting(2)))
+                    oKey.DeleteValue(CStr(oSetting(0)), False)
+                End Using
+            End If
+        Next
+        If Environment.GetEnvironmentVariable("KEEP") Is Nothing Then Directory.Delete(m_strRoot, True)
+    End Sub
+
+    Private Shared Sub Insert(ByVal oDatabase As KdoDatabase, ByVal strTable As String, ParamArray aNamesAndValues() As Object)
+        Dim oRecordset As KdoRecordset = oDatabase.OpenTable(strTable)
+        oRecordset.AddNew()
+        For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
+            oRecordset.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
+        Next
+        oRecordset.Update()
+        oRecordset.Close()
+    End Sub
+
+    ''' <summary>Batch class Invoices ({BC1}), published at both sites: Scan, the transfer to the central site, Validation.</summary>
+    Private Shared Sub AddBatchClass(ByVal oDatabase As KdoDatabase, ByVal strImages As String)
+        Insert(oDatabase, "BatchDef", "BatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", "{R}", "ImageDirectory", strImages)
+        Insert(oDatabase, "BatchDefID", "BatchDefID", 1, "Name", "Invoices", "Published", True, "PublishedBatchDefID", 1, "BatchDefGUID", "{BC1}")
+        Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 1, "Name", "Scan", "UniqueID", "Scan")
+        Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 15000, "Name", "Transfer", "UniqueID", "ACIS")
+        Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 3, "ProcessID", 4, "Name", "Validation", "UniqueID", "Index")
+    End Sub
+
+    ''' <summary>
+    ''' The remote site's batch 1 ({B1}) waiting for the transfer, bound for Validation at the central site: two
+    ''' documents with an invoice number and a page image each.
+    ''' </summary>
+    Private Sub AddWaitingBatch()
+        m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)
+        AddBatchClass(m_oRemote, Path.Combine(m_strRemote, "Images"))
+        Insert(m_oRemote, "BatchCatalog", "ExternalBatchID", 1, "BatchName", "Monday", "ClassName", "Invoices", "BatchDefID", 1, "ProcessID", 15000,
+               "State", 2, "Priority", 5, "BatchGUID", "{B1}", "ActualDocs", 2, "ActualPages", 2, "CreationDate", New Date(2026, 12, 14, 9, 0, 0))
+        Insert(m_oRemote, "Batch", "BatchID", 1, "Name", "Monday", "ExternalBatchID", 1, "PublishedBatchDefID", 1, "BatchDefID", 1, "BatchGUID", "{B1}",
+               "CreationSiteGUID", "{R}", "CreationSiteName", "Remote", "ImageDir", Path.Combine(m_strRemote, "Images"), "CreateDateTime", New Date(2026, 12, 14, 9, 0, 0),
+               "NextSiteProcessID", 4, "NextSiteState", 2)
+        Dim strImages As String = Path.Combine(Path.Combine(m_strRemote, "Images"), "00000001")
+        Directory.CreateDirectory(strImages)
+        For nDoc As Integer = 1 To 2
+            Insert(m_oRemote, "BatchDocument", "DocID", nDoc, "BatchID", 1, "OrderNumber", nDoc)
+            Insert(m_oRemote, "BatchPage", "ImageID", nDoc, "BatchID", 1, "DocID", nDoc, "OrderNumber", 1, "ImageFile", "Invoice_000" & nDoc & ".tif")
+            Insert(m_oRemote, "BatchField", "BatchID", 1, "DocID", nDoc, "Name", "Invoice Number", "Value", "471" & nDoc)
+            File.WriteAllText(Path.Combine(strImages, "Invoice_000" & nDoc & ".tif"), "page " & nDoc)
+        Next
+    End Sub
+
+    ''' <summary>The central site's suite database with the batch class, and its web service on loopback.</summary>
+    Private Sub StartCentralSite()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
+        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
+        oCentral.Create()
+        oCentral.Execute("UPDATE SiteInfo SET SiteName = 'Central', SiteGUID = '{C}'", False)
+        AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"))
+        ' The class's published copy of the Validation process.
+        Insert(oCentral, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
+        oCentral.Close()
+        AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+
+        Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ACISWebService.exe") & """ " & m_strUrl & " """ & m_strCentral & """")
+        oStart.UseShellExecute = False
+        oStart.RedirectStandardOutput = True
+        oStart.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(m_strRoot, "CentralRegistry")
+        oStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        m_oCentralSite = Process.Start(oStart)
+        ' The service says where it listens once it does.
+        Assert.Contains("listening", m_oCentralSite.StandardOutput.ReadLine())
+    End Sub
+
+    ''' <summary>What the synchronization agent does for one pass (examples/ACISync).</summary>
+    Private Function RunPass(ByVal strUrl As String) As clsACIActivityLog
+        Dim oLogin As New Galtarix.AbsDB.CAbsLoginClass()
+        oLogin.Login("", "")
+        Dim oSite As Galtarix.AbsDB.AbsSiteInfo = oLogin.SiteInfo
+        Dim oSession As Galtarix.AbsDB.AbsOpsSession = oLogin.OpenOpsSession(oSite.SiteID)
+        oSession.ProcessID = Galtarix.AbsDB.AbsProcessID.eProcID_Ascent
+        Dim oController As New ACINetClientController()
+        oController.Add(New ACINetClient(strUrl, "ST1") With {.RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
+        Dim oActivity As New clsACIActivityLog()
+        Call New clsACIBatches().SendBatches(oSession, m_oRemote, oActivity, oController, New Microsoft.VisualBasic.Collection(), False)
+        Return oActivity
+    End Function
+
+    <Fact>
+    Public Sub SendBatches_UploadsAWaitingBatchThatTheCentralSiteInserts()
+        AddWaitingBatch()
+        StartCentralSite()
+        RunPass(m_strUrl)
+
+        ' Inserted at the central site under a new ID, in the queue of its next module, with its documents and images.
+        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
+        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
+        oCentral.Open()
+        Try
+            Dim oCatalog As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B1}'")
+            Assert.False(oCatalog.EOF)
+            Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
+            Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
+            Assert.Equal(2, oCentral.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+            Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
+        Finally
+            oCentral.Close()
+            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        End Try
+        ' Done there, so gone here.
+        Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1").EOF)
+    End Sub
+
+End Class
