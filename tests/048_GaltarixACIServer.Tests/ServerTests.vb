@@ -261,6 +261,10 @@ Public Class ServerTests
             Assert.NotEqual(0, nBatchDefID)
             Assert.Equal("Order", m_oDatabase.OpenRecordset("SELECT Name FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("Name"))
             Assert.Equal("Galtarix.Tests.AciNextModuleAgent", m_oDatabase.OpenRecordset("SELECT WorkflowAgentProgID FROM AsnWorkflowAgent WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("WorkflowAgentProgID"))
+
+            ' A file that is not there is named in the error.
+            Assert.ThrowsAny(Of Exception)(Function() oServer.ImportBatchClassXml(m_strUpload & "Missing.xml", "{BC3}"))
+            Assert.Contains("Missing.xml", oServer.ErrorMsg)
         End Using
     End Sub
 
