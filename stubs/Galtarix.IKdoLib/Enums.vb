@@ -178,20 +178,20 @@ Public Enum AutoNumberType
     BCS_ACS = 1
 End Enum
 
-''' <summary>Service pack levels of a schema.</summary>
+''' <summary>Service pack levels of a schema version, numbered as the upgraders number them (11.2 FP1 is 35 / 1).</summary>
 Public Enum KfxServicePackNum
-    kdfSPNumCurrent = 0
-    kdfSPNumAcRT = 1
-    SP3_FP13 = 2
-    v10_2_FP4 = 3
+    kdfSPNumAcRT = 0
+    kdfSPNumCurrent = 1
+    SP3_FP13 = 3
+    v10_2_FP4 = 4
 End Enum
 
-''' <summary>Schema versions.</summary>
+''' <summary>Schema versions, numbered as the upgraders number them: 29 is 9.0, 32 is 10.2, 35 is 11.2, the current one.</summary>
 Public Enum KfxDatabaseVersion
     KfxDBVersionUnknown = 0
-    Version29 = 1
-    kdbVersionBaseSp1 = 2
-    v10_2_2 = 3
+    Version29 = 29
+    v10_2_2 = 32
+    kdbVersionBaseSp1 = 35
 End Enum
 
 ''' <summary>Kinds of table constraints.</summary>

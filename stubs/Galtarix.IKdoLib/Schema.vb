@@ -33,11 +33,25 @@ Public Class KfxSchemaClass
     End Property
 
     Public Sub New(ByVal strFile As String)
+        Me.New(strFile, Nothing, False)
+    End Sub
+
+    ''' <summary>
+    ''' The schema as it was at a version (Nothing: the current one), without the tables and fields whose
+    ''' Since attribute ("35.1": version 35, service pack 1) names a later one; with bStatsOnly, its statistics tables (Stats*) alone.
+    ''' </summary>
+    Public Sub New(ByVal strFile As String, ByVal oVersion As KfxSchemaVersion, ByVal bStatsOnly As Boolean)
         Dim oDoc As New XmlDocument()
         oDoc.Load(strFile)
         m_strName = oDoc.DocumentElement.GetAttribute("Name")
         m_strVersion = oDoc.DocumentElement.GetAttribute("Version")
         For Each oTable As XmlElement In oDoc.DocumentElement.SelectNodes("Table")
+            If Not ExistsAt(oTable, oVersion) OrElse (bStatsOnly AndAlso Not oTable.GetAttribute("Name").StartsWith("Stats")) Then Continue For
+            Dim oLater As New List(Of XmlElement)
+            For Each oField As XmlElement In oTable.SelectNodes("Field")
+                If Not ExistsAt(oField, oVersion) Then oLater.Add(oField)
+            Next
+            oLater.ForEach(Sub(f) oTable.RemoveChild(f))
             m_oTables.Add(New KfxTableClass(oTable))
         Next
         For Each oProcedure As XmlElement In oDoc.DocumentElement.SelectNodes("Procedure")
@@ -129,6 +143,16 @@ Public Class KfxSchemaClass
 End Class
 
 Friend Module SchemaFile
+    ''' <summary>True when the element of the schema data file exists at the version (Nothing: the current one).</summary>
+    Friend Function ExistsAt(ByVal oElement As XmlElement, ByVal oVersion As KfxSchemaVersion) As Boolean
+        If oVersion Is Nothing OrElse Not oElement.HasAttribute("Since") Then Return True
+        Dim strSince() As String = oElement.GetAttribute("Since").Split("."c)
+        Dim oSince As New KfxSchemaVersionClass()
+        oSince.DatabaseVersion = CType(CInt(strSince(0)), KfxDatabaseVersion)
+        oSince.ServicePackNumber = CType(CInt(strSince(1)), KfxServicePackNum)
+        Return oSince.Compare(oVersion) <= 0
+    End Function
+
     ''' <summary>An attribute of the schema data file, or the default when it is not given.</summary>
     Friend Function Attr(ByVal oElement As XmlElement, ByVal strName As String, ByVal strDefault As String) As String
         Return If(oElement.HasAttribute(strName), oElement.GetAttribute(strName), strDefault)
@@ -669,7 +693,7 @@ Public Class KfxSchemaVersionClass
     End Function
 End Class
 
-''' <summary>The DBMS of a stand-in database: the data layer's XML engine, which keeps no DDL.</summary>
+''' <summary>The DBMS of a stand-in database: the data layer's XML engine, and the data definition statements it runs.</summary>
 Public Class KfxDbmsClass
     Implements KfxDbms
 
@@ -689,40 +713,99 @@ Public Class KfxDbmsClass
         End Get
     End Property
 
-    ''' <summary>The schema data file holds one layout, that of the current version, so it stands for every version.</summary>
+    ''' <summary>The schema of a version: the schema data file without what later versions added.</summary>
     Public Function GetSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements IKfxDbms.GetSchemaWithDatabaseVersion
-        Return KfxSchemaClass.Default
+        Return New KfxSchemaClass(KfxSchemaClass.SchemaFile, VersionOf(eVersion, eServicePack), False)
     End Function
 
+    ''' <summary>The statistics tables of a version; the standard database holds them beside the others.</summary>
     Public Function GetStatsSchemaWithDatabaseVersion(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchema Implements IKfxDbms.GetStatsSchemaWithDatabaseVersion
-        Throw KdoEngine.NotInStandIn("GetStatsSchemaWithDatabaseVersion")
+        Return New KfxSchemaClass(KfxSchemaClass.SchemaFile, VersionOf(eVersion, eServicePack), True)
     End Function
 
-    ' The XML engine takes no DDL: the tables, columns and keys of a database are those of the schema data file it is made from.
+    Private Shared Function VersionOf(ByVal eVersion As KfxDatabaseVersion, ByVal eServicePack As KfxServicePackNum) As KfxSchemaVersion
+        Dim oVersion As New KfxSchemaVersionClass()
+        oVersion.DatabaseVersion = eVersion
+        oVersion.ServicePackNumber = eServicePack
+        Return oVersion
+    End Function
+
+    ''' <summary>The column type of a field in the XML engine's data definition statements.</summary>
+    Private Shared Function ColumnType(ByVal pField As KfxField) As String
+        Dim nLength As Integer = pField.DataDefinition.Length
+        Select Case pField.DataType
+            Case KfxDataType.kdtBool : Return "BIT"
+            Case KfxDataType.kdtByte : Return "TINYINT"
+            Case KfxDataType.kdtShort : Return "SMALLINT"
+            Case KfxDataType.kdtLong : Return "INTEGER"
+            Case KfxDataType.kdtFloat : Return "REAL"
+            Case KfxDataType.kdtDouble : Return "FLOAT"
+            Case KfxDataType.kdtDateTime : Return "DATETIME"
+            Case KfxDataType.kdtLongWChar : Return "NTEXT"
+            Case KfxDataType.KfxFIELD_CHAR38 : Return "NCHAR(38)"
+            Case KfxDataType.kdtBlob : Return "IMAGE"
+            Case Else : Return "NVARCHAR(" & If(nLength > 0, nLength, 255) & ")"
+        End Select
+    End Function
+
+    ''' <summary>"name type [DEFAULT literal] [IDENTITY]" of a field.</summary>
+    Private Shared Function ColumnDefinition(ByVal pField As KfxField) As String
+        Dim strDefinition As String = pField.Name & " " & ColumnType(pField)
+        Dim oDefault As Object = pField.DefaultValue
+        If oDefault IsNot Nothing AndAlso oDefault IsNot DBNull.Value Then
+            Dim strDefault As String = CStr(oDefault)
+            Select Case pField.DataType
+                Case KfxDataType.kdtBool
+                    strDefault = If(String.Compare(strDefault, "true", True) = 0 OrElse strDefault = "1", "1", "0")
+                Case KfxDataType.kdtByte, KfxDataType.kdtShort, KfxDataType.kdtLong, KfxDataType.kdtFloat, KfxDataType.kdtDouble
+                Case Else
+                    strDefault = "'" & strDefault.Replace("'", "''") & "'"
+            End Select
+            strDefinition &= " DEFAULT " & strDefault
+        End If
+        If pField.Flag(KfxFieldFlag.KFX_FIELD_AUTONUMBER) Then strDefinition &= " IDENTITY"
+        Return strDefinition
+    End Function
+
+    Private Shared Function KeyList(ByVal pConstraint As KfxConstraint) As String
+        Dim oFields As New List(Of String)
+        For i As Integer = 0 To pConstraint.FieldCount - 1
+            oFields.Add(pConstraint.Field(i))
+        Next
+        Return String.Join(", ", oFields.ToArray())
+    End Function
+
+    ' The data definition statements that the XML engine of the data layer runs (Galtarix.ObroVia.Dbms.Xml.DataDefinition).
     Public Function FormatCreateTable(ByVal pTable As KfxTable) As String Implements IKfxDbms.FormatCreateTable
-        Return ""
+        Dim oParts As New List(Of String)
+        For i As Integer = 0 To pTable.FieldCount - 1
+            oParts.Add(ColumnDefinition(pTable.Field(i)))
+        Next
+        If pTable.PrimaryKeyConstraint IsNot Nothing Then oParts.Add("PRIMARY KEY (" & KeyList(pTable.PrimaryKeyConstraint) & ")")
+        Return "CREATE TABLE " & pTable.Name & " (" & String.Join(", ", oParts.ToArray()) & ")"
     End Function
 
     Public Function FormatAddColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAddColumn
-        Return ""
+        Return "ALTER TABLE " & pTable.Name & " ADD " & ColumnDefinition(pField)
     End Function
 
     Public Function FormatDropColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatDropColumn
-        Return ""
+        Return "ALTER TABLE " & pTable.Name & " DROP COLUMN " & pField.Name
     End Function
 
     Public Function FormatAlterColumn(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAlterColumn
-        Return ""
+        Return "ALTER TABLE " & pTable.Name & " ALTER COLUMN " & ColumnDefinition(pField)
     End Function
 
     Public Function FormatAddConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements IKfxDbms.FormatAddConstraint
-        Return ""
+        Return "ALTER TABLE " & pTable.Name & " ADD CONSTRAINT " & pConstraint.Name & " PRIMARY KEY (" & KeyList(pConstraint) & ")"
     End Function
 
     Public Function FormatDropConstraint(ByVal pTable As KfxTable, ByVal pConstraint As KfxConstraint) As String Implements IKfxDbms.FormatDropConstraint
-        Return ""
+        Return FormatDropPrimaryKey(pTable, pConstraint.Name)
     End Function
 
+    ' The primary key is the one constraint of a table here; no constraint hangs on a single field.
     Public Function FormatAddConstraintsOnField(ByVal pTable As KfxTable, ByVal pField As KfxField) As String Implements IKfxDbms.FormatAddConstraintsOnField
         Return ""
     End Function
@@ -732,7 +815,7 @@ Public Class KfxDbmsClass
     End Function
 
     Public Function FormatDropPrimaryKey(ByVal pTable As KfxTable, ByVal bstrName As String) As String Implements IKfxDbms.FormatDropPrimaryKey
-        Return ""
+        Return "ALTER TABLE " & pTable.Name & " DROP CONSTRAINT " & bstrName
     End Function
 
     ' Named queries, views and functions of the XML engine live in the schema data file, not in the database: no DDL makes or drops them.

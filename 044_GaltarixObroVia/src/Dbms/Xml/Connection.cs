@@ -24,6 +24,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
         // The data as it stood when the current DBMS-level transaction began; null outside one.
         private DataSet m_oDataSetAtBeginTransaction;
         private ObroViaMultiTransactionCache m_oTransactionCache;
+        // A data definition statement has changed the tables, which HasChanges does not tell.
+        private Boolean m_bTablesChanged;
 
         // **********************************************************************
         // public Connection - constructor
@@ -208,9 +210,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(m_strXmlFile != null, "DorvolinXmlConnection Close method precondition\"m_strXmlFile != null\" not satisfied.");
 
-                if (m_oDataSet.HasChanges())
+                if (m_oDataSet.HasChanges() || m_bTablesChanged)
                 {
                     m_oDataSet.WriteXml(m_strXmlFile, XmlWriteMode.WriteSchema);
+                    m_bTablesChanged = false;
                 }
             }
         }
@@ -300,6 +303,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
             using (KdbLog log = new KdbLog())
             {
                 log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
+
+                if (DataDefinition.IsDataDefinition(strSQL))
+                {
+                    DataDefinition.Execute(strSQL, m_oDataSet);
+                    m_bTablesChanged = true;
+                    return 0;
+                }
 
                 //
                 // Call translator class to handle Update, Insert and
