@@ -156,9 +156,11 @@ Public Class KdoDatabaseClass
         Connection.FlushTransactionCache()
     End Sub
 
-    ''' <summary>Runs one INSERT, UPDATE or DELETE; outside a transaction the file is written at once.</summary>
+    ''' <summary>Runs one INSERT, UPDATE, DELETE or data definition statement; outside a transaction the file is written at once.</summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
+        ' An empty statement does nothing, as on a database server.
+        If bstrSQL.Trim().Length = 0 Then Return 0
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
         If Not Connection.IsInTransaction() Then Connection.Close()
         Return nResult

@@ -847,7 +847,8 @@ Public Class KfxDbmsClass
         Throw KdoEngine.NotInStandIn("GenerateCaseInsensitiveIndexes")
     End Function
 
+    ' The XML engine keeps no functions (see FormatCreateFunction): a buffered table is read as it is, and the definition is empty.
     Public Function GetBufferFunctionDefinition(ByVal pTable As KfxTable) As String Implements IKfxDbms.GetBufferFunctionDefinition
-        Throw KdoEngine.NotInStandIn("GetBufferFunctionDefinition")
+        Return ""
     End Function
 End Class

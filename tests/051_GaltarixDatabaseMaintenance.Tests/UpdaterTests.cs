@@ -14,6 +14,8 @@ public class UpdaterTests : IDisposable
     public UpdaterTests()
     {
         AscentInfo.SetRegistrySetting("ServerPath", m_strServer, true);
+        Directory.CreateDirectory(Path.Combine(m_strServer, "Config"));
+        File.WriteAllText(Path.Combine(m_strServer, "Config", "ACConfig.xml"), "<ACConfig />");
         m_oDatabase = new KdoDatabase();
         m_oDatabase.Create();
     }
@@ -25,14 +27,45 @@ public class UpdaterTests : IDisposable
         Directory.Delete(m_strServer, true);
     }
 
-    [Fact]
-    public void UpdateBringsAnOlderDatabaseToTheCurrentVersion()
+    static KfxSchemaVersion Version(int nDatabaseVersion, int nServicePack)
     {
-        KfxSchemaVersion oOld = new KfxSchemaVersionClass { DatabaseVersion = (KfxDatabaseVersion)34, ServicePackNumber = (KfxServicePackNum)0 };
-        m_oDatabase.UpdateSchemaVersion(oOld);
+        return new KfxSchemaVersionClass { DatabaseVersion = (KfxDatabaseVersion)nDatabaseVersion, ServicePackNumber = (KfxServicePackNum)nServicePack };
+    }
+
+    /// <summary>The database taken back to an older version, as -unpatchAll takes it back.</summary>
+    void Downgrade(KfxSchemaVersion oOld)
+    {
+        new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.CurrentSchemaVersion, oOld);
+    }
+
+    string Value(string strSql)
+    {
+        KdoRecordset oRecordset = m_oDatabase.OpenRecordset(strSql);
+        return oRecordset.EOF ? null : Convert.ToString(oRecordset.get_FieldValue(0));
+    }
+
+    string[] ErrorLogs()
+    {
+        string strLogs = Path.Combine(m_strServer, "Logs");
+        return Directory.Exists(strLogs) ? Directory.GetFiles(strLogs, "ERR_*") : new string[0];
+    }
+
+    [Fact]
+    public void UpdateBringsAnOlderDatabaseToTheCurrentVersionWithEachUpgradersChange()
+    {
+        Downgrade(Version(34, 0));
+        Assert.ThrowsAny<Exception>(() => Value("SELECT UserProfile FROM BatchFilter"));
+        m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('{6F9619FF-8B86-D011-B42D-00C04FC964FF}', 4)", false);
+        m_oDatabase.Execute("INSERT INTO USERS (ProfilePrimaryKey, UserID, USERPWD) VALUES (3, 'alice', 'secret')", false);
 
         new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
 
         Assert.Equal(0, m_oDatabase.ReadSchemaVersion().Compare(m_oDatabase.CurrentSchemaVersion));
+        Assert.Equal("{6F9619FF-8B86-D011-B42D-00C04FC964FF}", Value("SELECT UserProfile FROM BatchFilter WHERE ProcessID = 4"));
+        Assert.Equal("1", Value("SELECT EnableAdminAudit FROM KGlobal"));
+        Assert.NotEqual("secret", Value("SELECT USERPWD FROM USERS WHERE ProfilePrimaryKey = 3"));
+        Assert.Equal("Tungsten PDF", Value("SELECT Name FROM ImgCompressOpt WHERE ImgCompressOptID = 2"));
+        Assert.Equal("Download Images", Value("SELECT Name FROM Rights WHERE RightID = '17'"));
+        Assert.Empty(ErrorLogs());
     }
 }
