@@ -316,14 +316,14 @@ Public Class KdoDatabaseClass
 
     ''' <summary>Reserves lIncrementBy numbers of the series and returns the first of them.</summary>
     Public Function IncrementNextSharedAutoNumber(ByVal eType As AutoNumberType, ByVal lIncrementBy As Integer) As Integer Implements IKdoDatabase.IncrementNextSharedAutoNumber
-        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextValue FROM AutoNumber WHERE AutoNumberType = " & CInt(eType))
+        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextID FROM AutoNumber WHERE Type = " & CInt(eType) & " AND ColumnName = ''")
         Dim nNext As Integer = If(oReader.IsEOF(), 1, CInt(oReader.GetFieldValue(0)))
-        SetNextSharedAutoNumber("NextValue", eType, nNext + lIncrementBy)
+        SetNextSharedAutoNumber("NextID", eType, nNext + lIncrementBy)
         Return nNext
     End Function
 
     Public Sub SetNextSharedAutoNumber(ByVal bstrColumnName As String, ByVal eType As AutoNumberType, ByVal lValue As Integer) Implements IKdoDatabase.SetNextSharedAutoNumber
-        Execute("UPDATE AutoNumber SET NextValue = " & lValue & " WHERE AutoNumberType = " & CInt(eType), False)
+        Execute("UPDATE AutoNumber SET NextID = " & lValue & " WHERE Type = " & CInt(eType) & " AND ColumnName = ''", False)
     End Sub
 
     Public Sub OpenAutoNumber(ByVal eType As AutoNumberType, ByVal lBatchID As Integer) Implements IKdoDatabase.OpenAutoNumber
@@ -599,12 +599,23 @@ Public Class KdoDatabaseClass
     Public Sub CompleteChangingSecurityObjects() Implements IKdoDatabase.CompleteChangingSecurityObjects
     End Sub
 
+    ''' <summary>Gives each recognition profile that has none the OmniPage engine's settings row, with its defaults.</summary>
     Public Sub InsertOmniPageRecogOptDefaults() Implements IKdoDatabase.InsertOmniPageRecogOptDefaults
-        Throw KdoEngine.NotInStandIn("InsertOmniPageRecogOptDefaults")
+        Execute("INSERT INTO OmniPageRecogOpt (RecogOptID) SELECT RecogOptID FROM RecogOpt WHERE RecogOptID NOT IN (SELECT RecogOptID FROM OmniPageRecogOpt)", False)
     End Sub
 
+    ''' <summary>Adds the read-only recognition profile that puts the recognized text under the image of a PDF, unless it is there.</summary>
     Public Sub InsertPDFTextUnderImageProfile() Implements IKdoDatabase.InsertPDFTextUnderImageProfile
-        Throw KdoEngine.NotInStandIn("InsertPDFTextUnderImageProfile")
+        Dim oCommand As KdoCommand = GetNewCommand("SELECT COUNT(*) AS Profiles FROM RecogOpt WHERE Name = @Name")
+        oCommand.AddParameter("Name", "PDF Text Under Image")
+        If CInt(oCommand.OpenRecordset().FieldValue(0)) > 0 Then Return
+        oCommand.Command = "SELECT MAX(RecogOptID) AS LastID FROM RecogOpt"
+        Dim oLast As Object = oCommand.OpenRecordset().FieldValue(0)
+        oCommand.AddParameter("ID", If(IsDBNull(oLast), 1, CInt(oLast) + 1))
+        oCommand.Command = "INSERT INTO RecogOpt (RecogOptID, Name, ReadOnly, PublishedBatchDefID) VALUES (@ID, @Name, 1, 0)"
+        oCommand.Execute(False)
+        oCommand.Command = "INSERT INTO AbbyyRecogOpt (RecogOptID, ReadOnly) VALUES (@ID, 1)"
+        oCommand.Execute(False)
     End Sub
 #End Region
 End Class

@@ -19,6 +19,7 @@ Public Class CommandLineTests
         ' and the registry values, in a registry and home folder of this test's own.
         Directory.CreateDirectory(Path.Combine(ServerPath, "Config"))
         Directory.CreateDirectory(Path.Combine(ServerPath, "PubTypes"))
+        Directory.CreateDirectory(Path.Combine(ServerPath, "Logs"))
         ' The code spells the folder both ways (052 BatchDb, 003 BatchDB): one folder and a link, as the README sets it up.
         Directory.CreateDirectory(Path.Combine(ServerPath, "BatchDb", "Catalog"))
         Process.Start("ln", "-s BatchDb """ & Path.Combine(ServerPath, "BatchDB") & """").WaitForExit()
@@ -76,6 +77,41 @@ Public Class CommandLineTests
         RunDBUtil("-patch")
         Assert.Contains("<!ELEMENT", File.ReadAllText(Path.Combine(ServerPath, "AcBatch.dtd")))
         Assert.True(File.Exists(Path.Combine(ServerPath, "PubTypes", "Admin.dtd")))
+    End Sub
+
+    ''' <summary>The service pack that the DatabaseVars row of the standard database names, read or written as the file's data.</summary>
+    Private Property ServicePack As Integer
+        Get
+            Using oData As New DataSet()
+                oData.ReadXml(Path.Combine(ServerPath, "Database", "ACSystem.xml"), XmlReadMode.ReadSchema)
+                Return CInt(oData.Tables("DatabaseVars").Select("PublishedBatchDefID = 0")(0)("ServicePackNum"))
+            End Using
+        End Get
+        Set(ByVal value As Integer)
+            Dim strFile As String = Path.Combine(ServerPath, "Database", "ACSystem.xml")
+            Using oData As New DataSet()
+                oData.ReadXml(strFile, XmlReadMode.ReadSchema)
+                oData.Tables("DatabaseVars").Select("PublishedBatchDefID = 0")(0)("ServicePackNum") = value
+                oData.WriteXml(strFile, XmlWriteMode.WriteSchema)
+            End Using
+        End Set
+    End Property
+
+    <Fact>
+    Public Sub PatchBringsADatabaseOfTheEarlierServicePackToTheCurrentOne()
+        RunDBUtil("-install -standard")
+        ServicePack = 0
+        RunDBUtil("-patch")
+        Assert.Equal(1, ServicePack)
+        Assert.Empty(Directory.GetFiles(Path.Combine(ServerPath, "Logs"), "ERR_*"))
+    End Sub
+
+    <Fact>
+    Public Sub UnpatchAllTakesTheDatabaseBackToTheFirstServicePack()
+        RunDBUtil("-install -standard")
+        RunDBUtil("-unpatchAll")
+        Assert.Equal(0, ServicePack)
+        Assert.Empty(Directory.GetFiles(Path.Combine(ServerPath, "Logs"), "ERR_*"))
     End Sub
 
     <Fact>

@@ -72,24 +72,24 @@ public class CaptureDataObjectsTests : IDisposable
     [Fact]
     public void RecordsetEdits_AreWrittenToTheTable_AndSeenByTheNextOpen()
     {
-        m_oDatabase.Execute("INSERT INTO AutoNumber (AutoNumberType, NextValue) VALUES (7, 70)", false);
+        m_oDatabase.Execute("INSERT INTO AutoNumber (Type, NextID) VALUES (7, 70)", false);
         using (var oRecordset = Wrap(m_oDatabase.OpenTable("AutoNumber")))
         {
             Assert.Equal(3, oRecordset.RowCount);
             oRecordset.MoveLast();
-            Assert.Equal(7, oRecordset.get_FieldValueLong("AutoNumberType"));
+            Assert.Equal(7, oRecordset.get_FieldValueLong("Type"));
             oRecordset.Edit();
-            oRecordset.set_FieldValue("NextValue", 71);
+            oRecordset.set_FieldValue("NextID", 71);
             oRecordset.Update();
             oRecordset.MoveFirst();
             oRecordset.Delete();
             oRecordset.AddNew();
-            oRecordset.set_FieldValue("AutoNumberType", 8);
-            oRecordset.set_FieldValue("NextValue", 80);
+            oRecordset.set_FieldValue("Type", 8);
+            oRecordset.set_FieldValue("NextID", 80);
             oRecordset.Update();
         }
         using (var oOther = OpenAgain())
-        using (var oRecordset = Wrap(oOther.OpenRecordset("SELECT NextValue FROM AutoNumber ORDER BY AutoNumberType")))
+        using (var oRecordset = Wrap(oOther.OpenRecordset("SELECT NextID FROM AutoNumber ORDER BY Type")))
         {
             string strValues = "";
             for (; !oRecordset.EOF; oRecordset.MoveNext()) strValues += oRecordset.get_FieldValueString(0) + ";";

@@ -32,10 +32,24 @@ public class UpdaterTests : IDisposable
         return new KfxSchemaVersionClass { DatabaseVersion = (KfxDatabaseVersion)nDatabaseVersion, ServicePackNumber = (KfxServicePackNum)nServicePack };
     }
 
-    /// <summary>The database taken back to an older version, as -unpatchAll takes it back.</summary>
-    void Downgrade(KfxSchemaVersion oOld)
+    /// <summary>
+    /// The database taken back to an older version as -unpatchAll takes it back, without the tables
+    /// (of the statistics, with bStatistics) that the older version lacks.
+    /// </summary>
+    void Downgrade(KfxSchemaVersion oOld, bool bStatistics)
     {
-        new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.CurrentSchemaVersion, oOld);
+        Galtarix.DatabaseMaintenance.Updater oUpdater = new Galtarix.DatabaseMaintenance.Updater(m_oDatabase);
+        KfxSchema oNew = bStatistics ? m_oDatabase.Dbms.GetStatsSchemaWithDatabaseVersion(m_oDatabase.CurrentSchemaVersion.DatabaseVersion, m_oDatabase.CurrentSchemaVersion.ServicePackNumber) : m_oDatabase.Schema;
+        KfxSchema oOlder = bStatistics ? m_oDatabase.Dbms.GetStatsSchemaWithDatabaseVersion(oOld.DatabaseVersion, oOld.ServicePackNumber) : m_oDatabase.Dbms.GetSchemaWithDatabaseVersion(oOld.DatabaseVersion, oOld.ServicePackNumber);
+        if (bStatistics)
+            oUpdater.UpdateStatisticalDB(m_oDatabase.CurrentSchemaVersion, oOld);
+        else
+            oUpdater.Update(m_oDatabase.CurrentSchemaVersion, oOld);
+        for (int i = 0; i < oNew.TableCount; i++)
+        {
+            if (oOlder.get_Table(oNew.get_Table(i).Name) == null)
+                m_oDatabase.Execute("DROP TABLE " + oNew.get_Table(i).Name, false);
+        }
     }
 
     string Value(string strSql)
@@ -53,7 +67,7 @@ public class UpdaterTests : IDisposable
     [Fact]
     public void UpdateBringsAnOlderDatabaseToTheCurrentVersionWithEachUpgradersChange()
     {
-        Downgrade(Version(34, 0));
+        Downgrade(Version(34, 0), false);
         Assert.ThrowsAny<Exception>(() => Value("SELECT UserProfile FROM BatchFilter"));
         m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('{6F9619FF-8B86-D011-B42D-00C04FC964FF}', 4)", false);
         m_oDatabase.Execute("INSERT INTO USERS (ProfilePrimaryKey, UserID, USERPWD) VALUES (3, 'alice', 'secret')", false);
@@ -66,6 +80,19 @@ public class UpdaterTests : IDisposable
         Assert.NotEqual("secret", Value("SELECT USERPWD FROM USERS WHERE ProfilePrimaryKey = 3"));
         Assert.Equal("Tungsten PDF", Value("SELECT Name FROM ImgCompressOpt WHERE ImgCompressOptID = 2"));
         Assert.Equal("Download Images", Value("SELECT Name FROM Rights WHERE RightID = '17'"));
+        Assert.Empty(ErrorLogs());
+    }
+
+    [Fact]
+    public void UpdateStatisticalDBGivesAnOlderDatabaseTheStatisticsTablesOfTheCurrentVersion()
+    {
+        Downgrade(Version(32, 0), true);
+        Assert.ThrowsAny<Exception>(() => Value("SELECT COUNT(*) FROM StatsAuditKey"));
+
+        new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).UpdateStatisticalDB(m_oDatabase.ReadSchemaVersion());
+
+        Assert.Equal(0, m_oDatabase.ReadSchemaVersion().Compare(m_oDatabase.CurrentSchemaVersion));
+        Assert.Equal("0", Value("SELECT COUNT(*) FROM StatsAuditKey"));
         Assert.Empty(ErrorLogs());
     }
 }
