@@ -65,21 +65,36 @@ public class UpdaterTests : IDisposable
     }
 
     [Fact]
-    public void UpdateBringsAnOlderDatabaseToTheCurrentVersionWithEachUpgradersChange()
+    public void UpdateBringsA9_0DatabaseToTheCurrentVersionWithEachUpgradersChange()
     {
-        Downgrade(Version(34, 0), false);
+        Downgrade(Version(29, 0), false);
         Assert.ThrowsAny<Exception>(() => Value("SELECT UserProfile FROM BatchFilter"));
-        m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('{6F9619FF-8B86-D011-B42D-00C04FC964FF}', 4)", false);
-        m_oDatabase.Execute("INSERT INTO USERS (ProfilePrimaryKey, UserID, USERPWD) VALUES (3, 'alice', 'secret')", false);
+        m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('alice', 4)", false);
+        m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('0f8fad5b-d9cb-469f-a165-70867728950e', 15001)", false);
 
         new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
 
         Assert.Equal(0, m_oDatabase.ReadSchemaVersion().Compare(m_oDatabase.CurrentSchemaVersion));
-        Assert.Equal("{6F9619FF-8B86-D011-B42D-00C04FC964FF}", Value("SELECT UserProfile FROM BatchFilter WHERE ProcessID = 4"));
+        Assert.Equal("1", Value("SELECT COUNT(*) FROM OmniPageRecogOpt WHERE RecogOptID IN (SELECT RecogOptID FROM RecogOpt WHERE Name = 'PDF Text Under Image')"));
+        Assert.Equal("16", Value("SELECT COUNT(*) FROM Rights"));
+        Assert.Equal("1", Value("SELECT COUNT(*) FROM Relationships WHERE ProfilePrimaryKey = 1 AND RightTablePrimaryKey = '12'"));
+        Assert.Equal("batch class: publish", Value("SELECT AuditText FROM StatsAuditKey WHERE AuditKeyID = 103"));
+        Assert.Equal("alice", Value("SELECT UserProfile FROM BatchFilter WHERE ProcessID = 4"));
+        Assert.Null(Value("SELECT UserID FROM BatchFilter WHERE ProcessID = 15001"));
         Assert.Equal("1", Value("SELECT EnableAdminAudit FROM KGlobal"));
-        Assert.NotEqual("secret", Value("SELECT USERPWD FROM USERS WHERE ProfilePrimaryKey = 3"));
         Assert.Equal("Tungsten PDF", Value("SELECT Name FROM ImgCompressOpt WHERE ImgCompressOptID = 2"));
-        Assert.Equal("Download Images", Value("SELECT Name FROM Rights WHERE RightID = '17'"));
+        Assert.Empty(ErrorLogs());
+    }
+
+    [Fact]
+    public void UpdateFrom11_1RewritesTheStoredPasswords()
+    {
+        Downgrade(Version(34, 0), false);
+        m_oDatabase.Execute("INSERT INTO USERS (ProfilePrimaryKey, UserID, USERPWD) VALUES (3, 'alice', 'secret')", false);
+
+        new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
+
+        Assert.NotEqual("secret", Value("SELECT USERPWD FROM USERS WHERE ProfilePrimaryKey = 3"));
         Assert.Empty(ErrorLogs());
     }
 
