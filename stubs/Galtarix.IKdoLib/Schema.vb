@@ -775,7 +775,7 @@ Public Class KfxDbmsClass
         Return String.Join(", ", oFields.ToArray())
     End Function
 
-    ' The data definition statements that the XML engine of the data layer runs (Galtarix.ObroVia.Dbms.Xml.DataDefinition).
+    ' The data definition statements that the XML engine of the data layer (Galtarix.ObroVia.Dbms.Xml) runs.
     Public Function FormatCreateTable(ByVal pTable As KfxTable) As String Implements IKfxDbms.FormatCreateTable
         Dim oParts As New List(Of String)
         For i As Integer = 0 To pTable.FieldCount - 1
