@@ -23,7 +23,8 @@ public class UpdaterTests : IDisposable
     public void Dispose()
     {
         m_oDatabase.Close();
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, true);
+        if (m_strPrevious != "") AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, true);
+        else using (var k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, true)) k?.DeleteValue("ServerPath", false);
         Directory.Delete(m_strServer, true);
     }
 
