@@ -72,6 +72,12 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal("20000,2;20000,1;20000,4;100,3;",
             Rows("SELECT ProcessID, FilterID FROM BatchFilter Order By BatchFilter.ProcessID DESC, UserID ASC"));
         Assert.Equal("0,successful logon;0,failed logon;", Rows("SELECT 0 as ReadOnly, AuditText FROM StatsAuditKey ORDER BY AuditKeyID"));
+        // as the copy tool exports the users: all columns of one table, one of them taken from another
+        Assert.Equal("2,failed logon,,20000;1,successful logon,,20000;",
+            Rows("SELECT DISTINCT BatchFilter.*, StatsAuditKey.AuditText AS UserID FROM BatchFilter JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID DESC"));
+        m_oConnection.Execute("DELETE FROM StatsAuditKey WHERE AuditKeyID = 2", false);
+        Assert.Equal("1,successful logon;2,;3,;4,;",
+            Rows("SELECT BatchFilter.FilterID, StatsAuditKey.AuditText FROM BatchFilter LEFT OUTER JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID"));
     }
 
     [Fact]
@@ -84,12 +90,15 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal(1, m_oConnection.Execute("UPDATE BatchFilter SET BatchFilter.UserProfile = " +
             "(SELECT TOP 1 StatsAuditKey.AuditText FROM StatsAuditKey WHERE BatchFilter.FilterID = StatsAuditKey.AuditKeyID) WHERE BatchFilter.FilterID = 2", false));
         Assert.Equal("failed logon;", Rows("SELECT UserProfile FROM BatchFilter WHERE FilterID = 2"));
+        // an expression of the row's columns, as a counter is moved on
+        Assert.Equal(2, m_oConnection.Execute("UPDATE BatchFilter SET ProcessID = BatchFilter.ProcessID + FilterID, UserProfile = 'n(' + UserID + ')' WHERE FilterID > 2", false));
+        Assert.Equal("20004,n(operator);", Rows("SELECT ProcessID, UserProfile FROM BatchFilter WHERE FilterID = 4"));
         // the 11.0 upgraders: a national literal, the _ wildcard, a negative number
         Assert.Equal(1, m_oConnection.Execute("DELETE FROM BatchFilter WHERE UserID LIKE N'________-____-____-____-____________' AND ProcessID > 15000", false));
         Assert.Equal(1, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditKeyID, AuditText) VALUES(-1, 'Not set')", false));
         // INSERT ... SELECT
         Assert.Equal(2, m_oConnection.Execute("INSERT INTO StatsAuditKey(AuditText, AuditKeyID) SELECT UserID, ProcessID FROM BatchFilter WHERE UserID <> 'admin'", false));
-        Assert.Equal("-1,Not set;1,successful logon;2,failed logon;100,0f8fad5b-d9cb-469f-a165-70867728950e;20000,operator;",
+        Assert.Equal("-1,Not set;1,successful logon;2,failed logon;103,0f8fad5b-d9cb-469f-a165-70867728950e;20004,operator;",
             Rows("SELECT AuditKeyID, AuditText FROM StatsAuditKey ORDER BY AuditKeyID"));
         Assert.Equal(3, m_oConnection.Execute("DELETE FROM BatchFilter", false));
     }
@@ -107,6 +116,8 @@ public class XmlSqlFormsTests : IDisposable
         m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
         m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);
         m_oConnection.Execute("DROP TABLE BatchFilter", false);
+        // a definition the engine keeps none of (a view) is formatted as no statement
+        Assert.Equal(0, m_oConnection.Execute("", false));
         m_oConnection.Close();
 
         var oReopened = new Connection(Path.Combine(m_strFolder, "db.xml"), null);

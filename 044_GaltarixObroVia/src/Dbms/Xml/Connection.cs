@@ -310,6 +310,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
             {
                 log.Assert(strSQL != null, "DorvolinXmlConnection Execute method precondition\"strSQL != null\" not satisfied.");
 
+                // An empty statement, which the transaction cache drops as well, runs nothing.
+                if (strSQL.Trim().Length == 0)
+                {
+                    return 0;
+                }
+
                 //
                 // Call translator class to handle Update, Insert and
                 // Delete SQL statements ...
@@ -1778,9 +1784,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     return tokenLookAheadOneToken;
                 }
                 /// <summary>
-                /// This accepts "*", "col" or "qualifier.col". For the qualified form only the part
-                /// after the period is stored. "*" is accepted only in a SELECT, where it sets
-                /// SelectAllColumns instead of adding a name.
+                /// This accepts "*", "col", "qualifier.col", "qualifier.*", COUNT, MAX or MIN of a
+                /// column, and a constant. For the qualified form only the part after the period is
+                /// stored. "*" is accepted only in a SELECT, where it sets SelectAllColumns instead of
+                /// adding a name.
                 /// </summary>
                 private void ParseColumnRef()
                 {
@@ -1910,7 +1917,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The select list is parsed recursively, one column per call, separated by commas.
-                /// It stops at FROM without consuming it. After TOP n, parsing continues with the
+                /// It stops at FROM, or at WHERE or the end where there is no FROM, without consuming
+                /// it. After TOP n, parsing continues with the
                 /// next column reference, so "select top 5 a, b from t" is accepted.
                 /// </summary>
                 private void ParseSelectList()
@@ -1922,8 +1930,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
 
-                    // Only a comma, TOP or FROM may follow a column reference. Anything else, such
-                    // as an alias, is rejected.
+                    // Only a comma, TOP, FROM, or WHERE or the end of a SELECT without FROM may follow
+                    // a column reference. Anything else, such as an alias, is rejected.
                     switch (tokenLookAheadOneToken.TokenID)
                     {
                         case Token.TokenEnum.TComma:
@@ -1973,7 +1981,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         default:
                             int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
-                            // A column reference must be followed by a comma, TOP or FROM.
+                            // A column reference must be followed by a comma, TOP, FROM, WHERE or the end.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
                                 new ObroViaRes().GetString(iId), e.Source, e.StackTrace);
                     }
@@ -2116,7 +2124,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oScanner.m_oInput.InputIndex = iIndexFilterStartChar + iFilterExpressionLength;
                 }
                 /// <summary>
-                /// Order of clauses: select list, FROM table (or joined tables), optional WHERE, optional ORDER BY,
+                /// Order of clauses: optional DISTINCT, select list, FROM table (or joined tables; none for
+                /// constants alone), optional WHERE, optional ORDER BY,
                 /// optional ';'. The caller then requires TEOS, so any other trailing text fails
                 /// the parse.
                 /// </summary>
@@ -2180,12 +2189,11 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     m_oSymbolTable.TableNames.Add(tokenIdentifier.Lexeme);
 
                     Token tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
-                    // More tables follow "[INNER] JOIN t ON a = b" or a comma (their condition then
-                    // stands in the WHERE).
+                    // More tables follow "[INNER | LEFT [OUTER]] JOIN t ON a = b" or a comma (their
+                    // condition then stands in the WHERE).
                     while (Token.TokenEnum.TRightParen == tokenLookAheadOneToken.TokenID ||
                         Token.TokenEnum.TComma == tokenLookAheadOneToken.TokenID ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0 ||
-                        String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) == 0)
+                        Array.IndexOf(new String[] { "INNER", "LEFT", "JOIN" }, tokenLookAheadOneToken.Lexeme.ToUpperInvariant()) >= 0)
                     {
                         if (Token.TokenEnum.TComma == Match(tokenLookAheadOneToken.TokenID).TokenID)
                         {
@@ -2194,15 +2202,22 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         else if (Token.TokenEnum.TIdentifier == tokenLookAheadOneToken.TokenID)
                         {
-                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "INNER", StringComparison.OrdinalIgnoreCase) == 0)
+                            // A LEFT JOIN keeps a row that no row of the table matches, with NULL
+                            // in the table's columns.
+                            Boolean bLeft = String.Compare(tokenLookAheadOneToken.Lexeme, "LEFT", StringComparison.OrdinalIgnoreCase) == 0;
+                            if (bLeft)
                             {
-                                Match(Token.TokenEnum.TIdentifier);     // JOIN
+                                MatchWord("OUTER");
+                            }
+                            if (String.Compare(tokenLookAheadOneToken.Lexeme, "JOIN", StringComparison.OrdinalIgnoreCase) != 0)
+                            {
+                                RequireWord("JOIN");
                             }
                             m_oSymbolTable.TableNames.Add(Match(Token.TokenEnum.TIdentifier).Lexeme);
-                            Match(Token.TokenEnum.TIdentifier);     // ON
+                            RequireWord("ON");
                             String strLeft = ParseQualifiedName();
                             Match(Token.TokenEnum.TEqual);
-                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName() });
+                            m_oSymbolTable.JoinConditions.Add(new String[] { strLeft, ParseQualifiedName(), bLeft ? "LEFT" : null });
                         }
                         tokenLookAheadOneToken = m_oScanner.LookAheadOneToken();
                     }
@@ -2448,27 +2463,56 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     Match(Token.TokenEnum.TEqual);
 
-                    Token tokenValue = m_oScanner.LookAheadOneToken();
-                    if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
-                        String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
-                    {
-                        // SET a = b: the value of the column b of the same row, kept by its name.
-                        String strColumn = ParseQualifiedName();
-                        m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
-                    }
-                    else if (!bAttrPriKeyAssignExpr && Token.TokenEnum.TLeftParen == tokenValue.TokenID)
-                    {
-                        // SET a = (SELECT ...): the first value the sub-select gives for the row, kept
-                        // as its text.
-                        String strInput = m_oScanner.m_oInput.InputString;
-                        int iStart = strInput.IndexOf('(', m_oScanner.m_oInput.InputIndex);
-                        int iEnd = ClosingParenthesis(strInput, iStart + 1);
-                        m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
-                        m_oScanner.m_oInput.InputIndex = iEnd + 1;
-                    }
-                    else
+                    if (bAttrPriKeyAssignExpr)
                     {
                         ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        return;
+                    }
+                    String strInput = m_oScanner.m_oInput.InputString;
+                    int iValueStart = m_oScanner.m_oInput.InputIndex;
+                    Token tokenValue = m_oScanner.LookAheadOneToken();
+                    Boolean bOneValue;
+                    try
+                    {
+                        if (Token.TokenEnum.TIdentifier == tokenValue.TokenID &&
+                            String.Compare(tokenValue.Lexeme, "NULL", StringComparison.OrdinalIgnoreCase) != 0)
+                        {
+                            // SET a = b: the value of the column b of the same row, kept by its name.
+                            String strColumn = ParseQualifiedName();
+                            m_oSymbolTable.Values.Add(strColumn.Substring(strColumn.LastIndexOf('.') + 1));
+                        }
+                        else if (Token.TokenEnum.TLeftParen == tokenValue.TokenID &&
+                            Regex.IsMatch(strInput.Substring(iValueStart), @"^\s*\(\s*SELECT\b", RegexOptions.IgnoreCase))
+                        {
+                            // SET a = (SELECT ...): the first value the sub-select gives for the row,
+                            // kept as its text.
+                            int iStart = strInput.IndexOf('(', iValueStart);
+                            int iEnd = ClosingParenthesis(strInput, iStart + 1);
+                            m_oSymbolTable.Values.Add(strInput.Substring(iStart, iEnd - iStart + 1));
+                            m_oScanner.m_oInput.InputIndex = iEnd + 1;
+                        }
+                        else
+                        {
+                            ParseValueLiteral(bAttrPriKeyAssignExpr);
+                        }
+                        Token.TokenEnum eNext = m_oScanner.LookAheadOneToken().TokenID;
+                        bOneValue = Token.TokenEnum.TComma == eNext || Token.TokenEnum.TWhere == eNext ||
+                            Token.TokenEnum.TSemicolon == eNext || Token.TokenEnum.TEOS == eNext;
+                    }
+                    catch (ObroViaException)
+                    {
+                        bOneValue = false;
+                    }
+                    if (!bOneValue)
+                    {
+                        // SET a = an expression of the row's columns, such as "NextID + 1": kept as
+                        // "=" and its text, which runs to the next comma, WHERE or the end.
+                        m_oSymbolTable.Values.RemoveRange(m_oSymbolTable.ColumnNames.Count - 1,
+                            m_oSymbolTable.Values.Count - m_oSymbolTable.ColumnNames.Count + 1);
+                        Match oEnd = Regex.Match(strInput.Substring(iValueStart), @"^(?:'(?:[^']|'')*'|\((?:'(?:[^']|'')*'|[^'()])*\)|(?!\bWHERE\b)[^',;()])*",
+                            RegexOptions.IgnoreCase);
+                        m_oSymbolTable.Values.Add("=" + oEnd.Value.Trim());
+                        m_oScanner.m_oInput.InputIndex = iValueStart + oEnd.Length;
                     }
                 }
                 /// <summary>
@@ -2584,7 +2628,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// The column list is optional; without it the values are taken in the order of the
                 /// table's columns. Column names go to ColumnNames and literals to Values, paired by
-                /// index.
+                /// index; in place of VALUES a SELECT gives the rows.
                 /// </summary>
                 private void ParseInsertStmt()
                 {
@@ -3291,7 +3335,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         ArrayList arrNext = new ArrayList();
                         foreach (object[] arrRow in arrRows)
                         {
-                            foreach (DataRow oRow in oTable.Rows)
+                            int iPairs = arrNext.Count;
+                            // Rows deleted and not yet written are no longer rows of the table.
+                            foreach (DataRow oRow in oTable.Select())
                             {
                                 object[] arrPair = new object[arrRow.Length + oTable.Columns.Count];
                                 arrRow.CopyTo(arrPair, 0);
@@ -3302,6 +3348,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 {
                                     arrNext.Add(arrPair);
                                 }
+                            }
+                            if (null != arrOn && "LEFT" == arrOn[2] && iPairs == arrNext.Count)
+                            {
+                                object[] arrAlone = new object[arrRow.Length + oTable.Columns.Count];
+                                arrRow.CopyTo(arrAlone, 0);
+                                for (int iIndex = arrRow.Length; iIndex < arrAlone.Length; iIndex++)
+                                {
+                                    arrAlone[iIndex] = DBNull.Value;
+                                }
+                                arrNext.Add(arrAlone);
                             }
                         }
                         arrRows = arrNext;
@@ -3403,8 +3459,17 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
                         }
+                        // A name that "table.*" gave already ("SELECT t.*, u.Name AS DomainID") is
+                        // the column named last.
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn;
+                        if (oResult.Columns.Contains(strName))
+                        {
+                            arrSources[oResult.Columns[strName].Ordinal] = oFound.Ordinal;
+                            oResult.Columns[strName].DataType = oFound.DataType;
+                            continue;
+                        }
                         arrSources.Add(oFound.Ordinal);
-                        oResult.Columns.Add((String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn, oFound.DataType);
+                        oResult.Columns.Add(strName, oFound.DataType);
                     }
                     foreach (DataRow oRow in arrDataRows)
                     {
@@ -3626,7 +3691,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// key equals the WHERE values; any other WHERE updates the rows its filter selects.
                 /// Without one, every row in the table gets the SET
                 /// values. ColumnNames and Values must have equal counts because they are paired by
-                /// index.
+                /// index. The number of the rows updated is returned.
                 /// </summary>
                 public int UpdateDataSet()
                 {
@@ -3782,8 +3847,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                 /// <summary>
                 /// The SET values of the row, each computed from the row as it was before: a literal
-                /// converted by FormatValue, the value of another column of the row, or the first
-                /// value of a sub-select in which the row's "table.column" stand for its values.
+                /// converted by FormatValue, the value of another column of the row, an expression
+                /// of its columns, or the first value of a sub-select in which the row's
+                /// "table.column" stand for its values.
                 /// </summary>
                 private void SetValues(DataTable dataTable, DataRow dataRow)
                 {
@@ -3799,7 +3865,23 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
                         }
-                        if (strValue.StartsWith("("))
+                        if (strValue.StartsWith("="))
+                        {
+                            // An expression: computed for the row by a column of that expression,
+                            // its columns named without the table.
+                            DataColumn oExpression = new DataColumn("\u0002", dataColumn.DataType, Regex.Replace(strValue.Substring(1),
+                                @"(?<![\w\]])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.", "", RegexOptions.IgnoreCase));
+                            dataTable.Columns.Add(oExpression);
+                            try
+                            {
+                                arrValues[iIndex] = dataRow[oExpression];
+                            }
+                            finally
+                            {
+                                dataTable.Columns.Remove(oExpression);
+                            }
+                        }
+                        else if (strValue.StartsWith("("))
                         {
                             String strSubSelect = Regex.Replace(strValue.Substring(1, strValue.Length - 2),
                                 @"(?<![\w\[.])\[?" + Regex.Escape(dataTable.TableName) + @"\]?\.\[?(\w+)\]?",
@@ -3828,8 +3910,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// With a WHERE clause of key terms, at most the single row found by primary key is
                 /// marked deleted; any other WHERE deletes the rows its filter selects. Without one,
-                /// Clear empties the table. The key rules and the side effect
-                /// of setting PrimaryKey are the same as in UpdateDataSet.
+                /// every row is. The key rules and the side effect of setting PrimaryKey are the same
+                /// as in UpdateDataSet. The number of the rows deleted is returned.
                 /// </summary>
                 public int DeleteFromDataSet()
                 {
@@ -3962,6 +4044,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// <summary>
                 /// A value must be given for every column of the table that has no auto number or
                 /// default value, in the same order as ColumnNames. Values are converted with FormatValue, the same as for UPDATE.
+                /// The number of the rows inserted is returned.
                 /// </summary>
                 public int InsertRowIntoDataSet()
                 {
