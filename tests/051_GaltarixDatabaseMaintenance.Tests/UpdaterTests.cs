@@ -72,6 +72,8 @@ public class UpdaterTests : IDisposable
         Assert.ThrowsAny<Exception>(() => Value("SELECT UserProfile FROM BatchFilter"));
         m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('alice', 4)", false);
         m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('0f8fad5b-d9cb-469f-a165-70867728950e', 15001)", false);
+        m_oDatabase.Execute("INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, CreationDate, ReceivedDate) VALUES (7, 'Invoices 7', 'Invoices', '2026-12-01 10:00:00', '2026-12-01 10:00:00')", false);
+        m_oDatabase.Execute("INSERT INTO StatsBatch (ExternalBatchID, BatchName, CreationDateTime) VALUES (7, 'Invoices 7', '2026-12-01 10:00:00')", false);
 
         new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
 
@@ -104,11 +106,14 @@ public class UpdaterTests : IDisposable
     {
         Downgrade(Version(32, 0), true);
         Assert.ThrowsAny<Exception>(() => Value("SELECT COUNT(*) FROM StatsAuditKey"));
+        Assert.ThrowsAny<Exception>(() => Value("SELECT BatchReferenceID FROM StatsBatch"));
+        m_oDatabase.Execute("INSERT INTO StatsBatch (ExternalBatchID, BatchName, CreationDateTime) VALUES (7, 'Invoices 7', '2026-12-01 10:00:00')", false);
 
         new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).UpdateStatisticalDB(m_oDatabase.ReadSchemaVersion());
 
         Assert.Equal(0, m_oDatabase.ReadSchemaVersion().Compare(m_oDatabase.CurrentSchemaVersion));
         Assert.Equal("0", Value("SELECT COUNT(*) FROM StatsAuditKey"));
+        Assert.Equal("", Value("SELECT BatchReferenceID FROM StatsBatch WHERE BatchName = 'Invoices 7'"));
         Assert.Empty(ErrorLogs());
     }
 }
