@@ -78,6 +78,9 @@ public class XmlSqlFormsTests : IDisposable
         m_oConnection.Execute("DELETE FROM StatsAuditKey WHERE AuditKeyID = 2", false);
         Assert.Equal("1,successful logon;2,;3,;4,;",
             Rows("SELECT BatchFilter.FilterID, StatsAuditKey.AuditText FROM BatchFilter LEFT OUTER JOIN StatsAuditKey ON BatchFilter.FilterID = StatsAuditKey.AuditKeyID ORDER BY FilterID"));
+        // an unqualified column of the joined tables, as the 9.0 upgrader reads its profiles
+        Assert.Equal("1,0,successful logon;", Rows("SELECT BatchFilter.FilterID, 0 as ReadOnly, AuditText FROM BatchFilter, StatsAuditKey " +
+            "WHERE BatchFilter.FilterID = StatsAuditKey.AuditKeyID AND AuditText LIKE 'succ%' AND ProcessID > 100"));
     }
 
     [Fact]
@@ -112,8 +115,12 @@ public class XmlSqlFormsTests : IDisposable
         // as the upgraders change the shape of tables
         m_oConnection.Execute("CREATE TABLE Users (ProfilePrimaryKey INT NOT NULL, USERPWD NVARCHAR(40) DEFAULT '', CONSTRAINT PK_Users PRIMARY KEY (ProfilePrimaryKey))", false);
         m_oConnection.Execute("INSERT INTO Users (ProfilePrimaryKey) VALUES (1)", false);
+        m_oConnection.Execute("CREATE TABLE AuditKey (AuditKeyID INT)", false);
+        m_oConnection.Execute("INSERT INTO AuditKey VALUES (2)", false);
+        // a table whose name ends another's leaves that other's columns in a sub-select
+        Assert.Equal("2;", Rows("SELECT AuditKeyID FROM AuditKey WHERE AuditKeyID IN (SELECT StatsAuditKey.AuditKeyID FROM StatsAuditKey WHERE StatsAuditKey.AuditText = 'failed logon')"));
         m_oConnection.Execute("ALTER TABLE USERS ALTER COLUMN USERPWD nvarchar(80)", false);
-        m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT ''", false);
+        m_oConnection.Execute("ALTER TABLE StatsAuditKey ADD Area INT NOT NULL DEFAULT -1, Note NVARCHAR(max) DEFAULT '', Rate FLOAT NOT NULL DEFAULT 1.5", false);
         m_oConnection.Execute("ALTER TABLE BatchFilter DROP COLUMN UserProfile", false);
         m_oConnection.Execute("DROP TABLE BatchFilter", false);
         // a definition the engine keeps none of (a view) is formatted as no statement
@@ -125,8 +132,8 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Equal("", oReader.GetFieldValue(1));
         Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (1, 'x')", false));
         Assert.Throws<ObroViaException>(() => oReopened.Execute("INSERT INTO Users VALUES (2, '" + new string('x', 81) + "')", false));
-        oReader = oReopened.GetDataReader("SELECT AuditKeyID, Area, Note FROM StatsAuditKey WHERE AuditKeyID = 120");
-        Assert.Equal(new object[] { 120, -1, DBNull.Value }, new[] { oReader.GetFieldValue(0), oReader.GetFieldValue(1), oReader.GetFieldValue(2) });
+        oReader = oReopened.GetDataReader("SELECT AuditKeyID, Area, Note, Rate FROM StatsAuditKey WHERE AuditKeyID = 120");
+        Assert.Equal(new object[] { 120, -1, DBNull.Value, 1.5 }, new[] { oReader.GetFieldValue(0), oReader.GetFieldValue(1), oReader.GetFieldValue(2), oReader.GetFieldValue(3) });
         Assert.Contains("BatchFilter", Assert.Throws<ObroViaException>(() => oReopened.GetDataReader("SELECT * FROM BatchFilter")).Message);
     }
 
@@ -138,6 +145,7 @@ public class XmlSqlFormsTests : IDisposable
         Assert.Contains("BatchFilters", oNoTable.Message);
         var oNoValue = Assert.Throws<ObroViaException>(() => m_oConnection.Execute("INSERT INTO StatsAuditKey (AuditText) VALUES ('x')", false));
         Assert.Contains("AuditKeyID", oNoValue.Message);
+        Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.Execute("UPDATE StatsAuditKey SET AuditName = 'x'", false)).Message);
 
         // as a batch import runs its statements: the second row is refused, and neither stays
         m_oConnection.BeginTransaction();

@@ -1571,7 +1571,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                     sbToken.Append((char)chLeastRecentChar);
                                     chLeastRecentChar = m_oInput.GetChar();
                                 }
-                                while (Char.IsDigit(chLeastRecentChar));
+                                // A period between digits makes a decimal number, such as 1.5.
+                                while (Char.IsDigit(chLeastRecentChar) ||
+                                       ('.' == chLeastRecentChar && Char.IsDigit(NextChar()) && sbToken.ToString().IndexOf('.') < 0));
 
                                 token.Lexeme = sbToken.ToString();
                                 // The value is kept as text and parsed by the consumer.
@@ -2681,14 +2683,15 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 /// <summary>
                 /// The pattern is escaped so that characters such as '.' in "t." match literally
-                /// and are not read as regex wildcards.
+                /// and are not read as regex wildcards. It matches only where no letter, digit or
+                /// period stands before it, so that "RecogOpt." is not taken out of "AbbyyRecogOpt.".
                 /// </summary>
                 private string ReplaceNoCase(String strInput, String strPattern, String strReplacement)
                 {
                     // String.Replace() is case-sensitive, so Regex.Replace
                     // is used for a case-insensitive replacement.
 
-                    string strCompare = System.Text.RegularExpressions.Regex.Escape(strPattern);
+                    string strCompare = @"(?<![\w.])" + System.Text.RegularExpressions.Regex.Escape(strPattern);
                     return System.Text.RegularExpressions.Regex.Replace(
                         strInput,
                         strCompare, strReplacement,
@@ -3414,6 +3417,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     {
                         return ElideSingleQuotes(strLexeme);
                     }
+                    if (strLexeme.IndexOf('.') >= 0)
+                    {
+                        return Double.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
+                    }
                     long lValue = Int64.Parse(strLexeme, System.Globalization.CultureInfo.InvariantCulture);
                     return lValue >= Int32.MinValue && lValue <= Int32.MaxValue ? (object)(int)lValue : lValue;
                 }
@@ -3610,6 +3617,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // A column of the joined rows is named "table.column", which the filter brackets.
                         strFilter = Regex.Replace(strFilter, @"(?<![\w\[.])\[?(\w+)\]?\.\[?(\w+)\]?",
                             m => IsJoinedTable(m.Groups[1].Value) ? "[" + m.Groups[1].Value + "." + m.Groups[2].Value + "]" : m.Value);
+                        // An unqualified column is that of the first table that has it.
+                        strFilter = Regex.Replace(strFilter, @"'(?:[^']|'')*'|\[[^\]]*\]|(?<![\w.#])[A-Za-z_]\w*(?![\w.(])", m =>
+                        {
+                            DataColumn oColumn = Char.IsLetter(m.Value[0]) || '_' == m.Value[0] ? FindColumn(oFromTable, null, m.Value) : null;
+                            return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
+                        });
                     }
                     if (bJoin && strSort.Length > 0)
                     {
@@ -3863,7 +3876,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == dataColumn)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                m_oSymbolTable.ColumnNames[iIndex], dataTable.TableName), e.Source, e.StackTrace);
                         }
                         if (strValue.StartsWith("="))
                         {
