@@ -185,8 +185,9 @@ Public Class KdoDatabaseClass
         Return OpenRecordset("SELECT * FROM " & bstrTable)
     End Function
 
+    ''' <summary>A recordset of the table for new rows only: it holds none of the rows there are.</summary>
     Public Function OpenTableForInsert(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenTableForInsert
-        Return OpenTable(bstrTable)
+        Return OpenRecordset("SELECT * FROM " & bstrTable & " WHERE 1 = 0")
     End Function
 
     Public Function OpenBufferedTable(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenBufferedTable

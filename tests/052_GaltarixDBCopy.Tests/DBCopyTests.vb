@@ -271,4 +271,38 @@ Public Class DBCopyTests
             oNew.Close()
         End Try
     End Sub
+    ' A batch with a batch field; returns the batch ID.
+    Private Function AddBatch(ByVal oDb As KdoDatabase, ByVal strName As String, ByVal strValue As String) As Integer
+        AddRow(oDb, "Batch", "Name", strName)
+        Dim nBatchID As Integer = oDb.OpenRecordset("SELECT * FROM Batch WHERE Name = '" & strName & "'").FieldValueLong("BatchID")
+        AddRow(oDb, "UserField", "BatchID", nBatchID, "Name", "Region", "Value", strValue)
+        Return nBatchID
+    End Function
+
+    <Fact>
+    Public Sub RuntimeData_OfTwoBatches_ExportedToXml_ImportIntoTheirBatchesOfANewDatabase()
+        ' The new database is made before the source holds the rows.
+        Dim oNew As KdoDatabase = NewDatabase("runtime")
+        Dim anBatches As Integer() = {AddBatch(m_oDb, "Monday", "North"), AddBatch(m_oDb, "Tuesday", "South")}
+        Try
+            For Each nBatchID As Integer In anBatches
+                Dim strXml As String = Path.Combine(sm_strServer, "batch" & nBatchID & ".xml")
+                Using oConverter As New DbXmlConverter()
+                    oConverter.ExportRuntimeToXml(m_oDb, strXml, 0, nBatchID)
+                End Using
+                Using oConverter As New DbXmlConverter()
+                    oConverter.ImportRuntimeFromXml(oNew, strXml, 0, nBatchID)
+                End Using
+            Next
+            For Each strName As String In New String() {"Monday", "Tuesday"}
+                Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM Batch WHERE Name = '" & strName & "'")
+                Assert.Equal(1, oRs.RowCount)
+                oRs = oNew.OpenRecordset("SELECT * FROM UserField WHERE BatchID = " & oRs.FieldValueLong("BatchID"))
+                Assert.Equal(1, oRs.RowCount)
+                Assert.Equal(If(strName = "Monday", "North", "South"), oRs.FieldValueString("Value"))
+            Next
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
 End Class
