@@ -11,6 +11,8 @@ Public Class ProfileCaptureTests
     Implements IDisposable
 
     Private ReadOnly m_strPrevious As String = AscentInfo.GetRegistrySetting("ServerPath", True)
+    Private ReadOnly m_strPreviousHide As String = AscentInfo.GetRegistrySetting("HideLastLogonUserID", True)
+    Private ReadOnly m_bHadUserProfiles As Boolean = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU & "\User Profiles") IsNot Nothing
     Private ReadOnly m_strServer As String = Path.Combine(Path.GetTempPath(), "pfcapture-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
@@ -30,7 +32,9 @@ Public Class ProfileCaptureTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("ServerPath", False) Else AscentInfo.SetRegistrySetting("ServerPath", m_strPrevious, True)
+        If m_strPreviousHide = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue("HideLastLogonUserID", False)
+        If Not m_bHadUserProfiles Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(AscentInfo.AscentHKCU & "\User Profiles", False)
         Try
             Directory.Delete(m_strServer, True)
         Catch ex As IOException
