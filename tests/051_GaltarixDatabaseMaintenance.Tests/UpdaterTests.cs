@@ -66,9 +66,9 @@ public class UpdaterTests : IDisposable
     }
 
     [Fact]
-    public void UpdateBringsA9_0DatabaseToTheCurrentVersionWithEachUpgradersChange()
+    public void UpdateBringsADatabaseOfBefore9_0ToTheCurrentVersionWithEachUpgradersChange()
     {
-        Downgrade(Version(29, 0), false);
+        Downgrade(Version(28, 0), false);
         Assert.ThrowsAny<Exception>(() => Value("SELECT UserProfile FROM BatchFilter"));
         m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('alice', 4)", false);
         m_oDatabase.Execute("INSERT INTO BatchFilter (UserID, ProcessID) VALUES ('0f8fad5b-d9cb-469f-a165-70867728950e', 15001)", false);
@@ -78,6 +78,7 @@ public class UpdaterTests : IDisposable
         new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
 
         Assert.Equal(0, m_oDatabase.ReadSchemaVersion().Compare(m_oDatabase.CurrentSchemaVersion));
+        Assert.Equal("3", Value("SELECT NextID FROM AutoNumber WHERE ColumnName = 'ImgCompressOptID'"));
         Assert.Equal("1", Value("SELECT COUNT(*) FROM OmniPageRecogOpt WHERE RecogOptID IN (SELECT RecogOptID FROM RecogOpt WHERE Name = 'PDF Text Under Image')"));
         Assert.Equal("16", Value("SELECT COUNT(*) FROM Rights"));
         Assert.Equal("1", Value("SELECT COUNT(*) FROM Relationships WHERE ProfilePrimaryKey = 1 AND RightTablePrimaryKey = '12'"));
