@@ -271,11 +271,15 @@ Public Class DBCopyTests
             oNew.Close()
         End Try
     End Sub
-    ' A batch with a batch field; returns the batch ID.
+    ' A batch with a batch field and one document (of no form type) with its index field and its page; returns the batch ID.
     Private Function AddBatch(ByVal oDb As KdoDatabase, ByVal strName As String, ByVal strValue As String) As Integer
         AddRow(oDb, "Batch", "Name", strName)
         Dim nBatchID As Integer = oDb.OpenRecordset("SELECT * FROM Batch WHERE Name = '" & strName & "'").FieldValueLong("BatchID")
         AddRow(oDb, "UserField", "BatchID", nBatchID, "Name", "Region", "Value", strValue)
+        AddRow(oDb, "BatchDocument", "BatchID", nBatchID, "OrderNumber", 1)
+        Dim nDocID As Integer = oDb.OpenRecordset("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID).FieldValueLong("DocID")
+        AddRow(oDb, "BatchField", "BatchID", nBatchID, "DocID", nDocID, "Name", "Invoice Number", "Value", strValue & "-1")
+        AddRow(oDb, "BatchPage", "BatchID", nBatchID, "DocID", nDocID, "ImageFile", strValue & ".tif")
         Return nBatchID
     End Function
 
@@ -290,6 +294,9 @@ Public Class DBCopyTests
                 Using oConverter As New DbXmlConverter()
                     oConverter.ExportRuntimeToXml(m_oDb, strXml, 0, nBatchID)
                 End Using
+                Dim oDoc As New XmlDocument()
+                oDoc.Load(strXml)
+                Assert.Equal(1, oDoc.SelectNodes("/AscentCaptureRuntime/Batch/Documents/Document/IndexFields/IndexField").Count)
                 Using oConverter As New DbXmlConverter()
                     oConverter.ImportRuntimeFromXml(oNew, strXml, 0, nBatchID)
                 End Using
@@ -297,9 +304,14 @@ Public Class DBCopyTests
             For Each strName As String In New String() {"Monday", "Tuesday"}
                 Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM Batch WHERE Name = '" & strName & "'")
                 Assert.Equal(1, oRs.RowCount)
-                oRs = oNew.OpenRecordset("SELECT * FROM UserField WHERE BatchID = " & oRs.FieldValueLong("BatchID"))
+                Dim nBatchID As Integer = oRs.FieldValueLong("BatchID")
+                Dim strValue As String = If(strName = "Monday", "North", "South")
+                oRs = oNew.OpenRecordset("SELECT * FROM UserField WHERE BatchID = " & nBatchID)
                 Assert.Equal(1, oRs.RowCount)
-                Assert.Equal(If(strName = "Monday", "North", "South"), oRs.FieldValueString("Value"))
+                Assert.Equal(strValue, oRs.FieldValueString("Value"))
+                ' The index fields of a document come in with its form type (none here).
+                Dim nDocID As Integer = oNew.OpenRecordset("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID).FieldValueLong("DocID")
+                Assert.Equal(strValue & ".tif", oNew.OpenRecordset("SELECT * FROM BatchPage WHERE DocID = " & nDocID).FieldValueString("ImageFile"))
             Next
         Finally
             oNew.Close()
