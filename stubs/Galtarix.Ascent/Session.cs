@@ -215,7 +215,7 @@ namespace Galtarix.Ascent
             KdoRecordset docDefs = db.OpenRecordset("SELECT * FROM DocumentDef WHERE BatchDefID = " + batchDefID);
             for (docDefs.MoveFirst(); !docDefs.EOF; docDefs.MoveNext())
             {
-                KdoRecordset forms = db.OpenRecordset("SELECT * FROM FormDef WHERE DocumentDefID = " + docDefs.get_FieldValueLong("DocumentDefID") + " ORDER BY FormDefID");
+                KdoRecordset forms = db.OpenRecordset("SELECT * FROM FormDef WHERE DocDefID = " + docDefs.get_FieldValueLong("DocDefID") + " ORDER BY FormDefID");
                 for (forms.MoveFirst(); !forms.EOF; forms.MoveNext())
                 {
                     XmlElement form = Add(batchClass, "FormType");

@@ -57,8 +57,8 @@ Public Class ReleaseModuleTests
         Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices", "ReleaseScript", "Galtarix.Release.Tests.RecordingScript", "ReleaseSetupFile", setupFile)
         Insert("BatchDef", "BatchDefID", 2, "Name", "Unset")
         For id As Integer = 1 To 2
-            Insert("DocumentDef", "DocumentDefID", id, "BatchDefID", id, "Name", "Invoice")
-            Insert("FormDef", "FormDefID", id, "DocumentDefID", id, "Name", "Invoice")
+            Insert("DocumentDef", "DocDefID", id, "BatchDefID", id, "Name", "Invoice")
+            Insert("FormDef", "FormDefID", id, "DocDefID", id, "Name", "Invoice")
             Insert("BatchDefQueue", "BatchDefID", id, "Sequence", 1, "ProcessID", 7)
         Next
     End Sub

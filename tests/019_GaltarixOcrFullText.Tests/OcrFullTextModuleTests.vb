@@ -26,8 +26,8 @@ Public Class OcrFullTextModuleTests
         End If
         ' Batch class Invoices: form type Invoice of document class Invoice; OCR, then export.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices")
-        Insert("DocumentDef", "DocumentDefID", 1, "BatchDefID", 1, "Name", "Invoice")
-        Insert("FormDef", "FormDefID", 1, "DocumentDefID", 1, "Name", "Invoice")
+        Insert("DocumentDef", "DocDefID", 1, "BatchDefID", 1, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Invoice")
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 6)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 7)
     End Sub

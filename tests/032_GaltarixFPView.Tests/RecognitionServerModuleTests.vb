@@ -26,9 +26,9 @@ Public Class RecognitionServerModuleTests
         End If
         ' Batch class Mail: form types Invoice and CreditNote of document class Invoices; Recognition Server, then OCR.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Mail")
-        Insert("DocumentDef", "DocumentDefID", 1, "BatchDefID", 1, "Name", "Invoices")
-        Insert("FormDef", "FormDefID", 1, "DocumentDefID", 1, "Name", "Invoice")
-        Insert("FormDef", "FormDefID", 2, "DocumentDefID", 1, "Name", "CreditNote", "RegisterAllPages", True)
+        Insert("DocumentDef", "DocDefID", 1, "BatchDefID", 1, "Name", "Invoices")
+        Insert("FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 2, "DocDefID", 1, "Name", "CreditNote", "RegisterAllPages", True)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 3)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 6)
     End Sub

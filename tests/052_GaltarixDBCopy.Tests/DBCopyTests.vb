@@ -271,12 +271,12 @@ Public Class DBCopyTests
             oNew.Close()
         End Try
     End Sub
-    ' A batch with a batch field and one document (of no form type) with its index field and its page; returns the batch ID.
+    ' A batch with a batch field and one document (of form type 1) with its index field and its page; returns the batch ID.
     Private Function AddBatch(ByVal oDb As KdoDatabase, ByVal strName As String, ByVal strValue As String) As Integer
         AddRow(oDb, "Batch", "Name", strName)
         Dim nBatchID As Integer = oDb.OpenRecordset("SELECT * FROM Batch WHERE Name = '" & strName & "'").FieldValueLong("BatchID")
         AddRow(oDb, "UserField", "BatchID", nBatchID, "Name", "Region", "Value", strValue)
-        AddRow(oDb, "BatchDocument", "BatchID", nBatchID, "OrderNumber", 1)
+        AddRow(oDb, "BatchDocument", "BatchID", nBatchID, "OrderNumber", 1, "FormDefID", 1)
         Dim nDocID As Integer = oDb.OpenRecordset("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID).FieldValueLong("DocID")
         AddRow(oDb, "BatchField", "BatchID", nBatchID, "DocID", nDocID, "Name", "Invoice Number", "Value", strValue & "-1")
         AddRow(oDb, "BatchPage", "BatchID", nBatchID, "DocID", nDocID, "ImageFile", strValue & ".tif")
@@ -285,7 +285,9 @@ Public Class DBCopyTests
 
     <Fact>
     Public Sub RuntimeData_OfTwoBatches_ExportedToXml_ImportIntoTheirBatchesOfANewDatabase()
-        ' The new database is made before the source holds the rows.
+        ' Both databases hold the batch class with its form type; the new one is made before the source holds the batches.
+        AddBatchClass(m_oDb, "Invoices")
+        AddRow(m_oDb, "FormDef", "FormDefID", 1, "DocDefID", m_oDb.OpenRecordset("SELECT * FROM DocumentDef").FieldValueLong("DocDefID"), "Name", "Invoice")
         Dim oNew As KdoDatabase = NewDatabase("runtime")
         Dim anBatches As Integer() = {AddBatch(m_oDb, "Monday", "North"), AddBatch(m_oDb, "Tuesday", "South")}
         Try
@@ -309,8 +311,8 @@ Public Class DBCopyTests
                 oRs = oNew.OpenRecordset("SELECT * FROM UserField WHERE BatchID = " & nBatchID)
                 Assert.Equal(1, oRs.RowCount)
                 Assert.Equal(strValue, oRs.FieldValueString("Value"))
-                ' The index fields of a document come in with its form type (none here).
                 Dim nDocID As Integer = oNew.OpenRecordset("SELECT * FROM BatchDocument WHERE BatchID = " & nBatchID).FieldValueLong("DocID")
+                Assert.Equal(strValue & "-1", oNew.OpenRecordset("SELECT * FROM BatchField WHERE DocID = " & nDocID).FieldValueString("Value"))
                 Assert.Equal(strValue & ".tif", oNew.OpenRecordset("SELECT * FROM BatchPage WHERE DocID = " & nDocID).FieldValueString("ImageFile"))
             Next
         Finally

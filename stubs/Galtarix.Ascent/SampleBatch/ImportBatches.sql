@@ -1,9 +1,9 @@
 -- A sample batch for the unattended modules' queue, which the Galtarix.Ascent stand-in imports into the suite's database at its next connect: copy this folder's content to <ServerPath>.
 -- Batch class Invoices: document class Invoice with form types Invoice and CreditNote; its batches go Recognition Server (3), OCR Full Text (6), Export (7).
 INSERT INTO BatchDef (BatchDefID, Name) VALUES (1, 'Invoices')
-INSERT INTO DocumentDef (DocumentDefID, PublishedBatchDefID, BatchDefID, Name) VALUES (1, 1, 1, 'Invoice')
-INSERT INTO FormDef (FormDefID, DocumentDefID, Name) VALUES (1, 1, 'Invoice')
-INSERT INTO FormDef (FormDefID, DocumentDefID, Name, RegisterAllPages) VALUES (2, 1, 'CreditNote', true)
+INSERT INTO DocumentDef (DocDefID, PublishedBatchDefID, BatchDefID, Name) VALUES (1, 1, 1, 'Invoice')
+INSERT INTO FormDef (FormDefID, DocDefID, Name) VALUES (1, 1, 'Invoice')
+INSERT INTO FormDef (FormDefID, DocDefID, Name, RegisterAllPages) VALUES (2, 1, 'CreditNote', true)
 INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID, Name) VALUES (1, 1, 3, 'Recognition Server')
 INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID, Name) VALUES (1, 2, 6, 'OCR Full Text')
 INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID, Name, UniqueID) VALUES (1, 3, 7, 'Export', 'Release')
