@@ -488,11 +488,11 @@ namespace Galtarix.AbsDB
                 for (oDocs.MoveFirst(); !oDocs.EOF; oDocs.MoveNext())
                 {
                     AbsDocumentDef oDocDef = new AbsDocumentDef { Name = oDocs.get_FieldValueString("Name") };
-                    int nDocDefID = oDocs.get_FieldValueLong("DocumentDefID");
-                    KdoRecordset oForms = Database.OpenRecordset("SELECT * FROM FormDef WHERE DocumentDefID = " + nDocDefID);
+                    int nDocDefID = oDocs.get_FieldValueLong("DocDefID");
+                    KdoRecordset oForms = Database.OpenRecordset("SELECT * FROM FormDef WHERE DocDefID = " + nDocDefID);
                     for (oForms.MoveFirst(); !oForms.EOF; oForms.MoveNext())
                         oDocDef.GetFormDefColl(2, AbsCollType.ActiveColl).Add(new AbsFormDef { Name = oForms.get_FieldValueString("Name"), DocumentDef = oDocDef, FormDefID = oForms.get_FieldValueLong("FormDefID") });
-                    KdoRecordset oIndex = Database.OpenRecordset("SELECT Name FROM IndexFieldDef WHERE DocumentDefID = " + nDocDefID);
+                    KdoRecordset oIndex = Database.OpenRecordset("SELECT Name FROM IndexFieldDef WHERE DocDefID = " + nDocDefID);
                     for (oIndex.MoveFirst(); !oIndex.EOF; oIndex.MoveNext())
                         oBatchDef.GetIndexFieldColl(3, AbsCollType.ActiveColl).Add(new AbsIndexFieldDef { Name = oIndex.get_FieldValueString("Name") });
                     oBatchDef.GetDocumentDefColl(2, AbsCollType.ActiveColl).Add(oDocDef);

@@ -111,8 +111,8 @@ namespace Galtarix.Kacui
 
         private static void DeletePublished(KdoDatabase db, int id)
         {
-            Run(db, "DELETE FROM FormDef WHERE DocumentDefID IN (SELECT DocumentDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
-            Run(db, "DELETE FROM IndexFieldDef WHERE DocumentDefID IN (SELECT DocumentDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
+            Run(db, "DELETE FROM FormDef WHERE DocDefID IN (SELECT DocDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
+            Run(db, "DELETE FROM IndexFieldDef WHERE DocDefID IN (SELECT DocDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
             foreach (string table in new[] { "DocumentDef", "UserFieldDef", "BatchDefQueue", "BatchDefPublished", "BatchDef" })
                 Run(db, "DELETE FROM " + table + " WHERE BatchDefID = @ID", "ID", id);
         }
@@ -130,9 +130,9 @@ namespace Galtarix.Kacui
                 {
                     int docDefID = Key(Insert(db, "DocumentDef", "PublishedBatchDefID", c.ID, "BatchDefID", c.ID, "Name", d.Name));
                     foreach (IndexFieldDef f in d.IndexFields)
-                        Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocumentDefID", docDefID, "Name", f.Name);
+                        Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name);
                     foreach (FormTypeDef f in d.FormTypes)
-                        Insert(db, "FormDef", "DocumentDefID", docDefID, "Name", f.Name);
+                        Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
                 }
                 foreach (IndexFieldDef f in c.BatchFields)
                     Insert(db, "UserFieldDef", "BatchDefID", c.ID, "Name", f.Name);
@@ -151,7 +151,7 @@ namespace Galtarix.Kacui
             foreach (KdoRecordset d in Each(Rows(db, "SELECT * FROM DocumentDef WHERE BatchDefID = @ID", "ID", c.ID)))
             {
                 DocumentClassDef doc = Store.Find(c.DocumentClasses, d.get_FieldValueString("Name"));
-                foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM FormDef WHERE DocumentDefID = @ID", "ID", d.get_FieldValueLong("DocumentDefID"))))
+                foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM FormDef WHERE DocDefID = @ID", "ID", d.get_FieldValueLong("DocDefID"))))
                 {
                     FormTypeDef form = doc == null ? null : Store.Find(doc.FormTypes, f.get_FieldValueString("Name"));
                     if (form != null)

@@ -173,8 +173,8 @@ Public Class RecognitionServerModuleTests
     Public Sub AtTheClose_TheBatchClassWorkflowAgentChoosesTheNextQueue()
         ' Batch class Parcels: Recognition Server, OCR Full Text, Export, with an agent that skips OCR.
         Insert("BatchDef", "BatchDefID", 9, "Name", "Parcels")
-        Insert("DocumentDef", "DocumentDefID", 9, "BatchDefID", 9, "Name", "Parcels")
-        Insert("FormDef", "FormDefID", 9, "DocumentDefID", 9, "Name", "Invoice")
+        Insert("DocumentDef", "DocDefID", 9, "BatchDefID", 9, "Name", "Parcels")
+        Insert("FormDef", "FormDefID", 9, "DocDefID", 9, "Name", "Invoice")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 1, "ProcessID", 3, "Name", "Recognition Server")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 2, "ProcessID", 6, "Name", "OCR Full Text")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 3, "ProcessID", 7, "Name", "Export")
