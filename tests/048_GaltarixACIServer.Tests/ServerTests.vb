@@ -243,7 +243,7 @@ Public Class ServerTests
         Dim oRemote As KdoDatabase = New KdoDatabaseClass()
         oRemote.Create()
         Insert(oRemote, "BatchDef", "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Orders", "BatchDefGUID", "{BC2}")
-        Insert(oRemote, "DocumentDef", "DocumentDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
+        Insert(oRemote, "DocumentDef", "DocDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
         Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
         Using oConverter As New DbXmlConverter()
             oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
