@@ -33,7 +33,13 @@ Public Class ServerTests
         SetSetting("LocalPath", Path.Combine(m_strRoot, "Local"), True)
         SetSetting("ServerPath", m_strServer, True)
         m_oDatabase = New KdoDatabaseClass()
-        m_oDatabase.Create()
+        Try
+            m_oDatabase.Create()
+        Catch
+            ' No Dispose follows a failed constructor: the settings go back here.
+            Dispose()
+            Throw
+        End Try
         m_strUpload = Path.Combine(m_strRoot, "Upload") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(m_strUpload)
     End Sub
@@ -54,14 +60,15 @@ Public Class ServerTests
         m_oDatabase.Close()
         m_oPrevious.Reverse()
         For Each oSetting As Object() In m_oPrevious
-            AscentInfo.SetRegistrySetting(CStr(oSetting(0)), If(oSetting(1), ""), CBool(oSetting(2)))
             If oSetting(1) Is Nothing Then
                 Using oKey As RegistryKey = Key(CBool(oSetting(2)))
                     oKey.DeleteValue(CStr(oSetting(0)), False)
                 End Using
+            Else
+                AscentInfo.SetRegistrySetting(CStr(oSetting(0)), oSetting(1), CBool(oSetting(2)))
             End If
         Next
-        Directory.Delete(m_strRoot, True)
+        If Directory.Exists(m_strRoot) Then Directory.Delete(m_strRoot, True)
     End Sub
 
     Private Shared Sub Insert(ByVal oDatabase As KdoDatabase, ByVal strTable As String, ParamArray aNamesAndValues() As Object)
