@@ -96,6 +96,16 @@ Public Class BatchCatDBClientTests
         Assert.Equal(2, m_oClient.GetNextExternalBatchID())
         m_oClient.UpdateNextExternalBatchID(10)
         Assert.Equal(10, m_oClient.GetNextExternalBatchID())
+        ' A batch that a module enters in the catalog (a new row of the engine) takes the next ID as well.
+        Dim oDb As New Galtarix.IKdoLib.KdoDatabase
+        oDb.Open()
+        Dim oRow = oDb.OpenTable("BatchCatalog")
+        oRow.AddNew()
+        oRow.FieldValue("BatchName") = "Scanned"
+        oRow.Update()
+        Assert.Equal(11, CInt(oRow.FieldValue("ExternalBatchID")))
+        oDb.Close()
+        Assert.Equal(12, AddBatch("Monday", 0))
     End Sub
 
     <Fact>
