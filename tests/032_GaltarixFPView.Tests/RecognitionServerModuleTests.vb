@@ -38,9 +38,9 @@ Public Class RecognitionServerModuleTests
         End If
         ' Batch class Mail: form types Invoice and CreditNote of document class Invoices; Recognition Server, then OCR.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Mail")
-        Insert("DocumentDef", "DocumentDefID", 1, "BatchDefID", 1, "Name", "Invoices")
-        Insert("FormDef", "FormDefID", 1, "DocumentDefID", 1, "Name", "Invoice")
-        Insert("FormDef", "FormDefID", 2, "DocumentDefID", 1, "Name", "CreditNote", "RegisterAllPages", True)
+        Insert("DocumentDef", "DocDefID", 1, "BatchDefID", 1, "Name", "Invoices")
+        Insert("FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 2, "DocDefID", 1, "Name", "CreditNote", "RegisterAllPages", True)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 3)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 6)
         ' The modules of the installation that are not in every new database.
@@ -173,8 +173,8 @@ Public Class RecognitionServerModuleTests
     Public Sub AtTheClose_TheBatchClassWorkflowAgentChoosesTheNextQueue()
         ' Batch class Parcels: Recognition Server, OCR Full Text, Export, with an agent that skips OCR.
         Insert("BatchDef", "BatchDefID", 9, "Name", "Parcels")
-        Insert("DocumentDef", "DocumentDefID", 9, "BatchDefID", 9, "Name", "Parcels")
-        Insert("FormDef", "FormDefID", 9, "DocumentDefID", 9, "Name", "Invoice")
+        Insert("DocumentDef", "DocDefID", 9, "BatchDefID", 9, "Name", "Parcels")
+        Insert("FormDef", "FormDefID", 9, "DocDefID", 9, "Name", "Invoice")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 1, "ProcessID", 3, "Name", "Recognition Server")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 2, "ProcessID", 6, "Name", "OCR Full Text")
         Insert("BatchDefQueue", "BatchDefID", 9, "Sequence", 3, "ProcessID", 7, "Name", "Export")

@@ -33,7 +33,13 @@ Public Class ServerTests
         SetSetting("LocalPath", Path.Combine(m_strRoot, "Local"), True)
         SetSetting("ServerPath", m_strServer, True)
         m_oDatabase = New KdoDatabaseClass()
-        m_oDatabase.Create()
+        Try
+            m_oDatabase.Create()
+        Catch
+            ' No Dispose follows a failed constructor: the settings go back here.
+            Dispose()
+            Throw
+        End Try
         m_strUpload = Path.Combine(m_strRoot, "Upload") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(m_strUpload)
     End Sub
@@ -54,14 +60,15 @@ Public Class ServerTests
         m_oDatabase.Close()
         m_oPrevious.Reverse()
         For Each oSetting As Object() In m_oPrevious
-            AscentInfo.SetRegistrySetting(CStr(oSetting(0)), If(oSetting(1), ""), CBool(oSetting(2)))
             If oSetting(1) Is Nothing Then
                 Using oKey As RegistryKey = Key(CBool(oSetting(2)))
                     oKey.DeleteValue(CStr(oSetting(0)), False)
                 End Using
+            Else
+                AscentInfo.SetRegistrySetting(CStr(oSetting(0)), oSetting(1), CBool(oSetting(2)))
             End If
         Next
-        Directory.Delete(m_strRoot, True)
+        If Directory.Exists(m_strRoot) Then Directory.Delete(m_strRoot, True)
     End Sub
 
     Private Shared Sub Insert(ByVal oDatabase As KdoDatabase, ByVal strTable As String, ParamArray aNamesAndValues() As Object)
@@ -243,7 +250,7 @@ Public Class ServerTests
         Dim oRemote As KdoDatabase = New KdoDatabaseClass()
         oRemote.Create()
         Insert(oRemote, "BatchDef", "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Orders", "BatchDefGUID", "{BC2}")
-        Insert(oRemote, "DocumentDef", "DocumentDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
+        Insert(oRemote, "DocumentDef", "DocDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
         Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
         Using oConverter As New DbXmlConverter()
             oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
@@ -261,6 +268,10 @@ Public Class ServerTests
             Assert.NotEqual(0, nBatchDefID)
             Assert.Equal("Order", m_oDatabase.OpenRecordset("SELECT Name FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("Name"))
             Assert.Equal("Galtarix.Tests.AciNextModuleAgent", m_oDatabase.OpenRecordset("SELECT WorkflowAgentProgID FROM AsnWorkflowAgent WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("WorkflowAgentProgID"))
+
+            ' A file that is not there is named in the error.
+            Assert.ThrowsAny(Of Exception)(Function() oServer.ImportBatchClassXml(m_strUpload & "Missing.xml", "{BC3}"))
+            Assert.Contains("Missing.xml", oServer.ErrorMsg)
         End Using
     End Sub
 
