@@ -28,11 +28,18 @@ Module Program
         Dim oActivity As New clsACIActivityLog()
         Dim oBatches As New clsACIBatches()
         Dim colCheckStatus As New Microsoft.VisualBasic.Collection()
-        ' SendBatches uploads, checks the status of the sent batches and sends the tracking data.
-        oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
-        Console.WriteLine(oActivity.ReadUserLog(40))
-        oDb.Close()
-        Return 0
+        Try
+            ' SendBatches uploads, checks the status of the sent batches and sends the tracking data.
+            oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
+            Console.WriteLine("The pass is done.")
+            Return 0
+        Catch oEx As Exception
+            ' An error the pass raises (the central site unreachable, ...) ends it; the batches stay waiting.
+            Console.WriteLine("The pass ended in an error: " & oEx.Message)
+            Return 1
+        Finally
+            oDb.Close()
+        End Try
     End Function
 
 End Module

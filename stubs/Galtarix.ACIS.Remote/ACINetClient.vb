@@ -205,10 +205,10 @@ Public Class ACINetClient
         Throw New InvalidOperationException("The central site's licence service refuses the request.")
     End Function
 
-    ''' <summary>Sends a change of a user's password to the central site.</summary>
-    Public Sub ChangePassword(ByVal strUserName As String, ByVal strOldPassword As String, ByVal strNewPassword As String)
-        Request("password", New Dictionary(Of String, String) From {{"user", strUserName}, {"old", strOldPassword}, {"new", strNewPassword}})
-    End Sub
+    ''' <summary>Sends a change of a user's password to the central site; True when it changed it there.</summary>
+    Public Function ChangePassword(ByVal strUserID As String, ByVal strOldPassword As String, ByVal strNewPassword As String) As Boolean
+        Return Request("password", New Dictionary(Of String, String) From {{"user", strUserID}, {"old", strOldPassword}, {"new", strNewPassword}}) = "1"
+    End Function
 
     Private Function Request(ByVal strOp As String, ByVal oArgs As Dictionary(Of String, String), Optional ByVal abBody As Byte() = Nothing) As String
         Return Text.Encoding.UTF8.GetString(RequestBytes(strOp, oArgs, abBody))

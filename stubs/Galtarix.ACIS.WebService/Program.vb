@@ -117,6 +117,12 @@ Module Program
                 Finally
                     oDb.Close()
                 End Try
+            Case "password"
+                ' The user's password in the central site's user profiles.
+                Using oProfiles As New Galtarix.PrivateProfileData.ProfileData()
+                    oProfiles.InitProfileData()
+                    strReply = If(oProfiles.ChangePassword(oArgs("user"), oArgs("old"), oArgs("new")), "1", "0")
+                End Using
             Case "get"
                 Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, oArgs("path").TrimStart("/"c)))
             Case Else

@@ -30,7 +30,10 @@ Public Class SynchronizationTests
         For Each strServer As String In {m_strRemote, m_strCentral}
             Directory.CreateDirectory(Path.Combine(strServer, "Logs"))
             Directory.CreateDirectory(Path.Combine(strServer, "Config"))
-            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "setup", "Config", "ACConfig.xml"), Path.Combine(strServer, "Config", "ACConfig.xml"))
+            ' A failed upload is retried for one second (the client reads this once a process).
+            File.WriteAllText(Path.Combine(strServer, "Config", "ACConfig.xml"), "<ACConfig><ACIServer><BatchUploadTimeout TimeoutSeconds=""1""/></ACIServer></ACConfig>")
+            ' Where a change of the user profiles exports the catalog.
+            Directory.CreateDirectory(Path.Combine(strServer, "BatchDb", "Catalog"))
         Next
         m_oRemote = New KdoDatabaseClass()
         m_oRemote.Create()
@@ -107,12 +110,13 @@ Public Class SynchronizationTests
         Next
     End Sub
 
-    ''' <summary>The central site's suite database with the batch class, and its web service on loopback.</summary>
+    ''' <summary>The central site's suite database with the batch class and user jdoe, and its web service on loopback.</summary>
     Private Sub StartCentralSite()
         AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
         Dim oCentral As KdoDatabase = New KdoDatabaseClass()
         oCentral.Create()
         oCentral.Execute("UPDATE SiteInfo SET SiteName = 'Central', SiteGUID = '{C}'", False)
+        oCentral.Execute("INSERT INTO Profiles (ProfilePrimaryKey, IsGroup, UserID, Name, Description, UserPwd, ReadOnly, Linked, DomainID, SID, TimeOut, Temp) VALUES (3, false, 'jdoe', 'John Doe', 'Operator', '', false, false, 0, '', 15, false)", False)
         AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"))
         ' The class's published copy of the Validation process.
         Insert(oCentral, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
@@ -130,7 +134,7 @@ Public Class SynchronizationTests
     End Sub
 
     ''' <summary>What the synchronization agent does for one pass (examples/ACISync).</summary>
-    Private Function RunPass(ByVal strUrl As String) As clsACIActivityLog
+    Private Sub RunPass(ByVal strUrl As String, ByVal oActivity As clsACIActivityLog)
         Dim oLogin As New Galtarix.AbsDB.CAbsLoginClass()
         oLogin.Login("", "")
         Dim oSite As Galtarix.AbsDB.AbsSiteInfo = oLogin.SiteInfo
@@ -138,16 +142,14 @@ Public Class SynchronizationTests
         oSession.ProcessID = Galtarix.AbsDB.AbsProcessID.eProcID_Ascent
         Dim oController As New ACINetClientController()
         oController.Add(New ACINetClient(strUrl, "ST1") With {.RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
-        Dim oActivity As New clsACIActivityLog()
         Call New clsACIBatches().SendBatches(oSession, m_oRemote, oActivity, oController, New Microsoft.VisualBasic.Collection(), False)
-        Return oActivity
-    End Function
+    End Sub
 
     <Fact>
     Public Sub SendBatches_UploadsAWaitingBatchThatTheCentralSiteInserts()
         AddWaitingBatch()
         StartCentralSite()
-        RunPass(m_strUrl)
+        RunPass(m_strUrl, New clsACIActivityLog())
 
         ' Inserted at the central site under a new ID, in the queue of its next module, with its documents and images.
         AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
@@ -166,6 +168,30 @@ Public Class SynchronizationTests
         End Try
         ' Done there, so gone here.
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1").EOF)
+    End Sub
+
+    <Fact>
+    Public Sub SendBatches_WithTheCentralSiteUnreachable_LeavesTheBatchWaiting()
+        AddWaitingBatch()
+        ' Nothing listens at this URL: the pass ends in the connection error, logged.
+        Dim oError As Exception = Record.Exception(Sub() RunPass("http://127.0.0.1:9/ACIS/", New clsACIActivityLog()))
+        Assert.Contains("ConnectFailure", oError.Message)
+
+        Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1")
+        Assert.False(oCatalog.EOF)
+        Assert.Equal(15000, oCatalog.FieldValueLong("ProcessID"))
+        Assert.Equal(2, oCatalog.FieldValueLong("State"))
+        Assert.Equal("", oCatalog.FieldValueString("LockID"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeCentralSitePassword_IsDoneAtTheCentralSite()
+        StartCentralSite()
+        ' The remote site's settings name its central site.
+        Insert(m_oRemote, "AcisRProperty", "Name", "CentralURL", "Value", m_strUrl)
+        Assert.True(RemoteSitePassword.ChangeCentralSitePassword("jdoe", "", "new"))
+        ' A user the central site does not know is refused there.
+        Assert.False(RemoteSitePassword.ChangeCentralSitePassword("nobody", "", "new"))
     End Sub
 
 End Class
