@@ -243,7 +243,8 @@ Public Class DbXmlConverter
         KfxAcHtmlDoc = 2
         KfxAcNone = 3
         kfxAcXmlDataDefTypeAcisServer = KfxAcXmlSchema
-        comCentralSiteDataDef = KfxAcXmlSchema
+        ' The data definition a remote site sends with its tracking data: a DTD (AcTracking.dtd).
+        comCentralSiteDataDef = KfxAcXmlDtd
     End Enum
 
     ' ********** Member Functions **********

@@ -21,6 +21,7 @@ Public Class SynchronizationTests
     Private ReadOnly m_oPrevious As New List(Of Object())
     Private ReadOnly m_oRemote As KdoDatabase
     Private m_oCentralSite As Process
+    Private m_oCentralSiteLog As Threading.Thread
 
     Public Sub New()
         SetSetting("ExePath", AppDomain.CurrentDomain.BaseDirectory, False)
@@ -55,6 +56,7 @@ Public Class SynchronizationTests
         If m_oCentralSite IsNot Nothing Then
             m_oCentralSite.Kill()
             m_oCentralSite.WaitForExit()
+            m_oCentralSiteLog.Join()
         End If
         m_oRemote.Close()
         m_oPrevious.Reverse()
@@ -131,6 +133,11 @@ Public Class SynchronizationTests
         m_oCentralSite = Process.Start(oStart)
         ' The service says where it listens once it does.
         Assert.Contains("listening", m_oCentralSite.StandardOutput.ReadLine())
+        ' What it says later (the errors of its actions) goes to a log beside the server folders.
+        Dim oSite As Process = m_oCentralSite
+        Dim strLog As String = Path.Combine(m_strRoot, "CentralSite.log")
+        m_oCentralSiteLog = New Threading.Thread(Sub() File.WriteAllText(strLog, oSite.StandardOutput.ReadToEnd()))
+        m_oCentralSiteLog.Start()
     End Sub
 
     ''' <summary>What the synchronization agent does for one pass (examples/ACISync).</summary>
@@ -192,6 +199,29 @@ Public Class SynchronizationTests
         Assert.True(RemoteSitePassword.ChangeCentralSitePassword("jdoe", "", "new"))
         ' A user the central site does not know is refused there.
         Assert.False(RemoteSitePassword.ChangeCentralSitePassword("nobody", "", "new"))
+    End Sub
+
+    <Fact>
+    Public Sub SendBatches_SendsTheModuleLaunchStatisticsToTheCentralSite()
+        ' A launch of Scan at station RS1 that has ended and was not sent yet.
+        Insert(m_oRemote, "StatsModuleLaunch", "ModuleLaunchID", "{5A1C3B9E-0F2D-4C7A-9E61-3D8B2F4A7C10}", "ModuleName", "Scan", "StationID", "RS1",
+               "StartDateTime", New Date(2026, 12, 14, 8, 0, 0), "EndDateTime", New Date(2026, 12, 14, 9, 0, 0))
+        StartCentralSite()
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
+        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
+        oCentral.Open()
+        Try
+            Dim oLaunch As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM StatsModuleLaunch WHERE StationID = 'RS1'")
+            Assert.Equal(1, oLaunch.RowCount)
+            Assert.Equal("Scan", oLaunch.FieldValueString("ModuleName"))
+        Finally
+            oCentral.Close()
+            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        End Try
+        ' Marked here with the transfer that sent it.
+        Assert.NotEqual("", m_oRemote.OpenRecordset("SELECT CompletedTID FROM StatsModuleLaunch WHERE ModuleLaunchID = '{5A1C3B9E-0F2D-4C7A-9E61-3D8B2F4A7C10}'").FieldValueString("CompletedTID"))
     End Sub
 
 End Class
