@@ -1,7 +1,7 @@
 ' The synchronization agent's part (the agent is not in the repository): opens the remote site's
 ' suite database and session, builds the web-transfer controller for its central site and runs
-' one pass of 047: send the waiting batches, check the status of the sent ones, send the
-' tracking data (clsACIBatches.SendBatches).
+' one pass of 047: the polling settings (clsPollingSettings), then send the waiting batches, check
+' the status of the sent ones, send the tracking data (clsACIBatches.SendBatches).
 Imports Galtarix.ACIClient
 Imports Galtarix.ACIS.Remote
 
@@ -21,8 +21,14 @@ Module Program
         Dim oSession As Galtarix.AbsDB.AbsOpsSession = oLogin.OpenOpsSession(oSite.SiteID)
         oSession.ProcessID = Galtarix.AbsDB.AbsProcessID.eProcID_Ascent
 
+        Dim strStationID As String = If(astrArgs.Length > 1, astrArgs(1), Environment.MachineName)
+        ' The polling schedule of this station (an old agent's registry values are migrated first).
+        Dim oPolling As New clsPollingSettings()
+        oPolling.Load(oDb, strStationID)
+        Console.WriteLine("Polling every " & oPolling.RSAPollingInterval & " s")
+
         Dim oController As New ACINetClientController()
-        oController.Add(New ACINetClient(astrArgs(0), If(astrArgs.Length > 1, astrArgs(1), Environment.MachineName)) With {
+        oController.Add(New ACINetClient(astrArgs(0), strStationID) With {
             .RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
 
         Dim oActivity As New clsACIActivityLog()

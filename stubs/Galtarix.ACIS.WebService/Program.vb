@@ -17,7 +17,7 @@ Module Program
     ''' ACISWebService.exe [url [server folder]]; the default URL is http://127.0.0.1:18770/ACIS/. A server
     ''' folder given (&lt;folder&gt;/Server of the setup step) is written as this user's ServerPath, with
     ''' LocalPath its sibling Local and ExePath this program's folder, as the central site's installer
-    ''' would: run it with its own registry (MONO_REGISTRY_PATH).
+    ''' would: run it with its own registry (MONO_REGISTRY_PATH for HKLM, HOME for HKCU).
     ''' </summary>
     Sub Main(ByVal astrArgs As String())
         Dim strUrl As String = If(astrArgs.Length > 0, astrArgs(0), "http://127.0.0.1:18770/ACIS/")

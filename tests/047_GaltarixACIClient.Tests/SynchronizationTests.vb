@@ -41,8 +41,8 @@ Public Class SynchronizationTests
     End Sub
 
     Private Shared Function Key(ByVal bUser As Boolean) As RegistryKey
-        Return If(bUser, Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture"),
-                  Registry.LocalMachine.CreateSubKey("Software\Galtarix Image Products\Ascent Capture\3.0"))
+        Return If(bUser, Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture"),
+                  Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Galtarix Image Products\Ascent Capture\3.0"))
     End Function
 
     Private Sub SetSetting(ByVal strName As String, ByVal strValue As String, ByVal bUser As Boolean)
@@ -128,7 +128,9 @@ Public Class SynchronizationTests
         Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ACISWebService.exe") & """ " & m_strUrl & " """ & m_strCentral & """")
         oStart.UseShellExecute = False
         oStart.RedirectStandardOutput = True
+        ' Its own registry: HKLM under MONO_REGISTRY_PATH, HKCU under HOME.
         oStart.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(m_strRoot, "CentralRegistry")
+        oStart.EnvironmentVariables("HOME") = Path.Combine(m_strRoot, "CentralHome")
         oStart.EnvironmentVariables("MONO_IOMAP") = "all"
         m_oCentralSite = Process.Start(oStart)
         ' The service says where it listens once it does.
@@ -222,6 +224,36 @@ Public Class SynchronizationTests
         End Try
         ' Marked here with the transfer that sent it.
         Assert.NotEqual("", m_oRemote.OpenRecordset("SELECT CompletedTID FROM StatsModuleLaunch WHERE ModuleLaunchID = '{5A1C3B9E-0F2D-4C7A-9E61-3D8B2F4A7C10}'").FieldValueString("CompletedTID"))
+    End Sub
+
+    <Fact>
+    Public Sub PollingSettings_MigrateTheOldRegistryValues()
+        ' A site upgraded from an agent that kept its schedule in the registry (the old ACI server's App Paths key marks it).
+        Const strOld As String = "Software\Galtarix Image Products\ACIS Remote Synchronization Agent"
+        Const strAppPath As String = "Software\Microsoft\Windows\CurrentVersion\App Paths\ACIServer"
+        Dim bHadAppPath As Boolean = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strAppPath) IsNot Nothing
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strAppPath).Close()
+        Using oKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strOld)
+            oKey.SetValue("RescheduleTime", "2026-12-14 01:00:00")
+            oKey.SetValue("RescheduleFrequency", "+48H")
+            oKey.SetValue("RetryTime", "+24H15M")
+            oKey.SetValue("CentralControl", "1")
+        End Using
+        Try
+            Dim oPolling As New clsPollingSettings()
+            oPolling.Load(m_oRemote, "ST1")
+
+            ' Kept for all stations (central control), in seconds, and gone from the registry.
+            Dim oRow As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM AcisRPolling WHERE StationID = ''")
+            Assert.False(oRow.EOF)
+            Assert.Equal(48 * 3600, oRow.FieldValueLong("RSAPollingInterval"))
+            Assert.Equal(15 * 60, oRow.FieldValueLong("RSARetryInterval"))
+            Assert.Equal(24 * 3600, oRow.FieldValueLong("RSARetryMax"))
+            Assert.Null(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strOld))
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(strOld, False)
+            If Not bHadAppPath Then Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(strAppPath, False)
+        End Try
     End Sub
 
 End Class
