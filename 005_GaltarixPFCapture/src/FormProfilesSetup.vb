@@ -618,10 +618,11 @@ Friend Class FormProfilesSetup : Inherits System.Windows.Forms.Form
     End Sub
 
     Private Sub LVUsers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LVUsers.KeyPress, LVGroups.KeyPress
-        ' UserGroupListView hands the Delete key on as a key press. LVUsers_KeyUp deletes the row,
-        ' so the key press is only marked handled, and the list does not search for an item by it.
-        If e.KeyChar = Keys.Delete.ToString Then
+        ' UserGroupListView hands the Delete key on as a key press (DEL); it deletes the row as the
+        ' Delete button does, while that button is enabled.
+        If e.KeyChar = ChrW(127) Then
             e.Handled = True
+            If cmdDelete.Enabled Then cmdDelete_Click(sender, e)
         End If
     End Sub
 

@@ -74,19 +74,26 @@ Public Class ProfileCaptureTests
     End Sub
 
     <Fact>
-    Public Sub RightsFollowTheProfileRightsTable()
+    Public Sub RightsFollowTheProfileRightsTableAndTheUsersGroups()
         Using oCapture As ProfileCapture = NewCapture()
             Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
-            Assert.True(oCapture.HasRight(TableType.ProfileTable, "1"))
-            Assert.False(oCapture.HasRight(TableType.RightsTable, "3"))
-            ' Right 1 is held by a profile, right 3 by none.
+            ' The Administrator holds the rights as installed, the administration utilities' right (003) among them.
+            Assert.True(oCapture.HasRight(TableType.ProfileTable, ProfileRight.AdminUtilityRight.ToString("d")))
+            Assert.True(oCapture.HasRight(TableType.RightsTable, "5"))
+            Assert.False(oCapture.HasRight(TableType.RightsTable, "6"))
             Assert.True(oCapture.UsersCheckOK(TableType.RightsTable, "1"))
-            Assert.False(oCapture.UsersCheckOK(TableType.RightsTable, "3"))
+            Assert.False(oCapture.UsersCheckOK(TableType.RightsTable, "6"))
             oCapture.Logout()
         End Using
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabase
+        oDb.Open()
+        oDb.Execute("INSERT INTO ProfileRights (ProfilePrimaryKey, RightID, TableType) VALUES (4, '4', 1)")
+        oDb.Close()
         Using oCapture As ProfileCapture = NewCapture()
             Assert.True(oCapture.ValidateUser(False, "jdoe", ""))
             Assert.False(oCapture.HasRight(TableType.ProfileTable, "1"))
+            ' Right 4 is given to the group Operators, of which jdoe is a member.
+            Assert.True(oCapture.HasRight(TableType.ProfileTable, "4"))
             oCapture.Logout()
         End Using
     End Sub
@@ -245,47 +252,77 @@ Public Class ProfileCaptureTests
         Assert.Contains("<!ELEMENT AscentCaptureAdministrativeCatalog", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.dtd")))
         Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.xml")))
     End Sub
+    ''' <summary>On the profiles setup: makes a list the active one, selects an item and presses Delete (its key-down message).</summary>
+    Private Shared Function PressDelete(ByVal strList As String, ByVal strItem As String, ByVal astrSeen As List(Of String)) As Func(Of Form, Boolean)
+        Return Function(oForm)
+                   If oForm.Name <> "FormProfilesSetup" Then Return False
+                   Dim oList As ListView = Find(Of ListView)(oForm, strList)
+                   astrSeen.Add(strList & ":" & String.Join(",", oList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t)))
+                   Raise(oList, "OnEnter", EventArgs.Empty)
+                   SelectItem(oList, strItem)
+                   ' Posted, so that the confirmation opens after this answer returns.
+                   oForm.BeginInvoke(New Action(Sub() oList.PreProcessMessage(Message.Create(oList.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero))))
+                   Return True
+               End Function
+    End Function
+
     <Fact>
-    Public Sub TheProfilesSetupListsTheProfilesAndDeletesAUserOnTheDeleteKey()
-        Dim astrUsers() As String = Nothing
-        Dim astrGroups() As String = Nothing
+    Public Sub ChangePasswordWarnsAboutAShortNewPassword()
+        Dim strWarning As String = Nothing
         Using oCapture As ProfileCapture = NewCapture()
-            Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
             Answer(Function(oForm)
-                       If oForm.Name <> "FormProfilesSetup" Then Return False
-                       Dim oUsers As ListView = CType(oForm.Controls.Find("LVUsers", True)(0), ListView)
-                       astrUsers = oUsers.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
-                       astrGroups = CType(oForm.Controls.Find("LVGroups", True)(0), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
-                       ' The user clicks into the users list, selects jdoe and presses Delete.
-                       Raise(oUsers, "OnEnter", EventArgs.Empty)
-                       oUsers.SelectedItems.Clear()
-                       Dim oItem As ListViewItem = oUsers.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "jdoe")
-                       oItem.Selected = True
-                       oItem.Focused = True
-                       ' Posted, so that the confirmation opens after this answer returns.
-                       oForm.BeginInvoke(New Action(Sub() Raise(oUsers, "OnKeyUp", New KeyEventArgs(Keys.Delete))))
+                       If oForm.Name <> "FormLogin" Then Return False
+                       oForm.Controls.Find("txtUserID", True)(0).Text = "jdoe"
+                       PostClick(oForm, "cmdChangePwd")
                        Return True
                    End Function,
                    Function(oForm)
-                       ' The code asks before it deletes.
-                       If oForm.Name = "FormProfilesSetup" Then Return False
-                       CType(oForm.Controls.Cast(Of Control)().First(Function(c) c.Text.Replace("&", "") = "Yes"), Button).PerformClick()
+                       If oForm.Name <> "FormChangePsw" Then Return False
+                       Find(Of TextBox)(oForm, "txtNewPwd").Text = "abc"
+                       Find(Of TextBox)(oForm, "txtConfirmPwd").Text = "abc"
+                       PostClick(oForm, "cmdOK")
                        Return True
                    End Function,
                    Function(oForm)
-                       If oForm.Name <> "FormProfilesSetup" Then Return False
+                       If oForm.Name = "FormChangePsw" Then Return False
+                       ' The message box's text, as Mono's message box form keeps it.
+                       strWarning = CStr(oForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm))
                        oForm.Close()
                        Return True
-                   End Function)
+                   End Function,
+                   LogIn("jdoe"))
+            Assert.True(oCapture.ValidateUser(bShowUI:=True))
+            oCapture.Logout()
+        End Using
+        Assert.Equal("The new password must be at least four characters long.", strWarning)
+    End Sub
+
+    <Fact>
+    Public Sub TheProfilesSetupDeletesTheSelectedUserAndGroupOnTheDeleteKey()
+        Dim astrSeen As New List(Of String)
+        Dim nAsked As Integer = 0
+        Dim Confirm = Function(oForm As Form)
+                          ' The code asks before it deletes, once for each key press.
+                          If oForm.Name = "FormProfilesSetup" Then Return False
+                          nAsked += 1
+                          CType(oForm.Controls.Cast(Of Control)().First(Function(c) c.Text.Replace("&", "") = "Yes"), Button).PerformClick()
+                          Return True
+                      End Function
+        Using oCapture As ProfileCapture = NewCapture()
+            Assert.True(oCapture.ValidateUser(False, "Administrator", ""))
+            ' The built-in Administrator's Delete button is disabled: its key press deletes nothing and asks nothing.
+            Answer(PressDelete("LVUsers", "Administrator", astrSeen),
+                   PressDelete("LVUsers", "jdoe", astrSeen), Confirm,
+                   PressDelete("LVGroups", "Operators", astrSeen), Confirm,
+                   AddressOf CloseSetup)
             oCapture.ShowUserProfilesSetup()
             oCapture.Logout()
         End Using
-        Assert.Equal(New String() {"Administrator", "jdoe"}, astrUsers.OrderBy(Function(u) u).ToArray())
-        Assert.Equal(New String() {"Everyone", "Operators"}, astrGroups.OrderBy(Function(g) g).ToArray())
-        Using oData As New Galtarix.PrivateProfileData.ProfileData()
-            oData.InitProfileData()
-            oData.InitUserProfilesSetup()
+        Assert.Equal(New String() {"LVUsers:Administrator,jdoe", "LVUsers:Administrator,jdoe", "LVGroups:Everyone,Operators"}, astrSeen.ToArray())
+        Assert.Equal(2, nAsked)
+        Using oData As Galtarix.PrivateProfileData.ProfileData = NewProfileData()
             Assert.Equal(New String() {"Administrator"}, oData.GetUsersColl().Values.Select(Function(u) u.UserID).ToArray())
+            Assert.Equal(New String() {"Everyone"}, oData.GetGroupsColl().Values.Select(Function(g) g.Name).ToArray())
         End Using
     End Sub
 

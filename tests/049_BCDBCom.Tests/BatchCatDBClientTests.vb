@@ -41,12 +41,13 @@ Public Class BatchCatDBClientTests
         Dim oAdmin As IUserRow = m_oClient.GetUserByID("Administrator")
         Assert.Equal(1, oAdmin.ProfilePrimaryKey)
         Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "1"))
+        Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "3"))
+        m_oClient.RemoveProfileRight(1, 1, "3")
+        Assert.False(m_oClient.DoesProfileHaveRight(1, 1, "3"))
         Assert.True(m_oClient.UsersCheck(1, "3"))
         m_oClient.AddProfileRight(1, 1, "3")
         Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "3"))
         Assert.False(m_oClient.UsersCheck(1, "3"))
-        m_oClient.RemoveProfileRight(1, 1, "3")
-        Assert.False(m_oClient.DoesProfileHaveRight(1, 1, "3"))
     End Sub
 
     <Fact>
