@@ -2,10 +2,12 @@ using System;
 using System.IO;
 using System.Linq;
 using System.ServiceModel;
+using System.Windows.Forms;
 using System.Xml.Linq;
 using Galtarix.Connector.TotalAgility.Configuration;
 using Galtarix.Connector.TotalAgility.Runtime;
 using Galtarix.ReleaseLib;
+using Galtarix.TAPCommon.TAPControls;
 using Galtarix.TotalAgility.SdkServices;
 using Xunit;
 
@@ -89,6 +91,142 @@ public class ConnectorTests : IDisposable
         Assert.Equal("INV-1002", (string)document.Elements("Field").Single(f => (string)f.Attribute("Id") == "F101"));
         Assert.Equal("page 2", File.ReadAllText(Path.Combine(_dir, "Store", "Documents", (string)document.Attribute("File"))));
         Assert.Equal(2, jobs.Count);
+    }
+
+    /// <summary>
+    /// Runs the setup dialog as the Administration module does. Each answer gets the top form and says whether it is
+    /// done; a form that no answer expects is closed after 20 seconds, so that a hanging dialog fails the test.
+    /// </summary>
+    private void RunSetup(params Func<Form, bool>[] answers)
+    {
+        var next = 0;
+        var deadline = DateTime.Now.AddSeconds(20);
+        var timer = new Timer { Interval = 300 };
+        timer.Tick += (s, e) =>
+        {
+            var form = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible);
+            if (form == null) return;
+            if (next < answers.Length && answers[next](form)) next++;
+            if (DateTime.Now > deadline) form.Close();
+        };
+        timer.Start();
+        var script = new SetupScript { SetupData = new ReleaseSetupData(new BatchClassFile(BatchClassPath), "Invoice", "TA Export") };
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, script.OpenScript());
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, script.RunUI());
+        script.CloseScript();
+        timer.Stop();
+        Assert.True(DateTime.Now < deadline, "The setup dialog hung.");
+        Assert.Equal(answers.Length, next);
+    }
+
+    private static T Find<T>(Control parent, string name) where T : Control
+    {
+        return (T)parent.Controls.Find(name, true).Single();
+    }
+
+    /// <summary>Clicks the button after the answer returns, so that a dialog it opens runs on its own.</summary>
+    private static void PostClick(Form form, string button)
+    {
+        form.BeginInvoke(new Action(() => Find<Button>(form, button).PerformClick()));
+    }
+
+    /// <summary>Picks an index field from the link menu of the row of that destination.</summary>
+    private static void Map(Form form, string links, string destination, string field)
+    {
+        var row = Find<TAPLinks>(form, links).Rows.Single(r => r.Destination.ID == destination);
+        var menu = (TAPLinksContextMenu)row.GetType().GetProperty("linkContextMenu", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(row);
+        menu.LoadFullMenu();
+        menu.Items.OfType<ToolStripMenuItem>().SelectMany(i => i.DropDownItems.OfType<ToolStripMenuItem>()).First(i => i.Name == field).PerformClick();
+    }
+
+    [Fact]
+    public void Setup_SavesACustomImageFolderAndTwoMappedFields_WhichTheReleaseUses()
+    {
+        // The example's vendor links are taken out; the user maps them again.
+        var file = XElement.Load(BatchClassPath);
+        file.Descendants("Link").Where(l => ((string)l.Attribute("Destination")).EndsWith("F102") || (string)l.Attribute("Destination") == "V102").Remove();
+        file.Save(BatchClassPath);
+        var images = Path.Combine(_dir, "Images");
+        var hosts = Program.Start(Url, Path.Combine(_dir, "Store"));
+        try
+        {
+            RunSetup(form =>
+            {
+                if (form.Name != "ConfigDialog") return false;
+                // Leaving the server tab logs on; the user maps the vendor on the document and process tabs.
+                var tabs = Find<TabControl>(form, "tabControlPages");
+                tabs.SelectedIndex = 3;
+                Map(form, "tapLinksDocumentFields", "F102", "Vendor");
+                tabs.SelectedIndex = 2;
+                Map(form, "tapLinksProcessVariables", "V102", "Vendor");
+                tabs.SelectedIndex = 1;
+                Find<CheckBox>(form, "checkBoxSaveImages").Checked = true;
+                Find<TextBox>(form, "textBoxRootFolder").Text = images;
+                PostClick(form, "buttonRootFolderBrowse");
+                return true;
+            }, form =>
+            {
+                if (form.Name != "CustomFolderDialog") return false;
+                // Add Folder opens the menu of capture values; the user picks the index field Vendor.
+                Find<Button>(form, "buttonAddFolder").PerformClick();
+                var menu = (ContextMenuStrip)form.GetType().GetField("_exportValuesMenu", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(form);
+                menu.Items.OfType<ToolStripMenuItem>().SelectMany(i => i.DropDownItems.OfType<ToolStripItem>()).First(i => (string)i.Tag == "Vendor").PerformClick();
+                menu.Close();
+                PostClick(form, "buttonOK");
+                return true;
+            }, form =>
+            {
+                if (form.Name != "ConfigDialog" || Find<TextBox>(form, "textBoxRootFolder").Text == images) return false;
+                PostClick(form, "buttonOK");
+                return true;
+            }, form =>
+            {
+                // No process variable is mapped from the repository document ID: the user goes on.
+                if (form.Name == "ConfigDialog") return false;
+                form.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
+                return true;
+            });
+
+            var setup = Setup;
+            Assert.Equal("True", (string)setup.Elements("CustomProperty").Single(p => (string)p.Attribute("Name") == "ExportImagesToFolder").Attribute("Value"));
+            Assert.Equal(new[] { "Vendor", "Vendor" }, setup.Elements("Link").Where(l => (string)l.Attribute("Destination") == "V102" ||
+                ((string)l.Attribute("Destination")).EndsWith("F102")).Select(l => (string)l.Attribute("Source")));
+            Assert.All(Release(new BatchClassFile(BatchClassPath)), r => Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, r));
+        }
+        finally
+        {
+            foreach (var host in hosts) host.Close();
+        }
+        // The images go to a folder per vendor under the chosen folder; job and document hold the vendor.
+        Assert.Equal(new[] { "Acme", "Globex" }, Directory.GetDirectories(images).Select(Path.GetFileName).OrderBy(n => n));
+        var jobs = Directory.GetFiles(Path.Combine(_dir, "Store", "Jobs"), "*.xml").Select(XElement.Load).ToList();
+        var job = jobs.Single(j => (string)j.Attribute("CaseReference") == "INV-1002");
+        Assert.Equal("Globex", (string)job.Elements("Variable").Single(v => (string)v.Attribute("Id") == "V102"));
+        var document = XElement.Load(Path.Combine(_dir, "Store", "Documents", (string)job.Elements("Variable").Single(v => (string)v.Attribute("Id") == "V104") + ".xml"));
+        Assert.Equal("Globex", (string)document.Elements("Field").Single(f => (string)f.Attribute("Id") == "F102"));
+    }
+
+    [Fact]
+    public void Setup_FiveOKsInARow_AreEachAnsweredAndClose()
+    {
+        var hosts = Program.Start(Url, Path.Combine(_dir, "Store"));
+        try
+        {
+            // OK logs on and reads the server's categories, processes and groups before it saves.
+            for (var i = 0; i < 5; i++)
+            {
+                RunSetup(form =>
+                {
+                    if (form.Name != "ConfigDialog") return false;
+                    PostClick(form, "buttonOK");
+                    return true;
+                });
+            }
+        }
+        finally
+        {
+            foreach (var host in hosts) host.Close();
+        }
     }
 
     [Fact]

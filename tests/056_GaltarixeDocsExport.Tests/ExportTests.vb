@@ -3,7 +3,9 @@ Imports System.Data.Odbc
 Imports System.IO
 Imports System.Xml.Linq
 Imports Galtarix.eDocs.Export
+Imports System.Windows.Forms
 Imports Galtarix.ReleaseLib
+Imports Galtarix.TAPCommon.TAPControls
 Imports Xunit
 
 ''' <summary>
@@ -117,6 +119,60 @@ Public Class ExportTests
         Assert.Equal(KfxReturnValue.KFX_REL_ERROR, oScript.ReleaseDoc())
         Assert.Contains(oBatchFile.Messages, Function(m) m.Contains("Required field Document Name has no value"))
         Assert.Empty(Rows("SELECT DOCNUMBER FROM PROFILE WHERE ITEM_TYPE = 'D'"))
+    End Sub
+
+
+    ''' <summary>
+    ''' Runs the setup as the Administration module does: logs in as ALICE, sets Author on the document tab to BOB and
+    ''' saves with OK (Mono raises FormClosing before OK's Click, so the form asks whether to save: Yes).
+    ''' </summary>
+    Private Sub SetupAuthor()
+        Dim oFile As New BatchClassFile(BatchClassPath)
+        Dim oScript As New KfxReleaseSetupScript()
+        oScript.SetupData = New ReleaseSetupData(oFile, "Invoice", "Galtarix.eDocs.Export.Setup.8")
+        Dim astrSeen As New List(Of String)
+        Dim dtDeadline As Date = Date.Now.AddSeconds(30)
+        Dim oTimer As New Timer() With {.Interval = 500}
+        AddHandler oTimer.Tick, Sub()
+                                    Dim oForm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                                    If oForm Is Nothing Then Return
+                                    If Date.Now > dtDeadline Then oForm.Close() : Return
+                                    If astrSeen.Count > 5 Then Return
+                                    astrSeen.Add(oForm.Name)
+                                    If oForm.Name = "LoginForm" Then
+                                        oForm.Controls.Find("txtPassword", True)(0).Text = "alice-pw"
+                                        Click(oForm, oForm.Controls.Find("btnOK", True)(0))
+                                    ElseIf oForm.Name = "SetupForm" Then
+                                        Dim oRow As TAPLinksRow = CType(oForm.Controls.Find("tplDocument", True)(0), TAPLinks).Rows.Single(Function(r) r.Destination.DisplayName = "Author")
+                                        oRow.Source = New Source("BOB", KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
+                                        Click(oForm, oForm.Controls.Find("btnOK", True)(0))
+                                    Else
+                                        Click(oForm, oForm.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes"))
+                                    End If
+                                End Sub
+        oTimer.Start()
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, oScript.RunUI())
+        oTimer.Stop()
+        Assert.Equal({"LoginForm", "SetupForm"}, astrSeen.Take(2).ToArray())
+    End Sub
+
+    ''' <summary>Clicks the button after the answer returns, so that a dialog it opens runs on its own.</summary>
+    Private Shared Sub Click(ByVal oForm As Form, ByVal oButton As Control)
+        oForm.BeginInvoke(New Action(Sub() CType(oButton, Button).PerformClick()))
+    End Sub
+
+    <Fact>
+    Public Sub ASetupThatChangesAuthorKeepsTheOtherLinksAndTheReleaseFilesTheIndexValues()
+        SetupAuthor()
+        Dim oSetup As XElement = XDocument.Load(BatchClassPath).Descendants("ReleaseSetup").Single()
+        Assert.Equal({"{@Invoice Number}", "BOB", "{@Invoice Number}", "{@Vendor}", "", "{@Vendor}", "{$Region}"},
+                     oSetup.Elements("Link").Where(Function(l) l.Attribute("Destination").Value.Contains("AttributeDestination")).Select(Function(l) l.Attribute("Source").Value).ToArray())
+
+        Assert.Equal({KfxReturnValue.KFX_REL_SUCCESS, KfxReturnValue.KFX_REL_SUCCESS}, ReleaseBatch())
+        ' The documents have the changed author and their own index values, in a folder per vendor.
+        Assert.Equal({"2|Acme|F|ALICE", "3|INV-1001|D|BOB", "4|Globex|F|ALICE", "5|INV-1002|D|BOB"}, Rows("SELECT DOCNUMBER, DOCNAME, ITEM_TYPE, AUTHOR FROM PROFILE WHERE DOCNUMBER > 1 ORDER BY 1"))
+        Assert.Equal({"2|REGION|North", "3|INVOICE_NO|INV-1001", "3|VENDOR|Acme"},
+                     Rows("SELECT DOCNUMBER, NAME, VALUE FROM PROFILE_DATA WHERE DOCNUMBER IN (2, 3) ORDER BY 1, 2"))
     End Sub
 
     <Fact>

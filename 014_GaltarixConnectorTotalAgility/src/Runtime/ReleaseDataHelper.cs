@@ -34,15 +34,15 @@ namespace Galtarix.Connector.TotalAgility.Runtime
         private const string FileFolderNameInvalidCharacters = @"[*|\\/:?<>""]"; //Illegal Windows File \ / : * ? " < > |
         private const string FileNameInvalidChars = "/\\:*?\"<>|";
         /// <summary>
-        /// The folder check lets '\' and ':' through so a full path such as a drive and subfolders
-        /// passes, while the file-name check rejects both.
+        /// The folder check lets '\' and ':' (and this machine's directory separator) through so a
+        /// full path such as a drive and subfolders passes, while the file-name check rejects both.
         /// </summary>
         private const string FolderNameInvalidChars = "/*?\"<>|";
         
         public static bool IsIllegalFileFolderName(string path, bool isFolder)
         {
             // Returns true when any forbidden character is present; a null path throws.
-            return !(path.IndexOfAny(isFolder ? FolderNameInvalidChars.ToCharArray() : FileNameInvalidChars.ToCharArray()) == -1);
+            return !(path.IndexOfAny(isFolder ? FolderNameInvalidChars.Replace(Path.DirectorySeparatorChar.ToString(), string.Empty).ToCharArray() : FileNameInvalidChars.ToCharArray()) == -1);
         }
 
         public static string GetFieldTemplate(KfxLinkSourceType type)

@@ -97,6 +97,10 @@ namespace Galtarix.Connector.TotalAgility.Runtime
          {
             // Must run before the dialog's controls are created for visual styles to take effect.
             Application.EnableVisualStyles();
+            // Under Mono a service call made on the dialog's thread can wait for its reply for good
+            // when the WinForms synchronization context flows into the call's completion, so the
+            // dialog runs without one.
+            WindowsFormsSynchronizationContext.AutoInstall = false;
             ConfigDialog configDlg = CreateConfigDialog();
             // Modal: blocks until the dialog closes, and Success is returned whatever the dialog
             // result.

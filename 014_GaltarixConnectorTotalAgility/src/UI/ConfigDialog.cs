@@ -254,15 +254,15 @@ namespace Galtarix.Connector.TotalAgility.UI
 		/// </param>
 		protected virtual void OnButtonOkClick(object sender, EventArgs e)
 		{
-			// buttonOK carries DialogResult.OK, so the form closes after this handler unless
-			// DialogResult is reset.
+			// The form closes with OK only after the data is applied: Mono raises the close events
+			// (and so the log-off) as soon as DialogResult is set, so buttonOK carries none.
 			this.ApplyConfigData();
 
-			if (!this._allowToCloseDialog)
+			if (this._allowToCloseDialog)
 			{				
-				// Keeps the dialog open after a validation error, a failed logon or a warning
-				// answered with Cancel. Anything already saved by ApplyConfigData stays saved.
-				this.DialogResult = DialogResult.None;
+				// A validation error, a failed logon or a warning answered with Cancel keeps the
+				// dialog open. Anything already saved by ApplyConfigData stays saved.
+				this.DialogResult = DialogResult.OK;
 			}
 		}
 
@@ -1270,9 +1270,11 @@ namespace Galtarix.Connector.TotalAgility.UI
             var folderNames = folderPath.Split(Path.DirectorySeparatorChar);
             var storageFolderValues = new List<ExportValue>();
 
-            // The double-backslash prefix is restored only on the first kept segment, so
-            // "\\srv\share" is rebuilt as "\\srv\share" and not as "srv\share".
-            var isLocalPath = folderPath.StartsWith(DoubleSlash);
+            // The double-backslash prefix, or the separator of a path rooted on this machine
+            // ("/srv/export"), is restored only on the first kept segment, so "\\srv\share" is
+            // rebuilt as "\\srv\share" and not as "srv\share".
+            var prefix = folderPath.StartsWith(DoubleSlash) ? DoubleSlash :
+                folderPath.StartsWith(Path.DirectorySeparatorChar.ToString()) ? Path.DirectorySeparatorChar.ToString() : string.Empty;
             // Leading plain-text segments collapse into a single value. "C:\Export\Out" is stored
             // as the one value "C:\Export\Out". Once a value that is not a plain string is added,
             // the list holds more than one entry, and every later segment stays separate, one per
@@ -1285,7 +1287,7 @@ namespace Galtarix.Connector.TotalAgility.UI
                     continue;
                 }
 
-                var folderValue = new ExportValue((isLocalPath ? DoubleSlash : string.Empty) + originalFolderName);
+                var folderValue = new ExportValue(prefix + originalFolderName);
 
                 // A string segment is merged into the list's only entry when that entry is also a
                 // string. The merged value is joined from the display text of both with the
@@ -1298,10 +1300,10 @@ namespace Galtarix.Connector.TotalAgility.UI
                 }
 
                 // The list is empty here only before the first value is added or right after a
-                // merge, so the prefix flag is already false for every segment after the first.
+                // merge, so the prefix is already empty for every segment after the first.
                 if (string.IsNullOrEmpty(originalFolderName) || storageFolderValues.Count == 0)
                 {
-                    isLocalPath = false;
+                    prefix = string.Empty;
                 }
 
                 storageFolderValues.Add(folderValue);
@@ -2048,7 +2050,6 @@ namespace Galtarix.Connector.TotalAgility.UI
             // buttonOK
             // 
             resources.ApplyResources(this.buttonOK, "buttonOK");
-            this.buttonOK.DialogResult = DialogResult.OK;
             this.buttonOK.Name = "buttonOK";
             this.buttonOK.UseVisualStyleBackColor = true;
             this.buttonOK.Click += new EventHandler(this.OnButtonOkClick);
