@@ -12,6 +12,8 @@ Public Class KdoCommandClass
     Private m_strCommand As String = ""
     Private m_eType As CommandType = CommandType.Text
     Private ReadOnly m_oParameters As New List(Of KdoParameterClass)
+    ' The values that the columns of a procedure's SELECT give the statements after it.
+    Private ReadOnly m_oValues As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
     Public Property Database As KdoDatabase Implements IKdoCommand.Database
         Get
@@ -75,22 +77,35 @@ Public Class KdoCommandClass
         If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure AndAlso KfxSchemaClass.Default.Procedure(m_strCommand) Is Nothing Then Return New List(Of String)(New String() {m_strCommand})
         Dim oProcedure As KfxProcedureClass = DirectCast(KfxSchemaClass.Default.Procedure(m_strCommand), KfxProcedureClass)
         If oProcedure Is Nothing Then Throw New ArgumentException("The schema has no procedure " & m_strCommand & ".")
-        Return oProcedure.Statements
+        Return If(m_oDatabase.BatchID <> 0 AndAlso oProcedure.BatchStatements.Count > 0, oProcedure.BatchStatements, oProcedure.Statements)
     End Function
 
-    ''' <summary>@Name in a statement becomes the value of the parameter Name, as a SQL literal.</summary>
+    ''' <summary>
+    ''' @Name in a statement becomes the value of the parameter Name, or else of the column Name of
+    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it.
+    ''' </summary>
     Private Function Bind(ByVal strStatement As String) As String
-        Return Regex.Replace(strStatement, "@(\w+)",
+        Return Regex.Replace(strStatement, "@(\w+)(?:\s*\+\s*(\d+))?",
             Function(m As Match)
+                Dim oValue As Object = Nothing
                 Dim oParameter As KdoParameterClass = m_oParameters.Find(Function(p) String.Compare(p.Name, m.Groups(1).Value, True) = 0)
-                If oParameter Is Nothing Then Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
-                Return KdoEngine.FormatLiteral(m_oDatabase.Connection, oParameter.Value)
+                If oParameter IsNot Nothing Then
+                    oValue = oParameter.Value
+                ElseIf String.Compare(m.Groups(1).Value, "BatchID", True) = 0 AndAlso m_oDatabase.BatchID <> 0 Then
+                    ' @BatchID without a parameter of that name is the batch of a batch database.
+                    oValue = m_oDatabase.BatchID
+                ElseIf Not m_oValues.TryGetValue(m.Groups(1).Value, oValue) Then
+                    Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
+                End If
+                If m.Groups(2).Success Then oValue = CInt(oValue) + CInt(m.Groups(2).Value)
+                Return KdoEngine.FormatLiteral(m_oDatabase.Connection, oValue)
             End Function)
     End Function
 
     ''' <summary>
     ''' Runs the statements in order. A SELECT fills the output parameters named like its columns
-    ''' from its first row; its rows are the result of the command.
+    ''' from its first row (and the values of those names for the later statements); its rows are
+    ''' the result of the command.
     ''' </summary>
     Private Function Run() As KdoRecordsetClass
         Dim oResult As KdoRecordsetClass = Nothing
@@ -99,13 +114,16 @@ Public Class KdoCommandClass
             If strSQL.TrimStart().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then
                 oResult = New KdoRecordsetClass(m_oDatabase, m_oDatabase.Connection.GetDataReader(strSQL), KdoRecordsetClass.TableOf(strSQL), strSQL)
                 ' The engine hands out the rows of a named procedure indexed on the table's indexed parent key.
-                If m_eType = CommandType.NamedProcedure Then oResult.IndexBySchema()
+                If KfxSchemaClass.Default.Procedure(m_strCommand) IsNot Nothing Then oResult.IndexBySchema()
                 For Each oParameter As KdoParameterClass In m_oParameters
                     If oParameter.Direction <> ParameterType.Input AndAlso Not oResult.EOF Then
                         For nField As Integer = 0 To oResult.FieldCount - 1
                             If String.Compare(oResult.FieldName(nField), oParameter.Name, True) = 0 Then oParameter.Value = oResult.FieldValue(nField)
                         Next
                     End If
+                Next
+                For nField As Integer = 0 To oResult.FieldCount - 1
+                    m_oValues(oResult.FieldName(nField)) = If(oResult.EOF, DBNull.Value, oResult.FieldValue(nField))
                 Next
             Else
                 m_oDatabase.Execute(strSQL, False)

@@ -183,6 +183,9 @@ Public Class KdoRecordsetClass
         Set(ByVal value As Object)
             ' Setting a field of the current row starts its edit, as the engine's recordset does.
             If m_eMode = EditMode.None Then Edit()
+            ' An empty string in a field of another type is no value.
+            Dim oField As KfxField = If(SchemaTable Is Nothing, Nothing, SchemaTable.Field(m_oColumns(ColumnIndex(varField))))
+            If "".Equals(value) AndAlso oField IsNot Nothing AndAlso oField.DataType <> KfxDataType.kdtString Then value = Nothing
             m_oBuffer(ColumnIndex(varField)) = If(value, DBNull.Value)
         End Set
     End Property
@@ -239,6 +242,12 @@ Public Class KdoRecordsetClass
             If Not IsDBNull(oReader.GetFieldValue(0)) Then nMax = Math.Max(nMax, CInt(oReader.GetFieldValue(0)))
             oReader.MoveNextRow()
         End While
+        ' A batch takes the catalog's next batch ID, which 049's procedures and the support IDs also take and set.
+        If String.Equals(m_strTable, "BatchCatalog", StringComparison.OrdinalIgnoreCase) Then
+            Dim oNext As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT NextExternalBatchID FROM KGlobal")
+            If Not oNext.IsEOF() Then nMax = Math.Max(nMax, CInt(oNext.GetFieldValue(0)) - 1)
+            m_oDatabase.Connection.Execute("UPDATE KGlobal SET NextExternalBatchID = " & (nMax + 2), False)
+        End If
         Return nMax + 1
     End Function
 

@@ -20,6 +20,7 @@ public class AdminDialogsTests : IDisposable
     readonly string m_strServerPath = AscentInfo.GetRegistrySetting("ServerPath", true);
     readonly string m_strLocalPath = AscentInfo.GetRegistrySetting("LocalPath", true);
     readonly List<string> m_oMessages = new List<string>();
+    readonly bool m_bHadDialogs = Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU + @"\Galtarix Capture Administration") != null;
 
     public AdminDialogsTests()
     {
@@ -28,8 +29,13 @@ public class AdminDialogsTests : IDisposable
 
     public void Dispose()
     {
-        AscentInfo.SetRegistrySetting("ServerPath", m_strServerPath, true);
-        AscentInfo.SetRegistrySetting("LocalPath", m_strLocalPath, true);
+        using (RegistryKey k = Registry.CurrentUser.CreateSubKey(AscentInfo.AscentHKCU))
+        {
+            // A value that was absent goes again, and so do the dialogs' remembered ticks.
+            if (m_strServerPath == "") k.DeleteValue("ServerPath", false); else k.SetValue("ServerPath", m_strServerPath);
+            if (m_strLocalPath == "") k.DeleteValue("LocalPath", false); else k.SetValue("LocalPath", m_strLocalPath);
+            if (!m_bHadDialogs) k.DeleteSubKeyTree("Galtarix Capture Administration", false);
+        }
         if (Directory.Exists(m_strRoot))
             Directory.Delete(m_strRoot, true);
     }
@@ -136,6 +142,50 @@ public class AdminDialogsTests : IDisposable
         Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
         // The licence server refuses the profile update after the import; the user is told.
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
+    }
+
+    /// <summary>The export dialog keeps its ticks per user (DialogPersist); without them it shows its defaults.</summary>
+    static void ForgetExportDialogTicks()
+    {
+        using (RegistryKey oKey = Registry.CurrentUser.OpenSubKey(@"Software\Galtarix Image Products\Ascent Capture", true))
+            if (oKey != null)
+                foreach (string strApp in oKey.GetSubKeyNames().Where(s => s.EndsWith(" Administration", StringComparison.OrdinalIgnoreCase)))
+                    oKey.DeleteSubKeyTree(strApp + @"\BatchExportDialog", false);
+    }
+
+    [Fact]
+    public void BatchClasses_ExportedWithTheDefaultTicks_WriteTheCabWithTheProfiles()
+    {
+        ForgetExportDialogTicks();
+        KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
+        AddBatchClass(oDb, "Invoices");
+        oDb.Close();
+        string strCab = Path.Combine(m_strRoot, "Classes.cab");
+        IAdminDialogCom oCom = new AdminDialogCom();
+
+        int nResult, nCount;
+        int[] nIDs;
+        string[] strNames;
+        bool bSiteProfiles = false, bUserProfiles = false;
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            bSiteProfiles = Find<CheckBox>(oDialog, "chkExportKCNSProfiles").Checked;
+            bUserProfiles = Find<CheckBox>(oDialog, "chkExportUserProfiles").Checked;
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<TextBox>(oDialog, "txtSaveAs").Text = strCab;
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            nResult = oCom.ShowBatchExportDialog(new AbsAdminSession(), out nIDs, out strNames, out nCount);
+        Assert.True(bSiteProfiles && bUserProfiles);
+        Assert.Equal((int)DialogResult.OK, nResult);
+        oCom.CloseExportDialog(false, out string[] strUsers, out string[] strGroups, out string strCabName);
+        ForgetExportDialogTicks();
+        Assert.True(File.Exists(strCab), string.Join(" | ", m_oMessages));
+        // The cabinet is stored uncompressed: the profile files and their rows are in it as written.
+        string strContent = File.ReadAllText(strCab, System.Text.Encoding.GetEncoding("iso-8859-1"));
+        Assert.Contains("KCNSProfiles.xml", strContent);
+        Assert.Contains("<SiteProfile Name=\"Default\"", strContent);
+        Assert.Contains("<Profile Name=\"Administrator\"", strContent);
     }
 
     [Fact]
