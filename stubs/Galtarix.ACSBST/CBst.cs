@@ -1,5 +1,8 @@
-// Stand-in for the native security boost COM object: reports the interactive user of this machine.
+// Stand-in for the native security boost COM object: reports the interactive user of this machine and keeps the boost account in the registry.
 using System;
+using System.Security.Cryptography;
+using System.Text;
+using Microsoft.Win32;
 
 namespace Galtarix.ACSBST
 {
@@ -44,34 +47,44 @@ namespace Galtarix.ACSBST
             return m_bBoosted;
         }
 
-        // The security boost account of this machine: kept for the process, as no Windows account can be used here.
-        static bool sm_bBoostEnabled;
-        static string sm_strUserInfo = "";
-        static string sm_strPassword = "";
+        // The security boost account of this machine, kept in the registry as the native library keeps it
+        // (the password protected for this machine), so that every program of the suite reads it back.
+        const string BoostKey = @"Software\Galtarix Image Products\Ascent Capture\3.0\Security Boost";
+
+        static object Read(string strName, object oDefault)
+        {
+            using (RegistryKey oKey = Registry.LocalMachine.OpenSubKey(BoostKey))
+                return oKey == null ? oDefault : oKey.GetValue(strName, oDefault);
+        }
 
         public bool IsBoostEnabled()
         {
-            return sm_bBoostEnabled;
+            return Convert.ToInt32(Read("Enabled", 0)) != 0;
         }
 
         /// <summary>Sets whether boost is on and the account (DOMAIN\user) and password it runs as.</summary>
         public void Update(bool bEnable, string strUserInfo, string strPassword)
         {
-            sm_bBoostEnabled = bEnable;
-            sm_strUserInfo = strUserInfo ?? "";
-            sm_strPassword = strPassword ?? "";
+            byte[] aPassword = ProtectedData.Protect(Encoding.UTF8.GetBytes(strPassword ?? ""), null, DataProtectionScope.LocalMachine);
+            using (RegistryKey oKey = Registry.LocalMachine.CreateSubKey(BoostKey))
+            {
+                oKey.SetValue("Enabled", bEnable ? 1 : 0);
+                oKey.SetValue("UserInfo", strUserInfo ?? "");
+                oKey.SetValue("Password", aPassword);
+            }
         }
 
         /// <summary>The password of the boost account.</summary>
         public string GBWUP()
         {
-            return sm_strPassword;
+            byte[] aPassword = Read("Password", null) as byte[];
+            return aPassword == null ? "" : Encoding.UTF8.GetString(ProtectedData.Unprotect(aPassword, null, DataProtectionScope.LocalMachine));
         }
 
         /// <summary>The boost account, DOMAIN\user.</summary>
         public string GBWUI()
         {
-            return sm_strUserInfo;
+            return (string)Read("UserInfo", "");
         }
     }
 

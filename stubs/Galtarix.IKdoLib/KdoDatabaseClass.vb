@@ -431,7 +431,7 @@ Public Class KdoDatabaseClass
     End Function
 
     Public Sub Compact() Implements IKdoDatabase.Compact
-        Throw KdoEngine.NotInStandIn("Compact")
+        KdoEngine.Rewrite(m_strFile, False)
     End Sub
 
     Public Sub CreateAcisBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateAcisBatch
@@ -579,7 +579,7 @@ Public Class KdoDatabaseClass
     End Sub
 
     Public Sub Repair() Implements IKdoDatabase.Repair
-        Throw KdoEngine.NotInStandIn("Repair")
+        KdoEngine.Rewrite(m_strFile, True)
     End Sub
 
     Public Sub RepairACSystem() Implements IKdoDatabase.RepairACSystem

@@ -119,6 +119,31 @@ Friend NotInheritable Class KdoEngine
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' Compact writes the database file anew from the rows it holds, with the changes of this process; repair
+    ''' also checks it against the schema data file and adds the tables and columns that it lacks.
+    ''' </summary>
+    Friend Shared Sub Rewrite(ByVal strFile As String, ByVal bRepair As Boolean)
+        SyncLock sm_oFiles
+            Dim oFile As OpenFile = Nothing
+            If sm_oFiles.TryGetValue(strFile, oFile) Then oFile.Connection.Close()
+            Using oDataSet As New DataSet()
+                oDataSet.ReadXml(strFile, XmlReadMode.ReadSchema)
+                If bRepair Then
+                    Using oSchema As DataSet = KfxSchemaClass.Default.CreateDataSet()
+                        oDataSet.Merge(oSchema.Clone(), False, MissingSchemaAction.Add)
+                    End Using
+                End If
+                oDataSet.AcceptChanges()
+                oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema)
+            End Using
+            If oFile IsNot Nothing Then
+                oFile.Connection.Dispose()
+                oFile.Connection = New XmlConnection(strFile, Nothing)
+            End If
+        End SyncLock
+    End Sub
+
     ''' <summary>The system database of the installation: Database\ACSystem.xml in the server folder.</summary>
     Friend Shared ReadOnly Property SystemDatabaseFile As String
         Get

@@ -84,6 +84,15 @@ Public Class CommandLineTests
         Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(ServerPath, "BatchDb", "Catalog", "BatchCat.xml")))
     End Sub
 
+    <Fact>
+    Public Sub SecurityBoostAccountIsKeptForTheNextStart()
+        Assert.Contains("Status=0", RunDBUtil("-sb -SecurityBoostUserName:scan -SecurityBoostDomain:CORP -SecurityBoostPassword:pw1"))
+        ' Kept in the machine's registry, where the next start of any program reads it back.
+        Dim strValues As String = File.ReadAllText(Path.Combine(m_strRoot, "registry", "LocalMachine", "software", "galtarix image products", "ascent capture", "3.0", "security boost", "values.xml"))
+        Assert.Contains("CORP\scan", strValues)
+        Assert.DoesNotContain("pw1", strValues)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(m_strRoot, True)
     End Sub
