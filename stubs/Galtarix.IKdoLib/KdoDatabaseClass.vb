@@ -185,8 +185,9 @@ Public Class KdoDatabaseClass
         Return OpenRecordset("SELECT * FROM " & bstrTable)
     End Function
 
+    ''' <summary>A recordset of the table for new rows only: it holds none of the rows there are.</summary>
     Public Function OpenTableForInsert(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenTableForInsert
-        Return OpenTable(bstrTable)
+        Return OpenRecordset("SELECT * FROM " & bstrTable & " WHERE 1 = 0")
     End Function
 
     Public Function OpenBufferedTable(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenBufferedTable
@@ -259,9 +260,12 @@ Public Class KdoDatabaseClass
         End Get
     End Property
 
+    ''' <summary>The database version of the data under a root: the DatabaseVersion that the schema gives the root.</summary>
     Public ReadOnly Property SchemaVersion(ByVal bstrRootTable As String) As Integer Implements IKdoDatabase.SchemaVersion
         Get
-            Return 0
+            Dim oTable As KfxTable = KfxSchemaClass.Default.Table(bstrRootTable)
+            Dim oField As KfxField = If(oTable Is Nothing, Nothing, oTable.Field("DatabaseVersion"))
+            Return If(oField Is Nothing OrElse IsDBNull(oField.DefaultValue), 0, CInt(oField.DefaultValue))
         End Get
     End Property
 
