@@ -91,6 +91,9 @@ Public Class KdoCommandClass
                 Dim oParameter As KdoParameterClass = m_oParameters.Find(Function(p) String.Compare(p.Name, m.Groups(1).Value, True) = 0)
                 If oParameter IsNot Nothing Then
                     oValue = oParameter.Value
+                ElseIf String.Compare(m.Groups(1).Value, "BatchID", True) = 0 AndAlso m_oDatabase.BatchID <> 0 Then
+                    ' @BatchID without a parameter of that name is the batch of a batch database.
+                    oValue = m_oDatabase.BatchID
                 ElseIf Not m_oValues.TryGetValue(m.Groups(1).Value, oValue) Then
                     Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
                 End If
