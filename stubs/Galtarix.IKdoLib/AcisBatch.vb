@@ -127,8 +127,19 @@ Partial Public Class KdoDatabaseClass
         End Using
     End Sub
 
-    ''' <summary>Opens a batch database file of the stand-in (an uploaded batch); its one batch is the batch of the database.</summary>
+    ''' <summary>
+    ''' Opens a batch database file of the stand-in (an uploaded batch); its one batch is the batch of the database.
+    ''' A standard site's batch database, BatchDB\&lt;ID in 8 hex digits&gt;.mdb, is no file here: it is the batch of
+    ''' that ID in the suite database.
+    ''' </summary>
     Public Sub OpenMdbConnection(ByVal bstrFilename As String, Optional ByVal vbExclusive As Boolean = True, Optional ByVal vbReadOnly As Boolean = True) Implements IKdoDatabase.OpenMdbConnection
+        Dim astrParts As String() = bstrFilename.Split("\"c, "/"c)
+        Dim nBatchID As Integer
+        If Not System.IO.File.Exists(bstrFilename) AndAlso astrParts.Length > 1 AndAlso String.Equals(astrParts(astrParts.Length - 2), "BatchDB", StringComparison.OrdinalIgnoreCase) AndAlso
+            astrParts(astrParts.Length - 1).Length = 12 AndAlso Integer.TryParse(astrParts(astrParts.Length - 1).Substring(0, 8), Globalization.NumberStyles.HexNumber, Nothing, nBatchID) Then
+            OpenBatch(nBatchID)
+            Return
+        End If
         OpenXmlFile(bstrFilename)
         Dim oBatch As KdoRecordset = OpenRecordset("SELECT BatchID FROM Batch")
         m_nBatchID = If(oBatch.EOF, 0, oBatch.FieldValueLong("BatchID"))
