@@ -78,18 +78,15 @@ namespace Galtarix.AbsDB
             return oRow.EOF ? null : new AbsBatchInfo(this, oRow);
         }
 
-        /// <summary>The highest document ID that the batches hold.</summary>
+        /// <summary>The next unique document ID: that of the shared series that gives documents their unique IDs.</summary>
         public int UniqueDocID
         {
             get
             {
-                int nDocID = 0;
-                for (KdoRecordset oRows = Database.OpenRecordset("SELECT DocID FROM BatchDocument"); !oRows.EOF; oRows.MoveNext())
-                    nDocID = System.Math.Max(nDocID, oRows.get_FieldValueLong("DocID"));
-                return nDocID;
+                KdoRecordset oRow = Database.OpenRecordset("SELECT NextValue FROM AutoNumber WHERE AutoNumberType = " + (int)AutoNumberType.ACS);
+                return oRow.EOF ? 1 : oRow.get_FieldValueLong("NextValue");
             }
-            // The IKdoLib stand-in numbers new documents after the highest ID, so there is no counter to set.
-            set { throw new System.Runtime.InteropServices.COMException("The document ID counter follows the documents of the batches and cannot be set."); }
+            set { Database.SetNextSharedAutoNumber("NextValue", AutoNumberType.ACS, value); }
         }
 
         public void CloseBatchCatDb()
