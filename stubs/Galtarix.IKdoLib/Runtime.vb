@@ -79,6 +79,7 @@ Public Class KdoMoveTransaction
     Public Property LoginID As String = ""
     Public Property Password As String = ""
     Public Property CreateNew As Boolean
+    Public Property SqlAuthentication As Boolean
 
     ''' <summary>Back to the suite's own standard database.</summary>
     Public Sub InitializeACSystem()
@@ -87,10 +88,12 @@ Public Class KdoMoveTransaction
 
     Public Sub InitializeSqlServer(ByVal strServer As String, ByVal strDatabase As String, ByVal bSqlAuthentication As Boolean, ByVal strLoginID As String, ByVal strPassword As String)
         Initialize(KfxDbmsType.kfxDbmsSqlServer, strServer, strDatabase, strLoginID, strPassword, True)
+        SqlAuthentication = bSqlAuthentication
     End Sub
 
     Public Sub InitializeExistingSqlServer(ByVal strServer As String, ByVal strDatabase As String, ByVal bSqlAuthentication As Boolean, ByVal strLoginID As String, ByVal strPassword As String)
         Initialize(KfxDbmsType.kfxDbmsSqlServer, strServer, strDatabase, strLoginID, strPassword, False)
+        SqlAuthentication = bSqlAuthentication
     End Sub
 
     Public Sub InitializeOracle(ByVal strServiceName As String, ByVal strLoginID As String, ByVal strPassword As String)
@@ -125,10 +128,26 @@ Public Class DatabaseMove
         Dim bCancel As Boolean = Cancel
         RaiseEvent Status("Moving the database to " & oTransaction.DbmsType.ToString() & "...", bCancel)
         If bCancel Then Throw New COMException("The move was canceled.", 122)
-        ' Only the standard database, kept by the data layer on this machine, can be reached here.
+        ' The SQL Server of the move is reached through SqlClient, which reports what fails; the
+        ' stand-in keeps the suite's data only in the standard database on this machine.
+        If oTransaction.DbmsType = KfxDbmsType.kfxDbmsSqlServer Then
+            Using oConnection As New System.Data.SqlClient.SqlConnection("Pooling=false;server=" & oTransaction.Server & ";" &
+                If(oTransaction.SqlAuthentication, "User ID=" & oTransaction.LoginID & If(oTransaction.Password <> "", ";password=" & oTransaction.Password, ""), "Integrated Security=SSPI") &
+                If(oTransaction.CreateNew OrElse oTransaction.Database = "", "", ";Database=" & oTransaction.Database))
+                Try
+                    oConnection.Open()
+                Catch ex As System.Data.SqlClient.SqlException
+                    Throw New COMException(ex.Message, ex.ErrorCode)
+                End Try
+            End Using
+            Throw KdoEngine.NotInStandIn("A move of the suite database to SQL Server")
+        End If
         If oTransaction.DbmsType <> KfxDbmsType.kfxDbmsXml Then
             Throw New COMException("Unable to connect to the server " & oTransaction.Server & ".", &H80040FBA)
         End If
+        ' Its data are already there: the configuration names the standard database again.
+        Dim oConfig As New Galtarix.ObroVia.KfxConfig()
+        oConfig.SetAcSystemInstance()
         RaiseEvent Status("The standard database is in place.", bCancel)
     End Sub
 
