@@ -83,10 +83,10 @@ namespace Galtarix.AbsDB
         {
             get
             {
-                KdoRecordset oRow = Database.OpenRecordset("SELECT NextValue FROM AutoNumber WHERE AutoNumberType = " + (int)AutoNumberType.ACS);
-                return oRow.EOF ? 1 : oRow.get_FieldValueLong("NextValue");
+                KdoRecordset oRow = Database.OpenRecordset("SELECT NextID FROM AutoNumber WHERE Type = " + (int)AutoNumberType.ACS + " AND ColumnName = ''");
+                return oRow.EOF ? 1 : oRow.get_FieldValueLong("NextID");
             }
-            set { Database.SetNextSharedAutoNumber("NextValue", AutoNumberType.ACS, value); }
+            set { Database.SetNextSharedAutoNumber("NextID", AutoNumberType.ACS, value); }
         }
 
         public void CloseBatchCatDb()

@@ -159,7 +159,7 @@ Public Class MainFormTests
         oDb.Execute("INSERT INTO Batch (BatchID, Name, ExternalBatchID, CreateDateTime) VALUES (3, 'Invoices 3', 3, '2026-12-15')", False)
         oDb.Execute("INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber) VALUES (7, 3, 0, 1)", False)
         oDb.Execute("INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber) VALUES (8, 3, 0, 2)", False)
-        oDb.Execute("DROP TABLE AutoNumberColumn", False)
+        oDb.Execute("DROP TABLE StatsFormType", False)
         oDb.Close()
 
         OpenMainForm()
@@ -179,7 +179,8 @@ Public Class MainFormTests
         Click("btnCompact_Click")
 
         ' The repair gave the table back; the compact of the batch set its document numbers after the highest.
-        Assert.Equal(9, CInt(Value("SELECT NextID FROM AutoNumberColumn WHERE BatchID = 3 AND ColumnName = 'DocID'")))
+        Assert.Equal(0, CInt(Value("SELECT COUNT(*) FROM StatsFormType")))
+        Assert.Equal(9, CInt(Value("SELECT NextID FROM AutoNumber WHERE Type = 1 AND BatchID = 3 AND ColumnName = 'DocID'")))
     End Sub
 
     <Fact>
@@ -198,7 +199,7 @@ Public Class MainFormTests
 
         Assert.Equal(3, astrMessages.Count)
         Assert.Contains("changed", astrMessages(0))
-        Assert.Equal(500, CInt(Value("SELECT NextValue FROM AutoNumber WHERE AutoNumberType = 0")))
+        Assert.Equal(500, CInt(Value("SELECT NextID FROM AutoNumber WHERE Type = 0 AND ColumnName = ''")))
         Assert.Equal(100, CInt(Value("SELECT NextExternalBatchID FROM KGlobal")))
         Assert.Equal(42, CInt(Value("SELECT NextSequenceNumber FROM KGlobal")))
     End Sub

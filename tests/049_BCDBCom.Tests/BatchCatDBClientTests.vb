@@ -41,12 +41,13 @@ Public Class BatchCatDBClientTests
         Dim oAdmin As IUserRow = m_oClient.GetUserByID("Administrator")
         Assert.Equal(1, oAdmin.ProfilePrimaryKey)
         Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "1"))
+        Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "3"))
+        m_oClient.RemoveProfileRight(1, 1, "3")
+        Assert.False(m_oClient.DoesProfileHaveRight(1, 1, "3"))
         Assert.True(m_oClient.UsersCheck(1, "3"))
         m_oClient.AddProfileRight(1, 1, "3")
         Assert.True(m_oClient.DoesProfileHaveRight(1, 1, "3"))
         Assert.False(m_oClient.UsersCheck(1, "3"))
-        m_oClient.RemoveProfileRight(1, 1, "3")
-        Assert.False(m_oClient.DoesProfileHaveRight(1, 1, "3"))
     End Sub
 
     <Fact>
@@ -96,6 +97,16 @@ Public Class BatchCatDBClientTests
         Assert.Equal(2, m_oClient.GetNextExternalBatchID())
         m_oClient.UpdateNextExternalBatchID(10)
         Assert.Equal(10, m_oClient.GetNextExternalBatchID())
+        ' A batch that a module enters in the catalog (a new row of the engine) takes the next ID as well.
+        Dim oDb As New Galtarix.IKdoLib.KdoDatabase
+        oDb.Open()
+        Dim oRow = oDb.OpenTable("BatchCatalog")
+        oRow.AddNew()
+        oRow.FieldValue("BatchName") = "Scanned"
+        oRow.Update()
+        Assert.Equal(11, CInt(oRow.FieldValue("ExternalBatchID")))
+        oDb.Close()
+        Assert.Equal(12, AddBatch("Monday", 0))
     End Sub
 
     <Fact>
