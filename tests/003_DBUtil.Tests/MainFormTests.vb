@@ -258,4 +258,43 @@ Public Class MainFormTests
             End If
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SecurityBoostTabKeepsTheAccountThatTheNextStartShows()
+        Const strBoostKey As String = "Software\Galtarix Image Products\Ascent Capture\3.0\Security Boost"
+        Dim bHadKey As Boolean = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strBoostKey) IsNot Nothing
+        Dim aPrevious As Object() = If(bHadKey, {"Enabled", "UserInfo", "Password"}.Select(Function(n) Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strBoostKey).GetValue(n)).ToArray(), Nothing)
+        Try
+            OpenMainForm()
+            Field(Of TabControl)("tabMain").SelectedIndex = 1
+            Field(Of CheckBox)("chkEnableSecurityBoost").Checked = True
+            Field(Of TextBox)("txtSBDomain").Text = "CORP"
+            Field(Of TextBox)("txtSBUserName").Text = "scan"
+            Field(Of TextBox)("txtSBPassword").Text = "pw1"
+            Answer(Press("OK"))
+            Click("btnSBApply_Click")
+            Field(Of Button)("btnSBApply").Enabled = False
+            m_oForm.Dispose()
+
+            ' Kept in the machine's registry, and the next start shows the account on the tab.
+            Assert.Equal("CORP\scan", Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strBoostKey).GetValue("UserInfo"))
+            OpenMainForm()
+            Field(Of TabControl)("tabMain").SelectedIndex = 1
+            Assert.True(Field(Of CheckBox)("chkEnableSecurityBoost").Checked)
+            Assert.Equal("CORP", Field(Of TextBox)("txtSBDomain").Text)
+            Assert.Equal("scan", Field(Of TextBox)("txtSBUserName").Text)
+            Assert.Equal("pw1", Field(Of TextBox)("txtSBPassword").Text)
+        Finally
+            If Not bHadKey Then
+                Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(strBoostKey, False)
+            Else
+                Using oKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strBoostKey)
+                    For nIndex As Integer = 0 To 2
+                        Dim strName As String = {"Enabled", "UserInfo", "Password"}(nIndex)
+                        If aPrevious(nIndex) Is Nothing Then oKey.DeleteValue(strName, False) Else oKey.SetValue(strName, aPrevious(nIndex))
+                    Next
+                End Using
+            End If
+        End Try
+    End Sub
 End Class
