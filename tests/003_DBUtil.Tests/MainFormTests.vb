@@ -51,10 +51,14 @@ Public Class MainFormTests
             Field(Of Button)("btnSBApply").Enabled = False
             m_oForm.Dispose()
         End If
-        For Each strName As String In {"ServerPath", "LocalPath"}
-            Dim strPrevious As String = If(strName = "ServerPath", m_strPreviousServer, m_strPreviousLocal)
-            If strPrevious = "" Then Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, True)?.DeleteValue(strName, False) Else AscentInfo.SetRegistrySetting(strName, strPrevious, True)
-        Next
+        Using oKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(AscentInfo.AscentHKCU)
+            For Each strName As String In {"ServerPath", "LocalPath"}
+                Dim strPrevious As String = If(strName = "ServerPath", m_strPreviousServer, m_strPreviousLocal)
+                If strPrevious = "" Then oKey.DeleteValue(strName, False) Else oKey.SetValue(strName, strPrevious)
+            Next
+            ' Mono writes its registry lazily; the test host may end before it would.
+            oKey.Flush()
+        End Using
         Try
             Directory.Delete(m_strRoot, True)
         Catch ex As IOException
