@@ -188,6 +188,34 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub BatchInfoEditorListsTheBatchesAndChangesTheReleaseFoldersOfOne()
+        ' Batch class Invoices (document class Invoice, released by a setup) with two batches.
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = Database()
+        oDb.Execute("INSERT INTO BatchDef (BatchDefID, Name) VALUES (1, 'Invoices')", False)
+        oDb.Execute("INSERT INTO DocumentDef (DocDefID, BatchDefID, Name) VALUES (1, 1, 'Invoice')", False)
+        oDb.Execute("INSERT INTO ReleaseSetup (RelSetupID, BatchClassName, DocumentClassName, ReleaseDir) VALUES (1, 'Invoices', 'Invoice', '')", False)
+        For nBatch As Integer = 1 To 2
+            oDb.Execute("INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, CreationDate, ReceivedDate, BatchDefID, ProcessID, State, Priority) VALUES (" & nBatch & ", 'Invoices " & nBatch & "', 'Invoices', '2026-12-15', '2026-12-15', 1, 1, 2, 5)", False)
+        Next
+        oDb.Close()
+
+        OpenMainForm()
+        Answer()
+        Field(Of TabControl)("tabMain").SelectedIndex = 3
+        Dim oList As ListView = Field(Of ListView)("lstBIE")
+        Assert.Equal({"Invoices 1", "Invoices 2"}, oList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t).ToArray())
+        oList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Invoices 2").Selected = True
+        Answer(Function(oForm)
+                   If oForm.Name <> "frmBIEEdit" Then Return False
+                   AllControls(oForm).First(Function(c) c.Name = "txtRelDir").Text = m_strRoot
+                   Return Press("OK")(oForm)
+               End Function)
+        Click("btnEdit_Click")
+
+        Assert.Equal(m_strRoot, CStr(Value("SELECT ReleaseDir FROM ReleaseSetup WHERE RelSetupID = 1")))
+    End Sub
+
+    <Fact>
     Public Sub SupportTabChangesTheDocumentBatchAndSequenceNumbersInTheDatabase()
         OpenMainForm()
         Field(Of TextBox)("txtSupUniqueDocID").Text = "500"
