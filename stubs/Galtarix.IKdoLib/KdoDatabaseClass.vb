@@ -430,7 +430,7 @@ Public Class KdoDatabaseClass
     End Function
 
     Public Sub Compact() Implements IKdoDatabase.Compact
-        Throw KdoEngine.NotInStandIn("Compact")
+        KdoEngine.Rewrite(m_strFile, False)
     End Sub
 
     Public Sub CreateBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateBatch
@@ -546,7 +546,7 @@ Public Class KdoDatabaseClass
     End Sub
 
     Public Sub Repair() Implements IKdoDatabase.Repair
-        Throw KdoEngine.NotInStandIn("Repair")
+        KdoEngine.Rewrite(m_strFile, True)
     End Sub
 
     Public Sub RepairACSystem() Implements IKdoDatabase.RepairACSystem
