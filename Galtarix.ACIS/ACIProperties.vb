@@ -85,7 +85,7 @@ Namespace ACISInterface
         End Function
 
         Public Sub Remove(ByVal strName As String)
-            m_oKeys.Remove(strName)
+            m_oKeys.RemoveAll(Function(strKey As String) String.Equals(strKey, strName, StringComparison.OrdinalIgnoreCase))
             m_oValues.Remove(strName)
         End Sub
 

@@ -323,7 +323,7 @@ Friend Class BatchDownload
                 Dim oBatchPropertiesXML As New BatchPropertiesXML
                 ' Saved into the batch folder before InsertBatch moves that folder under the
                 ' default path.
-                oBatchPropertiesXML.SaveBatchProperties(aciMsgResultBatch, strLocalBatchFolder & cm_strBatchProperties & ".xml")
+                oBatchPropertiesXML.SaveBatchProperties(aciMsgResultBatch, strLocalBatchFolder & cm_strBatchProperties & ".XML")
                 oBatchPropertiesXML.Dispose()
 
                 ' Old tracking stats are cleared only for a batch already known locally.

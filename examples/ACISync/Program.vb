@@ -1,7 +1,8 @@
 ' The synchronization agent's part (the agent is not in the repository): opens the remote site's
 ' suite database and session, builds the web-transfer controller for its central site and runs
 ' one pass of 047: the polling settings (clsPollingSettings), then send the waiting batches, check
-' the status of the sent ones, send the tracking data (clsACIBatches.SendBatches).
+' the status of the sent ones, send the tracking data (clsACIBatches.SendBatches), download the
+' batches routed to this site (GetBatches).
 Imports Galtarix.ACIClient
 Imports Galtarix.ACIS.Remote
 
@@ -37,6 +38,8 @@ Module Program
         Try
             ' SendBatches uploads, checks the status of the sent batches and sends the tracking data.
             oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
+            ' Then the batches the central sites have routed here are downloaded and inserted.
+            Call New GetBatches().GetBatches(oSession, oDb, oActivity, oController)
             Console.WriteLine("The pass is done.")
             Return 0
         Catch oEx As Exception

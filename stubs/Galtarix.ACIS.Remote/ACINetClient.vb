@@ -144,24 +144,37 @@ Public Class ACINetClient
         Return Request("hasbatchdef", New Dictionary(Of String, String) From {{"guid", strBatchDefGUID}}) = "1"
     End Function
 
-    ''' <summary>The batches the central site has routed to this remote site: batch GUID → batch name.</summary>
+    ''' <summary>The batches the central site has routed to this remote site (BatchesToDownload: batch GUID, then BatchName and BatchDefGUID) and the ones it has done (CompletedBatches).</summary>
     Public Function GetBatchesToDownload() As ACIProperties
-        Dim oBatches As New ACIProperties
-        For Each strLine As String In Request("batches", Nothing).Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
-            Dim nEq As Integer = strLine.IndexOf("="c)
-            oBatches.AddString(strLine.Substring(0, nEq), strLine.Substring(nEq + 1))
-        Next
-        Return oBatches
+        Return Properties(Request("batches", New Dictionary(Of String, String) From {{"siteguid", RemoteSiteGUID}}))
     End Function
 
-    ''' <summary>A routed batch's properties: its server folder and the relative paths of its files.</summary>
+    ''' <summary>A routed batch's properties: its name, REC values and the Files nodes of its files at the central site.</summary>
     Public Function GetBatchProperties(ByVal strBatchGUID As String, ByVal bWantSetupData As Boolean) As ACIProperties
-        Dim oProperties As New ACIProperties
-        For Each strLine As String In Request("batch", New Dictionary(Of String, String) From {{"guid", strBatchGUID}, {"setup", If(bWantSetupData, "1", "0")}}).Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
+        Return Properties(Request("batch", New Dictionary(Of String, String) From {{"guid", strBatchGUID}, {"setup", If(bWantSetupData, "1", "0")}}))
+    End Function
+
+    ''' <summary>Reads "a/b=value" lines (names and values escaped) into nested properties; "a=" at the top is an empty bag.</summary>
+    Private Shared Function Properties(ByVal strReply As String) As ACIProperties
+        Dim oRoot As New ACIProperties
+        For Each strLine As String In strReply.Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
             Dim nEq As Integer = strLine.IndexOf("="c)
-            oProperties.AddString(strLine.Substring(0, nEq), strLine.Substring(nEq + 1))
+            Dim astrNames As String() = strLine.Substring(0, nEq).Split("/"c)
+            Dim oBag As ACIProperties = oRoot
+            For i As Integer = 0 To astrNames.Length - 2
+                Dim strName As String = Uri.UnescapeDataString(astrNames(i))
+                If Not oBag.ContainsKey(strName) Then oBag.AddAciProperties(strName, New ACIProperties)
+                oBag = CType(oBag(strName), ACIProperties)
+            Next
+            Dim strLast As String = Uri.UnescapeDataString(astrNames(astrNames.Length - 1))
+            Dim strValue As String = Uri.UnescapeDataString(strLine.Substring(nEq + 1))
+            If astrNames.Length = 1 AndAlso strValue = "" Then
+                If Not oBag.ContainsKey(strLast) Then oBag.AddAciProperties(strLast, New ACIProperties)
+            Else
+                oBag.AddString(strLast, strValue)
+            End If
         Next
-        Return oProperties
+        Return oRoot
     End Function
 
     ''' <summary>Tells the central site how far the download of a routed batch is.</summary>

@@ -61,6 +61,64 @@ Module Program
         Return Path.Combine(AscentInfo.ServerPath, "ACIS", "Cache", CStr(nCacheID))
     End Function
 
+    ''' <summary>
+    ''' A routed batch for download, as the remote site's BatchDownload reads it: its Batch.XML and AcisBC.XML
+    ''' exported into &lt;ServerPath&gt;/ACIS/Download/&lt;GUID&gt;/batchdb/&lt;GUID&gt;/, its images, and its REC values; each
+    ''' file list a Files node whose Path is below the server folder. One "name=value" line a property, escaped.
+    ''' </summary>
+    Private Function BatchProperties(ByVal strBatchGUID As String) As String
+        Dim strDownload As String = "ACIS/Download/" & strBatchGUID
+        Dim strBatchFolder As String = Path.Combine(AscentInfo.ServerPath, strDownload, "batchdb", strBatchGUID)
+        Directory.CreateDirectory(strBatchFolder)
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+        oDb.Open()
+        Try
+            Dim oBatch As Galtarix.IKdoLib.KdoRecordset = Query(oDb, "SELECT ExternalBatchID, BatchName, Priority, State, BatchDefID FROM BatchCatalog WHERE BatchGUID = @strBatchGUID", "strBatchGUID", strBatchGUID)
+            If oBatch.EOF Then Throw New ArgumentException("No batch " & strBatchGUID & " here.")
+            Dim nBatchID As Integer = oBatch.FieldValueLong("ExternalBatchID")
+            Dim oBatchDef As Galtarix.IKdoLib.KdoRecordset = Query(oDb, "SELECT BatchDefGUID, SiteGUID FROM BatchDef WHERE BatchDefID = @lBatchDefID", "lBatchDefID", oBatch.FieldValueLong("BatchDefID"))
+            Dim nProcess As Integer = Query(oDb, "SELECT NextSiteProcessID FROM Batch WHERE ExternalBatchID = @lBatchID", "lBatchID", nBatchID).FieldValueLong("NextSiteProcessID")
+            Dim strUniqueID As String = Query(oDb, "SELECT UniqueID FROM Processes WHERE OriginalProcessID = @lProcessID", "lProcessID", nProcess).FieldValueString("UniqueID")
+            oDb.ExportAcisXml(Path.Combine(strBatchFolder, "Batch.XML"), CStr(nBatchID), Galtarix.IKdoLib.KdoAcisXmlType.kd_ACIS_XML_BATCH, oBatchDef.FieldValueString("BatchDefGUID"))
+            Using oServer As New Server()
+                If Not oServer.ExportBatchCustomStringStorage(nBatchID, strBatchFolder) Then Throw New IOException(oServer.ErrorMsg)
+            End Using
+            Dim strRec As String = "<REC><Version>1</Version><AscentMajor>" & AscentInfo.FileVersionMajor & "</AscentMajor><AscentMinor>" & AscentInfo.FileVersionMinor & "</AscentMinor>" &
+                "<BatchName>" & System.Security.SecurityElement.Escape(oBatch.FieldValueString("BatchName")) & "</BatchName><Priority>" & oBatch.FieldValueLong("Priority") & "</Priority>" &
+                "<Process>" & nProcess & "</Process><PublishedProcessID>" & nProcess & "</PublishedProcessID><State>" & oBatch.FieldValueLong("State") & "</State>" &
+                "<RemoteDateFormat>yyyy-MM-dd</RemoteDateFormat><RemoteDecimalSymbol>.</RemoteDecimalSymbol><RemoteLocalizationID>1033</RemoteLocalizationID><RemoteTimeFormat>HH:mm:ss</RemoteTimeFormat>" &
+                "<UploadedDateTime>" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "</UploadedDateTime><BatchDefGUID>" & oBatchDef.FieldValueString("BatchDefGUID") & "</BatchDefGUID>" &
+                "<NextSiteProcessUniqueID>" & strUniqueID & "</NextSiteProcessUniqueID><BatchDefSiteGUID>" & oBatchDef.FieldValueString("SiteGUID") & "</BatchDefSiteGUID></REC>"
+            Return "BatchName=" & Uri.EscapeDataString(oBatch.FieldValueString("BatchName")) & vbLf &
+                   "Batch.XML=" & Uri.EscapeDataString(FilesNode(strDownload, "batchdb/" & strBatchGUID & "/Batch.XML")) & vbLf &
+                   "AcisBC.XML=" & Uri.EscapeDataString(FilesNode(strDownload, "batchdb/" & strBatchGUID & "/AcisBC.XML")) & vbLf &
+                   "IMAGES=" & Uri.EscapeDataString(FilesNode("Images/" & nBatchID.ToString("X8"), Nothing)) & vbLf &
+                   "REC=" & Uri.EscapeDataString(strRec) & vbLf
+        Finally
+            oDb.Close()
+        End Try
+    End Function
+
+    ''' <summary>The rows of a query that takes one value, as a parameter.</summary>
+    Private Function Query(ByVal oDb As Galtarix.IKdoLib.KdoDatabase, ByVal strSQL As String, ByVal strName As String, ByVal oValue As Object) As Galtarix.IKdoLib.KdoRecordset
+        Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand(strSQL, Galtarix.IKdoLib.CommandType.Text)
+        oCmd.AddParameter(strName, oValue)
+        Return oCmd.OpenRecordset()
+    End Function
+
+    ''' <summary>A Files node of the files in strFolder (below the server folder), or of the one file named there.</summary>
+    Private Function FilesNode(ByVal strFolder As String, ByVal strFile As String) As String
+        Dim strRoot As String = Path.Combine(AscentInfo.ServerPath, strFolder)
+        Dim astrFiles As String() = If(strFile Is Nothing, If(Directory.Exists(strRoot), Directory.GetFiles(strRoot), New String() {}), {Path.Combine(strRoot, strFile)})
+        Dim strNode As String = "<Files Path=""" & strFolder & """>"
+        For Each strPath As String In astrFiles
+            Dim oInfo As New FileInfo(strPath)
+            strNode &= "<File Name=""" & System.Security.SecurityElement.Escape(strPath.Substring(strRoot.Length + 1)) & """ LastUpdate=""" &
+                       oInfo.LastWriteTimeUtc.ToString("yyyy-MM-dd HH:mm:ss") & """ Size=""" & oInfo.Length & """ ReadOnly=""0""/>"
+        Next
+        Return strNode & "</Files>"
+    End Function
+
     Private Function Handle(ByVal oRequest As HttpListenerRequest) As Byte()
         Dim oArgs As Specialized.NameValueCollection = oRequest.QueryString
         Dim strOp As String = oRequest.Url.AbsolutePath.TrimEnd("/"c)
@@ -123,6 +181,39 @@ Module Program
                     oProfiles.InitProfileData()
                     strReply = If(oProfiles.ChangePassword(oArgs("user"), oArgs("old"), oArgs("new")), "1", "0")
                 End Using
+            Case "batches"
+                ' The batches in the transfer queue that are routed to the asking remote site, each with its name and batch class.
+                strReply = "CompletedBatches=" & vbLf
+                Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+                oDb.Open()
+                Try
+                    Dim oBatches As Galtarix.IKdoLib.KdoRecordset = Query(oDb, "SELECT BatchGUID, BatchName, BatchDefID FROM BatchCatalog WHERE ProcessID = 15000 AND NextSiteGUID = @strSiteGUID", "strSiteGUID", oArgs("siteguid"))
+                    Dim strBatches As String = "BatchesToDownload=" & vbLf
+                    While Not oBatches.EOF
+                        Dim strKey As String = "BatchesToDownload/" & Uri.EscapeDataString(oBatches.FieldValueString("BatchGUID")) & "/"
+                        strBatches &= strKey & "BatchName=" & Uri.EscapeDataString(oBatches.FieldValueString("BatchName")) & vbLf &
+                                      strKey & "BatchDefGUID=" & Uri.EscapeDataString(Query(oDb, "SELECT BatchDefGUID FROM BatchDef WHERE BatchDefID = @lBatchDefID", "lBatchDefID", oBatches.FieldValueLong("BatchDefID")).FieldValueString("BatchDefGUID")) & vbLf
+                        oBatches.MoveNext()
+                    End While
+                    strReply &= strBatches
+                Finally
+                    oDb.Close()
+                End Try
+            Case "batch"
+                strReply = BatchProperties(oArgs("guid"))
+            Case "downloadstatus"
+                ' The remote site has the batch: its InProgressState here becomes the state given.
+                Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+                oDb.Open()
+                Try
+                    Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("UPDATE BatchCatalog SET InProgressState = @lState WHERE BatchGUID = @strBatchGUID", Galtarix.IKdoLib.CommandType.Text)
+                    oCmd.AddParameter("lState", CInt(oArgs("state")))
+                    oCmd.AddParameter("strBatchGUID", oArgs("guid"))
+                    oCmd.Execute(False)
+                Finally
+                    oDb.Close()
+                End Try
+                strReply = ""
             Case "get"
                 Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, oArgs("path").TrimStart("/"c)))
             Case Else

@@ -97,23 +97,29 @@ Public Class SynchronizationTests
     Private Sub AddWaitingBatch()
         m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)
         AddBatchClass(m_oRemote, Path.Combine(m_strRemote, "Images"))
-        Insert(m_oRemote, "BatchCatalog", "ExternalBatchID", 1, "BatchName", "Monday", "ClassName", "Invoices", "BatchDefID", 1, "ProcessID", 15000,
-               "State", 2, "Priority", 5, "BatchGUID", "{B1}", "ActualDocs", 2, "ActualPages", 2, "CreationDate", New Date(2026, 12, 14, 9, 0, 0))
-        Insert(m_oRemote, "Batch", "BatchID", 1, "Name", "Monday", "ExternalBatchID", 1, "PublishedBatchDefID", 1, "BatchDefID", 1, "BatchGUID", "{B1}",
-               "CreationSiteGUID", "{R}", "CreationSiteName", "Remote", "ImageDir", Path.Combine(m_strRemote, "Images"), "CreateDateTime", New Date(2026, 12, 14, 9, 0, 0),
+        AddBatch(m_oRemote, m_strRemote, "{B1}", "Monday", "Remote", "{R}", "")
+    End Sub
+
+    ''' <summary>A site's batch 1 in its transfer queue, bound for Validation at the next site: two documents with an invoice number and a page image each.</summary>
+    Private Shared Sub AddBatch(ByVal oDatabase As KdoDatabase, ByVal strServer As String, ByVal strBatchGUID As String, ByVal strName As String,
+                                ByVal strSiteName As String, ByVal strSiteGUID As String, ByVal strNextSiteGUID As String)
+        Insert(oDatabase, "BatchCatalog", "ExternalBatchID", 1, "BatchName", strName, "ClassName", "Invoices", "BatchDefID", 1, "ProcessID", 15000,
+               "State", 2, "Priority", 5, "BatchGUID", strBatchGUID, "ActualDocs", 2, "ActualPages", 2, "CreationDate", New Date(2026, 12, 14, 9, 0, 0), "NextSiteGUID", strNextSiteGUID)
+        Insert(oDatabase, "Batch", "BatchID", 1, "Name", strName, "ExternalBatchID", 1, "PublishedBatchDefID", 1, "BatchDefID", 1, "BatchGUID", strBatchGUID,
+               "CreationSiteGUID", strSiteGUID, "CreationSiteName", strSiteName, "ImageDir", Path.Combine(strServer, "Images"), "CreateDateTime", New Date(2026, 12, 14, 9, 0, 0),
                "NextSiteProcessID", 4, "NextSiteState", 2)
-        Dim strImages As String = Path.Combine(Path.Combine(m_strRemote, "Images"), "00000001")
+        Dim strImages As String = Path.Combine(Path.Combine(strServer, "Images"), "00000001")
         Directory.CreateDirectory(strImages)
         For nDoc As Integer = 1 To 2
-            Insert(m_oRemote, "BatchDocument", "DocID", nDoc, "BatchID", 1, "OrderNumber", nDoc)
-            Insert(m_oRemote, "BatchPage", "ImageID", nDoc, "BatchID", 1, "DocID", nDoc, "OrderNumber", 1, "ImageFile", "Invoice_000" & nDoc & ".tif")
-            Insert(m_oRemote, "BatchField", "BatchID", 1, "DocID", nDoc, "Name", "Invoice Number", "Value", "471" & nDoc)
+            Insert(oDatabase, "BatchDocument", "DocID", nDoc, "BatchID", 1, "OrderNumber", nDoc)
+            Insert(oDatabase, "BatchPage", "ImageID", nDoc, "BatchID", 1, "DocID", nDoc, "OrderNumber", 1, "ImageFile", "Invoice_000" & nDoc & ".tif")
+            Insert(oDatabase, "BatchField", "BatchID", 1, "DocID", nDoc, "Name", "Invoice Number", "Value", "471" & nDoc)
             File.WriteAllText(Path.Combine(strImages, "Invoice_000" & nDoc & ".tif"), "page " & nDoc)
         Next
     End Sub
 
     ''' <summary>The central site's suite database with the batch class and user jdoe, and its web service on loopback.</summary>
-    Private Sub StartCentralSite()
+    Private Sub StartCentralSite(Optional ByVal bRoutedBatch As Boolean = False)
         AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
         Dim oCentral As KdoDatabase = New KdoDatabaseClass()
         oCentral.Create()
@@ -122,6 +128,8 @@ Public Class SynchronizationTests
         AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"))
         ' The class's published copy of the Validation process.
         Insert(oCentral, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
+        ' With bRoutedBatch its batch 1 ({B2}) waits in the transfer queue, routed to the remote site {R}.
+        If bRoutedBatch Then AddBatch(oCentral, m_strCentral, "{B2}", "Tuesday", "Central", "{C}", "{R}")
         oCentral.Close()
         AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
 
@@ -152,6 +160,7 @@ Public Class SynchronizationTests
         Dim oController As New ACINetClientController()
         oController.Add(New ACINetClient(strUrl, "ST1") With {.RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
         Call New clsACIBatches().SendBatches(oSession, m_oRemote, oActivity, oController, New Microsoft.VisualBasic.Collection(), False)
+        Call New GetBatches().GetBatches(oSession, m_oRemote, oActivity, oController)
     End Sub
 
     <Fact>
@@ -177,6 +186,24 @@ Public Class SynchronizationTests
         End Try
         ' Done there, so gone here.
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1").EOF)
+    End Sub
+
+    <Fact>
+    Public Sub GetBatches_DownloadsABatchRoutedToTheRemoteSiteAndInsertsIt()
+        m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)
+        AddBatchClass(m_oRemote, Path.Combine(m_strRemote, "Images"))
+        Insert(m_oRemote, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
+        StartCentralSite(True)
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        ' Inserted here under a new ID, in the queue of its next module, with its documents and images.
+        Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B2}'")
+        Assert.False(oCatalog.EOF)
+        Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
+        Assert.Equal("Tuesday", oCatalog.FieldValueString("BatchName"))
+        Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
+        Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+        Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
     End Sub
 
     <Fact>
