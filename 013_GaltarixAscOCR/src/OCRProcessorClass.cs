@@ -52,6 +52,7 @@ namespace Galtarix.AscOCR
           catch (Exception ex) when (ex is IOException || ex is UnauthorizedAccessException)
           {
             // Without a place for the output no document of any batch can be converted.
+            batch.ErrorText = ex.Message;
             Raise(s => s.FinalError(ex.Message, ref suspend));
             return BatchCloseState.Error;
           }
@@ -63,6 +64,7 @@ namespace Galtarix.AscOCR
         catch (IOException ex)
         {
           failed = true;
+          batch.ErrorText = "Document #" + document.Index + ": " + ex.Message;
           Raise(s => s.DocError(document, ex.Message, ref suspend));
         }
       }

@@ -64,7 +64,8 @@ namespace Galtarix.AscForm
 					if (scores.Count == 0 || scores[0].Score == 0)
 					{
 						failed = true;
-						Raise(s => s.Error("Document #" + document.Index + ": no form type identified.", ref suspend));
+						batch.ErrorText = "Document #" + document.Index + ": no form type identified.";
+						Raise(s => s.Error(batch.ErrorText, ref suspend));
 						continue;
 					}
 					document.FormType = scores[0].FormType;

@@ -71,6 +71,7 @@ namespace Galtarix.AscRApp {
                     catch (Exception ex) {
                         failed = true;
                         string message = (ex is TargetInvocationException && ex.InnerException != null) ? ex.InnerException.Message : ex.Message;
+                        batch.ErrorText = "Document #" + document.Index + ": " + message;
                         this.Raise(s => s.DocError(document, message, ref suspend));
                     }
                 }
@@ -99,13 +100,13 @@ namespace Galtarix.AscRApp {
         }
 
         /// <summary>
-        /// The document as the release data reads it: its pages' image files and its OCR full text file by
-        /// full path, its index values as they are.
+        /// The document as the release data reads it: its ID (DocID), its pages' image files and its OCR full
+        /// text file by full path, its index values as they are.
         /// </summary>
         private static XElement DocumentData(Batch batch, KCDocument document) {
             XElement data = XElement.Parse(document.Element.OuterXml);
             if (data.Attribute("ID") == null) {
-                data.SetAttributeValue("ID", document.Index);
+                data.SetAttributeValue("ID", (string)data.Attribute("DocID"));
             }
             foreach (XElement page in data.Elements("Page")) {
                 page.SetAttributeValue("File", Path.Combine(batch.Folder, (string)page.Attribute("ImageFile") ?? string.Empty));

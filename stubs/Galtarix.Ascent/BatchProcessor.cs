@@ -49,6 +49,11 @@ namespace Galtarix.Ascent
             {
                 state = Process(batch);
             }
+            catch (Exception ex)
+            {
+                batch.ErrorText = ex.Message;
+                throw;
+            }
             finally
             {
                 session.CloseBatch(batch, m_pid, state);

@@ -166,6 +166,9 @@ namespace Galtarix.Ascent
             }
         }
 
+        /// <summary>Why the module's processor failed on the batch; written to its catalog row when it is closed in error.</summary>
+        public string ErrorText { get; set; }
+
         /// <summary>Writes the state of the batch's documents back to the suite's database.</summary>
         public void Save() => Session.Save(this);
     }

@@ -65,6 +65,7 @@ namespace Galtarix.Ascent
                         db.CommitTransaction();
                         return 0;
                     });
+                    File.Delete(ImportFile + ".imported");
                     File.Move(ImportFile, ImportFile + ".imported");
                 }
             }
@@ -130,7 +131,8 @@ namespace Galtarix.Ascent
 
         /// <summary>
         /// Closes the batch: when done it goes to the next queue of its batch class (after the last it is
-        /// completed), when suspended it waits in this module's queue again, on error it is marked in error.
+        /// completed), when suspended it waits in this module's queue again, on error it is marked in error
+        /// with its reason (ErrorCode, ErrorText).
         /// </summary>
         public void CloseBatch(Batch batch, int pid, BatchCloseState state)
         {
@@ -149,6 +151,8 @@ namespace Galtarix.Ascent
                     row.set_FieldValue("State", state == BatchCloseState.Suspended ? StateReady : StateError);
                 }
                 row.set_FieldValue("ContainsErrors", state == BatchCloseState.Error);
+                row.set_FieldValue("ErrorCode", state == BatchCloseState.Error ? BatchProcessor.E_FAIL : 0);
+                row.set_FieldValue("ErrorText", state == BatchCloseState.Error ? batch.ErrorText ?? "" : "");
                 row.set_FieldValue("ActualDocs", db.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " + batch.ID).RowCount);
                 row.set_FieldValue("ActualPages", db.OpenRecordset("SELECT ImageID FROM BatchPage WHERE BatchID = " + batch.ID).RowCount);
                 row.set_FieldValue("LockID", "");

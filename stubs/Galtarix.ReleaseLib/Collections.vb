@@ -200,7 +200,8 @@ Namespace Global.Galtarix.ReleaseLib
     ''' <summary>
     ''' The pages of the current document. Copy writes them to a folder: a single-page image type
     ''' gives one file per page named by the hex page number, a multi-page type one file named
-    ''' after the document ID; the stand-in copies the page data and converts no image format.
+    ''' after the document ID with every page (TIFF pages joined into a multi-page TIFF); the
+    ''' stand-in converts no image format.
     ''' </summary>
     Public Class ImageFiles
         Inherits KeyedList(Of IImageFile)
@@ -228,7 +229,7 @@ Namespace Global.Galtarix.ReleaseLib
 
         Public ReadOnly Property ContainsNonImageFile As Integer
             Get
-                Return If(_items.Exists(Function(i) i.NonImageFileExtension <> String.Empty), 1, 0)
+                Return If(_items.Exists(Function(i) i.NonImageFileExtension <> String.Empty), -1, 0)
             End Get
         End Property
 
@@ -239,7 +240,7 @@ Namespace Global.Galtarix.ReleaseLib
             Directory = Directory.TrimEnd("\"c, "/"c)
             Dim multiPage As Boolean = (imageType >= 0 AndAlso imageType <= 5) OrElse imageType = 16 OrElse imageType >= 200
             Dim extension As String = ExtensionOf(imageType)
-            Dim firstImage As Boolean = True
+            Dim multiPages As New List(Of String)
             For index As Integer = 1 To _items.Count
                 Dim page As IImageFile = _items(index - 1)
                 If page.NonImageFileExtension <> String.Empty Then
@@ -247,11 +248,7 @@ Namespace Global.Galtarix.ReleaseLib
                     File.Copy(page.FileName, Path.Combine(Directory, name & "." & page.NonImageFileExtension), True)
                     _NonImageFilesReleasedDirectory = Directory
                 ElseIf multiPage Then
-                    ' One file per document; the stand-in keeps the first page's data.
-                    Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & "." & extension)
-                    If firstImage Then File.Copy(page.FileName, target, True)
-                    _ReleasedDirectory = target
-                    firstImage = False
+                    multiPages.Add(page.FileName)
                 Else
                     Dim name As String = If(_useOriginalFileNames AndAlso page.RawOriginalFileName <> String.Empty, page.RawOriginalFileName, Hex(index))
                     If extension = String.Empty Then extension = Path.GetExtension(page.FileName).TrimStart("."c)
@@ -259,7 +256,91 @@ Namespace Global.Galtarix.ReleaseLib
                     _ReleasedDirectory = Directory
                 End If
             Next
+            If multiPages.Count > 0 Then
+                ' One file per document; other types than TIFF keep the first page's data.
+                Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & "." & extension)
+                If extension = "TIF" Then
+                    WriteMultiPageTiff(multiPages, target)
+                Else
+                    File.Copy(multiPages(0), target, True)
+                End If
+                _ReleasedDirectory = target
+            End If
             _ReleasedToDirectory = 1
+        End Sub
+
+        ''' <summary>
+        ''' Joins TIFF files into one multi-page TIFF, all in the first file's byte order: each file is
+        ''' appended with its offsets moved by its position, and the last page directory of each file
+        ''' points to the first of the next.
+        ''' </summary>
+        Private Shared Sub WriteMultiPageTiff(files As List(Of String), target As String)
+            Dim typeSizes() As Integer = {1, 1, 1, 2, 4, 8, 1, 1, 2, 4, 8, 4, 8}
+            Dim parts As New List(Of Byte())
+            Dim shift As Integer = 0
+            Dim previous As Byte() = Nothing
+            Dim previousNext As Integer = 0
+            For Each fileName As String In files
+                Dim data As Byte() = File.ReadAllBytes(fileName)
+                Dim big As Boolean = data(0) = &H4D
+                Dim ifd As Integer = CInt(ReadUInt(data, 4, 4, big))
+                If previous IsNot Nothing Then WriteUInt(previous, previousNext, 4, big, ifd + shift)
+                Do While ifd <> 0
+                    Dim count As Integer = CInt(ReadUInt(data, ifd, 2, big))
+                    For e As Integer = 0 To count - 1
+                        Dim entry As Integer = ifd + 2 + 12 * e
+                        Dim tag As Integer = CInt(ReadUInt(data, entry, 2, big))
+                        Dim type As Integer = CInt(ReadUInt(data, entry + 2, 2, big))
+                        Dim n As Integer = CInt(ReadUInt(data, entry + 4, 4, big))
+                        Dim size As Integer = typeSizes(If(type < typeSizes.Length, type, 0))
+                        Dim valuePos As Integer = entry + 8
+                        If size * n > 4 Then
+                            valuePos = CInt(ReadUInt(data, entry + 8, 4, big))
+                            WriteUInt(data, entry + 8, 4, big, valuePos + shift)
+                        End If
+                        ' Strip, free, tile and JPEG offsets point into the file's data.
+                        If tag = 273 OrElse tag = 288 OrElse tag = 324 OrElse tag = 513 Then
+                            For v As Integer = valuePos To valuePos + size * (n - 1) Step size
+                                WriteUInt(data, v, size, big, ReadUInt(data, v, size, big) + shift)
+                            Next
+                        End If
+                    Next
+                    Dim nextPos As Integer = ifd + 2 + 12 * count
+                    ifd = CInt(ReadUInt(data, nextPos, 4, big))
+                    If ifd = 0 Then
+                        previous = data
+                        previousNext = nextPos
+                    Else
+                        WriteUInt(data, nextPos, 4, big, ifd + shift)
+                    End If
+                Loop
+                parts.Add(data)
+                shift += data.Length
+                ' The next file starts on a word boundary.
+                If shift Mod 2 = 1 Then
+                    parts.Add(New Byte() {0})
+                    shift += 1
+                End If
+            Next
+            Using output As FileStream = File.Create(target)
+                For Each part As Byte() In parts
+                    output.Write(part, 0, part.Length)
+                Next
+            End Using
+        End Sub
+
+        Private Shared Function ReadUInt(data As Byte(), pos As Integer, size As Integer, big As Boolean) As Long
+            Dim value As Long = 0
+            For i As Integer = 0 To size - 1
+                value = value Or (CLng(data(pos + i)) << (8 * If(big, size - 1 - i, i)))
+            Next
+            Return value
+        End Function
+
+        Private Shared Sub WriteUInt(data As Byte(), pos As Integer, size As Integer, big As Boolean, value As Long)
+            For i As Integer = 0 To size - 1
+                data(pos + i) = CByte((value >> (8 * If(big, size - 1 - i, i))) And &HFF)
+            Next
         End Sub
 
         Public Sub Delete(Optional Directory As String = "")

@@ -129,11 +129,19 @@ Namespace Global.Galtarix.ReleaseLib
             Return If(attribute Is Nothing, defaultValue, attribute.Value)
         End Function
 
+        ''' <summary>A COM boolean, as the engine gives its flags: True is -1, False 0.</summary>
+        Public Shared Function ComBool(value As String) As Integer
+            Return If(CInt(value) <> 0, -1, 0)
+        End Function
+
         Friend Sub FillFields(docClassName As String, indexFields As IndexFields, batchFields As BatchFields)
             Dim id As Integer = 0
             For Each f In DocumentClass(docClassName).Elements("IndexField")
                 id += 1
-                indexFields.Add(New IndexField With {.Name = Attr(f, "Name"), .FieldID = id, .Type = CType(CInt(Attr(f, "Type", "1")), KfxIndexFieldType),
+                ' A folder's index field is named "[folder class].field", the folder class name plus three
+                ' characters before the field's name, as the release scripts take it apart.
+                Dim name As String = If(Attr(f, "FolderClassName") = String.Empty, Attr(f, "Name"), "[" & Attr(f, "FolderClassName") & "]." & Attr(f, "FolderIndexFieldName"))
+                indexFields.Add(New IndexField With {.Name = name, .FieldID = id, .Type = CType(CInt(Attr(f, "Type", "1")), KfxIndexFieldType),
                     .FieldTypeName = Attr(f, "TypeName"), .FieldTypeLength = CShort(Attr(f, "Length", "0")),
                     .TableName = Attr(f, "TableName"), .FolderClassName = Attr(f, "FolderClassName"), .FolderIndexFieldName = Attr(f, "FolderIndexFieldName")})
             Next
@@ -243,7 +251,7 @@ Namespace Global.Galtarix.ReleaseLib
         End Property
         Public ReadOnly Property BatchClassSupportsNonImageFiles As Integer Implements IReleaseSetupData.BatchClassSupportsNonImageFiles
             Get
-                Return CInt(BatchClassFile.Attr(_file.Root, "SupportsNonImageFiles", "0"))
+                Return BatchClassFile.ComBool(BatchClassFile.Attr(_file.Root, "SupportsNonImageFiles", "0"))
             End Get
         End Property
         Public ReadOnly Property BatchFields As New BatchFields Implements IReleaseSetupData.BatchFields
@@ -280,7 +288,7 @@ Namespace Global.Galtarix.ReleaseLib
         Public ReadOnly Property IndexFields As New IndexFields Implements IReleaseSetupData.IndexFields
         Public ReadOnly Property GaltarixPDFDocClassEnabled As Integer Implements IReleaseSetupData.GaltarixPDFDocClassEnabled
             Get
-                Return CInt(BatchClassFile.Attr(_file.DocumentClass(_docClassName), "PDFEnabled", "0"))
+                Return BatchClassFile.ComBool(BatchClassFile.Attr(_file.DocumentClass(_docClassName), "PDFEnabled", "0"))
             End Get
         End Property
         Public Property GaltarixPDFPath As String Implements IReleaseSetupData.GaltarixPDFPath
@@ -310,7 +318,7 @@ Namespace Global.Galtarix.ReleaseLib
         Public Property TableName As String Implements IReleaseSetupData.TableName
         Public ReadOnly Property TextFileEnabled As Integer Implements IReleaseSetupData.TextFileEnabled
             Get
-                Return CInt(BatchClassFile.Attr(_file.Root, "TextFileEnabled", "0"))
+                Return BatchClassFile.ComBool(BatchClassFile.Attr(_file.Root, "TextFileEnabled", "0"))
             End Get
         End Property
         Public Property TextFilePath As String Implements IReleaseSetupData.TextFilePath
