@@ -151,7 +151,8 @@ namespace Galtarix.Ascent
                     row.set_FieldValue("State", state == BatchCloseState.Suspended ? StateReady : StateError);
                 }
                 row.set_FieldValue("ContainsErrors", state == BatchCloseState.Error);
-                row.set_FieldValue("ErrorCode", state == BatchCloseState.Error ? BatchProcessor.E_FAIL : 0);
+                // The code part of E_FAIL: the XML engine's SQL takes no negative number.
+                row.set_FieldValue("ErrorCode", state == BatchCloseState.Error ? BatchProcessor.E_FAIL & 0xFFFF : 0);
                 row.set_FieldValue("ErrorText", state == BatchCloseState.Error ? batch.ErrorText ?? "" : "");
                 row.set_FieldValue("ActualDocs", db.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " + batch.ID).RowCount);
                 row.set_FieldValue("ActualPages", db.OpenRecordset("SELECT ImageID FROM BatchPage WHERE BatchID = " + batch.ID).RowCount);

@@ -257,9 +257,9 @@ Namespace Global.Galtarix.ReleaseLib
                 End If
             Next
             If multiPages.Count > 0 Then
-                ' One file per document; other types than TIFF keep the first page's data.
+                ' One file per document, a single page as it is; other types than TIFF keep the first page's data.
                 Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & "." & extension)
-                If extension = "TIF" Then
+                If extension = "TIF" AndAlso multiPages.Count > 1 Then
                     WriteMultiPageTiff(multiPages, target)
                 Else
                     File.Copy(multiPages(0), target, True)

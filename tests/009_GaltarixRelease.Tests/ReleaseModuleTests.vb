@@ -111,8 +111,8 @@ Public Class ReleaseModuleTests
 
         Dim log As List(Of String) = RunBatch(71, 1)
 
-        Assert.Equal({"OpenScript", "ReleaseDoc 1: 2 pages", "ReleaseDoc 2: 1 pages", "CloseScript"}, RecordingScript.Calls)
-        Assert.Contains(log, Function(l) l.EndsWith("Message: KFX_REL_DOC_MESSAGE [0] stored 2"))
+        Assert.Equal({"OpenScript", "ReleaseDoc 710: 2 pages", "ReleaseDoc 711: 1 pages", "CloseScript"}, RecordingScript.Calls)
+        Assert.Contains(log, Function(l) l.EndsWith("Message: KFX_REL_DOC_MESSAGE [0] stored 711"))
         ' Released by the last module of its batch class, the batch is completed.
         Assert.Equal(64, State(71))
         Assert.Equal(2, log.Where(Function(l) l.Contains("Document released #")).Count())

@@ -23,7 +23,7 @@ Public Class SetupControlsTests
 
             Assert.Equal("Number|Vendor", Captions(Item(oMenu.Items, "Document Index Fields").DropDownItems))
             Assert.Equal("Customer|Box", Captions(oFolderItems))
-            Assert.Equal("Customer.Name", Item(oFolderItems, "Customer").DropDownItems(0).Tag)
+            Assert.Equal("[Customer].Name", Item(oFolderItems, "Customer").DropDownItems(0).Tag)
             Assert.Equal("Scan Date|Operator", Captions(Item(oMenu.Items, "Batch Fields").DropDownItems))
             Assert.Contains("Batch Name", Captions(Item(oMenu.Items, "Galtarix Capture Values").DropDownItems))
 
@@ -101,6 +101,6 @@ Public Class SetupControlsTests
                 Assert.Equal(DialogResult.OK, oDialog.DialogResult)
             End Using
         End Using
-        Assert.Equal("C:\out\{@Vendor}\{@Number}\{@Customer.Name}", oManager.BuildFolderDisplayedPath())
+        Assert.Equal("C:\out\{@Vendor}\{@Number}\{@[Customer].Name}", oManager.BuildFolderDisplayedPath())
     End Sub
 End Class

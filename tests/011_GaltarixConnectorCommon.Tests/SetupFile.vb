@@ -10,9 +10,9 @@ Friend Module SetupFile
         "<BatchField Name='Scan Date'/><BatchField Name='Operator'/>" &
         "<DocumentClass Name='Invoice'>" &
         "<IndexField Name='Number'/>" &
-        "<IndexField Name='Customer.Name' FolderClassName='Customer' FolderIndexFieldName='Name'/>" &
+        "<IndexField Name='[Customer].Name' FolderClassName='Customer' FolderIndexFieldName='Name'/>" &
         "<IndexField Name='Vendor'/>" &
-        "<IndexField Name='Box.Label' FolderClassName='Box' FolderIndexFieldName='Label'/>" &
+        "<IndexField Name='[Box].Label' FolderClassName='Box' FolderIndexFieldName='Label'/>" &
         "<ReleaseSetup Name='Export'>" &
         "<Link Source='Number' SourceType='0' Destination='Path#3#3'/>" &
         "<Link Source='C:\out' SourceType='1' Destination='Path#1#3'/>" &

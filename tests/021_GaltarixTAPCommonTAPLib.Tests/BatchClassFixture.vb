@@ -15,7 +15,7 @@ Public Class BatchClassFixture
         IO.File.WriteAllText(Path.Combine(Folder, "bc.xml"),
             "<BatchClass Name='Invoices' ID='7' Description='Incoming'>" &
             "<BatchField Name='Region' /><DocumentClass Name='Invoice' ID='3'>" &
-            "<IndexField Name='Number' /><IndexField Name='Customer' FolderClassName='Client' FolderIndexFieldName='Name' />" &
+            "<IndexField Name='Number' /><IndexField Name='[Client].Name' FolderClassName='Client' FolderIndexFieldName='Name' />" &
             "<IndexField Name='Amount' TableName='Lines' /></DocumentClass>" &
             "<Batch Name='B1'><BatchFieldValue Name='Region' Value='North' /><Document ID='26'>" &
             "<IndexValue Name='Number' Value='4711' /><Page File='p1.tif' /><Page File='p2.tif' /></Document></Batch></BatchClass>")

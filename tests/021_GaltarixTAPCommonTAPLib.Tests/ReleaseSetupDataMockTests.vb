@@ -15,9 +15,9 @@ Public Class ReleaseSetupDataMockTests
             Assert.Equal("Invoices", setup.BatchClassName)
             Assert.Equal("Invoice", setup.DocClassName)
             Assert.Equal(1, setup.[New])
-            Assert.Equal(New String() {"Number", "Customer", "Amount"}, setup.IndexFields.Select(Function(f) f.Name).ToArray())
+            Assert.Equal(New String() {"Number", "[Client].Name", "Amount"}, setup.IndexFields.Select(Function(f) f.Name).ToArray())
             Assert.Equal("Region", setup.IBatchFieldsNet(1).Name)
-            Assert.Equal("Customer", setup.IndexFields("customer").Name)
+            Assert.Equal("[Client].Name", setup.IndexFields("[client].name").Name)
 
             setup.ImageType = AC_IMAGE_TYPE.MTIFF_LZW
             setup.ImageFilePath = fixture.Folder

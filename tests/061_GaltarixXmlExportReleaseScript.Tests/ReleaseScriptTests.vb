@@ -142,6 +142,71 @@ Public Class ReleaseScriptTests
         Assert.Single(destinations.OfType(Of StorageXmlOutputDestination)())
     End Sub
 
+    ''' <summary>Applies a new setup with OCR output checked; returns the captions of the message boxes it showed.</summary>
+    Private Function ApplyWithOcrOutput(textFileEnabled As String) As List(Of String)
+        Dim root = XElement.Load(BatchClassPath)
+        root.SetAttributeValue("TextFileEnabled", textFileEnabled)
+        root.Element("DocumentClass").Elements("ReleaseSetup").Remove()
+        root.Save(BatchClassPath)
+        Dim script As New KfxReleaseSetupScript With {.SetupData = New ReleaseSetupData(New BatchClassFile(BatchClassPath), "Invoice", "XML Export")}
+        Dim boxes As New List(Of String)
+        ' The boxes come up inside the click, so a second timer closes them.
+        Dim boxTimer As New Timer With {.Interval = 200}
+        AddHandler boxTimer.Tick,
+            Sub()
+                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box Is Nothing Then Return
+                boxes.Add(box.Text)
+                box.Close()
+            End Sub
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                Dim form = Application.OpenForms.OfType(Of SetupForm)().FirstOrDefault()
+                If form Is Nothing Then Return
+                timer.Stop()
+                Try
+                    form.Controls.Find("txtWorkingFolder", True)(0).Text = _dir
+                    CType(form.Controls.Find("ckbOCROutput", True)(0), CheckBox).Checked = True
+                    CType(form.Controls.Find("btnApply", True)(0), Button).PerformClick()
+                Finally
+                    CType(form.Controls.Find("btnCancel", True)(0), Button).PerformClick()
+                End Try
+            End Sub
+        boxTimer.Start()
+        timer.Start()
+        script.OpenScript()
+        script.RunUI()
+        script.CloseScript()
+        boxTimer.Stop()
+        Return boxes
+    End Function
+
+    <Fact>
+    Public Sub OcrOutputIsWarnedAboutOnlyWhenTheTextFilesAreOff()
+        Assert.Empty(ApplyWithOcrOutput("1"))
+        Assert.Single(ApplyWithOcrOutput("0"))
+    End Sub
+
+    <Fact>
+    Public Sub FolderIndexFieldGoesUnderItsFolderByItsOwnName()
+        Dim root = XElement.Load(BatchClassPath)
+        root.Element("DocumentClass").Add(<IndexField FolderClassName="Customer" FolderIndexFieldName="Name"/>)
+        root.Save(BatchClassPath)
+        Dim file As New BatchClassFile(BatchClassPath)
+        Dim setup = Configure(file)
+        Dim field As IIndexField = setup.IndexFields(3)
+        setup.Links.Add(field.Name, KfxLinkSourceType.KFX_REL_INDEXFIELD, DestinationSerializer.Serialize(New DocumentAttributeDestination With {.Name = "3", .Order = 3, .ContainerName = field.FolderClassName, .ContainerType = 1}))
+        file.Root.Element("Batch").Element("Document").Add(New XElement("IndexValue", New XAttribute("Name", field.Name), New XAttribute("Value", "Springfield Ltd")))
+
+        ReleaseAll(file, setup)
+
+        Dim folder = XElement.Load(Path.Combine(_export, "00000001.xml")).Element("FOLDERINDEX")
+        Assert.Equal("Customer", folder.Attribute("Name").Value)
+        Assert.Equal("Name", folder.Element("FOLDERFIELD").Attribute("Name").Value)
+        Assert.Equal("Springfield Ltd", folder.Element("FOLDERFIELD").Value)
+    End Sub
+
     <Fact>
     Public Sub ActionEventsRenameAndDeleteTheLinksOfAnIndexField()
         Dim setup = Configure(New BatchClassFile(BatchClassPath))
