@@ -2,6 +2,8 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Galtarix.IKdoLib
 Imports Galtarix.Release
+Imports Galtarix.ReleaseLib
+Imports Galtarix.Xml.Export.ReleaseScript
 Imports Galtarix.RENLETEC.Configuration
 Imports Galtarix.UnattendedModules
 Imports Microsoft.Win32
@@ -98,6 +100,11 @@ Public Class ReleaseModuleTests
                 Insert("BatchPage", "BatchID", id, "DocID", id * 10 + d, "OrderNumber", p + 1, "ImageFile", pages(d)(p))
             Next
         Next
+        Return Start(id)
+    End Function
+
+    ''' <summary>Starts the module on batch id and returns its log.</summary>
+    Private Shared Function Start(ByVal id As Integer) As List(Of String)
         Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
         Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
         kc.listLog.Items.Clear()
@@ -126,6 +133,75 @@ Public Class ReleaseModuleTests
 
         Assert.Equal(2, log.Where(Function(l) l.Contains("Document error #") AndAlso l.Contains("No release script")).Count())
         Assert.Equal(32, State(72))
+    End Sub
+
+    ''' <summary>
+    ''' Batch class Xml (3): released through the XML export into one folder: each document's XML, its
+    ''' pages in one multi-page TIFF and its OCR text.
+    ''' </summary>
+    Private Shared Function SetUpXmlExport() As String
+        Dim export As String = Path.Combine(s_strServer, "Export")
+        Dim setupFile As String = Path.Combine(s_strServer, "Xml.xml")
+        System.IO.File.WriteAllText(setupFile, "<BatchClass Name='Xml' TextFileEnabled='1'><DocumentClass Name='Invoice'/></BatchClass>")
+        Dim setup As New ReleaseSetupData(New BatchClassFile(setupFile), "Invoice", "XML Export")
+        For Each name As String In {"Standard FileName", "Replace if Duplicate", "Enable Image Storage", "Enable OCR Storage"}
+            setup.CustomProperties.Add(name, "True")
+        Next
+        setup.CustomProperties.Add("ImageType", "MTIFF_G4")
+        setup.CustomProperties.Add("Secondary Image Type", "NONE")
+        setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageXmlOutputDestination With {.StaticPath = export, .DynamicPath = ""}))
+        setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageImageOutputDestination With {.StaticPath = export, .DynamicPath = ""}))
+        setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageOCROutputDestination With {.StaticPath = export, .DynamicPath = ""}))
+        setup.ImageFilePath = s_strServer
+        setup.Apply()
+        Insert("BatchDef", "BatchDefID", 3, "Name", "Xml", "ReleaseScript", "Galtarix.Xml.Export.8", "ReleaseSetupFile", setupFile)
+        Insert("DocumentDef", "DocumentDefID", 3, "BatchDefID", 3, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 3, "DocumentDefID", 3, "Name", "Invoice")
+        Insert("BatchDefQueue", "BatchDefID", 3, "Sequence", 1, "ProcessID", 7)
+        Return export
+    End Function
+
+    <Fact>
+    Public Sub TwoImportedBatchesAreReleasedThroughTheXmlExportUnderDistinctNames()
+        Dim export As String = SetUpXmlExport()
+        Dim import As String = Path.Combine(s_strServer, "ImportBatches.sql")
+        ' Each batch comes in its own import file, imported at the module's next start: documents
+        ' of two pages and of one page, each with its OCR text.
+        For Each id As Integer In {73, 74}
+            Dim folder As String = Path.Combine(s_strServer, "Images", id.ToString("X8"))
+            Directory.CreateDirectory(folder)
+            Dim lines As New List(Of String) From {
+                "INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate) VALUES (" & id & ", 'Batch " & id & "', 'Xml', 3, 7, 2, '2026-12-01 10:00:00')",
+                "INSERT INTO Batch (BatchID, Name) VALUES (" & id & ", 'Batch " & id & "')"}
+            For d As Integer = 0 To 1
+                Dim docID As Integer = id * 10 + d
+                System.IO.File.WriteAllText(Path.Combine(folder, docID & ".txt"), "text of " & docID)
+                lines.Add("INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber, FormDefID, OcrConvertedFileName) VALUES (" & docID & ", " & id & ", NULL, " & d + 1 & ", 3, '" & Path.Combine(folder, docID & ".txt") & "')")
+                For p As Integer = 1 To 2 - d
+                    Using page As New Drawing.Bitmap(8, 8)
+                        page.Save(Path.Combine(folder, docID & "-" & p & ".tif"), Drawing.Imaging.ImageFormat.Tiff)
+                    End Using
+                    lines.Add("INSERT INTO BatchPage (BatchID, DocID, OrderNumber, ImageFile) VALUES (" & id & ", " & docID & ", " & p & ", '" & docID & "-" & p & ".tif')")
+                Next
+            Next
+            System.IO.File.WriteAllLines(import, lines)
+
+            Start(id)
+
+            Assert.False(System.IO.File.Exists(import))
+            Assert.Equal(64, State(id))
+        Next
+
+        Dim names As String() = {730, 731, 740, 741}.SelectMany(Function(docID) {"xml", "TIF", "txt"}.Select(Function(ext) Hex(docID).PadLeft(8, "0"c) & "." & ext)).ToArray()
+        Assert.Equal(names.OrderBy(Function(n) n), Directory.GetFiles(export).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
+        For Each docID As Integer In {730, 731, 740, 741}
+            Dim name As String = Path.Combine(export, Hex(docID).PadLeft(8, "0"c))
+            Assert.Equal(CStr(docID), Xml.Linq.XElement.Load(name & ".xml").Attribute("UniqueDocumentID").Value)
+            Assert.Equal("text of " & docID, System.IO.File.ReadAllText(name & ".txt"))
+            Using image As Drawing.Image = Drawing.Image.FromFile(name & ".TIF")
+                Assert.Equal(If(docID Mod 10 = 0, 2, 1), image.GetFrameCount(Drawing.Imaging.FrameDimension.Page))
+            End Using
+        Next
     End Sub
 
     <Fact>

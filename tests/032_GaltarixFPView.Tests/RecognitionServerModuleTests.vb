@@ -92,5 +92,8 @@ Public Class RecognitionServerModuleTests
 
         Assert.Contains(log, Function(l) l.EndsWith("Error: Document #1: no form type identified."))
         Assert.Equal(32, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32", "State"))
+        ' The reason is kept in the batch's row.
+        Assert.Equal("Document #1: no form type identified.", Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32").FieldValueString("ErrorText")))
+        Assert.NotEqual(0, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32", "ErrorCode"))
     End Sub
 End Class
