@@ -17,7 +17,7 @@ Public Class ControlsTests
             Dim headers = menu.Items.OfType(Of ToolStripMenuItem)().ToDictionary(Function(i) i.Name)
             Assert.Equal(New String() {"Number", "Amount"}, Names(headers("Document Index Fields")))
             Assert.Equal(New String() {"Client"}, Names(headers("Folder Index Fields")))
-            Assert.Equal(New String() {"Customer"}, Names(CType(headers("Folder Index Fields").DropDownItems(0), ToolStripMenuItem)))
+            Assert.Equal(New String() {"[Client].Name"}, Names(CType(headers("Folder Index Fields").DropDownItems(0), ToolStripMenuItem)))
             Assert.Equal(New String() {"Region"}, Names(headers("Batch Fields")))
             Assert.Contains("Batch Name", Names(headers("Capture Values")))
 

@@ -10,8 +10,12 @@ Public Class BatchClassFixture
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
-        IO.File.WriteAllText(Path.Combine(Folder, "p1.tif"), "page one")
-        IO.File.WriteAllText(Path.Combine(Folder, "p2.tif"), "page two")
+        ' Blank pages of two sizes.
+        For Each page As Integer In {1, 2}
+            Using image As New Drawing.Bitmap(8 * page, 8)
+                image.Save(Path.Combine(Folder, "p" & page & ".tif"), Drawing.Imaging.ImageFormat.Tiff)
+            End Using
+        Next
         IO.File.WriteAllText(Path.Combine(Folder, "bc.xml"),
             "<BatchClass Name='Invoices' ID='7' Description='Incoming'>" &
             "<BatchField Name='Region' /><DocumentClass Name='Invoice' ID='3'>" &

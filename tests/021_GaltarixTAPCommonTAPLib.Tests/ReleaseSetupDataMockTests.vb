@@ -61,9 +61,15 @@ Public Class ReleaseSetupDataMockTests
 
             release.ImageFiles.Copy(target, AC_IMAGE_TYPE.TIFF_G4)
             Assert.Equal(target, release.ImageFiles.ReleasedDirectory)
-            Assert.Equal("page two", File.ReadAllText(Path.Combine(target, "2.TIF")))
+            Assert.Equal(File.ReadAllBytes(Path.Combine(fixture.Folder, "p2.tif")), File.ReadAllBytes(Path.Combine(target, "2.TIF")))
             release.ImageFiles.Copy(target, AC_IMAGE_TYPE.MTIFF_G4)
             Assert.Equal(Path.Combine(target, "0000001A.TIF"), release.ImageFiles.ReleasedDirectory)
+            ' Both pages, each as it was, in one multi-page TIFF.
+            Using image As Drawing.Image = Drawing.Image.FromFile(release.ImageFiles.ReleasedDirectory)
+                Assert.Equal(2, image.GetFrameCount(Drawing.Imaging.FrameDimension.Page))
+                image.SelectActiveFrame(Drawing.Imaging.FrameDimension.Page, 1)
+                Assert.Equal(16, image.Width)
+            End Using
         End Using
     End Sub
 End Class
