@@ -132,7 +132,7 @@ namespace Galtarix.Ascent
         /// <summary>
         /// Closes the batch: when done it goes to the next queue of its batch class (after the last it is
         /// completed), when suspended it waits in this module's queue again, on error it is marked in error
-        /// with its reason (ErrorCode, ErrorText).
+        /// with the processor's reason (ErrorCode, ErrorText).
         /// </summary>
         public void CloseBatch(Batch batch, int pid, BatchCloseState state)
         {
@@ -143,17 +143,26 @@ namespace Galtarix.Ascent
                 if (state == BatchCloseState.Done)
                 {
                     int next = NextProcess(db, row.get_FieldValueLong("BatchDefID"), pid);
+                    int nextState = next == 0 ? StateCompleted : StateReady, errorCode = 0;
+                    string errorText = "";
+                    if (next != 0)
+                        WorkflowAgents.Run(db, batch.ID, row.get_FieldValueLong("BatchDefID"), pid, ref nextState, ref next, ref errorCode, ref errorText);
                     row.set_FieldValue("ProcessID", next);
-                    row.set_FieldValue("State", next == 0 ? StateCompleted : StateReady);
+                    row.set_FieldValue("State", nextState);
+                    if (nextState == StateError)
+                    {
+                        state = BatchCloseState.Error;
+                        row.set_FieldValue("ErrorCode", errorCode);
+                        row.set_FieldValue("ErrorText", errorText);
+                    }
                 }
                 else
                 {
                     row.set_FieldValue("State", state == BatchCloseState.Suspended ? StateReady : StateError);
+                    row.set_FieldValue("ErrorCode", state == BatchCloseState.Error ? BatchProcessor.E_FAIL : 0);
+                    row.set_FieldValue("ErrorText", state == BatchCloseState.Error ? batch.ErrorText ?? "" : "");
                 }
                 row.set_FieldValue("ContainsErrors", state == BatchCloseState.Error);
-                // The code part of E_FAIL: the XML engine's SQL takes no negative number.
-                row.set_FieldValue("ErrorCode", state == BatchCloseState.Error ? BatchProcessor.E_FAIL & 0xFFFF : 0);
-                row.set_FieldValue("ErrorText", state == BatchCloseState.Error ? batch.ErrorText ?? "" : "");
                 row.set_FieldValue("ActualDocs", db.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " + batch.ID).RowCount);
                 row.set_FieldValue("ActualPages", db.OpenRecordset("SELECT ImageID FROM BatchPage WHERE BatchID = " + batch.ID).RowCount);
                 row.set_FieldValue("LockID", "");

@@ -156,7 +156,10 @@ Public Class KdoDatabaseClass
         Connection.FlushTransactionCache()
     End Sub
 
-    ''' <summary>Runs one INSERT, UPDATE or DELETE; outside a transaction the file is written at once.</summary>
+    ''' <summary>
+    ''' Runs one INSERT, UPDATE, DELETE or data definition statement and returns the number of the rows it
+    ''' changed (0 for one that a transaction holds until its commit); outside a transaction the file is written at once.
+    ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
@@ -185,8 +188,9 @@ Public Class KdoDatabaseClass
         Return OpenRecordset("SELECT * FROM " & bstrTable)
     End Function
 
+    ''' <summary>A recordset of the table for new rows only: it holds none of the rows there are.</summary>
     Public Function OpenTableForInsert(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenTableForInsert
-        Return OpenTable(bstrTable)
+        Return OpenRecordset("SELECT * FROM " & bstrTable & " WHERE 1 = 0")
     End Function
 
     Public Function OpenBufferedTable(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenBufferedTable
@@ -259,9 +263,12 @@ Public Class KdoDatabaseClass
         End Get
     End Property
 
+    ''' <summary>The database version of the data under a root: the DatabaseVersion that the schema gives the root.</summary>
     Public ReadOnly Property SchemaVersion(ByVal bstrRootTable As String) As Integer Implements IKdoDatabase.SchemaVersion
         Get
-            Return 0
+            Dim oTable As KfxTable = KfxSchemaClass.Default.Table(bstrRootTable)
+            Dim oField As KfxField = If(oTable Is Nothing, Nothing, oTable.Field("DatabaseVersion"))
+            Return If(oField Is Nothing OrElse IsDBNull(oField.DefaultValue), 0, CInt(oField.DefaultValue))
         End Get
     End Property
 
@@ -314,14 +321,14 @@ Public Class KdoDatabaseClass
 
     ''' <summary>Reserves lIncrementBy numbers of the series and returns the first of them.</summary>
     Public Function IncrementNextSharedAutoNumber(ByVal eType As AutoNumberType, ByVal lIncrementBy As Integer) As Integer Implements IKdoDatabase.IncrementNextSharedAutoNumber
-        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextValue FROM AutoNumber WHERE AutoNumberType = " & CInt(eType))
+        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextID FROM AutoNumber WHERE Type = " & CInt(eType) & " AND ColumnName = ''")
         Dim nNext As Integer = If(oReader.IsEOF(), 1, CInt(oReader.GetFieldValue(0)))
-        SetNextSharedAutoNumber("NextValue", eType, nNext + lIncrementBy)
+        SetNextSharedAutoNumber("NextID", eType, nNext + lIncrementBy)
         Return nNext
     End Function
 
     Public Sub SetNextSharedAutoNumber(ByVal bstrColumnName As String, ByVal eType As AutoNumberType, ByVal lValue As Integer) Implements IKdoDatabase.SetNextSharedAutoNumber
-        Execute("UPDATE AutoNumber SET NextValue = " & lValue & " WHERE AutoNumberType = " & CInt(eType), False)
+        Execute("UPDATE AutoNumber SET NextID = " & lValue & " WHERE Type = " & CInt(eType) & " AND ColumnName = ''", False)
     End Sub
 
     Public Sub OpenAutoNumber(ByVal eType As AutoNumberType, ByVal lBatchID As Integer) Implements IKdoDatabase.OpenAutoNumber
@@ -517,9 +524,9 @@ Public Class KdoDatabaseClass
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
     End Sub
 
-    ''' <summary>An existing database of the data layer needs no tables added: it was made from the schema data file.</summary>
+    ''' <summary>Opens the configured system database; one of the data layer needs no tables added: it was made from the schema data file.</summary>
     Public Sub InitializeExistingDatabase() Implements IKdoDatabase.InitializeExistingDatabase
-        If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
+        If Not IsOpen Then Open()
     End Sub
 
     Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
@@ -597,12 +604,23 @@ Public Class KdoDatabaseClass
     Public Sub CompleteChangingSecurityObjects() Implements IKdoDatabase.CompleteChangingSecurityObjects
     End Sub
 
+    ''' <summary>Gives each recognition profile that has none the OmniPage engine's settings row, with its defaults.</summary>
     Public Sub InsertOmniPageRecogOptDefaults() Implements IKdoDatabase.InsertOmniPageRecogOptDefaults
-        Throw KdoEngine.NotInStandIn("InsertOmniPageRecogOptDefaults")
+        Execute("INSERT INTO OmniPageRecogOpt (RecogOptID) SELECT RecogOptID FROM RecogOpt WHERE RecogOptID NOT IN (SELECT RecogOptID FROM OmniPageRecogOpt)", False)
     End Sub
 
+    ''' <summary>Adds the read-only recognition profile that puts the recognized text under the image of a PDF, unless it is there.</summary>
     Public Sub InsertPDFTextUnderImageProfile() Implements IKdoDatabase.InsertPDFTextUnderImageProfile
-        Throw KdoEngine.NotInStandIn("InsertPDFTextUnderImageProfile")
+        Dim oCommand As KdoCommand = GetNewCommand("SELECT COUNT(*) AS Profiles FROM RecogOpt WHERE Name = @Name")
+        oCommand.AddParameter("Name", "PDF Text Under Image")
+        If CInt(oCommand.OpenRecordset().FieldValue(0)) > 0 Then Return
+        oCommand.Command = "SELECT MAX(RecogOptID) AS LastID FROM RecogOpt"
+        Dim oLast As Object = oCommand.OpenRecordset().FieldValue(0)
+        oCommand.AddParameter("ID", If(IsDBNull(oLast), 1, CInt(oLast) + 1))
+        oCommand.Command = "INSERT INTO RecogOpt (RecogOptID, Name, ReadOnly, PublishedBatchDefID) VALUES (@ID, @Name, 1, 0)"
+        oCommand.Execute(False)
+        oCommand.Command = "INSERT INTO AbbyyRecogOpt (RecogOptID, ReadOnly) VALUES (@ID, 1)"
+        oCommand.Execute(False)
     End Sub
 #End Region
 End Class
