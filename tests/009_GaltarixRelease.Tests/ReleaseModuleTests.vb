@@ -173,7 +173,7 @@ Public Class ReleaseModuleTests
             Dim folder As String = Path.Combine(s_strServer, "Images", id.ToString("X8"))
             Directory.CreateDirectory(folder)
             Dim lines As New List(Of String) From {
-                "INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate) VALUES (" & id & ", 'Batch " & id & "', 'Xml', 3, 7, 2, '2026-12-01 10:00:00')",
+                "INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate, ReceivedDate) VALUES (" & id & ", 'Batch " & id & "', 'Xml', 3, 7, 2, '2026-12-01 10:00:00', '2026-12-01 10:00:00')",
                 "INSERT INTO Batch (BatchID, Name) VALUES (" & id & ", 'Batch " & id & "')"}
             For d As Integer = 0 To 1
                 Dim docID As Integer = id * 10 + d
