@@ -77,20 +77,25 @@ Public Class KdoCommandClass
         If m_eType <> CommandType.StoredProcedure AndAlso m_eType <> CommandType.NamedQuery AndAlso m_eType <> CommandType.NamedProcedure AndAlso KfxSchemaClass.Default.Procedure(m_strCommand) Is Nothing Then Return New List(Of String)(New String() {m_strCommand})
         Dim oProcedure As KfxProcedureClass = DirectCast(KfxSchemaClass.Default.Procedure(m_strCommand), KfxProcedureClass)
         If oProcedure Is Nothing Then Throw New ArgumentException("The schema has no procedure " & m_strCommand & ".")
-        Return oProcedure.Statements
+        Return If(m_oDatabase.BatchID <> 0 AndAlso oProcedure.BatchStatements.Count > 0, oProcedure.BatchStatements, oProcedure.Statements)
     End Function
 
     ''' <summary>
     ''' @Name in a statement becomes the value of the parameter Name, or else of the column Name of
-    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it.
+    ''' an earlier SELECT of the procedure, as a SQL literal; @Name + n adds n to it. GETDATE() is
+    ''' the time now, as a literal (the XML engine has no functions).
     ''' </summary>
     Private Function Bind(ByVal strStatement As String) As String
+        strStatement = Regex.Replace(strStatement, "GETDATE\(\)", Function(m As Match) KdoEngine.FormatLiteral(m_oDatabase.Connection, DateTime.Now), RegexOptions.IgnoreCase)
         Return Regex.Replace(strStatement, "@(\w+)(?:\s*\+\s*(\d+))?",
             Function(m As Match)
                 Dim oValue As Object = Nothing
                 Dim oParameter As KdoParameterClass = m_oParameters.Find(Function(p) String.Compare(p.Name, m.Groups(1).Value, True) = 0)
                 If oParameter IsNot Nothing Then
                     oValue = oParameter.Value
+                ElseIf String.Compare(m.Groups(1).Value, "BatchID", True) = 0 AndAlso m_oDatabase.BatchID <> 0 Then
+                    ' @BatchID without a parameter of that name is the batch of a batch database.
+                    oValue = m_oDatabase.BatchID
                 ElseIf Not m_oValues.TryGetValue(m.Groups(1).Value, oValue) Then
                     Throw New ArgumentException("No value for the parameter " & m.Groups(1).Value & ".")
                 End If

@@ -62,12 +62,6 @@ Public Class KdoDatabaseClass
         Open()
     End Sub
 
-    ''' <summary>Opens a database file of the XML engine that exists already.</summary>
-    Public Sub OpenXmlFile(ByVal bstrFilename As String) Implements IKdoDatabase.OpenXmlFile
-        OpenFile(bstrFilename, False)
-        m_strName = bstrFilename
-    End Sub
-
     ''' <summary>Creates the system database from the schema data file and opens it.</summary>
     Public Sub Create() Implements IKdoDatabase.Create
         CreateEmptyDb()
@@ -93,6 +87,7 @@ Public Class KdoDatabaseClass
             If Connection.IsInTransaction() Then Connection.RollbackTransaction()
             KdoEngine.Disconnect(m_strFile)
             m_strFile = Nothing
+            m_nBatchID = 0
         End If
     End Sub
 
@@ -280,7 +275,7 @@ Public Class KdoDatabaseClass
 #End Region
 
 #Region "Semaphores and auto numbers"
-    Public Function GetSemaphore(ByVal eType As SemaphoreType, ByVal varID As Object) As KdoSemaphore Implements IKdoDatabase.GetSemaphore
+    Public Function GetSemaphore(ByVal eType As SemaphoreType, Optional ByVal varID As Object = Nothing) As KdoSemaphore Implements IKdoDatabase.GetSemaphore
         Dim oSemaphore As New KdoSemaphoreClass()
         oSemaphore.Create(Me, eType, varID, "")
         Return oSemaphore
@@ -373,8 +368,9 @@ Public Class KdoDatabaseClass
         m_nTimeoutMinutes = nTimeoutMinutes
     End Sub
 
+    ''' <summary>Page licensing answers a licence challenge; like the licence stand-ins, this one refuses it.</summary>
     Public Function SetPUtil(ByVal x As Integer) As Boolean Implements IKdoDatabase.SetPUtil
-        Return True
+        Return False
     End Function
 
     Public Sub SetUtilityMode(ByVal bUtilityMode As Boolean) Implements IKdoDatabase.SetUtilityMode
@@ -425,10 +421,6 @@ Public Class KdoDatabaseClass
 #End Region
 
 #Region "Engine jobs the stand-in does not do"
-    Public Sub AcisSetNewBatchID(ByVal lBatchID As Integer) Implements IKdoDatabase.AcisSetNewBatchID
-        Throw KdoEngine.NotInStandIn("AcisSetNewBatchID")
-    End Sub
-
     Public Sub BackupExistingDatabase() Implements IKdoDatabase.BackupExistingDatabase
         Throw KdoEngine.NotInStandIn("BackupExistingDatabase")
     End Sub
@@ -438,11 +430,7 @@ Public Class KdoDatabaseClass
     End Function
 
     Public Sub Compact() Implements IKdoDatabase.Compact
-        Throw KdoEngine.NotInStandIn("Compact")
-    End Sub
-
-    Public Sub CreateAcisBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateAcisBatch
-        Throw KdoEngine.NotInStandIn("CreateAcisBatch")
+        KdoEngine.Rewrite(m_strFile, False)
     End Sub
 
     Public Sub CreateBatch(ByVal pAcSysDb As KdoDatabase, ByVal lBatchDefID As Integer, ByVal lExternalBatchID As Integer, ByVal bstrBatchName As String) Implements IKdoDatabase.CreateBatch
@@ -474,10 +462,6 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("CreateWithConfig2")
     End Sub
 
-    Public Sub DeleteBatch(ByVal lExternalBatchID As Integer) Implements IKdoDatabase.DeleteBatch
-        Throw KdoEngine.NotInStandIn("DeleteBatch")
-    End Sub
-
     Public Sub DeletePubTypes(ByVal lBatchDefID As Integer) Implements IKdoDatabase.DeletePubTypes
         Throw KdoEngine.NotInStandIn("DeletePubTypes")
     End Sub
@@ -488,14 +472,6 @@ Public Class KdoDatabaseClass
 
     ' The XML engine runs no triggers and the schema data file defines none.
     Public Sub DropTriggers(ByVal pSchema As KfxSchema) Implements IKdoDatabase.DropTriggers
-    End Sub
-
-    Public Sub ExportAcisXml(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String) Implements IKdoDatabase.ExportAcisXml
-        Throw KdoEngine.NotInStandIn("ExportAcisXml")
-    End Sub
-
-    Public Sub ExportAcisXml2(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String, ByVal eServicePackNum As KfxServicePackNum) Implements IKdoDatabase.ExportAcisXml2
-        Throw KdoEngine.NotInStandIn("ExportAcisXml2")
     End Sub
 
     Public Function GetBlobs(ByVal bstrTable As String, ByVal lParentID As Integer) As String Implements IKdoDatabase.GetBlobs
@@ -515,10 +491,6 @@ Public Class KdoDatabaseClass
         Throw KdoEngine.NotInStandIn("GetSchemaDump")
     End Function
 
-    Public Sub ImportAcisXml(ByVal bstrFilename As String, ByVal bstrNewID As String, ByVal eType As KdoAcisXmlType, Optional ByVal bstrBatchDefGUID As String = "") Implements IKdoDatabase.ImportAcisXml
-        Throw KdoEngine.NotInStandIn("ImportAcisXml")
-    End Sub
-
     ''' <summary>A database made from the schema data file already holds its default rows (site, auto numbers, versions).</summary>
     Public Sub InitDefaultValues() Implements IKdoDatabase.InitDefaultValues
         If Not IsOpen Then Throw New InvalidOperationException("The database is not open.")
@@ -529,20 +501,8 @@ Public Class KdoDatabaseClass
         If Not IsOpen Then Open()
     End Sub
 
-    Public Sub OpenAdminDatabaseForOldACISInsert() Implements IKdoDatabase.OpenAdminDatabaseForOldACISInsert
-        Throw KdoEngine.NotInStandIn("OpenAdminDatabaseForOldACISInsert")
-    End Sub
-
-    Public Sub OpenBatch(ByVal lExternalBatchID As Integer) Implements IKdoDatabase.OpenBatch
-        Throw KdoEngine.NotInStandIn("OpenBatch")
-    End Sub
-
     Public Sub OpenExistingConnection(ByVal eConnectionType As Galtarix.IKfxDb.KfxConnectionTypeEnum, ByVal varConnection As Object, Optional ByVal bInTransaction As Boolean = True) Implements IKdoDatabase.OpenExistingConnection
         Throw KdoEngine.NotInStandIn("OpenExistingConnection")
-    End Sub
-
-    Public Sub OpenMdbConnection(ByVal bstrFilename As String, Optional ByVal vbExclusive As Boolean = True, Optional ByVal vbReadOnly As Boolean = True) Implements IKdoDatabase.OpenMdbConnection
-        Throw KdoEngine.NotInStandIn("OpenMdbConnection")
     End Sub
 
     Public Sub OpenOldAdmin(ByVal bstrFilename As String, ByVal eVersion As Galtarix.IKfxDb.ACVersionsEnum) Implements IKdoDatabase.OpenOldAdmin
@@ -586,7 +546,7 @@ Public Class KdoDatabaseClass
     End Sub
 
     Public Sub Repair() Implements IKdoDatabase.Repair
-        Throw KdoEngine.NotInStandIn("Repair")
+        KdoEngine.Rewrite(m_strFile, True)
     End Sub
 
     Public Sub RepairACSystem() Implements IKdoDatabase.RepairACSystem

@@ -31,7 +31,7 @@ Friend NotInheritable Class KdoEngine
             If Not sm_oFiles.TryGetValue(strFile, oFile) Then
                 If String.Equals(strFile, SystemDatabaseFile, StringComparison.OrdinalIgnoreCase) Then OpenConfiguredServer()
                 If Not File.Exists(strFile) Then
-                    If Not bCreate Then Throw New FileNotFoundException("The database does not exist.", strFile)
+                    If Not bCreate Then Throw New FileNotFoundException("The database " & strFile & " does not exist.", strFile)
                     CreateFile(strFile)
                 End If
                 oFile = New OpenFile()
@@ -136,6 +136,31 @@ Friend NotInheritable Class KdoEngine
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' Compact writes the database file anew from the rows it holds, with the changes of this process; repair
+    ''' also checks it against the schema data file and adds the tables and columns that it lacks.
+    ''' </summary>
+    Friend Shared Sub Rewrite(ByVal strFile As String, ByVal bRepair As Boolean)
+        SyncLock sm_oFiles
+            Dim oFile As OpenFile = Nothing
+            If sm_oFiles.TryGetValue(strFile, oFile) Then oFile.Connection.Close()
+            Using oDataSet As New DataSet()
+                oDataSet.ReadXml(strFile, XmlReadMode.ReadSchema)
+                If bRepair Then
+                    Using oSchema As DataSet = KfxSchemaClass.Default.CreateDataSet()
+                        oDataSet.Merge(oSchema.Clone(), False, MissingSchemaAction.Add)
+                    End Using
+                End If
+                oDataSet.AcceptChanges()
+                oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema)
+            End Using
+            If oFile IsNot Nothing Then
+                oFile.Connection.Dispose()
+                oFile.Connection = New XmlConnection(strFile, Nothing)
+            End If
+        End SyncLock
+    End Sub
+
     ''' <summary>The system database of the installation: Database\ACSystem.xml in the server folder.</summary>
     Friend Shared ReadOnly Property SystemDatabaseFile As String
         Get
@@ -146,6 +171,8 @@ Friend NotInheritable Class KdoEngine
     ''' <summary>A SQL literal of a value, as the data layer formats it for its XML engine.</summary>
     Friend Shared Function FormatLiteral(ByVal oConnection As XmlConnection, ByVal oValue As Object) As String
         If oValue Is Nothing Then oValue = DBNull.Value
+        ' An enumeration value is stored as its number.
+        If TypeOf oValue Is [Enum] Then oValue = Convert.ToInt32(oValue)
         Dim oHelper As Galtarix.IKfxDb.IKfxSQLFormatterHelper = DirectCast(oConnection, Galtarix.IKfxDb.IKfxConnection).FormatterHelper
         Return New Galtarix.ObroVia.KfxColumnValues().Format(Nothing, Nothing, oValue, oHelper)
     End Function
