@@ -157,8 +157,8 @@ Public Class ReleaseModuleTests
         setup.ImageFilePath = s_strServer
         setup.Apply()
         Insert("BatchDef", "BatchDefID", 3, "Name", "Xml", "ReleaseScript", "Galtarix.Xml.Export.8", "ReleaseSetupFile", setupFile)
-        Insert("DocumentDef", "DocumentDefID", 3, "BatchDefID", 3, "Name", "Invoice")
-        Insert("FormDef", "FormDefID", 3, "DocumentDefID", 3, "Name", "Invoice")
+        Insert("DocumentDef", "DocDefID", 3, "BatchDefID", 3, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 3, "DocDefID", 3, "Name", "Invoice")
         Insert("BatchDefQueue", "BatchDefID", 3, "Sequence", 1, "ProcessID", 7)
         Return export
     End Function
@@ -174,7 +174,7 @@ Public Class ReleaseModuleTests
             Directory.CreateDirectory(folder)
             Dim lines As New List(Of String) From {
                 "INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate, ReceivedDate) VALUES (" & id & ", 'Batch " & id & "', 'Xml', 3, 7, 2, '2026-12-01 10:00:00', '2026-12-01 10:00:00')",
-                "INSERT INTO Batch (BatchID, Name) VALUES (" & id & ", 'Batch " & id & "')"}
+                "INSERT INTO Batch (BatchID, Name, CreateDateTime) VALUES (" & id & ", 'Batch " & id & "', '2026-12-01 10:00:00')"}
             For d As Integer = 0 To 1
                 Dim docID As Integer = id * 10 + d
                 System.IO.File.WriteAllText(Path.Combine(folder, docID & ".txt"), "text of " & docID)

@@ -9,7 +9,7 @@ INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID, Name) VALUES (1, 2, 
 INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID, Name, UniqueID) VALUES (1, 3, 7, 'Export', 'Release')
 -- Batch 1, waiting for Recognition Server; its images are in Images/00000001.
 INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate, ReceivedDate) VALUES (1, 'Sample invoices', 'Invoices', 1, 3, 2, '2026-12-01 10:00:00', '2026-12-01 10:00:00')
-INSERT INTO Batch (BatchID, Name, PublishedBatchDefID) VALUES (1, 'Sample invoices', 1)
+INSERT INTO Batch (BatchID, Name, PublishedBatchDefID, CreateDateTime) VALUES (1, 'Sample invoices', 1, '2026-12-01 10:00:00')
 INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber) VALUES (1, 1, NULL, 1)
 INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber) VALUES (2, 1, NULL, 2)
 INSERT INTO BatchPage (ImageID, BatchID, DocID, OrderNumber, ImageFile) VALUES (1, 1, 1, 1, 'Invoice_0001.tif')
