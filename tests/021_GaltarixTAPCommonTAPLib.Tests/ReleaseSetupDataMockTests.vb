@@ -15,9 +15,9 @@ Public Class ReleaseSetupDataMockTests
             Assert.Equal("Invoices", setup.BatchClassName)
             Assert.Equal("Invoice", setup.DocClassName)
             Assert.Equal(1, setup.[New])
-            Assert.Equal(New String() {"Number", "Customer", "Amount"}, setup.IndexFields.Select(Function(f) f.Name).ToArray())
+            Assert.Equal(New String() {"Number", "[Client].Name", "Amount"}, setup.IndexFields.Select(Function(f) f.Name).ToArray())
             Assert.Equal("Region", setup.IBatchFieldsNet(1).Name)
-            Assert.Equal("Customer", setup.IndexFields("customer").Name)
+            Assert.Equal("[Client].Name", setup.IndexFields("[client].name").Name)
 
             setup.ImageType = AC_IMAGE_TYPE.MTIFF_LZW
             setup.ImageFilePath = fixture.Folder
@@ -61,9 +61,15 @@ Public Class ReleaseSetupDataMockTests
 
             release.ImageFiles.Copy(target, AC_IMAGE_TYPE.TIFF_G4)
             Assert.Equal(target, release.ImageFiles.ReleasedDirectory)
-            Assert.Equal("page two", File.ReadAllText(Path.Combine(target, "2.TIF")))
+            Assert.Equal(File.ReadAllBytes(Path.Combine(fixture.Folder, "p2.tif")), File.ReadAllBytes(Path.Combine(target, "2.TIF")))
             release.ImageFiles.Copy(target, AC_IMAGE_TYPE.MTIFF_G4)
             Assert.Equal(Path.Combine(target, "0000001A.TIF"), release.ImageFiles.ReleasedDirectory)
+            ' Both pages, each as it was, in one multi-page TIFF.
+            Using image As Drawing.Image = Drawing.Image.FromFile(release.ImageFiles.ReleasedDirectory)
+                Assert.Equal(2, image.GetFrameCount(Drawing.Imaging.FrameDimension.Page))
+                image.SelectActiveFrame(Drawing.Imaging.FrameDimension.Page, 1)
+                Assert.Equal(16, image.Width)
+            End Using
         End Using
     End Sub
 End Class
