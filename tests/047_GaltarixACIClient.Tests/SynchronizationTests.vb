@@ -254,6 +254,28 @@ Public Class SynchronizationTests
     End Sub
 
     <Fact>
+    Public Sub SendBatches_SendsTheStatisticsOfADeletedBatchToTheCentralSite()
+        ' Batch 7 was deleted here; its module stage was not sent yet.
+        Insert(m_oRemote, "StatsBatch", "ExternalBatchID", 7, "BatchName", "Wednesday", "BatchGUID", "{B7}")
+        Insert(m_oRemote, "StatsBatchModule", "BatchModuleID", "{6B2D4E8F-1A3C-4B5D-8E7F-9A0B1C2D3E4F}", "ExternalBatchID", 7, "ModuleLaunchID", "{5A1C3B9E-0F2D-4C7A-9E61-3D8B2F4A7C11}", "ModuleName", "Scan", "StationID", "RS1",
+               "Deleted", True, "BatchGUID", "{B7}")
+        StartCentralSite()
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
+        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
+        oCentral.Open()
+        Try
+            Dim oBatch As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM StatsBatch WHERE BatchName = 'Wednesday'")
+            Assert.Equal(1, oBatch.RowCount)
+            Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM StatsBatchModule WHERE ExternalBatchID = " & oBatch.FieldValueLong("ExternalBatchID")).RowCount)
+        Finally
+            oCentral.Close()
+            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PollingSettings_MigrateTheOldRegistryValues()
         ' A site upgraded from an agent that kept its schedule in the registry (the old ACI server's App Paths key marks it).
         Const strOld As String = "Software\Galtarix Image Products\ACIS Remote Synchronization Agent"
