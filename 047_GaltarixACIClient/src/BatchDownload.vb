@@ -46,7 +46,7 @@ Friend Class BatchDownload
     Const cm_strPDFS As String = "PDFS"
     Const cm_strRec As String = "REC"
     Const cm_strAcisBCXML As String = "AcisBC.XML"
-    Const cm_strBatchClassXML As String = "BatchClass.XML"
+    Const cm_strBatchClassXML As String = "BatchClass.xml"
     Const cm_strBatchXML As String = "Batch.XML"
     Const cm_strBatchXMLCAB As String = "Batch.XML.CAB"
     Const cm_strPubTypeSamples As String = "PubTypeSamples"

@@ -2298,7 +2298,7 @@ UseOldName:
 
         ' Following actions are taken if the table has a NewRowRoutine - Special AC Handling
         If otblMap.NewRowRoutine AndAlso m_oRoutines.NewRowRoutine(oOldTable, oNewTable) Then
-            If RowAction = TransferModes.SkipDuplicates Then
+            If m_eRowAction = TransferModes.SkipDuplicates Then
                 SkipCachedChildren(oOldTable)
                 bReturn = False
             Else

@@ -65,8 +65,9 @@ Module Program
     ''' A routed batch for download, as the remote site's BatchDownload reads it: its Batch.XML and AcisBC.XML
     ''' exported into &lt;ServerPath&gt;/ACIS/Download/&lt;GUID&gt;/batchdb/&lt;GUID&gt;/, its images, and its REC values; each
     ''' file list a Files node whose Path is below the server folder. One "name=value" line a property, escaped.
+    ''' With bSetup also its batch class (052's setup export) and the files of the class: those of pubtypes and OcrDict.
     ''' </summary>
-    Private Function BatchProperties(ByVal strBatchGUID As String) As String
+    Private Function BatchProperties(ByVal strBatchGUID As String, ByVal bSetup As Boolean) As String
         Dim strDownload As String = "ACIS/Download/" & strBatchGUID
         Dim strBatchFolder As String = Path.Combine(AscentInfo.ServerPath, strDownload, "batchdb", strBatchGUID)
         Directory.CreateDirectory(strBatchFolder)
@@ -89,7 +90,19 @@ Module Program
                 "<RemoteDateFormat>yyyy-MM-dd</RemoteDateFormat><RemoteDecimalSymbol>.</RemoteDecimalSymbol><RemoteLocalizationID>1033</RemoteLocalizationID><RemoteTimeFormat>HH:mm:ss</RemoteTimeFormat>" &
                 "<UploadedDateTime>" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "</UploadedDateTime><BatchDefGUID>" & oBatchDef.FieldValueString("BatchDefGUID") & "</BatchDefGUID>" &
                 "<NextSiteProcessUniqueID>" & strUniqueID & "</NextSiteProcessUniqueID><BatchDefSiteGUID>" & oBatchDef.FieldValueString("SiteGUID") & "</BatchDefSiteGUID></REC>"
-            Return "BatchName=" & Uri.EscapeDataString(oBatch.FieldValueString("BatchName")) & vbLf &
+            Dim strSetup As String = ""
+            If bSetup Then
+                Using oConverter As New Galtarix.DBCopy.DbXmlConverter()
+                    oConverter.ExportSetupToXml(oDb, Path.Combine(strBatchFolder, "BatchClass.XML"), oBatch.FieldValueLong("BatchDefID"), 0)
+                End Using
+                ' Named from the server folder, the remote site fetches them from the virtual folder Ascent.
+                strSetup = "BatchClass.XML=" & Uri.EscapeDataString(File.ReadAllText(Path.Combine(strBatchFolder, "BatchClass.XML"))) & vbLf &
+                           "PubTypeSamples=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Samples")) & vbLf &
+                           "PubTypeScripts=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Scripts")) & vbLf &
+                           "PubTypeCustom=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Custom/" & oBatchDef.FieldValueString("BatchDefGUID"))) & vbLf &
+                           "DictionaryPaths=" & Uri.EscapeDataString(FilesNode("OcrDict", Nothing)) & vbLf
+            End If
+            Return strSetup & "BatchName=" & Uri.EscapeDataString(oBatch.FieldValueString("BatchName")) & vbLf &
                    "Batch.XML=" & Uri.EscapeDataString(FilesNode(strDownload, "batchdb/" & strBatchGUID & "/Batch.XML")) & vbLf &
                    "AcisBC.XML=" & Uri.EscapeDataString(FilesNode(strDownload, "batchdb/" & strBatchGUID & "/AcisBC.XML")) & vbLf &
                    "IMAGES=" & Uri.EscapeDataString(FilesNode("Images/" & nBatchID.ToString("X8"), Nothing)) & vbLf &
@@ -106,10 +119,11 @@ Module Program
         Return oCmd.OpenRecordset()
     End Function
 
-    ''' <summary>A Files node of the files in strFolder (below the server folder), or of the one file named there.</summary>
-    Private Function FilesNode(ByVal strFolder As String, ByVal strFile As String) As String
-        Dim strRoot As String = Path.Combine(AscentInfo.ServerPath, strFolder)
-        Dim astrFiles As String() = If(strFile Is Nothing, If(Directory.Exists(strRoot), Directory.GetFiles(strRoot), New String() {}), {Path.Combine(strRoot, strFile)})
+    ''' <summary>A Files node of the files in strFolder (below the server folder) or its subfolder strBelow, or of the one file named there.</summary>
+    Private Function FilesNode(ByVal strFolder As String, ByVal strFile As String, Optional ByVal strBelow As String = "") As String
+        Dim strRoot As String = Path.Combine(AscentInfo.ServerPath, strFolder).TrimEnd("/"c)
+        Dim strList As String = Path.Combine(strRoot, strBelow)
+        Dim astrFiles As String() = If(strFile Is Nothing, If(Directory.Exists(strList), Directory.GetFiles(strList, "*", SearchOption.AllDirectories), New String() {}), {Path.Combine(strRoot, strFile)})
         Dim strNode As String = "<Files Path=""" & strFolder & """>"
         For Each strPath As String In astrFiles
             Dim oInfo As New FileInfo(strPath)
@@ -200,7 +214,7 @@ Module Program
                     oDb.Close()
                 End Try
             Case "batch"
-                strReply = BatchProperties(oArgs("guid"))
+                strReply = BatchProperties(oArgs("guid"), oArgs("setup") = "1")
             Case "downloadstatus"
                 ' The remote site has the batch: its InProgressState here becomes the state given.
                 Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
@@ -215,7 +229,8 @@ Module Program
                 End Try
                 strReply = ""
             Case "get"
-                Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, oArgs("path").TrimStart("/"c)))
+                ' The virtual folder Ascent is the server folder.
+                Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, System.Text.RegularExpressions.Regex.Replace(oArgs("path"), "^/*(Ascent/)?", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)))
             Case Else
                 Throw New NotSupportedException("This central site does not serve '" & strOp & "'.")
         End Select

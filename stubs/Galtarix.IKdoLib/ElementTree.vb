@@ -15,6 +15,10 @@ Partial Public Class KdoDatabaseClass
         If oDoc.DocumentElement.SelectSingleNode("*[local-name()='schema']") IsNot Nothing Then Return strFile
         Dim strDatabase As String = strFile & ".kdb.xml"
         Using oData As DataSet = KfxSchemaClass.Default.CreateDataSet()
+            ' The file holds its own rows, none of those a new database starts with but its database variables.
+            For Each oRows As DataTable In oData.Tables
+                If oRows.TableName <> "DatabaseVars" Then oRows.Clear()
+            Next
             AddElementRows(oData, oDoc.DocumentElement, Nothing, Nothing)
             ' The exporting site's image folder of each batch class.
             For Each oBatchDef As DataRow In oData.Tables("BatchDef").Rows

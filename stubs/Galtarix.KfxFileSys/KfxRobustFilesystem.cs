@@ -78,9 +78,10 @@ namespace Galtarix.KfxFileSys
                 File.Delete(strPath);
         }
 
-        // The names of the files (as the native call, which joins the folder and the pattern, so a pattern may start with a separator).
+        // The names of the files (as the native call, which joins the folder and the pattern, so a pattern may start with a separator);
+        // a folder that is not there has none.
         public void GetFiles(string strPath, string strPattern, out string[] astrFiles) =>
-            astrFiles = Array.ConvertAll(Directory.GetFiles(strPath, strPattern.TrimStart('\\', '/')), Path.GetFileName);
+            astrFiles = Directory.Exists(strPath) ? Array.ConvertAll(Directory.GetFiles(strPath, strPattern.TrimStart('\\', '/')), Path.GetFileName) : new string[0];
         public void GetSubdirectories(string strPath, string strPattern, out string[] astrFolders) => astrFolders = Directory.GetDirectories(strPath, strPattern);
         public DateTime GetLastWriteTime(string strPath) => Directory.Exists(strPath) ? Directory.GetLastWriteTime(strPath) : File.GetLastWriteTime(strPath);
         public string ReadFile(string strPath) => File.ReadAllText(strPath);

@@ -82,8 +82,8 @@ Public Class SynchronizationTests
     End Sub
 
     ''' <summary>Batch class Invoices ({BC1}), published at both sites: Scan, the transfer to the central site, Validation.</summary>
-    Private Shared Sub AddBatchClass(ByVal oDatabase As KdoDatabase, ByVal strImages As String)
-        Insert(oDatabase, "BatchDef", "BatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", "{R}", "ImageDirectory", strImages)
+    Private Shared Sub AddBatchClass(ByVal oDatabase As KdoDatabase, ByVal strImages As String, Optional ByVal strSiteGUID As String = "{R}")
+        Insert(oDatabase, "BatchDef", "BatchDefID", 1, "PublishedBatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", strSiteGUID, "ImageDirectory", strImages)
         Insert(oDatabase, "BatchDefID", "BatchDefID", 1, "Name", "Invoices", "Published", True, "PublishedBatchDefID", 1, "BatchDefGUID", "{BC1}")
         Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 1, "Name", "Scan", "UniqueID", "Scan")
         Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 15000, "Name", "Transfer", "UniqueID", "ACIS")
@@ -125,7 +125,7 @@ Public Class SynchronizationTests
         oCentral.Create()
         oCentral.Execute("UPDATE SiteInfo SET SiteName = 'Central', SiteGUID = '{C}'", False)
         oCentral.Execute("INSERT INTO Profiles (ProfilePrimaryKey, IsGroup, UserID, Name, Description, UserPwd, ReadOnly, Linked, DomainID, SID, TimeOut, Temp) VALUES (3, false, 'jdoe', 'John Doe', 'Operator', '', false, false, 0, '', 15, false)", False)
-        AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"))
+        AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"), If(bRoutedBatch, "{C}", "{R}"))
         ' The class's published copy of the Validation process.
         Insert(oCentral, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
         ' With bRoutedBatch its batch 1 ({B2}) waits in the transfer queue, routed to the remote site {R}.
@@ -204,6 +204,24 @@ Public Class SynchronizationTests
         Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
         Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
         Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
+    End Sub
+
+    <Fact>
+    Public Sub GetBatches_OfABatchClassTheRemoteSiteHasNot_PublishesTheClassWithTheBatch()
+        ' The remote site has not published Invoices: the download brings the class's setup, published here before the insert.
+        m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)
+        StartCentralSite(True)
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        ' In the queue of its next module, the class's copy of Validation, with its documents.
+        Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B2}'")
+        Assert.False(oCatalog.EOF)
+        Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
+        Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
+        ' Published as the next download asks, which then takes no setup.
+        Dim oCmd As KdoCommand = m_oRemote.GetNewCommand("procHasPublishedBatchDef", CommandType.StoredProcedure)
+        oCmd.AddParameter("strBatchDefGUID", "{BC1}")
+        Assert.Equal(1, oCmd.OpenRecordset().RowCount)
     End Sub
 
     <Fact>

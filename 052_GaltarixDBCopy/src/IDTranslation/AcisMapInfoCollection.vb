@@ -15,7 +15,9 @@ End Class
 Public Class AcisMapInfoCollection
     Inherits System.Collections.ObjectModel.Collection(Of AcisIdMapInfo)
 
+    ''' <summary>A new value that is in the collection already (the same key saved twice) is kept once.</summary>
     Public Sub AddIdMapInfo(ByVal strBatchDefGUID As String, ByVal strTableName As String, ByVal strColumnName As String, ByVal iOldId As Integer, ByVal iNewId As Integer)
+        If Me.Any(Function(o) o.TableName = strTableName AndAlso o.ColumnName = strColumnName AndAlso o.NewID = iNewId) Then Exit Sub
         Add(New AcisIdMapInfo With {.BatchDefGUID = strBatchDefGUID, .TableName = strTableName, .ColumnName = strColumnName, .OldID = iOldId, .NewID = iNewId})
     End Sub
 End Class
