@@ -565,6 +565,13 @@ Friend Class BatchDownload
 
             oBatchDefTableNode = Nothing
 
+            ' 052's export of the class names it BatchClass and gives its image folder as the attribute ImageDirectory.
+            Dim oBatchClassElement As DataElement = oBatchClassNode.FindSingleChildElementByName("BatchClass")
+            If Not oBatchClassElement.IsNull Then
+                oBatchClassElement.SetStringAttribute(absFieldCentralSiteImageDir, oBatchClassElement.GetStringAttribute("ImageDirectory"))
+                oBatchClassElement.SetStringAttribute("ImageDirectory", m_strImagePath)
+            End If
+
             ' Dictionary paths
             DictionaryPathsMakeLocal(oBatchClassNode, absTableDocumentDef, absFieldFTDictionary)
             DictionaryPathsMakeLocal(oBatchClassNode, absTableDocumentDef, absFieldPdfDictionary)

@@ -213,11 +213,13 @@ Public Class SynchronizationTests
         StartCentralSite(True)
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        ' In the queue of its next module, the class's copy of Validation, with its documents.
+        ' In the queue of its next module, the class's copy of Validation, with its documents, its images in this site's image folder.
         Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B2}'")
         Assert.False(oCatalog.EOF)
+        Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
         Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
-        Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
+        Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
+        Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
         ' Published as the next download asks, which then takes no setup.
         Dim oCmd As KdoCommand = m_oRemote.GetNewCommand("procHasPublishedBatchDef", CommandType.StoredProcedure)
         oCmd.AddParameter("strBatchDefGUID", "{BC1}")
