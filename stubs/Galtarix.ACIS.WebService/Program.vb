@@ -97,7 +97,7 @@ Module Program
                 End Using
                 ' Named from the server folder, the remote site fetches them from the virtual folder Ascent.
                 strSetup = "BatchClass.XML=" & Uri.EscapeDataString(File.ReadAllText(Path.Combine(strBatchFolder, "BatchClass.XML"))) & vbLf &
-                           "PubTypeSamples=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Samples")) & vbLf &
+                           "PubTypeSamples=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/samples")) & vbLf &
                            "PubTypeScripts=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Scripts")) & vbLf &
                            "PubTypeCustom=" & Uri.EscapeDataString(FilesNode("", Nothing, "pubtypes/Custom/" & oBatchDef.FieldValueString("BatchDefGUID"))) & vbLf &
                            "DictionaryPaths=" & Uri.EscapeDataString(FilesNode("OcrDict", Nothing)) & vbLf
@@ -230,7 +230,7 @@ Module Program
                 strReply = ""
             Case "get"
                 ' The virtual folder Ascent is the server folder.
-                Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, System.Text.RegularExpressions.Regex.Replace(oArgs("path"), "^/*(Ascent/)?", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)))
+                Return File.ReadAllBytes(Path.Combine(AscentInfo.ServerPath, RegularExpressions.Regex.Replace(oArgs("path"), "^/*(Ascent/)?", "", RegularExpressions.RegexOptions.IgnoreCase)))
             Case Else
                 Throw New NotSupportedException("This central site does not serve '" & strOp & "'.")
         End Select
