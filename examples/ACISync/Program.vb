@@ -2,7 +2,7 @@
 ' suite database and session, builds the web-transfer controller for its central site and runs
 ' one pass of 047: the polling settings (clsPollingSettings), then send the waiting batches, check
 ' the status of the sent ones, send the tracking data (clsACIBatches.SendBatches), download the
-' batches routed to this site (GetBatches).
+' batches routed to this site (GetBatches), then the shared scanner profiles (ACISharedProfiles).
 Imports Galtarix.ACIClient
 Imports Galtarix.ACIS.Remote
 
@@ -40,6 +40,8 @@ Module Program
             oBatches.SendBatches(oSession, oDb, oActivity, oController, colCheckStatus, False)
             ' Then the batches the central sites have routed here are downloaded and inserted.
             Call New GetBatches().GetBatches(oSession, oDb, oActivity, oController)
+            ' Shared scanner profiles: newer ones of the central site come here, newer ones of this site go there.
+            SyncSharedProfiles(oController.PrimaryAciNetClient, oActivity)
             Console.WriteLine("The pass is done.")
             Return 0
         Catch oEx As Exception
@@ -50,5 +52,16 @@ Module Program
             oDb.Close()
         End Try
     End Function
+
+    ''' <summary>The shared scanner profiles compared with the central site's list (034's ScanSource keeps them), fetched and sent as they differ.</summary>
+    Sub SyncSharedProfiles(ByVal oClient As ACINetClient, ByVal oActivity As clsACIActivityLog)
+        Using oProfiles As New ACISharedProfiles()
+            oProfiles.SetServerSharedProfileXML(oClient.GetSharedProfileXML())
+            If oProfiles.GetSharedProfiles(Registry.GetAscentLocalPath(), oActivity, oClient) Then
+                oProfiles.UpdateTransferredProfiles(Registry.GetAscentLocalPath(), oActivity)
+            End If
+            oProfiles.SendIfNeeded(oActivity, oClient)
+        End Using
+    End Sub
 
 End Module

@@ -196,6 +196,11 @@ Public Class ACINetClient
         Return 1
     End Function
 
+    ''' <summary>The central site's list of shared scanner profiles (its SharedProfileMod.xml as 034's ScanSource gives it).</summary>
+    Public Function GetSharedProfileXML() As String
+        Return Request("profiles", Nothing)
+    End Function
+
     ''' <summary>Fetches the files of a shared scanner profile into strFolder; False when the central site has none.</summary>
     Public Function GetScanProfileFiles(ByVal strProfileName As String, ByVal strFolder As String) As Boolean
         Dim strList As String = Request("profile", New Dictionary(Of String, String) From {{"name", strProfileName}})

@@ -153,14 +153,35 @@ Module Program
                 Dim nStatus As Integer = 4
                 Using oServer As New Server()
                     Try
-                        nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), oArgs("version"), oArgs("station"), strTID,
-                                                        CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID)))
+                        If CInt(oArgs("action")) = 11 Then
+                            ' The shared scanner profiles that the remote site sent (its SharedProfileMod.xml and the folders) replace older ones here.
+                            Using oScanSource As New Galtarix.AscentCapture.ScanSource.ScanSource()
+                                oScanSource.UpdateFromRemote(Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID))
+                            End Using
+                            nStatus = Server.TIDStatus.tidsCompleted
+                        Else
+                            nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), oArgs("version"), oArgs("station"), strTID,
+                                                            CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID)))
+                        End If
                     Finally
                         s_oStatus(strTID) = nStatus
                         If oServer.ErrorMsg <> "" Then Console.WriteLine(strTID & ": " & oServer.ErrorMsg)
                     End Try
                 End Using
                 strReply = CStr(nStatus)
+            Case "profiles"
+                Using oScanSource As New Galtarix.AscentCapture.ScanSource.ScanSource()
+                    strReply = oScanSource.GetSharedProfileXMLString()
+                End Using
+            Case "profile"
+                ' The files of the shared scanner profile folder of that name, one path below the server folder a line.
+                Dim strFolder As String = Path.Combine("SharedScannerProfiles", Path.GetFileName(oArgs("name").Replace("\"c, "/"c)))
+                strReply = ""
+                If Directory.Exists(Path.Combine(AscentInfo.ServerPath, strFolder)) Then
+                    For Each strFile As String In Directory.GetFiles(Path.Combine(AscentInfo.ServerPath, strFolder))
+                        strReply &= Path.Combine(strFolder, Path.GetFileName(strFile)) & vbLf
+                    Next
+                End If
             Case "status"
                 Dim nStatus As Integer = 0
                 s_oStatus.TryGetValue(oArgs("tid"), nStatus)

@@ -92,11 +92,11 @@ namespace Galtarix.KfxFileSys
                 File.Copy(strFile, System.IO.Path.Combine(strDestination, strFile.Substring(strSource.Length + 1)), true);
         }
 
-        /// <summary>strPath relative to this folder.</summary>
+        /// <summary>strPath relative to this folder (a folder's without its closing separator).</summary>
         public string GetRelativePath(string strPath)
         {
             string strBase = m_strPath.TrimEnd('\\', '/');
-            return strPath.StartsWith(strBase, System.StringComparison.OrdinalIgnoreCase) ? strPath.Substring(strBase.Length).TrimStart('\\', '/') : strPath;
+            return strPath.StartsWith(strBase, System.StringComparison.OrdinalIgnoreCase) ? strPath.Substring(strBase.Length).Trim('\\', '/') : strPath;
         }
 
         /// <summary>The kind of drive of the path (0 unknown, 1 no root folder, 3 fixed).</summary>

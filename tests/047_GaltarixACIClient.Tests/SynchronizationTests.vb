@@ -150,8 +150,8 @@ Public Class SynchronizationTests
         m_oCentralSiteLog.Start()
     End Sub
 
-    ''' <summary>What the synchronization agent does for one pass (examples/ACISync).</summary>
-    Private Sub RunPass(ByVal strUrl As String, ByVal oActivity As clsACIActivityLog)
+    ''' <summary>What the synchronization agent does for one pass (examples/ACISync); the shared scanner profiles only when asked, since 034 reads the server folder once a process.</summary>
+    Private Sub RunPass(ByVal strUrl As String, ByVal oActivity As clsACIActivityLog, Optional ByVal bSharedProfiles As Boolean = False)
         Dim oLogin As New Galtarix.AbsDB.CAbsLoginClass()
         oLogin.Login("", "")
         Dim oSite As Galtarix.AbsDB.AbsSiteInfo = oLogin.SiteInfo
@@ -161,6 +161,14 @@ Public Class SynchronizationTests
         oController.Add(New ACINetClient(strUrl, "ST1") With {.RemoteSiteName = oSite.SiteName, .RemoteSiteGUID = oSite.SiteGUID, .RemoteSiteID = oSite.SiteID})
         Call New clsACIBatches().SendBatches(oSession, m_oRemote, oActivity, oController, New Microsoft.VisualBasic.Collection(), False)
         Call New GetBatches().GetBatches(oSession, m_oRemote, oActivity, oController)
+        If Not bSharedProfiles Then Return
+        Using oProfiles As New ACISharedProfiles()
+            oProfiles.SetServerSharedProfileXML(oController.PrimaryAciNetClient.GetSharedProfileXML())
+            If oProfiles.GetSharedProfiles(Path.Combine(m_strRoot, "Local"), oActivity, oController.PrimaryAciNetClient) Then
+                oProfiles.UpdateTransferredProfiles(Path.Combine(m_strRoot, "Local"), oActivity)
+            End If
+            oProfiles.SendIfNeeded(oActivity, oController.PrimaryAciNetClient)
+        End Using
     End Sub
 
     <Fact>
@@ -204,6 +212,31 @@ Public Class SynchronizationTests
         Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
         Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
         Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
+    End Sub
+
+    ''' <summary>A site's shared scanner profile folders (name, date changed), each with a file that holds its date, listed in the site's SharedProfileMod.xml.</summary>
+    Private Shared Sub AddSharedProfiles(ByVal strServer As String, ParamArray aNamesAndDates() As Object)
+        Dim strXml As String = "<GaltarixCaptureSharedProfiles>"
+        For i As Integer = 0 To aNamesAndDates.Length - 1 Step 2
+            Dim strFolder As String = Path.Combine(Path.Combine(strServer, "SharedScannerProfiles"), CStr(aNamesAndDates(i)))
+            Directory.CreateDirectory(strFolder)
+            File.WriteAllText(Path.Combine(strFolder, aNamesAndDates(i) & ".ini"), CDate(aNamesAndDates(i + 1)).ToString("s"))
+            strXml &= "<SharedProfileFolder><Name>" & strFolder & "</Name><FolderModDateTime>" & CDate(aNamesAndDates(i + 1)).ToString("s") & "</FolderModDateTime></SharedProfileFolder>"
+        Next
+        File.WriteAllText(Path.Combine(Path.Combine(strServer, "SharedScannerProfiles"), "SharedProfileMod.xml"), strXml & "</GaltarixCaptureSharedProfiles>")
+    End Sub
+
+    <Fact>
+    Public Sub SharedProfiles_TheNewerOfEachSiteReachTheOther()
+        AddSharedProfiles(m_strRemote, "fujitsu", New Date(2026, 12, 14, 8, 0, 0))
+        AddSharedProfiles(m_strCentral, "canon", New Date(2026, 12, 14, 9, 0, 0), "fujitsu", New Date(2026, 12, 14, 7, 0, 0))
+        StartCentralSite()
+        RunPass(m_strUrl, New clsACIActivityLog(), True)
+
+        ' The central site's new profile came here; this site's changed one replaced the older one there.
+        Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "SharedScannerProfiles"), "canon"), "canon.ini")))
+        Assert.Contains("canon", File.ReadAllText(Path.Combine(Path.Combine(m_strRemote, "SharedScannerProfiles"), "SharedProfileMod.xml")))
+        Assert.Equal("2026-12-14T08:00:00", File.ReadAllText(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "SharedScannerProfiles"), "fujitsu"), "fujitsu.ini")))
     End Sub
 
     <Fact>
