@@ -34,31 +34,18 @@ namespace Galtarix.AbsDB
         public int State => Row.get_FieldValueLong("State");
         public bool ContainsErrors => Convert.ToBoolean(Row.get_FieldValue("ContainsErrors"));
         public string CreationSiteTZName => Convert.ToString(Row.get_FieldValue("CreationSiteTZName"));
-        public int CreationTimeZone => Convert.ToInt32(Row.get_FieldValue("CreationTimeZone") ?? 0);
+        public int CreationTimeZone => Row.get_FieldValueLong("CreationTimeZone");
         public string ValProfileKey => Convert.ToString(Row.get_FieldValue("ValProfileKey"));
         /// <summary>The folder of the batch image folders (the batch class's, else the server's Images).</summary>
         public string ImageDir => string.IsNullOrEmpty(BatchDef?.ImageDir) ? System.IO.Path.Combine(Session.ServerPath, "Images") : BatchDef.ImageDir;
 
         /// <summary>The batch's process after the remote-site transfer in its class's queues (0 after the last).</summary>
-        public int NextSiteProcessID
-        {
-            get
-            {
-                KdoRecordset oQueues = Session.Database.OpenRecordset("SELECT ProcessID FROM BatchDefQueue WHERE BatchDefID = " + BatchDef.BatchDefID + " ORDER BY Sequence");
-                bool bFound = false;
-                for (oQueues.MoveFirst(); !oQueues.EOF; oQueues.MoveNext())
-                {
-                    if (bFound) return oQueues.get_FieldValueLong("ProcessID");
-                    bFound = oQueues.get_FieldValueLong("ProcessID") == (int)AbsProcessID.eProcID_Ascent;
-                }
-                return 0;
-            }
-        }
+        public int NextSiteProcessID => Session.NextProcess(BatchDef.BatchDefID, (int)AbsProcessID.eProcID_Ascent);
 
         public AbsProcessInfo GetProcess(int nProcessID)
         {
             KdoRecordset oRow = Session.Database.OpenRecordset("SELECT ProcessID, UniqueID FROM Processes WHERE ProcessID = " + nProcessID);
-            return new AbsProcessInfo { ProcessID = nProcessID, UniqueID = oRow.EOF ? "" : Convert.ToString(oRow.get_FieldValue("UniqueID")) };
+            return new AbsProcessInfo { UniqueID = oRow.EOF ? "" : Convert.ToString(oRow.get_FieldValue("UniqueID")) };
         }
 
         /// <summary>Writes the transfer state and its text into the batch's catalog row.</summary>
@@ -85,7 +72,6 @@ namespace Galtarix.AbsDB
 
     public class AbsProcessInfo
     {
-        public int ProcessID { get; set; }
         public string UniqueID { get; set; }
     }
 

@@ -503,7 +503,7 @@ namespace Galtarix.AbsDB
         }
 
         /// <summary>The process after nProcessID in the queues of the batch class; 0 after the last.</summary>
-        int NextProcess(int nBatchDefID, int nProcessID)
+        internal int NextProcess(int nBatchDefID, int nProcessID)
         {
             KdoRecordset oQueues = Database.OpenRecordset("SELECT ProcessID FROM BatchDefQueue WHERE BatchDefID = " + nBatchDefID + " ORDER BY Sequence");
             bool bFound = false;

@@ -149,12 +149,10 @@ namespace Galtarix.Ascent
                         WorkflowAgents.Run(db, batch.ID, row.get_FieldValueLong("BatchDefID"), pid, ref nextState, ref next, ref errorCode, ref errorText);
                     row.set_FieldValue("ProcessID", next);
                     row.set_FieldValue("State", nextState);
+                    row.set_FieldValue("ErrorCode", errorCode);
+                    row.set_FieldValue("ErrorText", errorText);
                     if (nextState == StateError)
-                    {
                         state = BatchCloseState.Error;
-                        row.set_FieldValue("ErrorCode", errorCode);
-                        row.set_FieldValue("ErrorText", errorText);
-                    }
                 }
                 else
                 {

@@ -38,7 +38,7 @@ namespace Galtarix.AscentCaptureModule
     public abstract class Field
     {
         /// <summary>The custom storage strings of the field's type, by name.</summary>
-        public readonly Dictionary<string, string> TypeCustomStorageStrings = new Dictionary<string, string>();
+        private readonly Dictionary<string, string> TypeCustomStorageStrings = new Dictionary<string, string>();
 
         protected Field(string strName, string strTypeName, int nSqlType, int nLength, int nPrecision, int nScale)
         {
@@ -88,8 +88,6 @@ namespace Galtarix.AscentCaptureModule
     {
         private readonly List<IndexField> m_oFields = new List<IndexField>();
 
-        public void Add(IndexField oField) => m_oFields.Add(oField);
-
         /// <summary>The field of that name; an unknown name is an error, as in the module.</summary>
         public IndexField this[string strName]
         {
@@ -119,14 +117,6 @@ namespace Galtarix.AscentCaptureModule
     public class TableRows : IEnumerable
     {
         private readonly List<TableRow> m_oRows = new List<TableRow>();
-
-        /// <summary>Adds the next row, numbered from 1.</summary>
-        public TableRow Add()
-        {
-            TableRow oRow = new TableRow(m_oRows.Count + 1);
-            m_oRows.Add(oRow);
-            return oRow;
-        }
 
         public IEnumerator GetEnumerator() => m_oRows.GetEnumerator();
     }

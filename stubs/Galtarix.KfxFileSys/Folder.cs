@@ -55,7 +55,7 @@ namespace Galtarix.KfxFileSys
             return lStatus == 0;
         }
 
-        /// <summary>Makes the folder and any missing parents (bForce: also when the path names no folder yet).</summary>
+        /// <summary>Makes the folder and any missing parents (bForce is not used: they are always made).</summary>
         public void CreatePath(bool bForce = false)
         {
             Directory.CreateDirectory(m_strPath);

@@ -48,8 +48,6 @@ namespace Galtarix.MSXML.Interop
 
     public interface IXMLDOMAttribute : IXMLDOMNode
     {
-        string name { get; }
-        object value { get; set; }
     }
 
     public interface IXMLDOMElement : IXMLDOMNode
@@ -98,8 +96,6 @@ namespace Galtarix.MSXML.Interop
         public IXMLDOMNodeList selectNodes(string queryString) => new XMLDOMNodeList(Node.SelectNodes(queryString));
         public IXMLDOMNode selectSingleNode(string queryString) => Wrap(Node.SelectSingleNode(queryString));
         public string tagName => Node.Name;
-        public string name => Node.Name;
-        public object value { get => Node.Value; set => Node.Value = Convert.ToString(value); }
         public IXMLDOMNode firstChild => Wrap(Node.FirstChild);
         public object getAttribute(string name) => ((XmlElement)Node).HasAttribute(name) ? ((XmlElement)Node).GetAttribute(name) : null;
         public void setAttribute(string name, object value) => ((XmlElement)Node).SetAttribute(name, Convert.ToString(value));

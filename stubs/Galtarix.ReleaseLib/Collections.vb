@@ -270,9 +270,9 @@ Namespace Global.Galtarix.ReleaseLib
         End Sub
 
         ''' <summary>
-        ''' Joins TIFF files into one multi-page TIFF, all in the first file's byte order: each file is
-        ''' appended with its offsets moved by its position, and the last page directory of each file
-        ''' points to the first of the next.
+        ''' Joins TIFF files of one byte order into one multi-page TIFF: each file is appended with its
+        ''' offsets moved by its position, and the last page directory of each file points to the first
+        ''' of the next.
         ''' </summary>
         Private Shared Sub WriteMultiPageTiff(files As List(Of String), target As String)
             Dim typeSizes() As Integer = {1, 1, 1, 2, 4, 8, 1, 1, 2, 4, 8, 4, 8}
