@@ -1848,7 +1848,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 String strFunction = tokenLookAheadOneToken.Lexeme.ToUpperInvariant();
                                 Match(Token.TokenEnum.TLeftParen);
                                 String strArgument = "*";
-                                if (Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
+                                if ("COUNT" == strFunction && Token.TokenEnum.TAsterisk == m_oScanner.LookAheadOneToken().TokenID)
                                 {
                                     Match(Token.TokenEnum.TAsterisk);
                                 }
@@ -1884,11 +1884,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         case Token.TokenEnum.TStringLiteral:
                             Match(tokenLookAheadOneToken.TokenID);
                             String strLiteralName = "Expr" + m_oSymbolTable.ColumnNames.Count;
-                            Token tokenAs = m_oScanner.LookAheadOneToken();
-                            if (tokenAs.TokenID == Token.TokenEnum.TIdentifier &&
-                                String.Compare(tokenAs.Lexeme, "AS", StringComparison.OrdinalIgnoreCase) == 0)
+                            if (null != MatchWord("AS"))
                             {
-                                Match(Token.TokenEnum.TIdentifier);
                                 strLiteralName = Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
                             }
                             m_oSymbolTable.ColumnNames.Add(strLiteralName);
@@ -2133,11 +2130,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 /// </summary>
                 private void ParseSelectStmt()
                 {
-                    Token tokenDistinct = m_oScanner.LookAheadOneToken();
-                    if (Token.TokenEnum.TIdentifier == tokenDistinct.TokenID &&
-                        String.Compare(tokenDistinct.Lexeme, "DISTINCT", StringComparison.OrdinalIgnoreCase) == 0)
+                    if (null != MatchWord("DISTINCT"))
                     {
-                        Match(Token.TokenEnum.TIdentifier);
                         m_oSymbolTable.SelectStmtAttributes.Distinct = true;
                     }
 
@@ -3208,7 +3202,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     Match oMatch;
                     while ((oMatch = Regex.Match(strFilter, @"\b(IN|EXISTS)\s*\(\s*SELECT\b", RegexOptions.IgnoreCase)).Success)
                     {
-                        // The sub-select ends at the parenthesis that closes the one after IN.
+                        // The sub-select ends at the parenthesis that closes the one after IN or EXISTS.
                         int iStart = strFilter.IndexOf('(', oMatch.Index) + 1;
                         int iEnd = ClosingParenthesis(strFilter, iStart) + 1;
                         SqlStmtTranslator oSubSelect =
@@ -3239,12 +3233,11 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 // "column LIKE 'a_c'" as "(LEN(column) = 3 AND SUBSTRING(column, 1, 1) = 'a' AND ...)".
                 private static String LikeComparisons(String strColumn, String strPattern)
                 {
-                    String strPatternText = strPattern.Replace("''", "'");
-                    StringBuilder sb = new StringBuilder("(LEN(" + strColumn + ") = " + strPatternText.Length);
-                    foreach (Match oRun in Regex.Matches(strPatternText, "[^_]+"))
+                    StringBuilder sb = new StringBuilder("(LEN(" + strColumn + ") = " + strPattern.Length);
+                    foreach (Match oRun in Regex.Matches(strPattern, "[^_]+"))
                     {
                         sb.Append(" AND SUBSTRING(" + strColumn + ", " + (oRun.Index + 1) + ", " + oRun.Length + ") = '" +
-                            oRun.Value.Replace("'", "''") + "'");
+                            oRun.Value + "'");
                     }
                     return sb.Append(")").ToString();
                 }
