@@ -119,7 +119,7 @@ namespace Galtarix.AscOCR
                 }
                 // count was 1, so the list is now empty. The connection point is released and both
                 // fields are reset, which makes the next add call Init again.
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 // Breaking right after RemoveAt keeps the loop from reading shifted or
@@ -188,7 +188,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -255,7 +255,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -321,7 +321,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -387,7 +387,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -454,7 +454,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -517,7 +517,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -582,7 +582,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -646,7 +646,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;
@@ -712,7 +712,7 @@ namespace Galtarix.AscOCR
                 {
                   break;
                 }
-                Marshal.ReleaseComObject(m_ConnectionPoint);
+                if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
                 m_ConnectionPoint = null;
                 m_aEventSinkHelpers = null;
                 break;

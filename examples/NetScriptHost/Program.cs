@@ -5,8 +5,6 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Reflection;
-using System.Runtime.InteropServices;
 using System.Xml.Linq;
 using Galtarix.AscentCapture.Scripting;
 using Galtarix.Capture.CaptureModule.InteropServices;
@@ -40,7 +38,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript.HostExample
             string[] strValues = args.Length == 2 ? args : new[] { " inv-42 ", "" };
             string strAssembly = BuildScript(GenerateScript());
 
-            INetScript oHost = (INetScript)Create("NetScript.NetScript");
+            INetScript oHost = (INetScript)Microsoft.VisualBasic.Interaction.CreateObject("NetScript.NetScript");
             using (ImportLogin oLogin = new ImportLogin())
             {
                 IApplication oApp = oLogin.Login("Admin", "");
@@ -154,27 +152,6 @@ namespace Galtarix.AscentCapture.Scripting.NetScript.HostExample
                 int nOpen = strSdk.IndexOf('[');
                 return Path.Combine(strSdk.Substring(nOpen + 1).TrimEnd(']', '\r'), strSdk.Substring(0, nOpen).Trim(), "Roslyn", "bincore", "vbc.dll");
             }
-        }
-
-        /// <summary>Creates the class whose ProgId attribute names strProgId, from the assemblies in the program's folder.</summary>
-        private static object Create(string strProgId)
-        {
-            foreach (string strDll in Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll"))
-            {
-                Type[] types;
-                try
-                {
-                    types = Assembly.LoadFrom(strDll).GetTypes();
-                }
-                catch (Exception ex) when (ex is BadImageFormatException || ex is ReflectionTypeLoadException || ex is FileLoadException)
-                {
-                    continue;
-                }
-                Type type = types.FirstOrDefault(t => t.GetCustomAttributes(typeof(ProgIdAttribute), false).Cast<ProgIdAttribute>().Any(a => string.Equals(a.Value, strProgId, StringComparison.OrdinalIgnoreCase)));
-                if (type != null)
-                    return Activator.CreateInstance(type);
-            }
-            throw new COMException("Cannot create '" + strProgId + "'.");
         }
     }
 }

@@ -256,12 +256,12 @@ namespace Galtarix.Connector.TotalAgility.UI
 		{
 			// The form closes with OK only after the data is applied: Mono raises the close events
 			// (and so the log-off) as soon as DialogResult is set, so buttonOK carries none.
+			// A validation error, a failed logon or a warning answered with Cancel keeps the
+			// dialog open. Anything already saved by ApplyConfigData stays saved.
 			this.ApplyConfigData();
 
 			if (this._allowToCloseDialog)
 			{				
-				// A validation error, a failed logon or a warning answered with Cancel keeps the
-				// dialog open. Anything already saved by ApplyConfigData stays saved.
 				this.DialogResult = DialogResult.OK;
 			}
 		}
