@@ -19,11 +19,10 @@ Public Class ACINetClient
     ''' <summary>The error text of the last request that failed.</summary>
     Public Property LastDllError As String = ""
 
-    ''' <summary>This remote site as the central site's actions name it, and its suite version.</summary>
+    ''' <summary>This remote site as the central site's actions name it.</summary>
     Public Property RemoteSiteName As String = ""
     Public Property RemoteSiteGUID As String = ""
     Public Property RemoteSiteID As Integer
-    Public Property ACVersion As String = ""
 
     Public Sub New(ByVal strUrl As String, ByVal strStationID As String)
         m_strUrl = strUrl.TrimEnd("/"c) & "/"
@@ -123,9 +122,8 @@ Public Class ACINetClient
     Public Function Action(ByVal lActionID As Integer, ByVal strTID As String, ByVal lPriority As Integer, ByVal bInteractive As Boolean,
                            Optional ByVal nCacheID As Integer = 0, Optional ByVal oRecord As ACIBatchRecord = Nothing) As ACITransferStatusEnum
         Dim oArgs As New Dictionary(Of String, String) From {
-            {"action", CStr(lActionID)}, {"tid", strTID}, {"priority", CStr(lPriority)}, {"cache", CStr(nCacheID)},
-            {"site", RemoteSiteName}, {"siteguid", RemoteSiteGUID}, {"siteid", CStr(RemoteSiteID)}, {"version", ACVersion}}
-        If oRecord IsNot Nothing Then oArgs("batchname") = oRecord.BatchName
+            {"action", CStr(lActionID)}, {"tid", strTID}, {"cache", CStr(nCacheID)},
+            {"site", RemoteSiteName}, {"siteguid", RemoteSiteGUID}, {"siteid", CStr(RemoteSiteID)}}
         m_oTIDs.Add(strTID)
         Return CType(CInt(Request("action", oArgs)), ACITransferStatusEnum)
     End Function

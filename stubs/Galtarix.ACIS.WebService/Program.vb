@@ -164,7 +164,7 @@ Module Program
             Case "action"
                 Dim strTID As String = oArgs("tid")
                 ' An action that ends in an error leaves the TID in error (048's tidsError), with the error logged.
-                Dim nStatus As Integer = 4
+                Dim nStatus As Integer = Server.TIDStatus.tidsError
                 Using oServer As New Server()
                     Try
                         If CInt(oArgs("action")) = 11 Then
@@ -174,7 +174,7 @@ Module Program
                             End Using
                             nStatus = Server.TIDStatus.tidsCompleted
                         Else
-                            nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), oArgs("version"), oArgs("station"), strTID,
+                            nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), "", oArgs("station"), strTID,
                                                             CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID)))
                         End If
                     Finally
