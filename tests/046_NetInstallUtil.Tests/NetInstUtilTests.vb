@@ -213,7 +213,8 @@ Public Class NetInstUtilTests
         MakeFile("server/Config/ACConfig.xml", "<ACConfig><Database><DataArchitecture>Standard</DataArchitecture></Database><ACIServer RemoteSite=""1""/></ACConfig>")
 
         ' Two batches in the site's batch catalog, added through this process's own HKCU server folder.
-        Dim previous As String = Galtarix.RENLETEC.Configuration.AscentInfo.GetRegistrySetting("ServerPath", True)
+        Const userKey As String = "Software\Galtarix Image Products\Ascent Capture"
+        Dim previous As Object = Registry.CurrentUser.CreateSubKey(userKey).GetValue("ServerPath")
         Galtarix.RENLETEC.Configuration.AscentInfo.SetRegistrySetting("ServerPath", server, True)
         Try
             Using client As New BCDBCom.BatchCatDBClient()
@@ -224,8 +225,9 @@ Public Class NetInstUtilTests
                 client.CloseDatabase()
             End Using
         Finally
+            ' Set back through AscentInfo, which also resets its cached server path for later tests.
             Galtarix.RENLETEC.Configuration.AscentInfo.SetRegistrySetting("ServerPath", If(previous, ""), True)
-            If previous Is Nothing Then Registry.CurrentUser.CreateSubKey("Software\Galtarix Image Products\Ascent Capture").DeleteValue("ServerPath", False)
+            If previous Is Nothing Then Registry.CurrentUser.CreateSubKey(userKey).DeleteValue("ServerPath", False)
         End Try
         Assert.Equal(2, Run("-RemoteSiteBatchCountCheck"))
     End Sub
