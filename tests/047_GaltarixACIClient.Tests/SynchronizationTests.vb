@@ -171,6 +171,19 @@ Public Class SynchronizationTests
         End Using
     End Sub
 
+    ''' <summary>Works on the central site's suite database, opened through this process's HKCU server folder, then points that back at this site.</summary>
+    Private Sub AtCentralSite(ByVal oWork As Action(Of KdoDatabase))
+        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
+        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
+        oCentral.Open()
+        Try
+            oWork(oCentral)
+        Finally
+            oCentral.Close()
+            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SendBatches_UploadsAWaitingBatchThatTheCentralSiteInserts()
         AddWaitingBatch()
@@ -178,20 +191,14 @@ Public Class SynchronizationTests
         RunPass(m_strUrl, New clsACIActivityLog())
 
         ' Inserted at the central site under a new ID, in the queue of its next module, with its documents and images.
-        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
-        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
-        oCentral.Open()
-        Try
+        AtCentralSite(Sub(oCentral)
             Dim oCatalog As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM BatchCatalog WHERE BatchGUID = '{B1}'")
             Assert.False(oCatalog.EOF)
             Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
             Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
             Assert.Equal(2, oCentral.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
             Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
-        Finally
-            oCentral.Close()
-            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
-        End Try
+        End Sub)
         ' Done there, so gone here.
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1").EOF)
     End Sub
@@ -291,17 +298,11 @@ Public Class SynchronizationTests
         StartCentralSite()
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
-        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
-        oCentral.Open()
-        Try
+        AtCentralSite(Sub(oCentral)
             Dim oLaunch As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM StatsModuleLaunch WHERE StationID = 'RS1'")
             Assert.Equal(1, oLaunch.RowCount)
             Assert.Equal("Scan", oLaunch.FieldValueString("ModuleName"))
-        Finally
-            oCentral.Close()
-            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
-        End Try
+        End Sub)
         ' Marked here with the transfer that sent it.
         Assert.NotEqual("", m_oRemote.OpenRecordset("SELECT CompletedTID FROM StatsModuleLaunch WHERE ModuleLaunchID = '{5A1C3B9E-0F2D-4C7A-9E61-3D8B2F4A7C10}'").FieldValueString("CompletedTID"))
     End Sub
@@ -315,17 +316,11 @@ Public Class SynchronizationTests
         StartCentralSite()
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
-        Dim oCentral As KdoDatabase = New KdoDatabaseClass()
-        oCentral.Open()
-        Try
+        AtCentralSite(Sub(oCentral)
             Dim oBatch As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM StatsBatch WHERE BatchName = 'Wednesday'")
             Assert.Equal(1, oBatch.RowCount)
             Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM StatsBatchModule WHERE ExternalBatchID = " & oBatch.FieldValueLong("ExternalBatchID")).RowCount)
-        Finally
-            oCentral.Close()
-            AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
