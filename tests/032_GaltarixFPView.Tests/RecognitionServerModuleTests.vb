@@ -74,6 +74,15 @@ Public Class RecognitionServerModuleTests
         Return Database(Function(oDb) oDb.OpenRecordset(strSQL).FieldValueLong(strField))
     End Function
 
+    ''' <summary>Runs the module on the batch with this ID; returns the lines it logged.</summary>
+    Private Shared Function RunModule(ByVal id As Integer) As List(Of String)
+        Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
+        Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
+        kc.listLog.Items.Clear()
+        kc.Start()
+        Return kc.listLog.Items.Cast(Of String)().ToList()
+    End Function
+
     ''' <summary>Queues batch id for the module, one document per array of page image names, and runs it.</summary>
     Private Shared Function RunBatch(ByVal id As Integer, ParamArray documents As String()()) As List(Of String)
         Insert("BatchCatalog", "ExternalBatchID", id, "BatchName", "Batch " & id, "ClassName", "Mail", "BatchDefID", 1, "ProcessID", 3, "State", 2, "CreationDate", Now)
@@ -84,11 +93,7 @@ Public Class RecognitionServerModuleTests
                 Insert("BatchPage", "BatchID", id, "DocID", id * 10 + d, "OrderNumber", p + 1, "ImageFile", documents(d)(p))
             Next
         Next
-        Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
-        Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
-        kc.listLog.Items.Clear()
-        kc.Start()
-        Return kc.listLog.Items.Cast(Of String)().ToList()
+        Return RunModule(id)
     End Function
 
     <Fact>
@@ -112,13 +117,6 @@ Public Class RecognitionServerModuleTests
         ' The reason is kept in the batch's row.
         Assert.Equal("Document #1: no form type identified.", Database(Function(oDb) oDb.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32").FieldValueString("ErrorText")))
         Assert.NotEqual(0, Value("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 32", "ErrorCode"))
-    End Sub
-
-    ''' <summary>Runs the module on the batch with this ID.</summary>
-    Private Shared Sub RunModule(ByVal id As Integer)
-        Assert.True(AppStateHolder.Init("/b:" & id & " /nologo", True))
-        Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
-        kc.Start()
     End Sub
 
     <Fact>
