@@ -58,15 +58,21 @@ namespace Galtarix.AscentCapture.UserInterface.Tests
                 oGroup.Controls.AddRange(new Control[] { oCheck, oFirst, oSecond });
                 oForm.Controls.Add(oGroup);
 
-                new DialogPersist("Galtarix.UserInterface.Tests").SaveStates(oForm);
-                oCheck.Checked = false;
-                oFirst.Checked = true;
-                new DialogPersist("Galtarix.UserInterface.Tests").RetrieveStates(oForm);
+                try
+                {
+                    new DialogPersist("Galtarix.UserInterface.Tests").SaveStates(oForm);
+                    oCheck.Checked = false;
+                    oFirst.Checked = true;
+                    new DialogPersist("Galtarix.UserInterface.Tests").RetrieveStates(oForm);
 
-                Assert.True(oCheck.Checked);
-                Assert.False(oFirst.Checked);
-                Assert.True(oSecond.Checked);
-                Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(@"Software\Galtarix Image Products\Ascent Capture\Galtarix.UserInterface.Tests", false);
+                    Assert.True(oCheck.Checked);
+                    Assert.False(oFirst.Checked);
+                    Assert.True(oSecond.Checked);
+                }
+                finally
+                {
+                    Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(@"Software\Galtarix Image Products\Ascent Capture\Galtarix.UserInterface.Tests", false);
+                }
             }
         }
     }
