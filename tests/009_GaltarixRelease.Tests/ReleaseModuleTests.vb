@@ -1,12 +1,9 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports Galtarix.IKdoLib
 Imports Galtarix.Release
 Imports Galtarix.ReleaseLib
 Imports Galtarix.Xml.Export.ReleaseScript
-Imports Galtarix.RENLETEC.Configuration
 Imports Galtarix.UnattendedModules
-Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>A release script as the Release module finds it: by its ProgId, with the release data set.</summary>
@@ -41,16 +38,7 @@ Public Class ReleaseModuleTests
     Private Shared ReadOnly s_strServer As String = Path.Combine(Path.GetTempPath(), "ReleaseModuleTests")
 
     Shared Sub New()
-        If Directory.Exists(s_strServer) Then Directory.Delete(s_strServer, True)
-        Directory.CreateDirectory(s_strServer)
-        ' AscentInfo keeps the server path once read, so the machine's setting is put back at once.
-        Dim oldValue As Object = Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM)?.GetValue("ServerPath")
-        AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
-        If oldValue IsNot Nothing Then
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
-        Else
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
-        End If
+        UseServerFolder(s_strServer)
         ' The release setups of the batch class, as the ReleaseLib stand-in keeps them.
         Dim setupFile As String = Path.Combine(s_strServer, "Invoices.xml")
         System.IO.File.WriteAllText(setupFile,
@@ -63,28 +51,6 @@ Public Class ReleaseModuleTests
             Insert("FormDef", "FormDefID", id, "DocDefID", id, "Name", "Invoice")
             Insert("BatchDefQueue", "BatchDefID", id, "Sequence", 1, "ProcessID", 7)
         Next
-    End Sub
-
-    Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
-        Dim oDb As KdoDatabase = New KdoDatabaseClass()
-        oDb.Open()
-        Try
-            Return work(oDb)
-        Finally
-            oDb.Close()
-        End Try
-    End Function
-
-    Private Shared Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
-        Database(Function(oDb)
-                     Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
-                     oRs.AddNew()
-                     For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
-                         oRs.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
-                     Next
-                     oRs.Update()
-                     Return 0
-                 End Function)
     End Sub
 
     Private Shared Function State(ByVal id As Integer) As Integer

@@ -1,9 +1,7 @@
 Imports System.IO
 Imports Galtarix.IKdoLib
 Imports Galtarix.OcrFullText
-Imports Galtarix.RENLETEC.Configuration
 Imports Galtarix.UnattendedModules
-Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
@@ -14,44 +12,13 @@ Public Class OcrFullTextModuleTests
     Private Shared ReadOnly s_strServer As String = Path.Combine(Path.GetTempPath(), "OcrFullTextModuleTests")
 
     Shared Sub New()
-        If Directory.Exists(s_strServer) Then Directory.Delete(s_strServer, True)
-        Directory.CreateDirectory(s_strServer)
-        ' AscentInfo keeps the server path once read, so the machine's setting is put back at once.
-        Dim oldValue As Object = Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM)?.GetValue("ServerPath")
-        AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
-        If oldValue IsNot Nothing Then
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
-        Else
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
-        End If
+        UseServerFolder(s_strServer)
         ' Batch class Invoices: form type Invoice of document class Invoice; OCR, then export.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Invoices")
         Insert("DocumentDef", "DocDefID", 1, "BatchDefID", 1, "Name", "Invoice")
         Insert("FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Invoice")
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 6)
         Insert("BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 7)
-    End Sub
-
-    Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
-        Dim oDb As KdoDatabase = New KdoDatabaseClass()
-        oDb.Open()
-        Try
-            Return work(oDb)
-        Finally
-            oDb.Close()
-        End Try
-    End Function
-
-    Private Shared Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
-        Database(Function(oDb)
-                     Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
-                     oRs.AddNew()
-                     For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
-                         oRs.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
-                     Next
-                     oRs.Update()
-                     Return 0
-                 End Function)
     End Sub
 
     ''' <summary>The queue (process) and state of the batch in the batch catalog.</summary>

@@ -1,8 +1,5 @@
 Imports System.IO
 Imports Galtarix.FPView
-Imports Galtarix.IKdoLib
-Imports Galtarix.RENLETEC.Configuration
-Imports Microsoft.Win32
 Imports Xunit
 Imports Admin = Galtarix.Capture.AdminModule.InteropServices
 Imports Capture = Galtarix.Capture.CaptureModule.InteropServices
@@ -26,16 +23,7 @@ Public Class RecognitionServerModuleTests
     Private Shared ReadOnly s_strServer As String = Path.Combine(Path.GetTempPath(), "RecognitionServerModuleTests")
 
     Shared Sub New()
-        If Directory.Exists(s_strServer) Then Directory.Delete(s_strServer, True)
-        Directory.CreateDirectory(s_strServer)
-        ' AscentInfo keeps the server path once read, so the machine's setting is put back at once.
-        Dim oldValue As Object = Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM)?.GetValue("ServerPath")
-        AscentInfo.SetRegistrySetting("ServerPath", s_strServer, False)
-        If oldValue IsNot Nothing Then
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).SetValue("ServerPath", oldValue)
-        Else
-            Registry.LocalMachine.CreateSubKey(AscentInfo.AscentHKLM).DeleteValue("ServerPath", False)
-        End If
+        UseServerFolder(s_strServer)
         ' Batch class Mail: form types Invoice and CreditNote of document class Invoices; Recognition Server, then OCR.
         Insert("BatchDef", "BatchDefID", 1, "Name", "Mail")
         Insert("DocumentDef", "DocDefID", 1, "BatchDefID", 1, "Name", "Invoices")
@@ -46,28 +34,6 @@ Public Class RecognitionServerModuleTests
         ' The modules of the installation that are not in every new database.
         Insert("Processes", "ProcessID", 3, "Name", "Recognition Server", "UniqueID", "Recognition Server")
         Insert("Processes", "ProcessID", 6, "Name", "OCR Full Text", "UniqueID", "OCR Full Text")
-    End Sub
-
-    Private Shared Function Database(Of T)(ByVal work As Func(Of KdoDatabase, T)) As T
-        Dim oDb As KdoDatabase = New KdoDatabaseClass()
-        oDb.Open()
-        Try
-            Return work(oDb)
-        Finally
-            oDb.Close()
-        End Try
-    End Function
-
-    Private Shared Sub Insert(ByVal strTable As String, ParamArray aNamesAndValues() As Object)
-        Database(Function(oDb)
-                     Dim oRs As KdoRecordset = oDb.OpenTable(strTable)
-                     oRs.AddNew()
-                     For i As Integer = 0 To aNamesAndValues.Length - 1 Step 2
-                         oRs.FieldValue(aNamesAndValues(i)) = aNamesAndValues(i + 1)
-                     Next
-                     oRs.Update()
-                     Return 0
-                 End Function)
     End Sub
 
     Private Shared Function Value(ByVal strSQL As String, ByVal strField As String) As Integer
