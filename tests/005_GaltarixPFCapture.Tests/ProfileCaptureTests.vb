@@ -231,22 +231,33 @@ Public Class ProfileCaptureTests
             AscentInfo.SetSubKeyValue("User Profiles", "Last UserID", oPrevious, True)
         End Try
     End Sub
+
+    ''' <summary>On the login dialog: enters the user ID and presses Change Password.</summary>
+    Private Shared Function ChangePasswordAtLogin(ByVal strUserID As String) As Func(Of Form, Boolean)
+        Return Function(oForm)
+                   If oForm.Name <> "FormLogin" Then Return False
+                   oForm.Controls.Find("txtUserID", True)(0).Text = strUserID
+                   PostClick(oForm, "cmdChangePwd")
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>On the change password dialog: enters the new password and its confirmation and presses OK.</summary>
+    Private Shared Function NewPassword(ByVal strPassword As String) As Func(Of Form, Boolean)
+        Return Function(oForm)
+                   If oForm.Name <> "FormChangePsw" Then Return False
+                   Find(Of TextBox)(oForm, "txtNewPwd").Text = strPassword
+                   Find(Of TextBox)(oForm, "txtConfirmPwd").Text = strPassword
+                   PostClick(oForm, "cmdOK")
+                   Return True
+               End Function
+    End Function
+
     <Fact>
     Public Sub ChangePasswordFromTheLoginDialogExportsTheCatalog()
         Using oCapture As ProfileCapture = NewCapture()
-            Answer(Function(oForm)
-                       If oForm.Name <> "FormLogin" Then Return False
-                       oForm.Controls.Find("txtUserID", True)(0).Text = "jdoe"
-                       PostClick(oForm, "cmdChangePwd")
-                       Return True
-                   End Function,
-                   Function(oForm)
-                       If oForm.Name <> "FormChangePsw" Then Return False
-                       Find(Of TextBox)(oForm, "txtNewPwd").Text = "secret"
-                       Find(Of TextBox)(oForm, "txtConfirmPwd").Text = "secret"
-                       PostClick(oForm, "cmdOK")
-                       Return True
-                   End Function,
+            Answer(ChangePasswordAtLogin("jdoe"),
+                   NewPassword("secret"),
                    LogIn("jdoe"))
             Assert.True(oCapture.ValidateUser(bShowUI:=True))
             oCapture.Logout()
@@ -274,19 +285,8 @@ Public Class ProfileCaptureTests
     Public Sub ChangePasswordWarnsAboutAShortNewPassword()
         Dim strWarning As String = Nothing
         Using oCapture As ProfileCapture = NewCapture()
-            Answer(Function(oForm)
-                       If oForm.Name <> "FormLogin" Then Return False
-                       oForm.Controls.Find("txtUserID", True)(0).Text = "jdoe"
-                       PostClick(oForm, "cmdChangePwd")
-                       Return True
-                   End Function,
-                   Function(oForm)
-                       If oForm.Name <> "FormChangePsw" Then Return False
-                       Find(Of TextBox)(oForm, "txtNewPwd").Text = "abc"
-                       Find(Of TextBox)(oForm, "txtConfirmPwd").Text = "abc"
-                       PostClick(oForm, "cmdOK")
-                       Return True
-                   End Function,
+            Answer(ChangePasswordAtLogin("jdoe"),
+                   NewPassword("abc"),
                    Function(oForm)
                        If oForm.Name = "FormChangePsw" Then Return False
                        ' The message box's text, as Mono's message box form keeps it.
