@@ -8,7 +8,8 @@ Module modMain
     ''' <summary>
     ''' The host of the import engine: runs the import as the command line asks, on one file, or
     ''' with /poll or /polldir on the polling folder once a second until the engine gives its
-    ''' final message. A missing licence (hardware key) ends the program with its message.
+    ''' final message. A missing licence (hardware key) ends the program with its message; /install,
+    ''' /uninstall, /modify and /stop belong to the service host and process no files.
     ''' </summary>
     Public Sub Main()
         Dim bPoll As Boolean = System.Text.RegularExpressions.Regex.IsMatch(Command, "[/-](gui\b|poll\b|polldir\b)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
@@ -28,6 +29,8 @@ Module modMain
                 Environment.ExitCode = 1
                 Return
             End Try
+            ' The service host's switches: the engine makes no login for them, so no files are processed.
+            If System.Text.RegularExpressions.Regex.IsMatch(Command, "[/-](install|uninstall|modify|stop)\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return
             Do
                 If Not oProcessor.DoProcessFiles() AndAlso bPoll AndAlso Not bFinished Then System.Threading.Thread.Sleep(1000)
             Loop While bPoll AndAlso Not bFinished

@@ -100,16 +100,17 @@ Partial Public Class CustomFolderForm
             Dim strDisplayName As String = String.Empty
             ' Generate the Link for different cases
             Select Case CType(menuItem.Tag, KfxLinkSourceType)
-                Case KfxLinkSourceType.KFX_REL_VARIABLE ' Folder name
-                    ' Placeholder forms are "{$name}" for a folder value, "{@name}" for a batch
-                    ' field and "{name}" for a document index field.
-                    strDisplayName = "{$" & menuItem.Name & "}"
+                Case KfxLinkSourceType.KFX_REL_VARIABLE ' Capture values
+                    ' Placeholder forms are those the release fills in a text constant: "{name}"
+                    ' for a capture value, "{$name}" for a batch field and "{@name}" for an index
+                    ' field, a folder's too.
+                    strDisplayName = "{" & menuItem.Name & "}"
                     dataType = CInt(KfxLinkSourceType.KFX_REL_VARIABLE)
                 Case KfxLinkSourceType.KfxLinkSrcBatchField ' Batch fields
-                    strDisplayName = "{@" & menuItem.Name & "}"
+                    strDisplayName = "{$" & menuItem.Name & "}"
                     dataType = CInt(KfxLinkSourceType.KfxLinkSrcBatchField)
                 Case KfxLinkSourceType.KfxLinkSrcDocumentIndexField ' Doc fields
-                    strDisplayName = "{" & menuItem.Name & "}"
+                    strDisplayName = "{@" & menuItem.Name & "}"
                     dataType = CInt(KfxLinkSourceType.KfxLinkSrcDocumentIndexField)
                 Case KfxLinkSourceType.KfxLinkSrcUnknown  ' New Folder
                     beginEditLabel = True
@@ -432,13 +433,13 @@ Partial Public Class CustomFolderForm
             ' adding a child.
             Select Case CType(menuItem.Tag, KfxLinkSourceType)
                 Case KfxLinkSourceType.KFX_REL_VARIABLE
-                    strDisplayName = "{$" & menuItem.Name & "}"
+                    strDisplayName = "{" & menuItem.Name & "}"
                     dataType = KfxLinkSourceType.KFX_REL_VARIABLE
                 Case KfxLinkSourceType.KfxLinkSrcBatchField
-                    strDisplayName = "{@" & menuItem.Name & "}"
+                    strDisplayName = "{$" & menuItem.Name & "}"
                     dataType = KfxLinkSourceType.KfxLinkSrcBatchField
                 Case KfxLinkSourceType.KfxLinkSrcDocumentIndexField
-                    strDisplayName = "{" & menuItem.Name & "}"
+                    strDisplayName = "{@" & menuItem.Name & "}"
                     dataType = KfxLinkSourceType.KfxLinkSrcDocumentIndexField
                 Case KfxLinkSourceType.KfxLinkSrcUnknown
                     beginEditLabel = True

@@ -82,31 +82,46 @@ namespace Galtarix.AscentCapture.Scripting.NetScript.HostExample
         /// <summary>Sets up the batch class in Administration and has the generator write its document class's script.</summary>
         private static string GenerateScript()
         {
+            string strProject = Path.Combine(AscentInfo.ServerPath, "AdminDB", "Scripts", "00000001", DocumentClass + "_Script", DocumentClass + ".vbproj");
             using (Admin.AdminLogin oLogin = new Admin.AdminLogin())
             {
                 Admin.IAdminApplication oApp = oLogin.Login("Admin", "");
-                oApp.CreateFieldType("Text");
-                oApp.CreateDocumentClass(DocumentClass);
+                // What the generator example or an earlier run set up stays in the suite database and is taken as it is.
+                if (!Has<Admin.IFieldType>(oApp.FieldTypes, "Text", t => t.Name))
+                    oApp.CreateFieldType("Text");
+                if (!Has<Admin.IDocumentClass>(oApp.DocumentClasses, DocumentClass, d => d.Name))
+                    oApp.CreateDocumentClass(DocumentClass);
                 Admin.DocumentClass oDocClass = (Admin.DocumentClass)((Admin.DocumentClasses)oApp.DocumentClasses)[DocumentClass];
                 Admin.IFieldType oType = ((Admin.FieldTypes)oApp.FieldTypes)["Text"];
                 foreach (string strField in IndexFields)
-                    oDocClass.CreateIndexField(strField, ref oType);
-                oDocClass.CreateFormType(DocumentClass + " Form");
-                oApp.CreateBatchClass(DocumentClass + " Batches");
+                    if (!Has<Admin.IIndexField>(oDocClass.IndexFields, strField, f => f.Name))
+                        oDocClass.CreateIndexField(strField, ref oType);
+                if (!Has<Admin.IFormType>(oDocClass.FormTypes, DocumentClass + " Form", f => f.Name))
+                    oDocClass.CreateFormType(DocumentClass + " Form");
+                if (!Has<Admin.IBatchClass>(oApp.BatchClasses, DocumentClass + " Batches", b => b.Name))
+                    oApp.CreateBatchClass(DocumentClass + " Batches");
                 Admin.BatchClass oBatchClass = (Admin.BatchClass)((Admin.BatchClasses)oApp.BatchClasses)[DocumentClass + " Batches"];
                 Admin.IDocumentClass oInsert = oDocClass;
                 oBatchClass.InsertDocumentClass(ref oInsert);
                 oBatchClass.Publish();
 
+                // The script project is written anew, so the handlers are added to a fresh class.
+                if (Directory.Exists(Path.GetDirectoryName(strProject)))
+                    Directory.Delete(Path.GetDirectoryName(strProject), true);
                 new NetScriptGenerator().GenerateDocumentScript(oApp, DocumentClass, DocumentClass, DocumentClass + " Script", 1);
             }
-            string strProject = Path.Combine(AscentInfo.ServerPath, "AdminDB", "Scripts", "00000001", DocumentClass + "_Script", DocumentClass + ".vbproj");
             string strSource = Path.ChangeExtension(strProject, ".vb");
             string strScript = File.ReadAllText(strSource);
             int nEnd = strScript.LastIndexOf("End Class", StringComparison.Ordinal);
             File.WriteAllText(strSource, strScript.Substring(0, nEnd) + ScriptLines + strScript.Substring(nEnd));
             Console.WriteLine("Generated {0}, added the handlers of Invoice Number, Total and the document", strSource);
             return strProject;
+        }
+
+        /// <summary>Whether a collection of the admin API holds an item of that name.</summary>
+        private static bool Has<T>(object oItems, string strName, Func<T, string> fnName)
+        {
+            return ((System.Collections.IEnumerable)oItems).Cast<T>().Any(o => string.Equals(fnName(o), strName, StringComparison.OrdinalIgnoreCase));
         }
 
         /// <summary>

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports Galtarix.ReleaseLib
@@ -205,6 +206,40 @@ Public Class ReleaseScriptTests
         Assert.Equal("Customer", folder.Attribute("Name").Value)
         Assert.Equal("Name", folder.Element("FOLDERFIELD").Attribute("Name").Value)
         Assert.Equal("Springfield Ltd", folder.Element("FOLDERFIELD").Value)
+    End Sub
+
+    ''' <summary>The item of that name in a menu or its submenus.</summary>
+    Private Shared Function MenuItem(items As ToolStripItemCollection, name As String) As ToolStripItem
+        For Each item As ToolStripMenuItem In items
+            Dim found = If(item.Name = name, item, MenuItem(item.DropDownItems, name))
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub CustomFolderLevelsOfAFolderFieldAndABatchFieldReleaseIntoTheirValues()
+        Dim root = XElement.Load(BatchClassPath)
+        root.Element("DocumentClass").Add(<IndexField FolderClassName="Customer" FolderIndexFieldName="Name"/>)
+        root.Save(BatchClassPath)
+        Dim file As New BatchClassFile(BatchClassPath)
+        file.Root.Element("Batch").Element("Document").Add(<IndexValue Name="[Customer].Name" Value="Springfield Ltd"/>)
+        Dim setup = Configure(file)
+        Dim xmlLink = setup.Links.Cast(Of ILink)().First(Function(l) TypeOf DestinationSerializer.Deserialize(l.Destination) Is StorageXmlOutputDestination)
+        ' The two levels as picked from the custom folder form's Add Folder menu.
+        Using form As New CustomFolderForm(setup, New StorageFolderItem(_export, _export, ""), "")
+            form.Show()
+            Dim menu = CType(GetType(CustomFolderForm).GetProperty("LinksContextMenu1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStrip)
+            For Each level In {"[Customer].Name", "Region"}
+                CType(form.Controls.Find("btnAddFolder", True)(0), Button).PerformClick()
+                MenuItem(menu.Items, level).PerformClick()
+            Next
+            xmlLink.Source = DirectoryUtil.FixLinksPath.GetFakePath(form.Path)
+        End Using
+
+        ReleaseAll(file, setup)
+
+        Assert.True(IO.File.Exists(Path.Combine(_export, "Springfield Ltd", "North", "00000001.xml")), xmlLink.Source)
     End Sub
 
     <Fact>
