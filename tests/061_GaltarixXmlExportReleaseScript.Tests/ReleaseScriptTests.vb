@@ -227,7 +227,7 @@ Public Class ReleaseScriptTests
         Dim setup = Configure(file)
         Dim xmlLink = setup.Links.Cast(Of ILink)().First(Function(l) TypeOf DestinationSerializer.Deserialize(l.Destination) Is StorageXmlOutputDestination)
         ' The two levels as picked from the custom folder form's Add Folder menu.
-        Using form As New CustomFolderForm(setup, New StorageFolderItem(_export, _export, ""), "")
+        Using form As New CustomFolderForm(setup, New StorageFolderItem(_export, _export, "\"), "")
             form.Show()
             Dim menu = CType(GetType(CustomFolderForm).GetProperty("LinksContextMenu1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStrip)
             For Each level In {"[Customer].Name", "Region"}
