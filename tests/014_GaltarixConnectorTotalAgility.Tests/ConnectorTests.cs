@@ -206,6 +206,69 @@ public class ConnectorTests : IDisposable
         Assert.Equal("Globex", (string)document.Elements("Field").Single(f => (string)f.Attribute("Id") == "F102"));
     }
 
+    /// <summary>Gives the files under a folder by their paths below it.</summary>
+    private static string[] FilesUnder(string folder)
+    {
+        return Directory.GetFiles(folder, "*", SearchOption.AllDirectories).Select(f => f.Substring(folder.Length + 1)).OrderBy(f => f).ToArray();
+    }
+
+    [Fact]
+    public void Setup_DefaultFolderOfCaptureValues_AndMappedLinks_ReleaseAlikeAfterASecondSave()
+    {
+        // The example's region link is taken out and its vendor is mapped as a text with an index field.
+        var file = XElement.Load(BatchClassPath);
+        file.Descendants("Link").Single(l => (string)l.Attribute("Destination") == "V103").Remove();
+        var vendor = file.Descendants("Link").Single(l => (string)l.Attribute("Destination") == "V102");
+        vendor.SetAttributeValue("Source", "VEN6:{@Vendor}");
+        vendor.SetAttributeValue("SourceType", "1");
+        file.Save(BatchClassPath);
+        var folder = Path.Combine(_dir, "TA Documents");
+        var files = new string[2][];
+        var hosts = Program.Start(Url, Path.Combine(_dir, "Store"));
+        try
+        {
+            for (var run = 0; run < 2; run++)
+            {
+                RunSetup(form =>
+                {
+                    if (form.Name != "ConfigDialog") return false;
+                    Find<TabControl>(form, "tabControlPages").SelectedIndex = 2;
+                    // Reopened, the user picks the invoice number again, so every row is saved anew as the dialog shows it.
+                    if (run == 1) Map(form, "tapLinksProcessVariables", "V101", "Invoice Number");
+                    else
+                    {
+                        // The user maps the batch field Region and copies the images into the default folder, placed in this test's folder.
+                        Map(form, "tapLinksProcessVariables", "V103", "Region");
+                        Find<CheckBox>(form, "checkBoxSaveImages").Checked = true;
+                        var root = Find<TextBox>(form, "textBoxRootFolder");
+                        root.Text = root.Text.Replace(Environment.GetFolderPath(Environment.SpecialFolder.Personal), _dir);
+                    }
+                    PostClick(form, "buttonOK");
+                    return true;
+                }, form =>
+                {
+                    if (form.Name == "ConfigDialog") return false;
+                    form.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
+                    return true;
+                });
+                Assert.All(Release(new BatchClassFile(BatchClassPath)), r => Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, r));
+                files[run] = FilesUnder(folder);
+                Directory.Delete(folder, true);
+            }
+        }
+        finally
+        {
+            foreach (var host in hosts) host.Close();
+        }
+        // Each release puts the images into <folder>/<batch class>/<document class>/<document ID>/ and sends the same values.
+        Assert.Equal(new[] { Path.Combine("Invoices", "Invoice", "1", "00000001.TIF"), Path.Combine("Invoices", "Invoice", "2", "00000002.TIF") }, files[0]);
+        Assert.Equal(files[0], files[1]);
+        var jobs = Directory.GetFiles(Path.Combine(_dir, "Store", "Jobs"), "*.xml").Select(XElement.Load).Where(j => (string)j.Attribute("CaseReference") == "INV-1002").ToList();
+        Assert.Equal(2, jobs.Count);
+        Assert.All(jobs, j => Assert.Equal("VEN6:Globex", (string)j.Elements("Variable").Single(v => (string)v.Attribute("Id") == "V102")));
+        Assert.All(jobs, j => Assert.Equal("North", (string)j.Elements("Variable").Single(v => (string)v.Attribute("Id") == "V103")));
+    }
+
     [Fact]
     public void Setup_FiveOKsInARow_AreEachAnsweredAndClose()
     {

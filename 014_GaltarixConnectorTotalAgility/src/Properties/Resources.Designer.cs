@@ -375,7 +375,7 @@ namespace Galtarix.Connector.TotalAgility.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to BATCHCLASSNAME.
+        ///   Looks up a localized string similar to Batch Class Name.
         /// </summary>
         internal static string GaltarixValue_BATCHCLASSNAME {
             get {
@@ -384,7 +384,7 @@ namespace Galtarix.Connector.TotalAgility.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to BATCHNAME.
+        ///   Looks up a localized string similar to Batch Name.
         /// </summary>
         internal static string GaltarixValue_BATCHNAME {
             get {
@@ -393,7 +393,7 @@ namespace Galtarix.Connector.TotalAgility.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to DOCCLASSNAME.
+        ///   Looks up a localized string similar to Document Class Name.
         /// </summary>
         internal static string GaltarixValue_DOCCLASSNAME {
             get {
@@ -402,7 +402,7 @@ namespace Galtarix.Connector.TotalAgility.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to DOCID.
+        ///   Looks up a localized string similar to Document ID.
         /// </summary>
         internal static string GaltarixValue_DOCID {
             get {

@@ -1172,7 +1172,7 @@ namespace Galtarix.Connector.TotalAgility.UI
 
             // Select is deferred, so the rows are read when the storage call enumerates the
             // result, not at this point.
-            return tapLinksControl.Rows.Select(r => new FieldsLink(r.Source.Text, r.Destination.ID, linkType));
+            return tapLinksControl.Rows.Select(r => new FieldsLink(r.Source.Text, r.Destination.ID, linkType, r.Source.SourceType));
 	    }
 
 		/// <summary>
