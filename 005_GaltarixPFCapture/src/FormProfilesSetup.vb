@@ -617,15 +617,6 @@ Friend Class FormProfilesSetup : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
-    Private Sub LVUsers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LVUsers.KeyPress, LVGroups.KeyPress
-        ' UserGroupListView hands the Delete key on as a key press (DEL); it deletes the row as the
-        ' Delete button does, while that button is enabled.
-        If e.KeyChar = ChrW(127) Then
-            e.Handled = True
-            If cmdDelete.Enabled Then cmdDelete_Click(sender, e)
-        End If
-    End Sub
-
     ' Links a Windows account to a new profile: a user when the users list is active, else a group.
     Private Sub cmdLink_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim strADsPath As String = InputBox("ADs path of the account to link (WinNT://domain/name):", m_sParentAppTitle)

@@ -267,16 +267,20 @@ Public Class ProfileCaptureTests
         Assert.Contains("<!ELEMENT AscentCaptureAdministrativeCatalog", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.dtd")))
         Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.xml")))
     End Sub
-    ''' <summary>On the profiles setup: makes a list the active one, selects an item and presses Delete (its key-down message).</summary>
+    ''' <summary>On the profiles setup: clicks an item of a list and presses Delete (its key-down message, then its key-up).</summary>
     Private Shared Function PressDelete(ByVal strList As String, ByVal strItem As String, ByVal astrSeen As List(Of String)) As Func(Of Form, Boolean)
         Return Function(oForm)
                    If oForm.Name <> "FormProfilesSetup" Then Return False
                    Dim oList As ListView = Find(Of ListView)(oForm, strList)
                    astrSeen.Add(strList & ":" & String.Join(",", oList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t)))
                    Raise(oList, "OnEnter", EventArgs.Empty)
-                   SelectItem(oList, strItem)
+                   ' As a click selects: an item already selected stays as it is, with the list's other selected items.
+                   oList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = strItem).Selected = True
                    ' Posted, so that the confirmation opens after this answer returns.
-                   oForm.BeginInvoke(New Action(Sub() oList.PreProcessMessage(Message.Create(oList.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero))))
+                   oForm.BeginInvoke(New Action(Sub()
+                                                    oList.PreProcessMessage(Message.Create(oList.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero))
+                                                    Raise(oList, "OnKeyUp", New KeyEventArgs(Keys.Delete))
+                                                End Sub))
                    Return True
                End Function
     End Function
