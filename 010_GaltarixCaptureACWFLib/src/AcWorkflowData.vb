@@ -182,10 +182,12 @@ Public Class ACWorkflowData
             m_oDefaultNextSite = Nothing
             m_oNextSite = Nothing
             ' The batch database came from Init and is only dropped here. The main database was
-            ' opened by this class and is released as a COM object.
+            ' opened by this class and is released as a COM object, or closed when it is none.
             m_oBatchDatabase = Nothing
             If (m_oMainDatabase IsNot Nothing) AndAlso Runtime.InteropServices.Marshal.IsComObject(m_oMainDatabase) Then
                 Runtime.InteropServices.Marshal.ReleaseComObject(m_oMainDatabase)
+            ElseIf m_oMainDatabase IsNot Nothing Then
+                m_oMainDatabase.Close()
             End If
             m_oMainDatabase = Nothing
             If m_oAcAdConfig IsNot Nothing Then

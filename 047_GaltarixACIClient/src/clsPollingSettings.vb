@@ -231,7 +231,7 @@ Public Class clsPollingSettings
             ' the registry again.
             If m_bOldRSASettings Then
                 ' Add new RSA settings from the registry
-                convertRegPollingSettings(oDb)
+                convertRegPollingSettings(oDb, strStationID)
                 ' Already checked settings, don't check again
                 m_bOldRSASettings = False
             End If
@@ -355,7 +355,7 @@ Public Class clsPollingSettings
     ''' saving, so partial old settings are dropped. If an exception is logged instead, the registry
     ''' is left as it was.
     ''' </summary>
-    Private Sub convertRegPollingSettings(ByRef oDb As KdoDatabase)
+    Private Sub convertRegPollingSettings(ByRef oDb As KdoDatabase, ByVal strStationID As String)
         Try
             Dim strOldRegValue As String
             Dim dtmTemp As DateTime
@@ -363,7 +363,6 @@ Public Class clsPollingSettings
             Dim strRetryTime As String
             Dim strRetryMax As String
             Dim strCentralControl As String
-            Dim strStationID As String
 
             ' Save the settings and clear the registry
 
@@ -465,11 +464,9 @@ Public Class clsPollingSettings
             ' Polling must be global for all ACIS_Rs when set to central control settings
             ' for the entire system will be stored.
 
+            ' Without central control, the converted settings are keyed to the station that Load reads them for.
             If CBool(CentralControl) = True Then
                 strStationID = ""
-            Else
-                ' Without central control, the converted settings are keyed to this station.
-                strStationID = AscentInfo.StationIDRaw
             End If
 
             ' The following two settings are new settings so get 

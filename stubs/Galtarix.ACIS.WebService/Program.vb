@@ -184,8 +184,9 @@ Module Program
                 End Using
                 strReply = CStr(nStatus)
             Case "profiles"
+                ' No list yet (no SharedProfileMod.xml) is answered as an empty one.
                 Using oScanSource As New Galtarix.AscentCapture.ScanSource.ScanSource()
-                    strReply = oScanSource.GetSharedProfileXMLString()
+                    strReply = If(oScanSource.GetSharedProfileXMLString(), "")
                 End Using
             Case "profile"
                 ' The files of the shared scanner profile folder of that name, one path below the server folder a line.

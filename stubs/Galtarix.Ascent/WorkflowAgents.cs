@@ -5,10 +5,10 @@ using Galtarix.IKdoLib;
 
 namespace Galtarix.Ascent
 {
-    internal static class WorkflowAgents
+    public static class WorkflowAgents
     {
         /// <summary>Runs the agents of the batch's class, when it has any, on its way from pid to next (state Ready); they may change state, process and error.</summary>
-        internal static void Run(KdoDatabase db, int batchID, int batchDefID, int pid, ref int state, ref int next, ref int errorCode, ref string errorText)
+        public static void Run(KdoDatabase db, int batchID, int batchDefID, int pid, ref int state, ref int next, ref int errorCode, ref string errorText)
         {
             if (db.OpenRecordset("SELECT BatchDefID FROM AsnWorkflowAgent WHERE BatchDefID = " + batchDefID).EOF)
                 return;

@@ -198,10 +198,14 @@ namespace Galtarix.Kacui
             });
         }
 
-        /// <summary>The batches of the catalog that no module holds open; their contents are read when one is opened.</summary>
+        /// <summary>
+        /// The batches that wait in the module's queue, where it enters its batches (the first of the batch class), and that no
+        /// module holds open; their contents are read when one is opened.
+        /// </summary>
         internal static List<BatchData> Available(Store store)
         {
-            return Use(db => Each(Rows(db, "SELECT * FROM BatchCatalog WHERE LockID = '' ORDER BY ExternalBatchID")).Select(r => new BatchData
+            return Use(db => Each(Rows(db, "SELECT * FROM BatchCatalog WHERE LockID = '' AND State <> @Completed ORDER BY ExternalBatchID", "Completed", StateCompleted))
+                .Where(r => r.get_FieldValueLong("ProcessID") == NextProcess(db, r.get_FieldValueLong("BatchDefID"), 0, true)).Select(r => new BatchData
             {
                 ID = r.get_FieldValueLong("ExternalBatchID"),
                 Name = r.get_FieldValueString("BatchName"),
@@ -312,7 +316,8 @@ namespace Galtarix.Kacui
 
         /// <summary>
         /// Writes the batch's contents and releases it in the new state: closed (Ready) it goes on to the next queue of its
-        /// batch class, completed after the last; suspended or rejected it stays in its queue.
+        /// batch class, completed after the last; suspended or rejected it stays in its queue. On the way to the next queue the
+        /// batch class's workflow agents choose the state, queue and error.
         /// </summary>
         internal static void Close(BatchData batch, int state, string errorText)
         {
@@ -322,9 +327,12 @@ namespace Galtarix.Kacui
                 KdoRecordset row = Rows(db, "SELECT * FROM BatchCatalog WHERE ExternalBatchID = @ID", "ID", batch.ID);
                 if (state == Store.StateReady)
                 {
-                    int next = NextProcess(db, batch.BatchClass.ID, row.get_FieldValueLong("ProcessID"), false);
-                    row.set_FieldValue("ProcessID", next);
+                    int pid = row.get_FieldValueLong("ProcessID"), next = NextProcess(db, batch.BatchClass.ID, pid, false), errorCode = 0;
                     state = next == 0 ? StateCompleted : Store.StateReady;
+                    if (next != 0)
+                        Galtarix.Ascent.WorkflowAgents.Run(db, batch.ID, batch.BatchClass.ID, pid, ref state, ref next, ref errorCode, ref errorText);
+                    row.set_FieldValue("ProcessID", next);
+                    row.set_FieldValue("ErrorCode", errorCode);
                 }
                 row.set_FieldValue("BatchName", batch.Name);
                 row.set_FieldValue("State", state);

@@ -1,9 +1,20 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Galtarix.Capture.CaptureModule.InteropServices
+Imports Galtarix.IKdoLib
 Imports Galtarix.RENLETEC.Configuration
 Imports Admin = Galtarix.Capture.AdminModule.InteropServices
 Imports Xunit
+
+''' <summary>A workflow agent that sends the batches bound for Validation on to Export.</summary>
+<ComVisible(True), ProgId("Galtarix.Tests.SkipValidationAgent")>
+Public Class SkipValidationAgent
+    Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As Galtarix.Capture.SDK.Workflow.IACWorkflowData) Implements Galtarix.Capture.SDK.Workflow.IACWorkflowAgent.ProcessWorkflow
+        If oWorkflowData.NextModule.Name = "Validation" Then oWorkflowData.NextModule = oWorkflowData.PossibleModules.Item("Export")
+    End Sub
+End Class
 
 ' The tests work on the suite's database of a server folder that the registry names (HKCU ServerPath).
 Public Class ImportLoginTests
@@ -22,8 +33,8 @@ Public Class ImportLoginTests
         Directory.Delete(sm_strServer, True)
     End Sub
 
-    ''' <summary>Publishes a batch class "Invoices" style: one document class with the index field Number.</summary>
-    Private Shared Function PublishBatchClass() As String
+    ''' <summary>Publishes a batch class "Invoices" style: one document class with the index field Number, through the queues named.</summary>
+    Private Shared Function PublishBatchClass(ParamArray astrQueues() As String) As String
         Dim strName As String = "Import" & Guid.NewGuid().ToString("N")
         Using oLogin As New Admin.AdminLogin
             Dim oApp As Admin.IAdminApplication = oLogin.Login("Admin", "")
@@ -35,6 +46,9 @@ Public Class ImportLoginTests
             oApp.CreateBatchClass(strName)
             Dim oClass As Admin.BatchClass = CType(CType(oApp.BatchClasses, Admin.BatchClasses)(strName), Admin.BatchClass)
             oClass.InsertDocumentClass(CType(oDoc, Admin.IDocumentClass))
+            For Each strQueue As String In astrQueues
+                oClass.AssignQueueDefaultOrder(CType(oApp.Queues, Admin.Queues)(strQueue))
+            Next
             oClass.Publish()
         End Using
         Return strName
@@ -45,6 +59,20 @@ Public Class ImportLoginTests
         Return oApp.CreateBatch(oClass, strBatch)
     End Function
 
+    ''' <summary>Runs a statement with the value @Value on the suite's database, opened for this only; a query gives its first row's first field.</summary>
+    Private Shared Function Query(ByVal strSql As String, ByVal oValue As Object) As Integer
+        Dim oDb As KdoDatabase = New KdoDatabaseClass()
+        oDb.Open()
+        Try
+            Dim oCmd As KdoCommand = oDb.GetNewCommand(strSql, CommandType.Text)
+            oCmd.AddParameter("Value", oValue)
+            If Not strSql.StartsWith("SELECT") Then Return oCmd.Execute(False)
+            Return oCmd.OpenRecordset().FieldValueLong(0)
+        Finally
+            oDb.Close()
+        End Try
+    End Function
+
     Private Shared Function Available(ByVal oApp As IApplication, ByVal strBatch As String) As IAvailableBatch
         For Each oBatch As IAvailableBatch In oApp.AvailableBatches
             If oBatch.Name = strBatch Then Return oBatch
@@ -53,7 +81,7 @@ Public Class ImportLoginTests
     End Function
 
     <Fact>
-    Public Sub BatchCreatedWithDocumentPagesAndIndexFieldsReadsBackAfterClose()
+    Public Sub BatchCreatedWithDocumentPagesAndIndexFieldsReadsBackAfterSuspend()
         Dim strClass As String = PublishBatchClass()
         Dim strImage As String = Path.GetTempFileName()
         Try
@@ -66,7 +94,7 @@ Public Class ImportLoginTests
                     oPage.MoveToDocument(oDoc)
                 Next
                 CType(oDoc.IndexFields, IndexFields)("Number").Value = "INV-42"
-                oApp.CloseBatch()
+                oApp.SuspendBatch()
                 Assert.Null(oApp.ActiveBatch)
             End Using
             ' Another login (as another process would) reads the batch from the suite's database.
@@ -103,6 +131,35 @@ Public Class ImportLoginTests
             oApp.DeleteBatch()
             Assert.Null(Available(oApp, strClass & " B"))
             Assert.Throws(Of COMException)(Sub() oApp.DeleteBatch())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseBatchRunsTheBatchClassWorkflowAgent()
+        Dim strClass As String = PublishBatchClass("Scan", "Validation", "Export")
+        Dim nBatchDefID As Integer = Query("SELECT BatchDefID FROM BatchDef WHERE Name = @Value", strClass)
+        Query("INSERT INTO AsnWorkflowAgent (BatchDefID, Sequence, Name, WorkflowAgentProgID) VALUES (@Value, 1, 'Skip Validation', 'Galtarix.Tests.SkipValidationAgent')", nBatchDefID)
+        Using oLogin As New ImportLogin
+            Dim oApp As IApplication = oLogin.Login("Admin", "")
+            NewBatch(oApp, strClass, strClass & " A")
+            oApp.CloseBatch()
+        End Using
+        ' Bound for Validation, sent on to Export by the agent.
+        Assert.Equal(7, Query("SELECT ProcessID FROM BatchCatalog WHERE BatchName = @Value", strClass & " A"))
+    End Sub
+
+    <Fact>
+    Public Sub AvailableBatchesAreThoseWaitingInTheModulesQueue()
+        Dim strClass As String = PublishBatchClass("Scan", "Export")
+        Using oLogin As New ImportLogin
+            Dim oApp As IApplication = oLogin.Login("Admin", "")
+            NewBatch(oApp, strClass, strClass & " A")
+            oApp.CloseBatch()
+            NewBatch(oApp, strClass, strClass & " B")
+            oApp.SuspendBatch()
+            ' A waits in Export, B in Scan.
+            Assert.Null(Available(oApp, strClass & " A"))
+            Assert.NotNull(Available(oApp, strClass & " B"))
         End Using
     End Sub
 

@@ -236,8 +236,11 @@ Public Class SynchronizationTests
     <Fact>
     Public Sub SharedProfiles_TheNewerOfEachSiteReachTheOther()
         AddSharedProfiles(m_strRemote, "fujitsu", New Date(2026, 12, 14, 8, 0, 0))
-        AddSharedProfiles(m_strCentral, "canon", New Date(2026, 12, 14, 9, 0, 0), "fujitsu", New Date(2026, 12, 14, 7, 0, 0))
         StartCentralSite()
+        ' The central site has no list yet: the pass ends (in this test, as 034 reads the server folder once a process).
+        RunPass(m_strUrl, New clsACIActivityLog(), True)
+
+        AddSharedProfiles(m_strCentral, "canon", New Date(2026, 12, 14, 9, 0, 0), "fujitsu", New Date(2026, 12, 14, 7, 0, 0))
         RunPass(m_strUrl, New clsACIActivityLog(), True)
 
         ' The central site's new profile came here; this site's changed one replaced the older one there.
@@ -323,8 +326,10 @@ Public Class SynchronizationTests
         End Sub)
     End Sub
 
-    <Fact>
-    Public Sub PollingSettings_MigrateTheOldRegistryValues()
+    <Theory>
+    <InlineData("1")>
+    <InlineData("0")>
+    Public Sub PollingSettings_MigrateTheOldRegistryValues(ByVal strCentralControl As String)
         ' A site upgraded from an agent that kept its schedule in the registry (the old ACI server's App Paths key marks it).
         Const strOld As String = "Software\Galtarix Image Products\ACIS Remote Synchronization Agent"
         Const strAppPath As String = "Software\Microsoft\Windows\CurrentVersion\App Paths\ACIServer"
@@ -334,18 +339,19 @@ Public Class SynchronizationTests
             oKey.SetValue("RescheduleTime", "2026-12-14 01:00:00")
             oKey.SetValue("RescheduleFrequency", "+48H")
             oKey.SetValue("RetryTime", "+24H15M")
-            oKey.SetValue("CentralControl", "1")
+            oKey.SetValue("CentralControl", strCentralControl)
         End Using
+        ' The site's settings say the same (the central site writes them).
+        Insert(m_oRemote, "AcisRProperty", "Name", "CentralControl", "Value", strCentralControl)
         Try
+            Call New clsPollingSettings().Load(m_oRemote, "ST1")
+
+            ' Kept for all stations (central control) or for the station given, in seconds, read back by the next pass; gone from the registry.
             Dim oPolling As New clsPollingSettings()
             oPolling.Load(m_oRemote, "ST1")
-
-            ' Kept for all stations (central control), in seconds, and gone from the registry.
-            Dim oRow As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM AcisRPolling WHERE StationID = ''")
-            Assert.False(oRow.EOF)
-            Assert.Equal(48 * 3600, oRow.FieldValueLong("RSAPollingInterval"))
-            Assert.Equal(15 * 60, oRow.FieldValueLong("RSARetryInterval"))
-            Assert.Equal(24 * 3600, oRow.FieldValueLong("RSARetryMax"))
+            Assert.Equal(48 * 3600, oPolling.RSAPollingInterval)
+            Assert.Equal(15 * 60, oPolling.RSARetryInterval)
+            Assert.Equal(24 * 3600, oPolling.RSARetryMax)
             Assert.Null(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strOld))
         Finally
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(strOld, False)
