@@ -80,19 +80,20 @@ Public Class XmlFileProcessorTests
         Poll(strPoll)
 
         Assert.True(File.Exists(Path.Combine(Root, "Success", "in1.xml")))
-        Using oLogin As New ImportLogin
-            Dim oApp As IApplication = oLogin.Login("", "")
-            Dim oAvailable As IAvailableBatch = Nothing
-            For Each oBatch As IAvailableBatch In oApp.AvailableBatches
-                If oBatch.Name = "Imported " & strClass Then oAvailable = oBatch
-            Next
-            Dim oRead As IBatch = oApp.OpenBatch(oAvailable)
-            Dim oDoc As IDocument = CType(oRead.Documents, Documents)(1)
-            Assert.Equal(strClass & "Form", oDoc.FormName)
-            Assert.Equal(1, oDoc.PageCount)
-            Assert.Equal("INV-7", CType(oDoc.IndexFields, IndexFields)("Number").Value)
-            oApp.CloseBatch()
-        End Using
+        ' Closed on past the import queue (the class has no other), so read from the suite's database.
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
+        oDb.Open()
+        Try
+            Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("SELECT ExternalBatchID FROM BatchCatalog WHERE BatchName = @Name", Galtarix.IKdoLib.CommandType.Text)
+            oCmd.AddParameter("Name", "Imported " & strClass)
+            Dim nBatchID As Integer = oCmd.OpenRecordset().FieldValueLong("ExternalBatchID")
+            Dim nFormDefID As Integer = oDb.OpenRecordset("SELECT FormDefID FROM BatchDocument WHERE BatchID = " & nBatchID).FieldValueLong("FormDefID")
+            Assert.Equal(strClass & "Form", oDb.OpenRecordset("SELECT Name FROM FormDef WHERE FormDefID = " & nFormDefID).FieldValueString("Name"))
+            Assert.Equal(1, oDb.OpenRecordset("SELECT ImageID FROM BatchPage WHERE BatchID = " & nBatchID).RowCount)
+            Assert.Equal("INV-7", oDb.OpenRecordset("SELECT Value FROM BatchField WHERE BatchID = " & nBatchID).FieldValueString("Value"))
+        Finally
+            oDb.Close()
+        End Try
     End Sub
 
     <Fact>
