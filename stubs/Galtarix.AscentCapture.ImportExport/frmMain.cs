@@ -1,5 +1,7 @@
-// Stand-in for the import/export program's main window: shows what it does, packs the export folder into a .cab and unpacks a .cab for import.
+// Stand-in for the import/export program's main window: shows what it does, packs the export folder into a .cab and unpacks a .cab for import; a failure reaches the caller as the COM server reports it, a COMException.
+using System;
 using System.IO;
+using System.Runtime.InteropServices;
 using System.Windows.Forms;
 
 namespace Galtarix.AscentCapture.ImportExport
@@ -18,22 +20,41 @@ namespace Galtarix.AscentCapture.ImportExport
         /// <summary>Extracts the package into the import folder, emptied first.</summary>
         public void Unpack(string strCabFile)
         {
-            if (Directory.Exists(m_oWork.ImportFolder))
-                Directory.Delete(m_oWork.ImportFolder, true);
-            Cabinet.Unpack(strCabFile, m_oWork.ImportFolder);
+            AsComServer(() =>
+            {
+                if (Directory.Exists(m_oWork.ImportFolder))
+                    Directory.Delete(m_oWork.ImportFolder, true);
+                Cabinet.Unpack(strCabFile, m_oWork.ImportFolder);
+            });
         }
 
         /// <summary>With a file name, exports into that .cab; with none, imports the unpacked package.</summary>
         public void Transfer(string strCabFile)
         {
-            if (string.IsNullOrEmpty(strCabFile))
+            AsComServer(() =>
             {
-                m_oWork.Import();
+                if (string.IsNullOrEmpty(strCabFile))
+                {
+                    m_oWork.Import();
+                }
+                else
+                {
+                    m_oWork.Export();
+                    Cabinet.Pack(m_oWork.ExportFolder, strCabFile);
+                }
+            });
+        }
+
+        /// <summary>Runs a step as the COM server does: a failure reaches the caller as a COMException with its message and error code.</summary>
+        static void AsComServer(Action oStep)
+        {
+            try
+            {
+                oStep();
             }
-            else
+            catch (Exception ex) when (!(ex is COMException))
             {
-                m_oWork.Export();
-                Cabinet.Pack(m_oWork.ExportFolder, strCabFile);
+                throw new COMException(ex.Message, ex.HResult);
             }
         }
 

@@ -188,6 +188,89 @@ public class AdminDialogsTests : IDisposable
         Assert.Contains("<Profile Name=\"Administrator\"", strContent);
     }
 
+    /// <summary>Exports, with the default ticks, the profiles of a database with two users, the first in a group added after him; returns the cab and the exported user and group names.</summary>
+    string ExportUserProfiles(out string[] strUsers, out string[] strGroups)
+    {
+        ForgetExportDialogTicks();
+        KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
+        foreach (string strValues in new[] { "false, 'jdoe', 'John Doe'", "true, '', 'Clerks'", "false, 'asmith', 'Ann Smith'" })
+            oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name) VALUES (" + strValues + ")", false);
+        oDb.Execute("INSERT INTO UserGroups (UserProfilePrimaryKey, GroupProfilePrimaryKey) VALUES (3, 4)", false);
+        oDb.Close();
+        string strCab = Path.Combine(m_strRoot, "Profiles.cab");
+        IAdminDialogCom oCom = new AdminDialogCom();
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            Find<TextBox>(oDialog, "txtSaveAs").Text = strCab;
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            oCom.ShowBatchExportDialog(new AbsAdminSession(), out int[] nIDs, out string[] strNames, out int nCount);
+        oCom.CloseExportDialog(false, out strUsers, out strGroups, out string strCabName);
+        ForgetExportDialogTicks();
+        return strCab;
+    }
+
+    int ImportUserProfiles(string strCab, out string[] strUsers, out string[] strGroups)
+    {
+        CreateDatabase(Path.Combine(m_strRoot, "NewServer")).Close();
+        using (WhenShown<BatchImportDialog>(oDialog =>
+        {
+            Find<CheckBox>(oDialog, "chkImportUserProfiles").Checked = true;
+            Find<Button>(oDialog, "buttonImport").PerformClick();
+        }))
+            return new AdminDialogCom().ShowBatchImportDialog(strCab, new AbsAdminSession(), out int[] nIDs, out string[] strOldNames, out int nCount, out bool bCatalogUpdated, out string[] strNames, out strUsers, out strGroups);
+    }
+
+    [Fact]
+    public void UserProfiles_ExportedToACab_ImportIntoANewDatabaseWithTheirMemberships()
+    {
+        string strCab = ExportUserProfiles(out string[] strUsers, out string[] strGroups);
+        Assert.Equal(new[] { "Administrator", "jdoe", "asmith" }, strUsers);
+        Assert.Equal(new[] { "Everyone", "Clerks" }, strGroups);
+
+        Assert.Equal((int)DialogResult.OK, ImportUserProfiles(strCab, out strUsers, out strGroups));
+        Assert.Equal(new[] { "jdoe", "asmith" }, strUsers);
+        Assert.Equal(new[] { "Clerks" }, strGroups);
+        KdoDatabase oNew = new KdoDatabaseClass();
+        oNew.Open();
+        try
+        {
+            Assert.Equal(5, oNew.OpenRecordset("SELECT * FROM Profiles").RowCount);
+            int nUser = oNew.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'").get_FieldValueLong("ProfilePrimaryKey");
+            int nGroup = oNew.OpenRecordset("SELECT * FROM Profiles WHERE Name = 'Clerks'").get_FieldValueLong("ProfilePrimaryKey");
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM UserGroups WHERE UserProfilePrimaryKey = " + nUser + " AND GroupProfilePrimaryKey = " + nGroup).RowCount);
+        }
+        finally
+        {
+            oNew.Close();
+        }
+    }
+
+    [Fact]
+    public void UserProfiles_WhoseImportFails_ShowTheImportsMessage()
+    {
+        string strCab = ExportUserProfiles(out string[] strUsers, out string[] strGroups);
+        // The cabinet is stored uncompressed: a membership comes to name a group of the same length that the package lacks.
+        System.Text.Encoding oLatin1 = System.Text.Encoding.GetEncoding("iso-8859-1");
+        File.WriteAllText(strCab, File.ReadAllText(strCab, oLatin1).Replace("GroupProfilePrimaryKey=\"Clerks\"", "GroupProfilePrimaryKey=\"Typist\""), oLatin1);
+
+        Assert.Equal((int)DialogResult.Cancel, ImportUserProfiles(strCab, out strUsers, out strGroups));
+        Assert.Contains(m_oMessages, s => s.StartsWith("The value Typist of GroupProfilePrimaryKey has no ProfilePrimaryKey in table Profile."));
+    }
+
+    [Fact]
+    public void Import_OfAFileThatIsNoCabinet_ShowsWhyAndAborts()
+    {
+        CreateDatabase(Path.Combine(m_strRoot, "Server")).Close();
+        string strFile = Path.Combine(m_strRoot, "Notes.cab");
+        File.WriteAllText(strFile, "not a cabinet");
+        int nResult;
+        using (WhenShown<BatchImportDialog>(oDialog => { }))
+            nResult = new AdminDialogCom().ShowBatchImportDialog(strFile, new AbsAdminSession(), out int[] nIDs, out string[] strOldNames, out int nCount, out bool bCatalogUpdated, out string[] strNames, out string[] strUsers, out string[] strGroups);
+        Assert.Equal((int)DialogResult.Abort, nResult);
+        Assert.Contains(strFile + " is not a cabinet file.", m_oMessages);
+    }
+
     [Fact]
     public void ExternalFieldDialog_ListsTheRegisteredPlugins()
     {

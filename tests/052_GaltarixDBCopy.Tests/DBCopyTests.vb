@@ -202,29 +202,58 @@ Public Class DBCopyTests
         End Try
     End Sub
 
+    ' Two users, the first in the group Clerks (added after it) and in Everyone; returns the export file.
+    Private Function ExportUserProfiles(ByVal oConverter As AcisDbXmlConverter) As String
+        m_oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name, Description) VALUES (false, 'jdoe', 'John Doe', 'Clerk')", False)
+        m_oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name, Description) VALUES (true, '', 'Clerks', 'The clerks')", False)
+        m_oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name, Description) VALUES (false, 'asmith', 'Ann Smith', 'Clerk')", False)
+        Dim nUser As Integer = m_oDb.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'").FieldValueLong("ProfilePrimaryKey")
+        Dim nGroup As Integer = m_oDb.OpenRecordset("SELECT * FROM Profiles WHERE Name = 'Clerks'").FieldValueLong("ProfilePrimaryKey")
+        m_oDb.Execute("INSERT INTO UserGroups (UserProfilePrimaryKey, GroupProfilePrimaryKey) VALUES (" & nUser & ", 2)", False)
+        m_oDb.Execute("INSERT INTO UserGroups (UserProfilePrimaryKey, GroupProfilePrimaryKey) VALUES (" & nUser & ", " & nGroup & ")", False)
+        m_oDb.Execute("INSERT INTO ProfileRights (ProfilePrimaryKey, RightID, TableType) VALUES (" & nUser & ", '4', 1)", False)
+        Dim strXml As String = Path.Combine(sm_strServer, "userprofiles.xml")
+        oConverter.ExportUserProfilesToXml(m_oDb, strXml)
+        Return strXml
+    End Function
+
     <Fact>
     Public Sub UserProfiles_ExportedToXml_ImportIntoAnotherDatabase()
         ' The new database is made before the source holds the rows.
         Dim oNew As KdoDatabase = NewDatabase("userprofiles")
-        m_oDb.Execute("INSERT INTO Profiles (IsGroup, UserID, Name, Description) VALUES (false, 'jdoe', 'John Doe', 'Clerk')", False)
-        Dim nUser As Integer = m_oDb.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'").FieldValueLong("ProfilePrimaryKey")
-        m_oDb.Execute("INSERT INTO UserGroups (UserProfilePrimaryKey, GroupProfilePrimaryKey) VALUES (" & nUser & ", 2)", False)
-        m_oDb.Execute("INSERT INTO ProfileRights (ProfilePrimaryKey, RightID, TableType) VALUES (" & nUser & ", '4', 1)", False)
-        Dim strXml As String = Path.Combine(sm_strServer, "userprofiles.xml")
-        Using oConverter As New AcisDbXmlConverter()
-            oConverter.ExportUserProfilesToXml(m_oDb, strXml)
-        End Using
         Try
             Using oConverter As New AcisDbXmlConverter()
+                Dim strXml As String = ExportUserProfiles(oConverter)
+                Assert.Equal({"Administrator", "jdoe", "asmith"}, oConverter.UserProfileNames)
+                Assert.Equal({"Everyone", "Clerks"}, oConverter.GroupProfileNames)
                 oConverter.TransferMode = DbXmlConverter.KfxAcTransferModes.UpdateDuplicates
                 oConverter.ImportUserProfilesFromXml(oNew, strXml)
+                Assert.Equal({"jdoe", "asmith"}, oConverter.UserProfileNames)
+                Assert.Equal({"Clerks"}, oConverter.GroupProfileNames)
             End Using
             Dim oRs As KdoRecordset = oNew.OpenRecordset("SELECT * FROM Profiles WHERE UserID = 'jdoe'")
             Assert.Equal("Clerk", oRs.FieldValueString("Description"))
             Dim nNew As Integer = oRs.FieldValueLong("ProfilePrimaryKey")
+            Dim nGroup As Integer = oNew.OpenRecordset("SELECT * FROM Profiles WHERE Name = 'Clerks'").FieldValueLong("ProfilePrimaryKey")
             Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM UserGroups WHERE UserProfilePrimaryKey = " & nNew & " AND GroupProfilePrimaryKey = 2").RowCount)
+            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM UserGroups WHERE UserProfilePrimaryKey = " & nNew & " AND GroupProfilePrimaryKey = " & nGroup).RowCount)
             Assert.Equal("4", oNew.OpenRecordset("SELECT * FROM ProfileRights WHERE ProfilePrimaryKey = " & nNew).FieldValueString("RightID"))
-            Assert.Equal(1, oNew.OpenRecordset("SELECT * FROM Profiles WHERE Name = 'Administrator'").RowCount)
+            Assert.Equal(5, oNew.OpenRecordset("SELECT * FROM Profiles").RowCount)
+        Finally
+            oNew.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserProfiles_AMembershipWhoseGroupIsMissing_IsRefusedWithWhatIsMissing()
+        Dim oNew As KdoDatabase = NewDatabase("nogroup")
+        Try
+            Using oConverter As New AcisDbXmlConverter()
+                Dim strXml As String = ExportUserProfiles(oConverter)
+                File.WriteAllText(strXml, File.ReadAllText(strXml).Replace("GroupProfilePrimaryKey=""Clerks""", "GroupProfilePrimaryKey=""Typists"""))
+                Dim oError As Exception = Assert.ThrowsAny(Of Exception)(Sub() oConverter.ImportUserProfilesFromXml(oNew, strXml))
+                Assert.StartsWith("The value Typists of GroupProfilePrimaryKey has no ProfilePrimaryKey in table Profile.", oError.Message)
+            End Using
         Finally
             oNew.Close()
         End Try

@@ -124,8 +124,9 @@ Friend Class UserProfilesRoutines
     Private Function ExportRoutine(ByRef oTableMap As Schema.TableMap, ByRef oOldParent As IO.IBaseTable, ByRef oNewParent As IO.IBaseTable) As Boolean Implements IBaseRoutines.ExportRoutine
         If oNewParent.IsExternal And oTableMap.ExportRoutine Then
             Select Case oTableMap.Name
-                Case "Users"
-                    m_oEngine.ExportBySql(oTableMap, oOldParent, oNewParent, UserProfiles.GetExportExcludeSignOnSql())
+                Case "Profiles"
+                    ' Groups go first, so that the memberships of the users after them find them at import.
+                    m_oEngine.ExportBySql(oTableMap, oOldParent, oNewParent, UserProfiles.GetExportExcludeSignOnSql(oTableMap.Name) & "ORDER BY IsGroup DESC, ProfilePrimaryKey")
                     Return True
 
                 Case "Relationships"
@@ -236,7 +237,7 @@ Friend Class UserProfilesRoutines
                     m_oEngine.Translator.SaveNewPrimaryKey(oNewTable.TableMap, oColumn, oNewTable.ColumnValue(oColumn), oOldTable.ColumnValue(oColumn))
                 End If
 
-            Case "Users.UserID"
+            Case "Profiles.UserID"
                 m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
                 Dim strUserID As String
                 If IsImport(oNewTable) Then
@@ -244,10 +245,10 @@ Friend Class UserProfilesRoutines
                 Else
                     strUserID = oOldTable.ColumnValue(oColumn)
                 End If
-                If Not String.IsNullOrEmpty(strUserID) Then
+                If Not String.IsNullOrEmpty(strUserID) And Not CBool(oOldTable.Value("IsGroup")) Then
                     m_oUserNames.Add(strUserID)
                 End If
-            Case "Groups.Name"
+            Case "Profiles.Name"
                 m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
                 Dim strGroupName As String
                 If IsImport(oNewTable) Then
@@ -255,7 +256,7 @@ Friend Class UserProfilesRoutines
                 Else
                     strGroupName = oOldTable.ColumnValue(oColumn)
                 End If
-                If Not String.IsNullOrEmpty(strGroupName) Then
+                If Not String.IsNullOrEmpty(strGroupName) And CBool(oOldTable.Value("IsGroup")) Then
                     m_oGroupNames.Add(strGroupName)
                 End If
             Case "Relationships.RightTablePrimaryKey"
