@@ -1410,7 +1410,7 @@ Friend Module Utilities
                 ' untouched.
                 If nDbVersionNumber <> Galtarix.IKdoLib.KfxDatabaseVersion.kdbVersionBaseSp1 Then
 
-                    LogError(0, strProcedure, Erl, My.Resources.PatchUnpatchInvalidDbVersion)
+                    LogError(0, strProcedure, Err.Erl, My.Resources.PatchUnpatchInvalidDbVersion)
 
                     Exit Sub
 
@@ -1456,7 +1456,7 @@ Friend Module Utilities
 
                 ' Success and failure both go only to the log through LogError, with no dialog.
                 ' Exceptions are never rethrown from here.
-                LogError(0, strProcedure, Erl, My.Resources.PatchSuccessful)
+                LogError(0, strProcedure, Err.Erl, My.Resources.PatchSuccessful)
 
             End Using
 
@@ -1488,7 +1488,7 @@ Friend Module Utilities
 
                 If nDbVersionNumber <> Galtarix.IKdoLib.KfxDatabaseVersion.kdbVersionBaseSp1 Then
 
-                    LogError(0, strProcedure, Erl, My.Resources.PatchUnpatchInvalidDbVersion)
+                    LogError(0, strProcedure, Err.Erl, My.Resources.PatchUnpatchInvalidDbVersion)
 
                     Exit Sub
 
@@ -1498,13 +1498,13 @@ Friend Module Utilities
                 ' The default value -- for those that do not store a value -- is kdfSPNumRTM. We don't patch that value.
                 If nDbServicePackNumber = 0 OrElse nDbServicePackNumber = eTargetPatchNum Then
 
-                    LogError(0, strProcedure, Erl, My.Resources.DbIsAlreadyUnPatched)
+                    LogError(0, strProcedure, Err.Erl, My.Resources.DbIsAlreadyUnPatched)
 
                     Exit Sub
 
                 ElseIf nDbServicePackNumber > Galtarix.IKdoLib.KfxServicePackNum.kdfSPNumCurrent Then
 
-                    LogError(0, strProcedure, Erl, My.Resources.UnpatchUnknownSpNumber)
+                    LogError(0, strProcedure, Err.Erl, My.Resources.UnpatchUnknownSpNumber)
 
                     Exit Sub
 
@@ -1533,7 +1533,7 @@ Friend Module Utilities
 
                 End If
 
-                LogError(0, strProcedure, Erl, My.Resources.UnPatchSuccessful)
+                LogError(0, strProcedure, Err.Erl, My.Resources.UnPatchSuccessful)
 
             End Using
 

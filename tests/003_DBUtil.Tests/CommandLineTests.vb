@@ -34,7 +34,7 @@ Public Class CommandLineTests
             "<value name=""LocalPath"" type=""string"">" & Path.Combine(m_strRoot, "Local") & "</value></values>")
     End Sub
 
-    ''' <summary>Runs DBUtil with the arguments and returns what it wrote to its -logfile.</summary>
+    ''' <summary>Runs DBUtil with the arguments and returns what it wrote to its -logfile, then what it logged (the trace, on its output).</summary>
     Private Function RunDBUtil(ByVal strArguments As String) As String
         Dim strFolder As String = AppDomain.CurrentDomain.BaseDirectory
         While Not File.Exists(Path.Combine(strFolder, "bin", "DBUtil.exe"))
@@ -46,18 +46,20 @@ Public Class CommandLineTests
         oStart.EnvironmentVariables("HOME") = Path.Combine(m_strRoot, "home")
         oStart.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(m_strRoot, "registry")
         oStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        oStart.EnvironmentVariables("MONO_TRACE_LISTENER") = "Console.Out"
+        Dim strOutput As String = ""
         oStart.RedirectStandardOutput = True
         oStart.RedirectStandardError = True
         ' Now and then Mono's WinForms cannot open the virtual display at start; such a run is repeated.
         For nTry As Integer = 1 To 3
             Using oProcess As Process = Process.Start(oStart)
                 Dim oError = oProcess.StandardError.ReadToEndAsync()
-                Dim strOutput As String = oProcess.StandardOutput.ReadToEnd()
+                strOutput = oProcess.StandardOutput.ReadToEnd()
                 Assert.True(oProcess.WaitForExit(120000), "DBUtil " & strArguments & " did not end")
                 If Not (strOutput & oError.Result).Contains("Could not open display") Then Exit For
             End Using
         Next
-        Return If(File.Exists(strLog), File.ReadAllText(strLog), "")
+        Return If(File.Exists(strLog), File.ReadAllText(strLog), "") & strOutput
     End Function
 
     <Fact>
@@ -101,7 +103,7 @@ Public Class CommandLineTests
     Public Sub PatchBringsADatabaseOfTheEarlierServicePackToTheCurrentOne()
         RunDBUtil("-install -standard")
         ServicePack = 0
-        RunDBUtil("-patch")
+        Assert.Contains("The database has been patched.", RunDBUtil("-patch"))
         Assert.Equal(1, ServicePack)
         Assert.Empty(Directory.GetFiles(Path.Combine(ServerPath, "Logs"), "ERR_*"))
     End Sub
@@ -109,7 +111,8 @@ Public Class CommandLineTests
     <Fact>
     Public Sub UnpatchAllTakesTheDatabaseBackToTheFirstServicePack()
         RunDBUtil("-install -standard")
-        RunDBUtil("-unpatchAll")
+        RunDBUtil("-patch")
+        Assert.Contains("The database has been unpatched.", RunDBUtil("-unpatchAll"))
         Assert.Equal(0, ServicePack)
         Assert.Empty(Directory.GetFiles(Path.Combine(ServerPath, "Logs"), "ERR_*"))
     End Sub

@@ -62,6 +62,12 @@ public class XmlConnectionTests : IDisposable
         Assert.Equal(3, oReader.GetFieldCount());
         Assert.Equal("O'Neil", oReader.GetFieldValue(1));
         Assert.Equal(KfxDbDataTypeEnum.KfxDataBit, oReader.GetFieldDataType(2));
+        // a row written by a Close and deleted after it, as an admin semaphore is taken and relinquished
+        oReopened.Execute("INSERT INTO Users VALUES (9, 'Lock', 1)", false);
+        oReopened.Close();
+        oReopened.Execute("DELETE FROM Users WHERE ID = 9", false);
+        oReopened.Close();
+        Assert.Equal("", Names(new Connection(strFile, null).GetDataReader("SELECT Name FROM Users WHERE ID = 9")));
     }
 
     [Fact]

@@ -84,6 +84,22 @@ public class XmlSqlFormsTests : IDisposable
     }
 
     [Fact]
+    public void Select_ComparesAStringColumnWithANumberAsTheDbms_AndKeepsTheAliasesOfSameNamedJoinedColumns()
+    {
+        m_oConnection.Execute("CREATE TABLE BatchDef (BatchDefID NVARCHAR(10) NOT NULL, Name NVARCHAR(40), CONSTRAINT PK_BatchDef PRIMARY KEY (BatchDefID))", false);
+        m_oConnection.Execute("CREATE TABLE DocumentDef (BatchDefID NVARCHAR(10), Name NVARCHAR(40))", false);
+        foreach (string strID in new[] { "1", "2", "5", "9", "10", "16", "17" })
+            m_oConnection.Execute("INSERT INTO BatchDef VALUES ('" + strID + "', 'Class " + strID + "')", false);
+        m_oConnection.Execute("INSERT INTO DocumentDef VALUES ('17', 'Invoice')", false);
+        m_oConnection.Execute("INSERT INTO DocumentDef VALUES ('9', 'Order')", false);
+        // as 051's rights upgrader looks for a right before it adds it
+        Assert.Equal("17,Class 17;", Rows("SELECT * FROM BatchDef WHERE BatchDefID = 17"));
+        Assert.Equal(3, m_oConnection.Execute("UPDATE BatchDef SET Name = 'Done' WHERE BatchDefID > 9", false));
+        Assert.Equal("Class 9,Order;Done,Invoice;", Rows("SELECT BatchDef.Name AS BName, DocumentDef.Name AS DName FROM BatchDef " +
+            "JOIN DocumentDef ON BatchDef.BatchDefID = DocumentDef.BatchDefID ORDER BY DName DESC"));
+    }
+
+    [Fact]
     public void UpdateDeleteInsert_TakeColumnsSubSelectsAndNamedLiterals_AndCountTheirRows()
     {
         // the 11.2 upgrader: a column takes another column's value
@@ -146,6 +162,7 @@ public class XmlSqlFormsTests : IDisposable
         var oNoValue = Assert.Throws<ObroViaException>(() => m_oConnection.Execute("INSERT INTO StatsAuditKey (AuditText) VALUES ('x')", false));
         Assert.Contains("AuditKeyID", oNoValue.Message);
         Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.Execute("UPDATE StatsAuditKey SET AuditName = 'x'", false)).Message);
+        Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.GetDataReader("SELECT AuditKeyID, AuditName FROM StatsAuditKey")).Message);
 
         // as a batch import runs its statements: the second row is refused, and neither stays
         m_oConnection.BeginTransaction();

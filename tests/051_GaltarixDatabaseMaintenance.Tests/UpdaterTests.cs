@@ -81,6 +81,7 @@ public class UpdaterTests : IDisposable
         Assert.Equal("3", Value("SELECT NextID FROM AutoNumber WHERE ColumnName = 'ImgCompressOptID'"));
         Assert.Equal("1", Value("SELECT COUNT(*) FROM OmniPageRecogOpt WHERE RecogOptID IN (SELECT RecogOptID FROM RecogOpt WHERE Name = 'PDF Text Under Image')"));
         Assert.Equal("16", Value("SELECT COUNT(*) FROM Rights"));
+        Assert.Equal("Download Images", Value("SELECT Name FROM Rights WHERE RightID = 17"));
         Assert.Equal("1", Value("SELECT COUNT(*) FROM Relationships WHERE ProfilePrimaryKey = 1 AND RightTablePrimaryKey = '12'"));
         Assert.Equal("batch class: publish", Value("SELECT AuditText FROM StatsAuditKey WHERE AuditKeyID = 103"));
         Assert.Equal("alice", Value("SELECT UserProfile FROM BatchFilter WHERE ProcessID = 4"));

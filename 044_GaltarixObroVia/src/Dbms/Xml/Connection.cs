@@ -202,7 +202,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
         /// <summary>
         /// The file is written only if rows or tables changed, and it is written with its schema so it can be
-        /// reopened with ReadSchema. Without any change the file is left untouched.
+        /// reopened with ReadSchema. Without any change the file is left untouched. What was written counts as
+        /// unchanged from then on, so a row added and written is deleted from the file by a later delete.
         /// </summary>
         public void Close()
         {
@@ -213,6 +214,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 if (m_oDataSet.HasChanges() || m_bDefinitionsChanged)
                 {
                     m_oDataSet.WriteXml(m_strXmlFile, XmlWriteMode.WriteSchema);
+                    m_oDataSet.AcceptChanges();
                     m_bDefinitionsChanged = false;
                 }
             }
@@ -1867,13 +1869,16 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             m_oSymbolTable.ColumnNames.Add(tokenLookAheadOneToken.Lexeme);
                             m_oSymbolTable.ColumnQualifiers.Add(strQualifier);
 
-                            // "AS name" (AS is scanned as an identifier) names the column in the result.
+                            // "AS name" (AS is scanned as an identifier) names the column in the result;
+                            // it is kept under the column as qualified, so that same-named columns of
+                            // joined tables keep their own names.
                             tokenNext = m_oScanner.LookAheadOneToken();
                             if (tokenNext.TokenID == Token.TokenEnum.TIdentifier &&
                                 String.Compare(tokenNext.Lexeme, "AS", StringComparison.OrdinalIgnoreCase) == 0)
                             {
                                 Match(Token.TokenEnum.TIdentifier);
-                                m_oSymbolTable.SelectStmtAttributes.ColumnAliases[tokenLookAheadOneToken.Lexeme.Trim('[', ']')] =
+                                m_oSymbolTable.SelectStmtAttributes.ColumnAliases[(null == strQualifier ? "" : strQualifier.Trim('[', ']') + ".") +
+                                    tokenLookAheadOneToken.Lexeme.Trim('[', ']')] =
                                     Match(Token.TokenEnum.TIdentifier).Lexeme.Trim('[', ']');
                             }
                             break;
@@ -2001,6 +2006,15 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     do
                     {
                         String strColumn = ParseQualifiedName();
+                        // A name given by "AS" sorts by the column that it names.
+                        foreach (DictionaryEntry oAlias in m_oSymbolTable.SelectStmtAttributes.ColumnAliases)
+                        {
+                            if (String.Compare((String)oAlias.Value, strColumn.Trim('[', ']'), StringComparison.OrdinalIgnoreCase) == 0 &&
+                                ((String)oAlias.Key).IndexOf('(') < 0)
+                            {
+                                strColumn = (String)oAlias.Key;
+                            }
+                        }
                         if (m_oSymbolTable.TableNames.Count < 2)
                         {
                             strColumn = strColumn.Substring(strColumn.LastIndexOf('.') + 1);
@@ -3093,6 +3107,12 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     foreach (String strSelected in m_oSymbolTable.ColumnNames)
                     {
                         String strName = strSelected.Trim('[', ']');
+                        if ("*" != strName && !oDataColumns.Contains(strName) && !m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
+                        {
+                            Exception e = new Exception();
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                strName, m_oSymbolTable.TableName), e.Source, e.StackTrace);
+                        }
                         if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
                         {
                             object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strName]);
@@ -3113,9 +3133,10 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // A column named with "AS" takes that name in the result.
                     foreach (DictionaryEntry oAlias in m_oSymbolTable.SelectStmtAttributes.ColumnAliases)
                     {
-                        if (oDataColumns.Contains((String)oAlias.Key))
+                        String strColumn = ((String)oAlias.Key).Substring(((String)oAlias.Key).LastIndexOf('.') + 1);
+                        if (oDataColumns.Contains(strColumn))
                         {
-                            oDataColumns[(String)oAlias.Key].ColumnName = (String)oAlias.Value;
+                            oDataColumns[strColumn].ColumnName = (String)oAlias.Value;
                         }
                     }
                     //
@@ -3228,6 +3249,24 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             strFilter.Substring(iEnd - 1);
                     }
                     return strFilter;
+                }
+
+                /// <summary>
+                /// A string column compared with a number is compared as a number, as the DBMS converts the
+                /// column's values to the type of the number: "RightID = 17" finds the RightID '17'.
+                /// </summary>
+                private static String CompareStringColumnsAsNumbers(DataTable oTable, String strFilter)
+                {
+                    if (null == strFilter)
+                    {
+                        return null;
+                    }
+                    return Regex.Replace(strFilter, @"'(?:[^']|'')*'|(\[[^\]]+\]|(?<![\w.\]])[A-Za-z_][\w.]*)(\s*(?:=|<>|<=|>=|<|>)\s*-?\d+(?:\.\d+)?(?![\w.]))", m =>
+                    {
+                        DataColumn oColumn = m.Groups[1].Success ? oTable.Columns[m.Groups[1].Value.Trim('[', ']')] : null;
+                        return null != oColumn && typeof(String) == oColumn.DataType ?
+                            "CONVERT(" + m.Groups[1].Value + ", 'System.Decimal')" + m.Groups[2].Value : m.Value;
+                    });
                 }
 
                 // "column LIKE 'a_c'" as "(LEN(column) = 3 AND SUBSTRING(column, 1, 1) = 'a' AND ...)".
@@ -3457,11 +3496,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == oFound)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                                strColumn, strQualifier ?? String.Join(", ", (String[])m_oSymbolTable.TableNames.ToArray(typeof(String)))), e.Source, e.StackTrace);
                         }
                         // A name that "table.*" gave already ("SELECT t.*, u.Name AS DomainID") is
                         // the column named last.
-                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[strColumn] ?? strColumn;
+                        String strName = (String)m_oSymbolTable.SelectStmtAttributes.ColumnAliases[
+                            (null == strQualifier ? "" : strQualifier.Trim('[', ']') + ".") + strColumn] ?? strColumn;
                         if (oResult.Columns.Contains(strName))
                         {
                             arrSources[oResult.Columns[strName].Ordinal] = oFound.Ordinal;
@@ -3627,7 +3668,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             return null == oColumn ? m.Value : "[" + oColumn.ColumnName + "]";
                         });
                     }
-                    DataRow[] arrDataRows = oFromTable.Select(strFilter, strSort);
+                    DataRow[] arrDataRows = oFromTable.Select(CompareStringColumnsAsNumbers(oFromTable, strFilter), strSort);
                     //
                     // COUNT, MAX and MIN give one row with one column each ...
                     //
@@ -3842,7 +3883,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // no where clause was encountered.
                         //
                         DataRow[] arrDataRows = dataTable.Select(m_oSymbolTable.UpdateStmtAttributes.WhereEncountered ?
-                            ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
+                            CompareStringColumnsAsNumbers(dataTable, ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression)) : null);
                         foreach (DataRow dataRow in arrDataRows)
                         {
                             SetValues(dataTable, dataRow);
@@ -4039,8 +4080,8 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     // Any other WHERE deletes the rows its filter selects, as a SELECT does; without
                     // a WHERE clause all rows in the table are deleted. Each is marked deleted, so
                     // that Close writes the file without it.
-                    DataRow[] arrDataRows = Table(m_oSymbolTable.TableName).Select(
-                        m_oSymbolTable.DeleteStmtAttributes.WhereEncountered ? ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression) : null);
+                    DataRow[] arrDataRows = Table(m_oSymbolTable.TableName).Select(m_oSymbolTable.DeleteStmtAttributes.WhereEncountered ?
+                        CompareStringColumnsAsNumbers(Table(m_oSymbolTable.TableName), ExpandSubSelects(m_oSymbolTable.SelectStmtAttributes.FilterExpression)) : null);
                     foreach (DataRow dataRow in arrDataRows)
                     {
                         dataRow.Delete();
