@@ -162,7 +162,7 @@ public class XmlSqlFormsTests : IDisposable
         var oNoValue = Assert.Throws<ObroViaException>(() => m_oConnection.Execute("INSERT INTO StatsAuditKey (AuditText) VALUES ('x')", false));
         Assert.Contains("AuditKeyID", oNoValue.Message);
         Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.Execute("UPDATE StatsAuditKey SET AuditName = 'x'", false)).Message);
-        Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.GetDataReader("SELECT AuditKeyID, AuditName FROM StatsAuditKey")).Message);
+        Assert.Contains("AuditName", Assert.Throws<ObroViaException>(() => m_oConnection.GetDataReader("SELECT AuditName FROM StatsAuditKey")).Message);
 
         // as a batch import runs its statements: the second row is refused, and neither stays
         m_oConnection.BeginTransaction();

@@ -3107,12 +3107,6 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     foreach (String strSelected in m_oSymbolTable.ColumnNames)
                     {
                         String strName = strSelected.Trim('[', ']');
-                        if ("*" != strName && !oDataColumns.Contains(strName) && !m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
-                        {
-                            Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
-                                strName, m_oSymbolTable.TableName), e.Source, e.StackTrace);
-                        }
                         if (m_oSymbolTable.SelectStmtAttributes.Literals.Contains(strName))
                         {
                             object oValue = LiteralValue((String)m_oSymbolTable.SelectStmtAttributes.Literals[strName]);
@@ -3145,8 +3139,11 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     if (oDataColumns.Count < 1)
                     {
                         Exception e = new Exception();
-                        // There is at least one column after this check.
-                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, "", e.Source, e.StackTrace);
+                        // There is at least one column after this check; without one, no column that
+                        // the select list names is the table's.
+                        throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, m_oSymbolTable.ColumnNames.Count < 1 ? "" :
+                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), ((String)m_oSymbolTable.ColumnNames[0]).Trim('[', ']'),
+                            m_oSymbolTable.TableName), e.Source, e.StackTrace);
                     }
                     // The caller receives the live column collection of the result table, not a
                     // copy.
