@@ -39,11 +39,14 @@ Partial Public Class KdoDatabaseClass
     End Function
 
     Private Shared Sub AddElementRows(ByVal oData As DataSet, ByVal oElement As XmlElement, ByVal oParentTable As KfxTableClass, ByVal oParentRow As DataRow)
+        ' Of the tables of an element's name, the one that is a child of the parent table (at the top, of the root that the document names) is meant.
+        Dim oScope As KfxTableClass = If(oParentTable, DirectCast(KfxSchemaClass.Default.Table(oElement.OwnerDocument.DocumentElement.LocalName), KfxTableClass))
         For Each oChild As XmlElement In oElement.ChildNodes.OfType(Of XmlElement)()
             Dim oTable As KfxTableClass = Nothing
             For nTable As Integer = 0 To KfxSchemaClass.Default.TableCount - 1
                 Dim oCandidate As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table(nTable), KfxTableClass)
-                If String.Compare(oCandidate.ExternalName, oChild.LocalName, True) = 0 AndAlso Not oCandidate.Flag(KfxTableFlag.KFX_TABLE_ROOT) Then oTable = oCandidate
+                If String.Compare(oCandidate.ExternalName, oChild.LocalName, True) = 0 AndAlso Not oCandidate.Flag(KfxTableFlag.KFX_TABLE_ROOT) AndAlso
+                    (oTable Is Nothing OrElse oScope Is Nothing OrElse Not Enumerable.Range(0, oScope.ChildCount).Any(Function(i) oScope.Child(i) = oTable.Name)) Then oTable = oCandidate
             Next
             If oTable Is Nothing Then
                 ' A collection: its elements are rows of the same parent.

@@ -245,12 +245,13 @@ Public Class ServerTests
 
     <Fact>
     Public Sub ImportBatchClassXml_PublishesAnExportedBatchClass()
-        ' A batch class with one document class and a workflow agent, exported by another site's suite database.
+        ' A batch class with one document class with a form type and a workflow agent, exported by another site's suite database.
         AscentInfo.SetRegistrySetting("ServerPath", m_strRemote, True)
         Dim oRemote As KdoDatabase = New KdoDatabaseClass()
         oRemote.Create()
         Insert(oRemote, "BatchDef", "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Orders", "BatchDefGUID", "{BC2}")
         Insert(oRemote, "DocumentDef", "DocDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
+        Insert(oRemote, "FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Order form")
         Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
         Using oConverter As New DbXmlConverter()
             oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
@@ -267,6 +268,7 @@ Public Class ServerTests
             Assert.Equal("", oServer.ErrorMsg)
             Assert.NotEqual(0, nBatchDefID)
             Assert.Equal("Order", m_oDatabase.OpenRecordset("SELECT Name FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("Name"))
+            Assert.Equal("Order form", m_oDatabase.OpenRecordset("SELECT Name FROM FormDef WHERE DocDefID = " & m_oDatabase.OpenRecordset("SELECT DocDefID FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValue("DocDefID")).FieldValueString("Name"))
             Assert.Equal("Galtarix.Tests.AciNextModuleAgent", m_oDatabase.OpenRecordset("SELECT WorkflowAgentProgID FROM AsnWorkflowAgent WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("WorkflowAgentProgID"))
 
             ' A file that is not there is named in the error.
