@@ -157,6 +157,8 @@ Public Class KdoDatabaseClass
     ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
+        ' A delete outside a transaction works on the rows as written (KdoEngine.Reread).
+        If Not Connection.IsInTransaction() AndAlso bstrSQL.TrimStart().StartsWith("DELETE", StringComparison.OrdinalIgnoreCase) Then KdoEngine.Reread(m_strFile)
         Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
         If Not Connection.IsInTransaction() Then Connection.Close()
         Return nResult

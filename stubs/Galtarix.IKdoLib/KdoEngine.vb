@@ -126,6 +126,10 @@ Friend NotInheritable Class KdoEngine
             Dim strFolder As String = Path.GetDirectoryName(strFile)
             If strFolder.Length > 0 Then Directory.CreateDirectory(strFolder)
             Using oDataSet As DataSet = KfxSchemaClass.Default.CreateDataSet()
+                ' A new suite database is a site of its own.
+                For Each oSite As DataRow In oDataSet.Tables("SiteInfo").Rows
+                    oSite("SiteGUID") = Guid.NewGuid().ToString("B")
+                Next
                 oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema)
             End Using
             Dim oFile As OpenFile = Nothing
@@ -133,6 +137,20 @@ Friend NotInheritable Class KdoEngine
                 oFile.Connection.Dispose()
                 oFile.Connection = New XmlConnection(strFile, Nothing)
             End If
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Writes what the connection of a file holds and reads the file anew, so that its rows count as written: the
+    ''' XML engine writes the file only while it holds changed rows, and a row added since it read the file and then
+    ''' deleted leaves none, so that delete would not reach the file.
+    ''' </summary>
+    Friend Shared Sub Reread(ByVal strFile As String)
+        SyncLock sm_oFiles
+            Dim oFile As OpenFile = sm_oFiles(strFile)
+            oFile.Connection.Close()
+            oFile.Connection.Dispose()
+            oFile.Connection = New XmlConnection(strFile, Nothing)
         End SyncLock
     End Sub
 

@@ -15,6 +15,8 @@ namespace Galtarix.Kacui
     {
         // Batch states of the catalog (KfxDbState) beyond those the module APIs share.
         internal const int StateCompleted = 0x40;
+        // The queue of the transfer to the next site.
+        private const int TransferProcessID = 15000;
 
         private static readonly object s_lock = new object();
 
@@ -100,7 +102,7 @@ namespace Galtarix.Kacui
         /// <summary>The installation's modules (the queues a batch class can go through).</summary>
         internal static List<Node> Processes()
         {
-            return Use(db => Each(Rows(db, "SELECT * FROM Processes WHERE Deleted = false ORDER BY ProcessID")).Select(p =>
+            return Use(db => Each(Rows(db, "SELECT * FROM Processes WHERE Deleted = false AND PublishedBatchDefID = 0 ORDER BY ProcessID")).Select(p =>
             {
                 var node = new Node { Name = p.get_FieldValueString("Name"), Description = p.get_FieldValueString("Description") };
                 node.Settings["ProcessID"] = p.get_FieldValueLong("ProcessID");
@@ -113,18 +115,25 @@ namespace Galtarix.Kacui
         {
             Run(db, "DELETE FROM FormDef WHERE DocDefID IN (SELECT DocDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
             Run(db, "DELETE FROM IndexFieldDef WHERE DocDefID IN (SELECT DocDefID FROM DocumentDef WHERE BatchDefID = @ID)", "ID", id);
-            foreach (string table in new[] { "DocumentDef", "UserFieldDef", "BatchDefQueue", "BatchDefPublished", "BatchDef" })
+            foreach (string table in new[] { "DocumentDef", "UserFieldDef", "BatchDefQueue", "BatchDefPublished", "BatchDef", "BatchDefID" })
                 Run(db, "DELETE FROM " + table + " WHERE BatchDefID = @ID", "ID", id);
+            Run(db, "DELETE FROM Processes WHERE PublishedBatchDefID = @ID", "ID", id);
         }
 
         /// <summary>Writes the batch class as the runtime reads it: its document classes, form types, fields and queues.</summary>
         internal static void Publish(BatchClassDef c)
         {
+            // The class keeps its GUID from its first publishing on; the image folder is the server's unless the class names one.
+            if (!c.Settings.ContainsKey("BatchDefGUID"))
+                c.Settings["BatchDefGUID"] = Guid.NewGuid().ToString("B").ToUpperInvariant();
+            string images = Convert.ToString(ApplicationApi.Setting(c, 1161) ?? "");
             Use(db =>
             {
                 DeletePublished(db, c.ID);
                 Insert(db, "BatchDef", "BatchDefID", c.ID, "Name", c.Name, "PublishedBatchDefID", c.ID,
-                       "ImageDirectory", Convert.ToString(ApplicationApi.Setting(c, 1161) ?? ""));
+                       "ImageDirectory", images != "" ? images : Path.Combine(AscentInfo.ServerPath ?? "", "Images"),
+                       "BatchDefGUID", c.Settings["BatchDefGUID"], "SiteGUID", Rows(db, "SELECT SiteGUID FROM SiteInfo").get_FieldValueString("SiteGUID"));
+                Insert(db, "BatchDefID", "BatchDefID", c.ID, "Name", c.Name, "Published", true, "PublishedBatchDefID", c.ID, "BatchDefGUID", c.Settings["BatchDefGUID"]);
                 Insert(db, "BatchDefPublished", "BatchDefID", c.ID, "LastPublished", c.PublishTime, "Priority", Convert.ToInt32(ApplicationApi.Setting(c, 1163) ?? 5));
                 foreach (DocumentClassDef d in c.DocumentClasses)
                 {
@@ -133,12 +142,20 @@ namespace Galtarix.Kacui
                         Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name);
                     foreach (FormTypeDef f in d.FormTypes)
                         Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
+                    // The release setup of the document class, kept over a new publishing.
+                    if (Rows(db, "SELECT RelSetupID FROM ReleaseSetup WHERE BatchClassName = @Class AND DocumentClassName = @Doc", "Class", c.Name, "Doc", d.Name).EOF)
+                        Insert(db, "ReleaseSetup", "BatchClassName", c.Name, "DocumentClassName", d.Name);
                 }
                 foreach (IndexFieldDef f in c.BatchFields)
                     Insert(db, "UserFieldDef", "BatchDefID", c.ID, "Name", f.Name);
                 for (int i = 0; i < c.Queues.Count; i++)
+                {
                     Insert(db, "BatchDefQueue", "BatchDefID", c.ID, "Sequence", i + 1, "ProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
                            "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]));
+                    // The class's published copy of the process, which its batches' queues run.
+                    Insert(db, "Processes", "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]), "PublishedBatchDefID", c.ID,
+                           "OriginalProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]));
+                }
             });
         }
 
@@ -194,7 +211,13 @@ namespace Galtarix.Kacui
                                   "ProcessID", NextProcess(db, batch.BatchClass.ID, 0, true), "State", batch.State, "Priority", batch.Priority,
                                   "StationID", batch.StationID, "ScanStationID", batch.StationID, "ScanUserID", user ?? "",
                                   "CreationDate", batch.CreateTime, "BatchGUID", batch.Guid, "LockID", lockID));
-                Insert(db, "Batch", "BatchID", batch.ID, "Name", batch.Name, "PublishedBatchDefID", batch.BatchClass.ID, "ImageDirectory", ImageFolder(batch));
+                // What the batch transfer reads of it: its class, creation, origin and where it goes after the transfer queue.
+                KdoRecordset site = Rows(db, "SELECT SiteName, SiteGUID FROM SiteInfo");
+                Insert(db, "Batch", "BatchID", batch.ID, "Name", batch.Name, "ExternalBatchID", batch.ID, "PublishedBatchDefID", batch.BatchClass.ID,
+                       "BatchDefID", batch.BatchClass.ID, "ImageDirectory", ImageFolder(batch), "Priority", batch.Priority, "CreateDateTime", batch.CreateTime,
+                       "CreateUserID", user ?? "", "BatchGUID", batch.Guid, "CreationSiteGUID", site.get_FieldValueString("SiteGUID"),
+                       "CreationSiteName", site.get_FieldValueString("SiteName"), "NextSiteProcessID", NextProcess(db, batch.BatchClass.ID, TransferProcessID, false),
+                       "NextSiteState", Store.StateReady);
             });
         }
 
