@@ -40,10 +40,13 @@ Partial Public Class KdoDatabaseClass
 
     Private Shared Sub AddElementRows(ByVal oData As DataSet, ByVal oElement As XmlElement, ByVal oParentTable As KfxTableClass, ByVal oParentRow As DataRow)
         For Each oChild As XmlElement In oElement.ChildNodes.OfType(Of XmlElement)()
+            ' Tables of one external name (FormDef, StatsFormType) are told apart by the parent table they are under; else the last.
             Dim oTable As KfxTableClass = Nothing
             For nTable As Integer = 0 To KfxSchemaClass.Default.TableCount - 1
                 Dim oCandidate As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table(nTable), KfxTableClass)
-                If String.Compare(oCandidate.ExternalName, oChild.LocalName, True) = 0 AndAlso Not oCandidate.Flag(KfxTableFlag.KFX_TABLE_ROOT) Then oTable = oCandidate
+                If String.Compare(oCandidate.ExternalName, oChild.LocalName, True) <> 0 OrElse oCandidate.Flag(KfxTableFlag.KFX_TABLE_ROOT) Then Continue For
+                If oTable IsNot Nothing AndAlso oParentTable IsNot Nothing AndAlso IsChildOf(oTable, oParentTable) AndAlso Not IsChildOf(oCandidate, oParentTable) Then Continue For
+                oTable = oCandidate
             Next
             If oTable Is Nothing Then
                 ' A collection: its elements are rows of the same parent.
@@ -64,6 +67,13 @@ Partial Public Class KdoDatabaseClass
             AddElementRows(oData, oChild, oTable, oRow)
         Next
     End Sub
+
+    Private Shared Function IsChildOf(ByVal oTable As KfxTableClass, ByVal oParentTable As KfxTableClass) As Boolean
+        For Each oField As KfxFieldClass In oTable.Fields
+            If oField.ParentKeyTable = oParentTable.Name Then Return True
+        Next
+        Return False
+    End Function
 
     ''' <summary>Opens a database file of the XML engine that exists already, or 052's XML export of a root.</summary>
     Public Sub OpenXmlFile(ByVal bstrFilename As String) Implements IKdoDatabase.OpenXmlFile

@@ -6,6 +6,8 @@ Imports Galtarix.IKdoLib
 Imports Galtarix.RENLETEC.Configuration
 Imports Microsoft.Win32
 Imports Xunit
+Imports Admin = Galtarix.Capture.AdminModule.InteropServices
+Imports CaptureModule = Galtarix.Capture.CaptureModule.InteropServices
 
 ' One synchronization pass of a remote site as the synchronization agent starts it (examples/ACISync): the
 ' remote site's suite database and session, the web-transfer controller for its central site and
@@ -118,14 +120,14 @@ Public Class SynchronizationTests
         Next
     End Sub
 
-    ''' <summary>The central site's suite database with the batch class and user jdoe, and its web service on loopback.</summary>
-    Private Sub StartCentralSite(Optional ByVal bRoutedBatch As Boolean = False)
+    ''' <summary>The central site's suite database with user jdoe and (unless bBatchClass is off) the batch class, and its web service on loopback.</summary>
+    Private Sub StartCentralSite(Optional ByVal bRoutedBatch As Boolean = False, Optional ByVal bBatchClass As Boolean = True)
         AscentInfo.SetRegistrySetting("ServerPath", m_strCentral, True)
         Dim oCentral As KdoDatabase = New KdoDatabaseClass()
         oCentral.Create()
         oCentral.Execute("UPDATE SiteInfo SET SiteName = 'Central', SiteGUID = '{C}'", False)
         oCentral.Execute("INSERT INTO Profiles (ProfilePrimaryKey, IsGroup, UserID, Name, Description, UserPwd, ReadOnly, Linked, DomainID, SID, TimeOut, Temp) VALUES (3, false, 'jdoe', 'John Doe', 'Operator', '', false, false, 0, '', 15, false)", False)
-        AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"), If(bRoutedBatch, "{C}", "{R}"))
+        If bBatchClass Then AddBatchClass(oCentral, Path.Combine(m_strCentral, "Images"), If(bRoutedBatch, "{C}", "{R}"))
         ' The class's published copy of the Validation process.
         Insert(oCentral, "Processes", "ProcessID", 20, "Name", "Validation", "UniqueID", "Index", "PublishedBatchDefID", 1, "OriginalProcessID", 4)
         ' With bRoutedBatch its batch 1 ({B2}) waits in the transfer queue, routed to the remote site {R}.
@@ -219,6 +221,75 @@ Public Class SynchronizationTests
         Assert.Equal(4, oCatalog.FieldValueLong("ProcessID"))
         Assert.Equal(2, m_oRemote.OpenRecordset("SELECT DocID FROM BatchDocument WHERE BatchID = " & nBatchID).RowCount)
         Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strRemote, "Images"), nBatchID.ToString("X8")), "Invoice_0002.tif")))
+    End Sub
+
+    ''' <summary>What examples/CustomModule's setup does at the site of this process's server folder: batch class Invoices (Scan, ACIS, Export) published through 041.</summary>
+    Private Shared Sub PublishThroughAdminApi()
+        Using oLogin As New Admin.AdminLogin()
+            Dim oApp As Admin.IAdminApplication = oLogin.Login(Environment.UserName, "")
+            oApp.CreateFieldType("Number Text")
+            oApp.CreateDocumentClass("Invoice Document")
+            Dim oDoc As Admin.DocumentClass = CType(CType(oApp.DocumentClasses, Admin.DocumentClasses)("Invoice Document"), Admin.DocumentClass)
+            Dim oText As Admin.IFieldType = CType(oApp.FieldTypes, Admin.FieldTypes)("Number Text")
+            oDoc.CreateIndexField("Number", oText)
+            oDoc.CreateFormType("Invoice")
+            oApp.CreateBatchClass("Invoices")
+            Dim oClass As Admin.BatchClass = CType(CType(oApp.BatchClasses, Admin.BatchClasses)("Invoices"), Admin.BatchClass)
+            Dim oDocClass As Admin.IDocumentClass = oDoc
+            oClass.InsertDocumentClass(oDocClass)
+            Dim oPrevious As Admin.IQueue = Nothing
+            For Each strQueue As String In {"Scan", "ACIS", "Export"}
+                Dim oQueue As Admin.IQueue = CType(oApp.Queues, Admin.Queues)(strQueue)
+                oClass.AssignQueue(oQueue, oPrevious)
+                oPrevious = oQueue
+            Next
+            oClass.Publish()
+            Assert.True(oClass.PublishStatus)
+        End Using
+    End Sub
+
+    ''' <summary>What examples/CustomModule's import does (040): a batch of Invoices, one document a page image with its number, closed to the transfer queue.</summary>
+    Private Sub ImportThroughCaptureApi(ByVal strNumber As String, ParamArray aPages() As String)
+        Using oLogin As New CaptureModule.ImportLogin()
+            Dim oApp As CaptureModule.IApplication = oLogin.Login(Environment.UserName, "")
+            Dim oClass As CaptureModule.IBatchClass = CType(oApp.BatchClasses, CaptureModule.BatchClasses)("Invoices")
+            Dim oBatch As CaptureModule.IBatch = oApp.CreateBatch(oClass, "")
+            Dim oLast As CaptureModule.IDocument = Nothing, oEnd As CaptureModule.IPage = Nothing
+            For Each strPage As String In aPages
+                Dim strFile As String = Path.Combine(m_strRoot, strPage)
+                File.WriteAllText(strFile, strPage)
+                Dim oDoc As CaptureModule.IDocument = oBatch.CreateDocument(oLast)
+                oDoc.FormType = CType(oBatch.FormTypes, CaptureModule.FormTypes)("Invoice")
+                oDoc.IndexFields("Number").Value = strNumber
+                For Each oPage As CaptureModule.IPage In oBatch.ImportFile(strFile)
+                    oPage.MoveToDocument(oDoc, oEnd)
+                Next
+            Next
+            oApp.CloseBatch()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendBatches_UploadsBatchesMadeThroughTheModuleApi_TheCentralSiteInsertsThem()
+        ' The class published at each site as the custom module's setup does it, two batches imported here.
+        StartCentralSite(False, False)
+        AtCentralSite(Sub(oCentral) PublishThroughAdminApi())
+        PublishThroughAdminApi()
+        ImportThroughCaptureApi("4711", "a1.tif", "a2.tif")
+        ImportThroughCaptureApi("4712", "b1.tif")
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        ' Inserted at the central site, bound for Export, with their index values and images; gone here.
+        AtCentralSite(Sub(oCentral)
+            Dim oCatalog As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM BatchCatalog ORDER BY ExternalBatchID")
+            Assert.Equal(2, oCatalog.RowCount)
+            Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
+            Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
+            Assert.Equal(2, oCentral.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & nBatchID).RowCount)
+            Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "a2.tif")))
+            Assert.True(oCentral.OpenRecordset("SELECT * FROM Semaphore").EOF)
+        End Sub)
+        Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
     End Sub
 
     ''' <summary>A site's shared scanner profile folders (name, date changed), each with a file that holds its date, listed in the site's SharedProfileMod.xml.</summary>
