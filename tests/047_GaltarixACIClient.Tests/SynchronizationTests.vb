@@ -292,6 +292,26 @@ Public Class SynchronizationTests
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
     End Sub
 
+    <Fact>
+    Public Sub SendBatches_AfterAFailedInsert_TheNextPassInsertsTheBatch()
+        ' The central site lacks the class at first: the insert fails and leaves no batch, semaphore or field rows there.
+        PublishThroughAdminApi()
+        ImportThroughCaptureApi("4711", "a1.tif")
+        StartCentralSite(False, False)
+        RunPass(m_strUrl, New clsACIActivityLog())
+        AtCentralSite(Sub(oCentral)
+            Assert.True(oCentral.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
+            Assert.True(oCentral.OpenRecordset("SELECT * FROM Semaphore").EOF)
+            Assert.True(oCentral.OpenRecordset("SELECT * FROM BatchField").EOF)
+            PublishThroughAdminApi()
+        End Sub)
+
+        ' Published there, the next pass inserts it.
+        RunPass(m_strUrl, New clsACIActivityLog())
+        AtCentralSite(Sub(oCentral) Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM BatchCatalog").RowCount))
+        Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
+    End Sub
+
     ''' <summary>A site's shared scanner profile folders (name, date changed), each with a file that holds its date, listed in the site's SharedProfileMod.xml.</summary>
     Private Shared Sub AddSharedProfiles(ByVal strServer As String, ParamArray aNamesAndDates() As Object)
         Dim strXml As String = "<GaltarixCaptureSharedProfiles>"
