@@ -126,6 +126,10 @@ Friend NotInheritable Class KdoEngine
             Dim strFolder As String = Path.GetDirectoryName(strFile)
             If strFolder.Length > 0 Then Directory.CreateDirectory(strFolder)
             Using oDataSet As DataSet = KfxSchemaClass.Default.CreateDataSet()
+                ' A new suite database is a site of its own.
+                For Each oSite As DataRow In oDataSet.Tables("SiteInfo").Rows
+                    oSite("SiteGUID") = Guid.NewGuid().ToString("B")
+                Next
                 oDataSet.WriteXml(strFile, XmlWriteMode.WriteSchema)
             End Using
             Dim oFile As OpenFile = Nothing
