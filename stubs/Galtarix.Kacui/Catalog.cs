@@ -1,6 +1,6 @@
 // Stand-in for the native engine's store: the Administration's setup, the published batch classes and the batches,
 // kept in the suite's database (IKdoLib stand-in) in the tables that the AbsDB and Ascent stand-ins use (BatchDef,
-// DocumentDef, FormDef, IndexFieldDef, BatchDefQueue; BatchCatalog, Batch, BatchDocument, BatchPage, BatchField,
+// DocumentDef, FormDef, IndexFieldDef, FieldDef, BatchDefQueue; BatchCatalog, Batch, BatchDocument, BatchPage, BatchField,
 // UserField), plus what only the module API keeps (AdminSetup, BatchDefPublished, UserFieldDef, ApiSetting).
 using System;
 using System.Collections.Generic;
@@ -118,6 +118,7 @@ namespace Galtarix.Kacui
             foreach (string table in new[] { "DocumentDef", "UserFieldDef", "BatchDefQueue", "BatchDefPublished", "BatchDef", "BatchDefID" })
                 Run(db, "DELETE FROM " + table + " WHERE BatchDefID = @ID", "ID", id);
             Run(db, "DELETE FROM Processes WHERE PublishedBatchDefID = @ID", "ID", id);
+            Run(db, "DELETE FROM FieldDef WHERE PublishedBatchDefID = @ID", "ID", id);
         }
 
         /// <summary>Writes the batch class as the runtime reads it: its document classes, form types, fields and queues.</summary>
@@ -139,13 +140,16 @@ namespace Galtarix.Kacui
                 {
                     int docDefID = Key(Insert(db, "DocumentDef", "PublishedBatchDefID", c.ID, "BatchDefID", c.ID, "Name", d.Name));
                     foreach (IndexFieldDef f in d.IndexFields)
-                        Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name);
+                        Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name, "FieldTypeName", f.FieldType?.Name ?? "");
                     foreach (FormTypeDef f in d.FormTypes)
                         Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
                     // The release setup of the document class, kept over a new publishing.
                     if (Rows(db, "SELECT RelSetupID FROM ReleaseSetup WHERE BatchClassName = @Class AND DocumentClassName = @Doc", "Class", c.Name, "Doc", d.Name).EOF)
                         Insert(db, "ReleaseSetup", "BatchClassName", c.Name, "DocumentClassName", d.Name);
                 }
+                // The field types that its index fields use.
+                foreach (string type in c.DocumentClasses.SelectMany(d => d.IndexFields).Where(f => f.FieldType != null).Select(f => f.FieldType.Name).Distinct())
+                    Insert(db, "FieldDef", "PublishedBatchDefID", c.ID, "Name", type);
                 foreach (IndexFieldDef f in c.BatchFields)
                     Insert(db, "UserFieldDef", "BatchDefID", c.ID, "Name", f.Name);
                 for (int i = 0; i < c.Queues.Count; i++)

@@ -293,6 +293,26 @@ Public Class SynchronizationTests
     End Sub
 
     <Fact>
+    Public Sub GetBatches_OfABatchMadeThroughTheModuleApi_BringsItsClassAndInsertsIt()
+        ' Published and imported at the central site only, routed to this site {R}.
+        m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)
+        StartCentralSite(False, False)
+        AtCentralSite(Sub(oCentral)
+            PublishThroughAdminApi()
+            ImportThroughCaptureApi("4711", "a1.tif")
+            oCentral.Execute("UPDATE BatchCatalog SET NextSiteGUID = '{R}'", False)
+        End Sub)
+        RunPass(m_strUrl, New clsACIActivityLog())
+
+        ' Here with its class, bound for Export, with its index value.
+        Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog")
+        Assert.Equal(1, oCatalog.RowCount)
+        Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
+        Assert.Equal(1, m_oRemote.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
+        Assert.False(m_oRemote.OpenRecordset("SELECT * FROM BatchDef WHERE Name = 'Invoices'").EOF)
+    End Sub
+
+    <Fact>
     Public Sub SendBatches_AfterAFailedInsert_TheNextPassInsertsTheBatch()
         ' The central site lacks the class at first: the insert fails and leaves no batch, semaphore or field rows there.
         PublishThroughAdminApi()
