@@ -474,6 +474,8 @@ Public Class clsPollingSettings
             RSAStatusPollingInterval = 300
             InteractivePollingInterval = INTERACTIVE_DEFAULT_VALUE
 
+            ' Central control is stored as SetPollingProperties stores it, so that Load finds the settings.
+            setCentralControl(oDb, CentralControl)
             Save(oDb, strStationID)
 
             ' Cleared only after Save, so the registry still holds the values if an earlier step

@@ -452,8 +452,6 @@ Public Class SynchronizationTests
             oKey.SetValue("RetryTime", "+24H15M")
             oKey.SetValue("CentralControl", strCentralControl)
         End Using
-        ' The site's settings say the same (the central site writes them).
-        Insert(m_oRemote, "AcisRProperty", "Name", "CentralControl", "Value", strCentralControl)
         Try
             Call New clsPollingSettings().Load(m_oRemote, "ST1")
 
