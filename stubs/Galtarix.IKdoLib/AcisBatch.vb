@@ -76,6 +76,15 @@ Partial Public Class KdoDatabaseClass
                     oRows.MoveNext()
                 Loop
             Next
+            ' The document class and form type that each form ID of its documents names, by which the site that
+            ' imports the batch finds its own form type.
+            Dim oNames As DataTable = oData.Tables.Add("FormTypeName")
+            oNames.Columns.Add("FormDefID", GetType(Integer))
+            oNames.Columns.Add("DocumentClass")
+            oNames.Columns.Add("FormType")
+            For Each oForm As KdoRecordset In From oDoc In oData.Tables("BatchDocument").Select("FormDefID <> 0") Select OpenRecordset("SELECT FormDefID, DocDefID, Name FROM FormDef WHERE FormDefID = " & CInt(oDoc("FormDefID")))
+                If Not oForm.EOF Then oNames.Rows.Add(oForm.FieldValueLong("FormDefID"), OpenRecordset("SELECT Name FROM DocumentDef WHERE DocDefID = " & oForm.FieldValueLong("DocDefID")).FieldValueString("Name"), oForm.FieldValueString("Name"))
+            Next
             oData.WriteXml(bstrFilename, XmlWriteMode.WriteSchema)
         End Using
     End Sub
@@ -95,6 +104,20 @@ Partial Public Class KdoDatabaseClass
         Dim oNewKeys As New Dictionary(Of String, Dictionary(Of Integer, Integer))(StringComparer.OrdinalIgnoreCase)
         Using oData As New DataSet()
             oData.ReadXml(bstrFilename, XmlReadMode.ReadSchema)
+            ' A document's form ID becomes that of the form type of the same names in this site's batch class.
+            Dim oForms As New Dictionary(Of Integer, Integer)
+            Dim oClass As KdoRecordset = OpenRecordset("SELECT PublishedBatchDefID FROM Batch WHERE BatchID = " & nBatchID)
+            If oData.Tables.Contains("FormTypeName") AndAlso Not oClass.EOF Then
+                Dim nBatchDefID As Integer = oClass.FieldValueLong("PublishedBatchDefID")
+                For Each oName As DataRow In oData.Tables("FormTypeName").Rows
+                    Dim oCommand As KdoCommand = GetNewCommand("SELECT FormDefID FROM FormDef INNER JOIN DocumentDef ON FormDef.DocDefID = DocumentDef.DocDefID WHERE DocumentDef.PublishedBatchDefID = @Class AND DocumentDef.Name = @Doc AND FormDef.Name = @Form", CommandType.kCmdSQLStatement)
+                    oCommand.AddParameter("Class", nBatchDefID)
+                    oCommand.AddParameter("Doc", oName("DocumentClass"))
+                    oCommand.AddParameter("Form", oName("FormType"))
+                    Dim oForm As KdoRecordset = oCommand.OpenRecordset()
+                    If Not oForm.EOF Then oForms(CInt(oName("FormDefID"))) = oForm.FieldValueLong("FormDefID")
+                Next
+            End If
             For Each oTable As KfxTableClass In BatchTables()
                 Dim oSource As DataTable = oData.Tables(oTable.Name)
                 If oSource Is Nothing Then Continue For
@@ -116,6 +139,8 @@ Partial Public Class KdoDatabaseClass
                             Continue For
                         ElseIf bCreated AndAlso (oField.Name = "Name" OrElse oField.Name = "PublishedBatchDefID" OrElse oField.Name = "BatchDefID") Then
                             Continue For
+                        ElseIf oField.Name = "FormDefID" AndAlso Not IsDBNull(oValue) AndAlso oForms.ContainsKey(CInt(oValue)) Then
+                            oValue = oForms(CInt(oValue))
                         ElseIf oNewKeys.ContainsKey(oField.ParentKeyTable) AndAlso Not IsDBNull(oValue) AndAlso oNewKeys(oField.ParentKeyTable).ContainsKey(CInt(oValue)) Then
                             oValue = oNewKeys(oField.ParentKeyTable)(CInt(oValue))
                         End If
