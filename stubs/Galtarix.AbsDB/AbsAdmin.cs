@@ -15,14 +15,14 @@ namespace Galtarix.AbsDB
             return oDatabase;
         }
 
-        /// <summary>The batch classes of the database, as they stand now.</summary>
+        /// <summary>The batch classes of the database as the setup holds them (not their published copies), as they stand now.</summary>
         public AbsBatchDefColl GetBatchDefColl(int nSearchType, AbsCollType eCollType)
         {
             AbsBatchDefColl oBatchDefs = new AbsBatchDefColl();
             KdoDatabase oDatabase = GetKdoDatabase(null);
             try
             {
-                KdoRecordset oRows = oDatabase.OpenRecordset("SELECT BatchDefID, Name FROM BatchDef ORDER BY Name");
+                KdoRecordset oRows = oDatabase.OpenRecordset("SELECT BatchDefID, Name FROM BatchDef WHERE PublishedBatchDefID = 0 ORDER BY Name");
                 for (; !oRows.EOF; oRows.MoveNext())
                     oBatchDefs.Add(new AbsBatchDef { BatchDefID = oRows.get_FieldValueLong("BatchDefID"), Name = oRows.get_FieldValueString("Name") });
             }

@@ -96,6 +96,25 @@ namespace Galtarix.Kacui
             {
                 Run(db, "DELETE FROM AdminSetup WHERE SetupID = 1");
                 Insert(db, "AdminSetup", "SetupID", 1, "Definitions", xml);
+                // Each batch class also as the setup tables hold it (PublishedBatchDefID 0), where a batch-class export finds it.
+                foreach (BatchClassDef c in store.BatchClasses)
+                {
+                    KdoRecordset row = Rows(db, "SELECT BatchDefID FROM BatchDef WHERE Name = @Name AND PublishedBatchDefID = 0", "Name", c.Name);
+                    int id = row.EOF ? store.NextBatchClassID++ : row.get_FieldValueLong("BatchDefID");
+                    DeletePublished(db, id);
+                    Insert(db, "BatchDef", "BatchDefID", id, "Name", c.Name);
+                    foreach (DocumentClassDef d in c.DocumentClasses)
+                    {
+                        int docDefID = Key(Insert(db, "DocumentDef", "BatchDefID", id, "Name", d.Name));
+                        foreach (IndexFieldDef f in d.IndexFields)
+                            Insert(db, "IndexFieldDef", "DocDefID", docDefID, "Name", f.Name);
+                        foreach (FormTypeDef f in d.FormTypes)
+                            Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
+                    }
+                    for (int i = 0; i < c.Queues.Count; i++)
+                        Insert(db, "BatchDefQueue", "BatchDefID", id, "Sequence", i + 1, "ProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
+                               "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]));
+                }
             });
         }
 

@@ -10,6 +10,7 @@ using Galtarix.IKdoLib;
 using Galtarix.RENLETEC.Configuration;
 using Microsoft.Win32;
 using Xunit;
+using Admin = Galtarix.Capture.AdminModule.InteropServices;
 
 // The tests write the registry (ServerPath, LocalPath, the validation plug-ins), so they share one class.
 // Each plays Administration: it calls the COM class, and a timer plays the user on the dialog it opens.
@@ -142,6 +143,74 @@ public class AdminDialogsTests : IDisposable
         Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
         // The licence server refuses the profile update after the import; the user is told.
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
+    }
+
+    [Fact]
+    public void AdministrationMadeBatchClass_ExportedAndImportedIntoANewDatabase_ArrivesOnceWithItsDocumentClass()
+    {
+        CreateDatabase(Path.Combine(m_strRoot, "Server")).Close();
+        // As the custom-module example's setup does it, through the Administration's module API.
+        using (var oLogin = new Admin.AdminLogin())
+        {
+            Admin.IAdminApplication oApp = oLogin.Login(Environment.UserName, "");
+            oApp.CreateFieldType("Number Text");
+            oApp.CreateDocumentClass("Invoice Document");
+            var oDoc = (Admin.DocumentClass)((Admin.DocumentClasses)oApp.DocumentClasses)["Invoice Document"];
+            Admin.IFieldType oText = ((Admin.FieldTypes)oApp.FieldTypes)["Number Text"];
+            oDoc.CreateIndexField("Number", ref oText);
+            oDoc.CreateFormType("Invoice");
+            oApp.CreateBatchClass("Invoices");
+            var oClass = (Admin.BatchClass)((Admin.BatchClasses)oApp.BatchClasses)["Invoices"];
+            Admin.IDocumentClass oDocClass = oDoc;
+            oClass.InsertDocumentClass(ref oDocClass);
+            Admin.IQueue oPrevious = null;
+            foreach (string strQueue in new[] { "Scan", "Export" })
+            {
+                Admin.IQueue oQueue = ((Admin.Queues)oApp.Queues)[strQueue];
+                oClass.AssignQueue(ref oQueue, ref oPrevious);
+                oPrevious = oQueue;
+            }
+            oClass.Publish();
+            Assert.True(oClass.PublishStatus);
+        }
+        string strCab = Path.Combine(m_strRoot, "Classes.cab");
+        IAdminDialogCom oCom = new AdminDialogCom();
+        int nCount;
+        int[] nIDs;
+        string[] strNames, strUsers, strGroups, strOldNames;
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<TextBox>(oDialog, "txtSaveAs").Text = strCab;
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            oCom.ShowBatchExportDialog(new AbsAdminSession(), out nIDs, out strNames, out nCount);
+        oCom.CloseExportDialog(false, out strUsers, out strGroups, out string strCabName);
+        Assert.True(File.Exists(strCab), string.Join(" | ", m_oMessages));
+
+        CreateDatabase(Path.Combine(m_strRoot, "NewServer")).Close();
+        using (WhenShown<BatchImportDialog>(oDialog =>
+        {
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<Button>(oDialog, "buttonImport").PerformClick();
+        }))
+            oCom.ShowBatchImportDialog(strCab, new AbsAdminSession(), out nIDs, out strOldNames, out nCount, out bool bCatalogUpdated, out strNames, out strUsers, out strGroups);
+        Assert.Equal(1, nCount);
+        KdoDatabase oNew = new KdoDatabaseClass();
+        oNew.Open();
+        try
+        {
+            KdoRecordset oRows = oNew.OpenRecordset("SELECT BatchDef.Name AS Class, DocumentDef.Name AS Document, IndexFieldDef.Name AS Field FROM BatchDef " +
+                "INNER JOIN DocumentDef ON BatchDef.BatchDefID = DocumentDef.BatchDefID INNER JOIN IndexFieldDef ON DocumentDef.DocDefID = IndexFieldDef.DocDefID");
+            var oFound = new List<string>();
+            for (; !oRows.EOF; oRows.MoveNext())
+                oFound.Add(oRows.get_FieldValueString("Class") + "/" + oRows.get_FieldValueString("Document") + "/" + oRows.get_FieldValueString("Field"));
+            Assert.Equal(new[] { "Invoices/Invoice Document/Number" }, oFound);
+        }
+        finally
+        {
+            oNew.Close();
+        }
     }
 
     /// <summary>The export dialog keeps its ticks per user (DialogPersist); without them it shows its defaults.</summary>
