@@ -224,6 +224,15 @@ namespace Galtarix.Kacui
         }
 
         /// <summary>Enters a new batch in the catalog, in the first queue of its batch class, held by the lock.</summary>
+        /// <summary>A default batch name not yet in the catalog: the given one, else it with the lowest free number after it.</summary>
+        internal static string FreeName(string name) => Use(db =>
+        {
+            string free = name;
+            for (int n = 2; !Rows(db, "SELECT ExternalBatchID FROM BatchCatalog WHERE BatchName = @Name", "Name", free).EOF; n++)
+                free = name + " (" + n + ")";
+            return free;
+        });
+
         internal static void Create(BatchData batch, string user, string lockID)
         {
             Use(db =>

@@ -121,7 +121,7 @@ namespace Galtarix.Kacui
                 StationID = Environment.MachineName,
                 Priority = Int(Setting(batchClass, 1163))
             };
-            batch.Name = string.IsNullOrEmpty(name) ? batchClass.Name + " " + batch.CreateTime.ToString("G", CultureInfo.CurrentCulture) : name;
+            batch.Name = string.IsNullOrEmpty(name) ? Catalog.FreeName(batchClass.Name + " " + batch.CreateTime.ToString("G", CultureInfo.CurrentCulture)) : name;
             if (!string.IsNullOrEmpty(guid))
                 batch.Guid = guid;
             batch.Settings["CreatedBy"] = m_strUser;
