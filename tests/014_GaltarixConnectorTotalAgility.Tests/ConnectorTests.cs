@@ -93,6 +93,14 @@ public class ConnectorTests : IDisposable
         Assert.Equal(2, jobs.Count);
     }
 
+    /// <summary>Answers the setup's warning box, the one form that is no ConfigDialog, with OK.</summary>
+    private static bool ConfirmWarning(Form form)
+    {
+        if (form.Name == "ConfigDialog") return false;
+        form.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
+        return true;
+    }
+
     /// <summary>
     /// Runs the setup dialog as the Administration module does. Each answer gets the top form and says whether it is
     /// done; a form that no answer expects is closed after 20 seconds, so that a hanging dialog fails the test.
@@ -179,13 +187,9 @@ public class ConnectorTests : IDisposable
                 if (form.Name != "ConfigDialog" || Find<TextBox>(form, "textBoxRootFolder").Text == images) return false;
                 PostClick(form, "buttonOK");
                 return true;
-            }, form =>
-            {
-                // No process variable is mapped from the repository document ID: the user goes on.
-                if (form.Name == "ConfigDialog") return false;
-                form.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
-                return true;
-            });
+            },
+            // No process variable is mapped from the repository document ID: the user goes on.
+            ConfirmWarning);
 
             var setup = Setup;
             Assert.Equal("True", (string)setup.Elements("CustomProperty").Single(p => (string)p.Attribute("Name") == "ExportImagesToFolder").Attribute("Value"));
@@ -245,12 +249,7 @@ public class ConnectorTests : IDisposable
                     }
                     PostClick(form, "buttonOK");
                     return true;
-                }, form =>
-                {
-                    if (form.Name == "ConfigDialog") return false;
-                    form.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
-                    return true;
-                });
+                }, ConfirmWarning);
                 Assert.All(Release(new BatchClassFile(BatchClassPath)), r => Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, r));
                 files[run] = FilesUnder(folder);
                 Directory.Delete(folder, true);

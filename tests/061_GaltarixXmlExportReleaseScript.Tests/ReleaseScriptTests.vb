@@ -191,10 +191,7 @@ Public Class ReleaseScriptTests
 
     <Fact>
     Public Sub FolderIndexFieldGoesUnderItsFolderByItsOwnName()
-        Dim root = XElement.Load(BatchClassPath)
-        root.Element("DocumentClass").Add(<IndexField FolderClassName="Customer" FolderIndexFieldName="Name"/>)
-        root.Save(BatchClassPath)
-        Dim file As New BatchClassFile(BatchClassPath)
+        Dim file As BatchClassFile = WithCustomerFolderField()
         Dim setup = Configure(file)
         Dim field As IIndexField = setup.IndexFields(3)
         setup.Links.Add(field.Name, KfxLinkSourceType.KFX_REL_INDEXFIELD, DestinationSerializer.Serialize(New DocumentAttributeDestination With {.Name = "3", .Order = 3, .ContainerName = field.FolderClassName, .ContainerType = 1}))
@@ -208,6 +205,14 @@ Public Class ReleaseScriptTests
         Assert.Equal("Springfield Ltd", folder.Element("FOLDERFIELD").Value)
     End Sub
 
+    ''' <summary>The batch-class file with the folder field [Customer].Name added to its document class.</summary>
+    Private Function WithCustomerFolderField() As BatchClassFile
+        Dim root = XElement.Load(BatchClassPath)
+        root.Element("DocumentClass").Add(<IndexField FolderClassName="Customer" FolderIndexFieldName="Name"/>)
+        root.Save(BatchClassPath)
+        Return New BatchClassFile(BatchClassPath)
+    End Function
+
     ''' <summary>The item of that name in a menu or its submenus.</summary>
     Private Shared Function MenuItem(items As ToolStripItemCollection, name As String) As ToolStripItem
         For Each item As ToolStripMenuItem In items
@@ -219,10 +224,7 @@ Public Class ReleaseScriptTests
 
     <Fact>
     Public Sub CustomFolderLevelsOfAFolderFieldAndABatchFieldReleaseIntoTheirValues()
-        Dim root = XElement.Load(BatchClassPath)
-        root.Element("DocumentClass").Add(<IndexField FolderClassName="Customer" FolderIndexFieldName="Name"/>)
-        root.Save(BatchClassPath)
-        Dim file As New BatchClassFile(BatchClassPath)
+        Dim file As BatchClassFile = WithCustomerFolderField()
         file.Root.Element("Batch").Element("Document").Add(<IndexValue Name="[Customer].Name" Value="Springfield Ltd"/>)
         Dim setup = Configure(file)
         Dim xmlLink = setup.Links.Cast(Of ILink)().First(Function(l) TypeOf DestinationSerializer.Deserialize(l.Destination) Is StorageXmlOutputDestination)
