@@ -189,8 +189,9 @@ Partial Friend Class BatchInserter
                 'need to write information about forms known to the batch
                 If lFormDefID Then
                     ' A new setup database is opened for each document that has a form type.
-                    ' It is released when the KcDatabase wrapper is disposed.
+                    ' It is closed in the Finally after the KcDatabase wrapper is disposed.
                     Dim pKdoDB As KdoDatabase = GetSetupDatabase()
+                    Try
                     Using oRecord As New KcDatabase(pKdoDB)
                         Dim pKdoCmd As KdoCommand = pKdoDB.GetNewCommand("qryFormDef_FromID", CommandType.kdoCMD_STOREDPROC)
                         Using oRecord2 As New KcCommand(pKdoCmd)
@@ -245,6 +246,9 @@ Partial Friend Class BatchInserter
                             End Using  'oRecord7
                         End If
                     End Using  'oRecord1
+                    Finally
+                        CloseDatabase(pKdoDB)
+                    End Try
                 End If
 
                 ' add the pages for the document

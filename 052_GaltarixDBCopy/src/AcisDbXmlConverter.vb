@@ -182,6 +182,7 @@ Public Class AcisDbXmlConverter
                 oAscentDatabase.DisabledResourceLookup = True
 
                 oAscentDatabase.OpenWithName("AcisDbXmlConverter::SimpleExportCatalogToXml")
+                Try
 
                 Dim strCatalogDir As String = strServerPath + "\" + "BatchDb\Catalog"
 
@@ -230,6 +231,9 @@ Public Class AcisDbXmlConverter
                     Catch oException As Exception
                     End Try
                 End Using
+                Finally
+                    oAscentDatabase.Close()
+                End Try
             End Using
         Catch ex As Exception
             HandleError()

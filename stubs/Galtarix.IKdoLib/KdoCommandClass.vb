@@ -107,9 +107,15 @@ Public Class KdoCommandClass
     ''' <summary>
     ''' Runs the statements in order. A SELECT fills the output parameters named like its columns
     ''' from its first row (and the values of those names for the later statements); its rows are
-    ''' the result of the command.
+    ''' the result of the command. No other process comes between them.
     ''' </summary>
     Private Function Run() As KdoRecordsetClass
+        Using m_oDatabase.Hold()
+            Return RunStatements()
+        End Using
+    End Function
+
+    Private Function RunStatements() As KdoRecordsetClass
         Dim oResult As KdoRecordsetClass = Nothing
         For Each strStatement As String In Statements()
             Dim strSQL As String = Bind(strStatement)

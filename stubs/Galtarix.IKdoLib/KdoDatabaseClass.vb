@@ -25,6 +25,15 @@ Public Class KdoDatabaseClass
         End Get
     End Property
 
+    ''' <summary>
+    ''' Work on the database that no other process may come between (a statement, reads and the changes made
+    ''' of them), ended by Dispose; what it reads is what the file holds now.
+    ''' </summary>
+    Friend Function Hold() As IDisposable
+        If m_strFile Is Nothing Then Throw New InvalidOperationException("The database is not open.")
+        Return KdoEngine.Hold(m_strFile)
+    End Function
+
     Private Sub OpenFile(ByVal strFile As String, ByVal bCreate As Boolean)
         If m_strFile IsNot Nothing Then Close()
         KdoEngine.Connect(strFile, bCreate)
@@ -84,7 +93,7 @@ Public Class KdoDatabaseClass
 
     Public Sub Close() Implements IKdoDatabase.Close
         If m_strFile IsNot Nothing Then
-            If Connection.IsInTransaction() Then Connection.RollbackTransaction()
+            If Connection.IsInTransaction() Then RollbackTransaction()
             KdoEngine.Disconnect(m_strFile)
             m_strFile = Nothing
             m_nBatchID = 0
@@ -114,8 +123,20 @@ Public Class KdoDatabaseClass
 #End Region
 
 #Region "Transactions and statements"
+    ''' <summary>No other process works on the database from the begin of a transaction to its commit or rollback.</summary>
     Public Sub BeginTransaction() Implements IKdoDatabase.BeginTransaction
-        Connection.BeginTransaction()
+        Dim oHold As IDisposable = Hold()
+        Try
+            Connection.BeginTransaction()
+        Catch
+            oHold.Dispose()
+            Throw
+        End Try
+    End Sub
+
+    ''' <summary>Ends the hold that the transaction's begin took, once the transaction has ended.</summary>
+    Private Sub EndTransaction(ByVal strFile As String)
+        If Not KdoEngine.Connection(strFile).IsInTransaction() Then KdoEngine.Leave(strFile)
     End Sub
 
     Public Sub BeginTransactionUpdateOnlyOnce() Implements IKdoDatabase.BeginTransactionUpdateOnlyOnce
@@ -133,12 +154,24 @@ Public Class KdoDatabaseClass
 
     ''' <summary>Commits and writes the database file.</summary>
     Public Sub CommitTransaction() Implements IKdoDatabase.CommitTransaction
-        Connection.CommitTransaction()
-        Connection.Close()
+        Dim strFile As String = m_strFile
+        Dim bInTransaction As Boolean = Connection.IsInTransaction()
+        Try
+            Connection.CommitTransaction()
+            Connection.Close()
+        Finally
+            If bInTransaction Then EndTransaction(strFile)
+        End Try
     End Sub
 
     Public Sub RollbackTransaction() Implements IKdoDatabase.RollbackTransaction
-        Connection.RollbackTransaction()
+        Dim strFile As String = m_strFile
+        Dim bInTransaction As Boolean = Connection.IsInTransaction()
+        Try
+            Connection.RollbackTransaction()
+        Finally
+            If bInTransaction Then EndTransaction(strFile)
+        End Try
     End Sub
 
     Public ReadOnly Property IsInTransaction As Boolean Implements IKdoDatabase.IsInTransaction
@@ -157,9 +190,11 @@ Public Class KdoDatabaseClass
     ''' </summary>
     Public Function Execute(ByVal bstrSQL As String, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.Execute
         If m_bUpdateNotAllowed Then Throw New InvalidOperationException("Updates are not allowed on this database.")
-        Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
-        If Not Connection.IsInTransaction() Then Connection.Close()
-        Return nResult
+        Using Hold()
+            Dim nResult As Integer = Connection.Execute(bstrSQL, bWantReturn)
+            If Not Connection.IsInTransaction() Then Connection.Close()
+            Return nResult
+        End Using
     End Function
 
     Public Function ExecuteCommand(ByVal pCommand As KdoCommand, Optional ByVal bWantReturn As Boolean = True) As Integer Implements IKdoDatabase.ExecuteCommand
@@ -176,7 +211,9 @@ Public Class KdoDatabaseClass
 
     ''' <summary>The rows of a SELECT of the engine.</summary>
     Public Function OpenRecordset(ByVal bstrSQL As String) As KdoRecordset Implements IKdoDatabase.OpenRecordset
-        Return New KdoRecordsetClass(Me, Connection.GetDataReader(bstrSQL), KdoRecordsetClass.TableOf(bstrSQL), bstrSQL)
+        Using Hold()
+            Return New KdoRecordsetClass(Me, Connection.GetDataReader(bstrSQL), KdoRecordsetClass.TableOf(bstrSQL), bstrSQL)
+        End Using
     End Function
 
     Public Function OpenTable(ByVal bstrTable As String) As KdoRecordset Implements IKdoDatabase.OpenTable
@@ -316,10 +353,12 @@ Public Class KdoDatabaseClass
 
     ''' <summary>Reserves lIncrementBy numbers of the series and returns the first of them.</summary>
     Public Function IncrementNextSharedAutoNumber(ByVal eType As AutoNumberType, ByVal lIncrementBy As Integer) As Integer Implements IKdoDatabase.IncrementNextSharedAutoNumber
-        Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextID FROM AutoNumber WHERE Type = " & CInt(eType) & " AND ColumnName = ''")
-        Dim nNext As Integer = If(oReader.IsEOF(), 1, CInt(oReader.GetFieldValue(0)))
-        SetNextSharedAutoNumber("NextID", eType, nNext + lIncrementBy)
-        Return nNext
+        Using Hold()
+            Dim oReader As IDorvolinDataReader = Connection.GetDataReader("SELECT NextID FROM AutoNumber WHERE Type = " & CInt(eType) & " AND ColumnName = ''")
+            Dim nNext As Integer = If(oReader.IsEOF(), 1, CInt(oReader.GetFieldValue(0)))
+            SetNextSharedAutoNumber("NextID", eType, nNext + lIncrementBy)
+            Return nNext
+        End Using
     End Function
 
     Public Sub SetNextSharedAutoNumber(ByVal bstrColumnName As String, ByVal eType As AutoNumberType, ByVal lValue As Integer) Implements IKdoDatabase.SetNextSharedAutoNumber

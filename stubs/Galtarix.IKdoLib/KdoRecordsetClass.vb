@@ -236,19 +236,22 @@ Public Class KdoRecordsetClass
     End Sub
 
     Private Function NextKey(ByVal strField As String) As Integer
-        Dim nMax As Integer = 0
-        Dim oReader As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT " & strField & " FROM " & m_strTable)
-        While Not oReader.IsEOF()
-            If Not IsDBNull(oReader.GetFieldValue(0)) Then nMax = Math.Max(nMax, CInt(oReader.GetFieldValue(0)))
-            oReader.MoveNextRow()
-        End While
-        ' A batch takes the catalog's next batch ID, which 049's procedures and the support IDs also take and set.
-        If String.Equals(m_strTable, "BatchCatalog", StringComparison.OrdinalIgnoreCase) Then
-            Dim oNext As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT NextExternalBatchID FROM KGlobal")
-            If Not oNext.IsEOF() Then nMax = Math.Max(nMax, CInt(oNext.GetFieldValue(0)) - 1)
-            m_oDatabase.Connection.Execute("UPDATE KGlobal SET NextExternalBatchID = " & (nMax + 2), False)
-        End If
-        Return nMax + 1
+        Using m_oDatabase.Hold()
+            Dim nMax As Integer = 0
+            Dim oReader As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT " & strField & " FROM " & m_strTable)
+            While Not oReader.IsEOF()
+                If Not IsDBNull(oReader.GetFieldValue(0)) Then nMax = Math.Max(nMax, CInt(oReader.GetFieldValue(0)))
+                oReader.MoveNextRow()
+            End While
+            ' A batch takes the catalog's next batch ID, which 049's procedures and the support IDs also take and set;
+            ' the ID is taken at once, so that a batch that another process enters meanwhile takes the next.
+            If String.Equals(m_strTable, "BatchCatalog", StringComparison.OrdinalIgnoreCase) Then
+                Dim oNext As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT NextExternalBatchID FROM KGlobal")
+                If Not oNext.IsEOF() Then nMax = Math.Max(nMax, CInt(oNext.GetFieldValue(0)) - 1)
+                m_oDatabase.Execute("UPDATE KGlobal SET NextExternalBatchID = " & (nMax + 2), False)
+            End If
+            Return nMax + 1
+        End Using
     End Function
 
     Public Sub CancelUpdate() Implements IKdoRecordset.CancelUpdate

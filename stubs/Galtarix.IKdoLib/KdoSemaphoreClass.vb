@@ -42,10 +42,21 @@ Public Class KdoSemaphoreClass
     ''' LastOwner names the holder. A lock left by an ended process is taken over.
     ''' </summary>
     Public Sub Seize(ByVal bWait As Boolean, ByVal lRetryCount As Integer, ByVal lRetryDelay As Integer) Implements IKdoSemaphore.Seize
-        Dim oConnection = m_oDatabase.Connection
-        Dim strKey As String = KdoEngine.FormatLiteral(oConnection, m_strName)
+        Dim strKey As String = KdoEngine.FormatLiteral(m_oDatabase.Connection, m_strName)
         Dim nTry As Integer = 0
         Do
+            If TrySeize(strKey) Then Return
+            nTry += 1
+            If Not bWait OrElse nTry > lRetryCount Then Exit Do
+            Thread.Sleep(lRetryDelay)
+        Loop
+        Throw KdoEngine.EngineError(Galtarix.IKfxDb.KfxDbErrorEnum.KDB_E_SEMAPHORE_LOCKED, "The semaphore " & m_strName & " is held by " & m_strLastOwner & ".")
+    End Sub
+
+    ''' <summary>Takes the lock if it is free, with no other process between the look and the take.</summary>
+    Private Function TrySeize(ByVal strKey As String) As Boolean
+        Using m_oDatabase.Hold()
+            Dim oConnection = m_oDatabase.Connection
             Dim oReader As IDorvolinDataReader = oConnection.GetDataReader("SELECT Owner, OwnerToken FROM Semaphore WHERE SemaphoreName = " & strKey)
             Dim bFree As Boolean = oReader.IsEOF()
             If Not bFree Then
@@ -62,14 +73,10 @@ Public Class KdoSemaphoreClass
                     KdoEngine.FormatLiteral(oConnection, DateTime.Now), KdoEngine.FormatLiteral(oConnection, LockID)), False)
                 m_bSeized = True
                 m_strLastOwner = m_strOwner
-                Return
             End If
-            nTry += 1
-            If Not bWait OrElse nTry > lRetryCount Then Exit Do
-            Thread.Sleep(lRetryDelay)
-        Loop
-        Throw KdoEngine.EngineError(Galtarix.IKfxDb.KfxDbErrorEnum.KDB_E_SEMAPHORE_LOCKED, "The semaphore " & m_strName & " is held by " & m_strLastOwner & ".")
-    End Sub
+            Return bFree
+        End Using
+    End Function
 
     Public Sub Relinquish() Implements IKdoSemaphore.Relinquish
         If m_bSeized Then

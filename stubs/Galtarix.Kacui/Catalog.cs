@@ -20,16 +20,20 @@ namespace Galtarix.Kacui
 
         private static readonly object s_lock = new object();
 
-        /// <summary>Works on the suite's database, opened for this call only, so that what other processes wrote is read.</summary>
+        /// <summary>
+        /// Works on the suite's database, opened for this call only, so that what other processes wrote is read; none of them
+        /// comes between what this call reads and what it writes.
+        /// </summary>
         internal static T Use<T>(Func<KdoDatabase, T> work)
         {
             lock (s_lock)
             {
-                KdoDatabase db = new KdoDatabaseClass();
+                KdoDatabaseClass db = new KdoDatabaseClass();
                 db.Open();
                 try
                 {
-                    return work(db);
+                    using (db.Hold())
+                        return work(db);
                 }
                 finally
                 {
@@ -223,20 +227,25 @@ namespace Galtarix.Kacui
             return Path.Combine(folder != "" ? folder : Path.Combine(AscentInfo.ServerPath ?? "", "Images"), batch.ID.ToString("X8"));
         }
 
-        /// <summary>Enters a new batch in the catalog, in the first queue of its batch class, held by the lock.</summary>
         /// <summary>A default batch name not yet in the catalog: the given one, else it with the lowest free number after it.</summary>
-        internal static string FreeName(string name) => Use(db =>
+        private static string FreeName(KdoDatabase db, string name)
         {
             string free = name;
             for (int n = 2; !Rows(db, "SELECT ExternalBatchID FROM BatchCatalog WHERE BatchName = @Name", "Name", free).EOF; n++)
                 free = name + " (" + n + ")";
             return free;
-        });
+        }
 
-        internal static void Create(BatchData batch, string user, string lockID)
+        /// <summary>
+        /// Enters a new batch in the catalog, in the first queue of its batch class, held by the lock; a default name
+        /// (bDefaultName) is made free when the batch is entered.
+        /// </summary>
+        internal static void Create(BatchData batch, string user, string lockID, bool bDefaultName)
         {
             Use(db =>
             {
+                if (bDefaultName)
+                    batch.Name = FreeName(db, batch.Name);
                 if (!Rows(db, "SELECT ExternalBatchID FROM BatchCatalog WHERE BatchName = @Name", "Name", batch.Name).EOF)
                     throw new System.Runtime.InteropServices.COMException("Batch '" + batch.Name + "' already exists.", unchecked((int)0x800A0854));
                 batch.ID = Key(Insert(db, "BatchCatalog", "BatchName", batch.Name, "ClassName", batch.BatchClass.Name, "BatchDefID", batch.BatchClass.ID,

@@ -121,13 +121,13 @@ namespace Galtarix.Kacui
                 StationID = Environment.MachineName,
                 Priority = Int(Setting(batchClass, 1163))
             };
-            batch.Name = string.IsNullOrEmpty(name) ? Catalog.FreeName(batchClass.Name + " " + batch.CreateTime.ToString("G", CultureInfo.CurrentCulture)) : name;
+            batch.Name = string.IsNullOrEmpty(name) ? batchClass.Name + " " + batch.CreateTime.ToString("G", CultureInfo.CurrentCulture) : name;
             if (!string.IsNullOrEmpty(guid))
                 batch.Guid = guid;
             batch.Settings["CreatedBy"] = m_strUser;
             foreach (IndexFieldDef def in batchClass.BatchFields)
                 batch.BatchFields.Add(Store.NewValue(def));
-            Catalog.Create(batch, m_strUser, m_strLockID);
+            Catalog.Create(batch, m_strUser, m_strLockID, string.IsNullOrEmpty(name));
             m_oActive = batch;
             return new BatchApi(batch);
         }

@@ -293,6 +293,26 @@ Public Class SynchronizationTests
     End Sub
 
     <Fact>
+    Public Sub SendBatches_ABatchMadeAtTheCentralSiteBetweenTwoPasses_StaysWhenTheNextPassInsertsOne()
+        ' The central site's web service has inserted a batch, then a batch is made there by another program.
+        StartCentralSite(False, False)
+        AtCentralSite(Sub(oCentral) PublishThroughAdminApi())
+        PublishThroughAdminApi()
+        ImportThroughCaptureApi("4711", "a1.tif")
+        RunPass(m_strUrl, New clsACIActivityLog())
+        AtCentralSite(Sub(oCentral) ImportThroughCaptureApi("4713", "c1.tif"))
+
+        ' The next pass inserts the next batch beside it.
+        ImportThroughCaptureApi("4712", "b1.tif")
+        RunPass(m_strUrl, New clsACIActivityLog())
+        AtCentralSite(Sub(oCentral)
+            Assert.Equal(3, oCentral.OpenRecordset("SELECT * FROM BatchCatalog").RowCount)
+            Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4713'").RowCount)
+            Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4712'").RowCount)
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GetBatches_OfABatchMadeThroughTheModuleApi_BringsItsClassAndInsertsIt()
         ' Published and imported at the central site only, routed to this site {R}.
         m_oRemote.Execute("UPDATE SiteInfo SET SiteName = 'Remote', SiteGUID = '{R}'", False)

@@ -26,7 +26,8 @@ Public Class DBCopyTests
     End Sub
 
     Private Function NewDatabase(ByVal strName As String) As KdoDatabase
-        Dim strFile As String = Path.Combine(sm_strServer, strName & ".xml")
+        ' Named apart from the export files: an export written over the database's file is a change to the database.
+        Dim strFile As String = Path.Combine(sm_strServer, "new-" & strName & ".xml")
         File.Copy(Path.Combine(Path.Combine(sm_strServer, "Database"), "ACSystem.xml"), strFile, True)
         Dim oDb As KdoDatabase = New KdoDatabase()
         oDb.OpenXmlFile(strFile)
