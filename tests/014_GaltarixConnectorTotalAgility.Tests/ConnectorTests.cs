@@ -1,4 +1,6 @@
 using System;
+using System.Drawing;
+using System.Drawing.Imaging;
 using System.IO;
 using System.Linq;
 using System.ServiceModel;
@@ -66,8 +68,16 @@ public class ConnectorTests : IDisposable
     }
 
     [Fact]
-    public void Release_CreatesAJobWithTheFieldValuesAndADocumentWithItsPage()
+    public void Release_CreatesAJobWithTheFieldValuesAndADocumentWithItsPages()
     {
+        // The second invoice has two pages of different widths.
+        var file = XElement.Load(BatchClassPath);
+        file.Descendants("Page").Last().AddAfterSelf(new XElement("Page", new XAttribute("File", "Batch/2-2.tif")));
+        file.Save(BatchClassPath);
+        for (var page = 1; page <= 2; page++)
+        {
+            using (var image = new Bitmap(30 + 10 * page, 52)) image.Save(Path.Combine(_dir, "Batch", "2-" + page + ".tif"), ImageFormat.Tiff);
+        }
         var hosts = Program.Start(Url, Path.Combine(_dir, "Store"));
         try
         {
@@ -89,7 +99,15 @@ public class ConnectorTests : IDisposable
         var document = XElement.Load(Path.Combine(_dir, "Store", "Documents", documentId + ".xml"));
         Assert.Equal("T100", (string)document.Attribute("DocumentType"));
         Assert.Equal("INV-1002", (string)document.Elements("Field").Single(f => (string)f.Attribute("Id") == "F101"));
-        Assert.Equal("page 2", File.ReadAllText(Path.Combine(_dir, "Store", "Documents", (string)document.Attribute("File"))));
+        using (var tiff = Image.FromFile(Path.Combine(_dir, "Store", "Documents", (string)document.Attribute("File"))))
+        {
+            // Both pages, in order, in the one multipage TIFF.
+            Assert.Equal(new[] { 40, 50 }, Enumerable.Range(0, tiff.GetFrameCount(FrameDimension.Page)).Select(i =>
+            {
+                tiff.SelectActiveFrame(FrameDimension.Page, i);
+                return tiff.Width;
+            }));
+        }
         Assert.Equal(2, jobs.Count);
     }
 

@@ -42,10 +42,17 @@ namespace Galtarix.Connector.TotalAgility.Runtime
             var baseName = Path.Combine(tempPath, _releaseData.UniqueDocumentID.ToString("X8"));
             var ext = GetFileExtension(configData);
             var multipage = IsMultipage() || configData.ExportDataType == OutputDataType.PDF;
-            if (!multipage)
+            if (multipage)
             {
-                Directory.CreateDirectory(baseName);
+                // The host joins every page into the one file of the output type.
+                _releaseData.ImageFiles.Copy(tempPath, configData.ExportDataType == OutputDataType.PDF
+                    ? (int)AC_IMAGE_TYPE.PDF : (int)configData.ImageFormatType);
+                images.Add(new KCImage { TempFileName = Path.ChangeExtension(baseName, ext), PageImage = new TAPageImage { ImageId = "1" } });
+                Logger.LogInfo("{0} page(s) copied to {1}", _releaseData.ImageFiles.Count, images[0].TempFileName);
+                return images;
             }
+
+            Directory.CreateDirectory(baseName);
 
             var number = 0;
             foreach (ImageFile imageFile in _releaseData.ImageFiles)
@@ -56,18 +63,13 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                     continue;
                 }
 
-                var target = multipage
-                    ? Path.ChangeExtension(baseName, ext)
-                    : Path.Combine(baseName, number.ToString("D4") + "." + ext);
-                if (!multipage || images.Count == 0)
+                var target = Path.Combine(baseName, number.ToString("D4") + "." + ext);
+                File.Copy(imageFile.FileName, target, true);
+                images.Add(new KCImage
                 {
-                    File.Copy(imageFile.FileName, target, true);
-                    images.Add(new KCImage
-                    {
-                        TempFileName = target,
-                        PageImage = new TAPageImage { ImageId = number.ToString() }
-                    });
-                }
+                    TempFileName = target,
+                    PageImage = new TAPageImage { ImageId = number.ToString() }
+                });
             }
 
             Logger.LogInfo("{0} image file(s) copied to {1}", images.Count, tempPath);
