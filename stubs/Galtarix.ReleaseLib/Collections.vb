@@ -200,8 +200,8 @@ Namespace Global.Galtarix.ReleaseLib
     ''' <summary>
     ''' The pages of the current document. Copy writes them to a folder: a single-page image type
     ''' gives one file per page named by the hex page number, a multi-page type one file named
-    ''' after the document ID with every page (TIFF pages joined into a multi-page TIFF); the
-    ''' stand-in converts no image format.
+    ''' after the document ID with every page (TIFF pages joined into a multi-page TIFF, the page
+    ''' images of a PDF type written as a PDF); the stand-in converts no other image format.
     ''' </summary>
     Public Class ImageFiles
         Inherits KeyedList(Of IImageFile)
@@ -257,10 +257,12 @@ Namespace Global.Galtarix.ReleaseLib
                 End If
             Next
             If multiPages.Count > 0 Then
-                ' One file per document, a single page as it is; other types than TIFF keep the first page's data.
+                ' One file per document, a single TIFF page as it is; other types than TIFF and PDF keep the first page's data.
                 Dim target As String = Path.Combine(Directory, Hex(DocumentID).PadLeft(8, "0"c) & "." & extension)
                 If extension = "TIF" AndAlso multiPages.Count > 1 Then
                     WriteMultiPageTiff(multiPages, target)
+                ElseIf extension = "PDF" Then
+                    WritePdf(multiPages, target)
                 Else
                     File.Copy(multiPages(0), target, True)
                 End If
@@ -327,6 +329,58 @@ Namespace Global.Galtarix.ReleaseLib
                     output.Write(part, 0, part.Length)
                 Next
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' Writes the page images as a PDF of one page each, in their order: every image kept
+        ''' uncompressed as 8-bit RGB, on a page of the image's size at its resolution (72 dpi if it has none).
+        ''' </summary>
+        Private Shared Sub WritePdf(files As List(Of String), target As String)
+            Dim objects As New List(Of Byte())
+            Dim kids As New List(Of String)
+            For Each fileName As String In files
+                Using page As New Drawing.Bitmap(fileName)
+                    Dim pixels As New List(Of Byte)
+                    For y As Integer = 0 To page.Height - 1
+                        For x As Integer = 0 To page.Width - 1
+                            Dim c As Drawing.Color = page.GetPixel(x, y)
+                            pixels.AddRange({c.R, c.G, c.B})
+                        Next
+                    Next
+                    Dim w As String = (page.Width * 72 / If(page.HorizontalResolution > 0, page.HorizontalResolution, 72)).ToString("0.##", Globalization.CultureInfo.InvariantCulture)
+                    Dim h As String = (page.Height * 72 / If(page.VerticalResolution > 0, page.VerticalResolution, 72)).ToString("0.##", Globalization.CultureInfo.InvariantCulture)
+                    Dim n As Integer = objects.Count + 3
+                    objects.Add(PdfStream(String.Format("/Type /XObject /Subtype /Image /Width {0} /Height {1} /ColorSpace /DeviceRGB /BitsPerComponent 8", page.Width, page.Height), pixels.ToArray()))
+                    objects.Add(PdfStream("", Text.Encoding.ASCII.GetBytes(String.Format("q {0} 0 0 {1} 0 0 cm /Im Do Q", w, h))))
+                    objects.Add(Text.Encoding.ASCII.GetBytes(String.Format("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 {0} {1}] /Resources << /XObject << /Im {2} 0 R >> >> /Contents {3} 0 R >>", w, h, n, n + 1)))
+                    kids.Add((n + 2) & " 0 R")
+                End Using
+            Next
+            objects.Insert(0, Text.Encoding.ASCII.GetBytes("<< /Type /Catalog /Pages 2 0 R >>"))
+            objects.Insert(1, Text.Encoding.ASCII.GetBytes(String.Format("<< /Type /Pages /Kids [{0}] /Count {1} >>", String.Join(" ", kids), kids.Count)))
+            Using output As New MemoryStream
+                Dim offsets As New Text.StringBuilder
+                WriteAscii(output, "%PDF-1.4" & vbLf)
+                For i As Integer = 0 To objects.Count - 1
+                    offsets.Append(output.Position.ToString("D10") & " 00000 n " & vbLf)
+                    WriteAscii(output, (i + 1) & " 0 obj" & vbLf)
+                    output.Write(objects(i), 0, objects(i).Length)
+                    WriteAscii(output, vbLf & "endobj" & vbLf)
+                Next
+                WriteAscii(output, String.Format("xref{0}0 {1}{0}0000000000 65535 f {0}{2}trailer{0}<< /Size {1} /Root 1 0 R >>{0}startxref{0}{3}{0}%%EOF{0}",
+                                                 vbLf, objects.Count + 1, offsets, output.Position))
+                File.WriteAllBytes(target, output.ToArray())
+            End Using
+        End Sub
+
+        Private Shared Function PdfStream(dictionary As String, data As Byte()) As Byte()
+            Dim head As Byte() = Text.Encoding.ASCII.GetBytes(String.Format("<< {0} /Length {1} >>{2}stream{2}", dictionary, data.Length, vbLf))
+            Return head.Concat(data).Concat(Text.Encoding.ASCII.GetBytes(vbLf & "endstream")).ToArray()
+        End Function
+
+        Private Shared Sub WriteAscii(output As Stream, value As String)
+            Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes(value)
+            output.Write(bytes, 0, bytes.Length)
         End Sub
 
         Private Shared Function ReadUInt(data As Byte(), pos As Integer, size As Integer, big As Boolean) As Long
