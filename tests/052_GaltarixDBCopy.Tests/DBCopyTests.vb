@@ -97,6 +97,9 @@ Public Class DBCopyTests
             Assert.Equal(nRows, oRs.RowCount)
             oRs = oNew.OpenRecordset("SELECT * FROM BatchDef WHERE Name = 'Orders'")
             Assert.Equal(strOrdersDir, oRs.FieldValueString("ImageDirectory"))
+            ' The standard processes that the export carries stay single, under their own IDs, in every mode.
+            Assert.Equal(5, oNew.OpenRecordset("SELECT * FROM Processes").RowCount)
+            Assert.Equal("Scan", oNew.OpenRecordset("SELECT * FROM Processes WHERE ProcessID = 1").FieldValueString("UniqueID"))
         Finally
             oNew.Close()
         End Try
