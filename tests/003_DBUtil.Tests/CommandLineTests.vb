@@ -120,7 +120,7 @@ Public Class CommandLineTests
     <Fact>
     Public Sub InstallStandardCreatesTheDatabaseAndExportsTheCatalog()
         Assert.Contains("Status=0", RunDBUtil("-install -standard"))
-        Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(ServerPath, "BatchDb", "Catalog", "BatchCat.xml")))
+        Assert.Matches("<Processes [^>]*Name=""Scan""", File.ReadAllText(Path.Combine(ServerPath, "BatchDb", "Catalog", "BatchCat.xml")))
     End Sub
 
     <Fact>

@@ -265,7 +265,7 @@ Public Class ProfileCaptureTests
         ' 022 exports the catalog, with the DTD beside it, after a changed password.
         Dim strCatalog As String = Path.Combine(m_strServer, "BatchDb", "Catalog")
         Assert.Contains("<!ELEMENT AscentCaptureAdministrativeCatalog", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.dtd")))
-        Assert.Contains("<Processes Name=""Scan""", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.xml")))
+        Assert.Matches("<Processes [^>]*Name=""Scan""", File.ReadAllText(Path.Combine(strCatalog, "BatchCat.xml")))
     End Sub
     ''' <summary>On the profiles setup: clicks an item of a list and presses Delete (its key-down message, then its key-up).</summary>
     Private Shared Function PressDelete(ByVal strList As String, ByVal strItem As String, ByVal astrSeen As List(Of String)) As Func(Of Form, Boolean)
