@@ -464,6 +464,8 @@ namespace Galtarix.AscentCapture.ScanSource
                     IKfxRobustFilesystem oKfxRobustFilesystem = new KfxRobustFilesystemClass();
                     using (ComDisposer oKfxRobustFilesystemDisposer = new ComDisposer(oKfxRobustFilesystem))
                     {
+                        // A site without shared profiles has no shared folder yet, and the semaphore lies in it.
+                        oKfxRobustFilesystem.CreateDirectory(m_strSharedProfileParentFolder);
                         using (KdoFileSemaphore oFileSem = new KdoFileSemaphore(m_strSharedProfileParentFolder))
                         {
                             if (oFileSem.Seize())

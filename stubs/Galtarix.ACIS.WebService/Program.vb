@@ -173,6 +173,9 @@ Module Program
                                 oScanSource.UpdateFromRemote(Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID))
                             End Using
                             nStatus = Server.TIDStatus.tidsCompleted
+                        ElseIf CInt(oArgs("action")) = 10 Then
+                            ' The batch class that the remote site sent (its BatchClass.xml, pubtypes and OcrDict; the TID is its GUID) is published here.
+                            If oServer.ImportBatchClassXml(Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID, "BatchClass.xml"), strTID) > 0 Then nStatus = Server.TIDStatus.tidsCompleted
                         Else
                             nStatus = CInt(oServer.DoAction(oArgs("site"), oArgs("siteguid"), CInt("0" & oArgs("siteid")), "", oArgs("station"), strTID,
                                                             CInt(oArgs("action")), Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID)))
@@ -218,12 +221,16 @@ Module Program
                     strReply = If(oProfiles.ChangePassword(oArgs("user"), oArgs("old"), oArgs("new")), "1", "0")
                 End Using
             Case "batches"
-                ' The batches in the transfer queue that are routed to the asking remote site, each with its name and batch class.
+                ' The batches in the transfer queue that are routed to the asking remote site, each with its name and batch class;
+                ' not those it has reported downloaded (BatchDownloading).
                 strReply = "CompletedBatches=" & vbLf
                 Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
                 oDb.Open()
                 Try
-                    Dim oBatches As Galtarix.IKdoLib.KdoRecordset = Query(oDb, "SELECT BatchGUID, BatchName, BatchDefID FROM BatchCatalog WHERE ProcessID = 15000 AND NextSiteGUID = @strSiteGUID", "strSiteGUID", oArgs("siteguid"))
+                    Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("SELECT BatchGUID, BatchName, BatchDefID FROM BatchCatalog WHERE ProcessID = 15000 AND NextSiteGUID = @strSiteGUID AND InProgressState <> @lState", Galtarix.IKdoLib.CommandType.Text)
+                    oCmd.AddParameter("strSiteGUID", oArgs("siteguid"))
+                    oCmd.AddParameter("lState", CInt(Galtarix.ACIS.ACISInterface.InProgressStateEnum.BatchDownloading))
+                    Dim oBatches As Galtarix.IKdoLib.KdoRecordset = oCmd.OpenRecordset()
                     Dim strBatches As String = "BatchesToDownload=" & vbLf
                     While Not oBatches.EOF
                         Dim strKey As String = "BatchesToDownload/" & Uri.EscapeDataString(oBatches.FieldValueString("BatchGUID")) & "/"

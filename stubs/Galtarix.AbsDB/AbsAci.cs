@@ -1,4 +1,5 @@
 // Stand-in for the native AbsDB COM library: what the remote-site transfer (ACI) parts call: this site's info from the suite's database, batch and process enums.
+using System;
 using Galtarix.IKdoLib;
 
 namespace Galtarix.AbsDB
@@ -55,8 +56,15 @@ namespace Galtarix.AbsDB
 
     public partial class AbsBatch
     {
-        /// <summary>Whether the batch's image files go along with it.</summary>
-        public bool RetainImages { get; set; } = true;
+        /// <summary>Whether the batch's image files are kept when it is deleted: its Batch row's RetainImages.</summary>
+        public bool RetainImages
+        {
+            get
+            {
+                KdoRecordset oRow = Session.Database.OpenRecordset("SELECT RetainImages FROM Batch WHERE BatchID = " + ExternalBatchID);
+                return !oRow.EOF && Convert.ToBoolean(oRow.get_FieldValue("RetainImages"));
+            }
+        }
     }
 
     public partial class CAbsLogin

@@ -20,7 +20,11 @@ namespace Galtarix.AbsDB
         public void DelBatch(AbsBatch oBatch, int nState) => DelBatch(oBatch, nState, 0, "");
 
         /// <summary>Deletes the batch but leaves its image folder.</summary>
-        public void DelBatchRetainImageData(AbsBatch oBatch, int nState) => DelBatch(oBatch, nState, 0, "");
+        public void DelBatchRetainImageData(AbsBatch oBatch, int nState)
+        {
+            foreach (string strTable in new[] { "BatchField", "BatchPage", "BatchDocument", "UserField", "BatchCustomStorage", "Batch", "BatchCatalog" })
+                Database.Execute("DELETE FROM " + strTable + " WHERE " + (strTable == "BatchCatalog" ? "ExternalBatchID" : "BatchID") + " = " + oBatch.ExternalBatchID, false);
+        }
 
         /// <summary>Pages left on the page licence: none without a licence.</summary>
         public int GetPagesRemaining() => 0;

@@ -440,11 +440,13 @@ namespace Galtarix.AbsDB
             UnlockBatch(oBatch, nState, cm_nQueueNext, 0, "");
 
         /// <summary>Deletes the batch: its catalog row and its data.</summary>
+        /// <summary>Deletes the batch with its image folder.</summary>
         public void DelBatch(AbsBatch oBatch, int nState, int nErrorCode, string strErrorText)
         {
-            int nBatchID = oBatch.ExternalBatchID;
-            foreach (string strTable in new[] { "BatchField", "BatchPage", "BatchDocument", "UserField", "BatchCustomStorage", "Batch", "BatchCatalog" })
-                Database.Execute("DELETE FROM " + strTable + " WHERE " + (strTable == "BatchCatalog" ? "ExternalBatchID" : "BatchID") + " = " + nBatchID, false);
+            string strImages = System.IO.Path.Combine(oBatch.ImageDir, oBatch.ExternalBatchID.ToString("X8"));
+            DelBatchRetainImageData(oBatch, nState);
+            if (System.IO.Directory.Exists(strImages))
+                System.IO.Directory.Delete(strImages, true);
         }
 
         /// <summary>

@@ -289,7 +289,9 @@ Public Class SynchronizationTests
             Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "a2.tif")))
             Assert.True(oCentral.OpenRecordset("SELECT * FROM Semaphore").EOF)
         End Sub)
+        ' Gone here, with their images.
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
+        Assert.Empty(Directory.GetDirectories(Path.Combine(m_strRemote, "Images")))
     End Sub
 
     <Fact>
@@ -303,11 +305,16 @@ Public Class SynchronizationTests
             oCentral.Execute("UPDATE BatchCatalog SET NextSiteGUID = '{R}'", False)
         End Sub)
         RunPass(m_strUrl, New clsACIActivityLog())
+        ' The next pass takes it no more.
+        RunPass(m_strUrl, New clsACIActivityLog())
 
-        ' Here with its class, bound for Export, with its index value.
+        ' Here once with its class, bound for Export, free for it, with its index value; downloaded at the central site.
         Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog")
         Assert.Equal(1, oCatalog.RowCount)
         Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
+        Assert.Equal("", oCatalog.FieldValueString("LockID"))
+        AtCentralSite(Sub(oCentral) Assert.Equal(4, oCentral.OpenRecordset("SELECT InProgressState FROM BatchCatalog").FieldValueLong("InProgressState")))
+        Assert.Equal(0, CType(New ACINetClient(m_strUrl, "ST1") With {.RemoteSiteGUID = "{R}"}.GetBatchesToDownload()("BatchesToDownload"), Galtarix.ACIS.ACISInterface.ACIProperties).Count)
         Assert.Equal(1, m_oRemote.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
         Assert.False(m_oRemote.OpenRecordset("SELECT * FROM BatchDef WHERE Name = 'Invoices'").EOF)
     End Sub
@@ -348,8 +355,9 @@ Public Class SynchronizationTests
     Public Sub SharedProfiles_TheNewerOfEachSiteReachTheOther()
         AddSharedProfiles(m_strRemote, "fujitsu", New Date(2026, 12, 14, 8, 0, 0))
         StartCentralSite()
-        ' The central site has no list yet: the pass ends (in this test, as 034 reads the server folder once a process).
+        ' The central site has no list yet: this site's profile is placed there (this test's 034 reads the server folder once a process).
         RunPass(m_strUrl, New clsACIActivityLog(), True)
+        Assert.Contains("fujitsu", File.ReadAllText(Path.Combine(Path.Combine(m_strCentral, "SharedScannerProfiles"), "SharedProfileMod.xml")))
 
         AddSharedProfiles(m_strCentral, "canon", New Date(2026, 12, 14, 9, 0, 0), "fujitsu", New Date(2026, 12, 14, 7, 0, 0))
         RunPass(m_strUrl, New clsACIActivityLog(), True)
