@@ -228,7 +228,7 @@ Partial Friend Class BatchInserter
 									 m_oCreateInfo.lActualDocs,
 									 m_oCreateInfo.lInternalFlags,
 									 m_oCreateInfo.strDescription,
-									 If(m_BatchInserterFlags.LockBatch, m_oBatchSemaphore.LockID, ""),
+									 m_oBatchSemaphore.LockID,
 									 eCurrentBatchState,
 									 strRemoteBatchName,
 									 m_oUnlockInfo.eBatchType,

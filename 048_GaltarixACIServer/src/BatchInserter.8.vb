@@ -124,7 +124,6 @@ Partial Class BatchInserter
         Dim RetainImages As Boolean     ' retain images in Release Batch flag 
         Dim NewPagesCount As Integer    ' The new pages count in Release batch 
         Dim InsertingBatchCompleted As Boolean  ' The inserting new batch is completed successfully 
-        Dim LockBatch As Boolean        ' the batch stays locked after the insert (else its catalog row is left free) 
 
     End Structure
 

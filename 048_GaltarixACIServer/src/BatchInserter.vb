@@ -475,8 +475,7 @@ Partial Friend Class BatchInserter
 10:         InitACSystemDatabase()
 
             ' When bLockBatch is False the batch is not seized here, and m_oAcisBatchSemaphore
-            ' keeps whatever it held before; nor is it left locked in the catalog after the insert.
-            m_BatchInserterFlags.LockBatch = bLockBatch
+            ' keeps whatever it held before.
             If bLockBatch Then
 35:             m_oAcisBatchSemaphore = New BatchSemaphore
 38:             m_oAcisBatchSemaphore.Seize(

@@ -74,6 +74,10 @@ Public Class KdoSemaphoreClass
     Public Sub Relinquish() Implements IKdoSemaphore.Relinquish
         If m_bSeized Then
             m_oDatabase.Execute("DELETE FROM Semaphore WHERE SemaphoreName = " & KdoEngine.FormatLiteral(m_oDatabase.Connection, m_strName), False)
+            ' What was locked under its lock ID (a catalog row) is free again.
+            Dim oCommand As KdoCommand = m_oDatabase.GetNewCommand("UPDATE BatchCatalog SET LockID = '' WHERE LockID = @strLockID", CommandType.Text)
+            oCommand.AddParameter("strLockID", LockID)
+            oCommand.Execute(False)
             m_bSeized = False
         End If
     End Sub

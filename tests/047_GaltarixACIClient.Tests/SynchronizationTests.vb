@@ -279,11 +279,12 @@ Public Class SynchronizationTests
         ImportThroughCaptureApi("4712", "b1.tif")
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        ' Inserted at the central site, bound for Export, with their index values and images; gone here.
+        ' Inserted at the central site, bound for Export and free for it, with their index values and images; gone here.
         AtCentralSite(Sub(oCentral)
             Dim oCatalog As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM BatchCatalog ORDER BY ExternalBatchID")
             Assert.Equal(2, oCatalog.RowCount)
             Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
+            Assert.Equal("", oCatalog.FieldValueString("LockID"))
             Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
             Assert.Equal(2, oCentral.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & nBatchID).RowCount)
             Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "a2.tif")))
