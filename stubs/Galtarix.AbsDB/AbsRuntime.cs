@@ -439,8 +439,7 @@ namespace Galtarix.AbsDB
         public void CloseBatch(AbsBatch oBatch, string strModuleID, int nState) =>
             UnlockBatch(oBatch, nState, cm_nQueueNext, 0, "");
 
-        /// <summary>Deletes the batch: its catalog row and its data.</summary>
-        /// <summary>Deletes the batch with its image folder.</summary>
+        /// <summary>Deletes the batch: its catalog row, its data and its image folder.</summary>
         public void DelBatch(AbsBatch oBatch, int nState, int nErrorCode, string strErrorText)
         {
             string strImages = System.IO.Path.Combine(oBatch.ImageDir, oBatch.ExternalBatchID.ToString("X8"));
