@@ -279,12 +279,13 @@ Public Class SynchronizationTests
         ImportThroughCaptureApi("4712", "b1.tif")
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        ' Inserted at the central site, bound for Export and free for it, with their index values and images; gone here.
+        ' Inserted at the central site in its class, bound for Export and free for it, with their index values and images; gone here.
         AtCentralSite(Sub(oCentral)
             Dim oCatalog As KdoRecordset = oCentral.OpenRecordset("SELECT * FROM BatchCatalog ORDER BY ExternalBatchID")
             Assert.Equal(2, oCatalog.RowCount)
             Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
             Assert.Equal("", oCatalog.FieldValueString("LockID"))
+            Assert.Equal("Invoices", oCatalog.FieldValueString("ClassName"))
             Dim nBatchID As Integer = oCatalog.FieldValueLong("ExternalBatchID")
             Assert.Equal(2, oCentral.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & nBatchID).RowCount)
             Assert.True(File.Exists(Path.Combine(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8")), "a2.tif")))
@@ -329,11 +330,12 @@ Public Class SynchronizationTests
         ' The next pass takes it no more.
         RunPass(m_strUrl, New clsACIActivityLog())
 
-        ' Here once with its class, bound for Export, free for it, with its index value; downloaded at the central site.
+        ' Here once with its class and in it, bound for Export, free for it, with its index value; downloaded at the central site.
         Dim oCatalog As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog")
         Assert.Equal(1, oCatalog.RowCount)
         Assert.Equal(7, oCatalog.FieldValueLong("ProcessID"))
         Assert.Equal("", oCatalog.FieldValueString("LockID"))
+        Assert.Equal("Invoices", oCatalog.FieldValueString("ClassName"))
         AtCentralSite(Sub(oCentral) Assert.Equal(4, oCentral.OpenRecordset("SELECT InProgressState FROM BatchCatalog").FieldValueLong("InProgressState")))
         Assert.Equal(0, CType(New ACINetClient(m_strUrl, "ST1") With {.RemoteSiteGUID = "{R}"}.GetBatchesToDownload()("BatchesToDownload"), Galtarix.ACIS.ACISInterface.ACIProperties).Count)
         Assert.Equal(1, m_oRemote.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
