@@ -565,11 +565,11 @@ Friend Class BatchDownload
 
             oBatchDefTableNode = Nothing
 
-            ' 052's export of the class names it BatchClass and gives its image folder as the attribute ImageDirectory.
+            ' 052's export of the class names it BatchClass and gives its image folder as the attribute ImageDir.
             Dim oBatchClassElement As DataElement = oBatchClassNode.FindSingleChildElementByName("BatchClass")
             If Not oBatchClassElement.IsNull Then
-                oBatchClassElement.SetStringAttribute(absFieldCentralSiteImageDir, oBatchClassElement.GetStringAttribute("ImageDirectory"))
-                oBatchClassElement.SetStringAttribute("ImageDirectory", m_strImagePath)
+                oBatchClassElement.SetStringAttribute(absFieldCentralSiteImageDir, oBatchClassElement.GetStringAttribute(absFieldImageDir))
+                oBatchClassElement.SetStringAttribute(absFieldImageDir, m_strImagePath)
             End If
 
             ' Dictionary paths

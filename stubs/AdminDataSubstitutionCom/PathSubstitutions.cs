@@ -45,12 +45,12 @@ namespace AdminDataSubstitutionCom
         /// <summary>Applies the rules to the image folder of a batch class.</summary>
         public void DoSubstitutions(KdoDatabase oDatabase, int lBatchClassId)
         {
-            KdoRecordset oRows = oDatabase.OpenRecordset("SELECT BatchDefID, ImageDirectory FROM BatchDef WHERE BatchDefID = " + lBatchClassId);
+            KdoRecordset oRows = oDatabase.OpenRecordset("SELECT BatchDefID, ImageDir FROM BatchDef WHERE BatchDefID = " + lBatchClassId);
             if (oRows.EOF) return;
-            string strNew = Substitution(oRows.get_FieldValueString("ImageDirectory"), "");
+            string strNew = Substitution(oRows.get_FieldValueString("ImageDir"), "");
             if (strNew.Length == 0) return;
             oRows.Edit();
-            oRows.set_FieldValue("ImageDirectory", strNew);
+            oRows.set_FieldValue("ImageDir", strNew);
             oRows.Update();
         }
 

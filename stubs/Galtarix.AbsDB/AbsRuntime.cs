@@ -478,7 +478,7 @@ namespace Galtarix.AbsDB
             for (oRows.MoveFirst(); !oRows.EOF; oRows.MoveNext())
             {
                 int nID = oRows.get_FieldValueLong("BatchDefID");
-                AbsBatchDef oBatchDef = new AbsBatchDef { Name = oRows.get_FieldValueString("Name"), BatchDefID = nID, ImageDir = oRows.get_FieldValueString("ImageDirectory"),
+                AbsBatchDef oBatchDef = new AbsBatchDef { Name = oRows.get_FieldValueString("Name"), BatchDefID = nID, ImageDir = oRows.get_FieldValueString("ImageDir"),
                                                       BatchDefGUID = oRows.get_FieldValueString("BatchDefGUID"), SiteGUID = oRows.get_FieldValueString("SiteGUID") };
                 KdoRecordset oPublished = Database.OpenRecordset("SELECT LastPublished FROM BatchDefPublished WHERE BatchDefID = " + nID);
                 if (!oPublished.EOF)

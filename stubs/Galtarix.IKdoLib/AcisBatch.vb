@@ -61,9 +61,13 @@ Partial Public Class KdoDatabaseClass
         Loop
     End Sub
 
-    ''' <summary>Writes the rows of one batch to a database file of the stand-in.</summary>
+    ''' <summary>Writes the rows of one batch to a database file of the stand-in; a batch class, as the element tree that 052 exports.</summary>
     Public Sub ExportAcisXml(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String) Implements IKdoDatabase.ExportAcisXml
-        If eType <> KdoAcisXmlType.acisXmlTypeBatch Then Throw KdoEngine.NotInStandIn("ExportAcisXml of a batch class")
+        If eType = KdoAcisXmlType.kd_ACIS_XML_BATCHDEF Then
+            ExportBatchClassXml(bstrFilename, CInt(bstrID))
+            Return
+        End If
+        If eType <> KdoAcisXmlType.acisXmlTypeBatch Then Throw KdoEngine.NotInStandIn("ExportAcisXml of " & eType.ToString())
         Using oData As DataSet = KfxSchemaClass.Default.CreateDataSet()
             For Each oTable As KfxTableClass In BatchTables()
                 Dim oRows As KdoRecordsetClass = DirectCast(OpenRecordset("SELECT * FROM " & oTable.Name & " WHERE BatchID = " & CInt(bstrID)), KdoRecordsetClass)

@@ -155,7 +155,7 @@ namespace Galtarix.Kacui
             {
                 DeletePublished(db, c.ID);
                 Insert(db, "BatchDef", "BatchDefID", c.ID, "Name", c.Name, "PublishedBatchDefID", c.ID,
-                       "ImageDirectory", images != "" ? images : Path.Combine(AscentInfo.ServerPath ?? "", "Images"),
+                       "ImageDir", images != "" ? images : Path.Combine(AscentInfo.ServerPath ?? "", "Images"),
                        "BatchDefGUID", c.Settings["BatchDefGUID"], "SiteGUID", Rows(db, "SELECT SiteGUID FROM SiteInfo").get_FieldValueString("SiteGUID"));
                 Insert(db, "BatchDefID", "BatchDefID", c.ID, "Name", c.Name, "Published", true, "PublishedBatchDefID", c.ID, "BatchDefGUID", c.Settings["BatchDefGUID"]);
                 Insert(db, "BatchDefPublished", "BatchDefID", c.ID, "LastPublished", c.PublishTime, "Priority", Convert.ToInt32(ApplicationApi.Setting(c, 1163) ?? 5));

@@ -85,7 +85,7 @@ Public Class SynchronizationTests
 
     ''' <summary>Batch class Invoices ({BC1}), published at both sites: Scan, the transfer to the central site, Validation.</summary>
     Private Shared Sub AddBatchClass(ByVal oDatabase As KdoDatabase, ByVal strImages As String, Optional ByVal strSiteGUID As String = "{R}")
-        Insert(oDatabase, "BatchDef", "BatchDefID", 1, "PublishedBatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", strSiteGUID, "ImageDirectory", strImages)
+        Insert(oDatabase, "BatchDef", "BatchDefID", 1, "PublishedBatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", strSiteGUID, "ImageDir", strImages)
         Insert(oDatabase, "BatchDefID", "BatchDefID", 1, "Name", "Invoices", "Published", True, "PublishedBatchDefID", 1, "BatchDefGUID", "{BC1}")
         Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 1, "Name", "Scan", "UniqueID", "Scan")
         Insert(oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 15000, "Name", "Transfer", "UniqueID", "ACIS")
@@ -344,21 +344,27 @@ Public Class SynchronizationTests
 
     <Fact>
     Public Sub SendBatches_AfterAFailedInsert_TheNextPassInsertsTheBatch()
-        ' The central site lacks the class at first: the insert fails and leaves no batch, semaphore or field rows there.
+        ' The central site lacks the class, which the pass sends, and its pubtypes folder is blocked (a file in its place):
+        ' the class is not published there, so the insert fails and leaves no batch, semaphore or field rows.
         PublishThroughAdminApi()
         ImportThroughCaptureApi("4711", "a1.tif")
         StartCentralSite(False, False)
+        File.WriteAllText(Path.Combine(m_strCentral, "pubtypes"), "")
         RunPass(m_strUrl, New clsACIActivityLog())
         AtCentralSite(Sub(oCentral)
             Assert.True(oCentral.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
             Assert.True(oCentral.OpenRecordset("SELECT * FROM Semaphore").EOF)
             Assert.True(oCentral.OpenRecordset("SELECT * FROM BatchField").EOF)
-            PublishThroughAdminApi()
         End Sub)
 
-        ' Published there, the next pass inserts it.
+        ' Unblocked, the next pass publishes the class there and inserts the batch, its image in the central site's folder.
+        File.Delete(Path.Combine(m_strCentral, "pubtypes"))
         RunPass(m_strUrl, New clsACIActivityLog())
-        AtCentralSite(Sub(oCentral) Assert.Equal(1, oCentral.OpenRecordset("SELECT * FROM BatchCatalog").RowCount))
+        AtCentralSite(Sub(oCentral)
+            Assert.Equal("Invoices", oCentral.OpenRecordset("SELECT Name FROM BatchDef WHERE PublishedBatchDefID > 0").FieldValueString("Name"))
+            Dim nBatchID As Integer = oCentral.OpenRecordset("SELECT ExternalBatchID FROM BatchCatalog").FieldValueLong("ExternalBatchID")
+            Assert.Single(Directory.GetFiles(Path.Combine(Path.Combine(m_strCentral, "Images"), nBatchID.ToString("X8"))))
+        End Sub)
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog").EOF)
     End Sub
 

@@ -113,7 +113,7 @@ Public Class ServerTests
         WriteBatchProperties(AscentInfo.FileVersionMajor, AscentInfo.FileVersionMinor)
         AscentInfo.SetRegistrySetting("ServerPath", m_strServer, True)
 
-        Insert(m_oDatabase, "BatchDef", "BatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", "{R}", "ImageDirectory", Path.Combine(m_strServer, "Images"))
+        Insert(m_oDatabase, "BatchDef", "BatchDefID", 1, "Name", "Invoices", "BatchDefGUID", "{BC1}", "SiteGUID", "{R}", "ImageDir", Path.Combine(m_strServer, "Images"))
         Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 1, "ProcessID", 1, "Name", "Scan", "UniqueID", "Scan")
         Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 2, "ProcessID", 4, "Name", "Validation", "UniqueID", "Index")
         Insert(m_oDatabase, "BatchDefQueue", "BatchDefID", 1, "Sequence", 3, "ProcessID", 7, "Name", "Export", "UniqueID", "Release")
