@@ -165,7 +165,7 @@ namespace Galtarix.Kacui
                     foreach (IndexFieldDef f in d.IndexFields)
                         Insert(db, "IndexFieldDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name, "FieldTypeName", f.FieldType?.Name ?? "");
                     foreach (FormTypeDef f in d.FormTypes)
-                        Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
+                        Insert(db, "FormDef", "PublishedBatchDefID", c.ID, "DocDefID", docDefID, "Name", f.Name);
                     // The release setup of the document class, kept over a new publishing.
                     if (Rows(db, "SELECT RelSetupID FROM ReleaseSetup WHERE BatchClassName = @Class AND DocumentClassName = @Doc", "Class", c.Name, "Doc", d.Name).EOF)
                         Insert(db, "ReleaseSetup", "BatchClassName", c.Name, "DocumentClassName", d.Name);

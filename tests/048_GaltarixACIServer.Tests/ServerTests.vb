@@ -251,7 +251,7 @@ Public Class ServerTests
         oRemote.Create()
         Insert(oRemote, "BatchDef", "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Orders", "BatchDefGUID", "{BC2}")
         Insert(oRemote, "DocumentDef", "DocDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
-        Insert(oRemote, "FormDef", "FormDefID", 1, "DocDefID", 1, "Name", "Order form")
+        Insert(oRemote, "FormDef", "FormDefID", 1, "DocDefID", 1, "PublishedBatchDefID", 3, "Name", "Order form")
         Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
         Using oConverter As New DbXmlConverter()
             oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
