@@ -61,10 +61,14 @@ Partial Public Class KdoDatabaseClass
         Loop
     End Sub
 
-    ''' <summary>Writes the rows of one batch to a database file of the stand-in; a batch class, as the element tree that 052 exports.</summary>
+    ''' <summary>Writes the rows of one batch to a database file of the stand-in; a batch class, as 052 exports it.</summary>
     Public Sub ExportAcisXml(ByVal bstrFilename As String, ByVal bstrID As String, ByVal eType As KdoAcisXmlType, ByVal bstrBatchDefGUID As String) Implements IKdoDatabase.ExportAcisXml
         If eType = KdoAcisXmlType.kd_ACIS_XML_BATCHDEF Then
-            ExportBatchClassXml(bstrFilename, CInt(bstrID))
+            ' 052 reaches this library, so its export of the published batch class is found by name, in the program's folder.
+            Dim oConverter As Object = Activator.CreateInstance(Type.GetType("Galtarix.DBCopy.DbXmlConverter, Galtarix.DBCopy", True))
+            Using DirectCast(oConverter, IDisposable)
+                oConverter.ExportSetupToXml(Me, bstrFilename, CInt(bstrID), 0)
+            End Using
             Return
         End If
         If eType <> KdoAcisXmlType.acisXmlTypeBatch Then Throw KdoEngine.NotInStandIn("ExportAcisXml of " & eType.ToString())

@@ -1,5 +1,4 @@
-' Stand-in for the native IKdoLib engine's reading of the suite's XML exports (052's element trees) as a database,
-' and its writing of a batch class as such a tree.
+' Stand-in for the native IKdoLib engine's reading of the suite's XML exports (052's element trees) as a database.
 Imports System.Data
 Imports System.IO
 Imports System.Xml
@@ -67,52 +66,6 @@ Partial Public Class KdoDatabaseClass
             oRows.Rows.Add(oRow)
             AddElementRows(oData, oChild, oTable, oRow)
         Next
-    End Sub
-
-    ''' <summary>
-    ''' A published batch class as the element tree of the setup root that 052 exports: its BatchDef row and the rows
-    ''' below it, and the root's other rows of that published batch class (elements and attributes named as the
-    ''' tables and fields, a table's rows in its collection); keys that the tree gives, and default values, left out.
-    ''' </summary>
-    Private Sub ExportBatchClassXml(ByVal strFile As String, ByVal nBatchDefID As Integer)
-        Dim oRoot As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table("AscentCaptureSetup"), KfxTableClass)
-        Dim oDoc As New XmlDocument()
-        Dim oTop As XmlElement = DirectCast(oDoc.AppendChild(oDoc.CreateElement(oRoot.ExternalName)), XmlElement)
-        For Each oField As KfxFieldClass In oRoot.Fields
-            oTop.SetAttribute(oField.ExternalName, CStr(oField.DefaultValue))
-        Next
-        For nChild As Integer = 0 To oRoot.ChildCount - 1
-            Dim oTable As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table(oRoot.Child(nChild)), KfxTableClass)
-            If oTable.Name = "BatchDef" Then
-                AddTableElements(oTop, oTable, "BatchDefID", nBatchDefID)
-            ElseIf oTable.Field("PublishedBatchDefID") IsNot Nothing Then
-                AddTableElements(oTop, oTable, "PublishedBatchDefID", nBatchDefID)
-            End If
-        Next
-        oDoc.Save(strFile)
-    End Sub
-
-    Private Sub AddTableElements(ByVal oParent As XmlElement, ByVal oTable As KfxTableClass, ByVal strField As String, ByVal nID As Integer)
-        Dim oCommand As KdoCommand = GetNewCommand("SELECT * FROM " & oTable.Name & " WHERE " & strField & " = @ID", CommandType.Text)
-        oCommand.AddParameter("ID", nID)
-        Dim oRows As KdoRecordset = oCommand.OpenRecordset()
-        If Not oRows.EOF AndAlso oTable.ExtCollectionName <> "" Then oParent = DirectCast(oParent.AppendChild(oParent.OwnerDocument.CreateElement(oTable.ExtCollectionName)), XmlElement)
-        Do While Not oRows.EOF
-            Dim oElement As XmlElement = DirectCast(oParent.AppendChild(oParent.OwnerDocument.CreateElement(oTable.ExternalName)), XmlElement)
-            For Each oField As KfxFieldClass In oTable.Fields
-                Dim oValue As Object = oRows.FieldValue(oField.Name)
-                Dim strValue As String = Convert.ToString(oValue, Globalization.CultureInfo.InvariantCulture)
-                If oField.IsAutoNumber OrElse oField.ParentKeyTable <> "" OrElse oField.Name = "PublishedBatchDefID" OrElse IsDBNull(oValue) OrElse
-                    String.Equals(strValue, Convert.ToString(oField.DefaultValue), StringComparison.OrdinalIgnoreCase) Then Continue For
-                oElement.SetAttribute(oField.ExternalName, If(TypeOf oValue Is Boolean, If(CBool(oValue), "1", "0"), strValue))
-            Next
-            For nChild As Integer = 0 To oTable.ChildCount - 1
-                Dim oChild As KfxTableClass = DirectCast(KfxSchemaClass.Default.Table(oTable.Child(nChild)), KfxTableClass)
-                Dim oParentKey As KfxFieldClass = oChild.Fields.Find(Function(f) f.ParentKeyTable = oTable.Name)
-                If oParentKey IsNot Nothing Then AddTableElements(oElement, oChild, oParentKey.Name, CInt(oRows.FieldValue(oTable.KeyFields(0).Name)))
-            Next
-            oRows.MoveNext()
-        Loop
     End Sub
 
     ''' <summary>Opens a database file of the XML engine that exists already, or 052's XML export of a root.</summary>
