@@ -44,8 +44,13 @@ namespace Galtarix.Ascent
             if (!Directory.Exists(AscentInfo.ServerPath ?? ""))
                 throw new System.Runtime.InteropServices.COMException(
                     "The server folder '" + AscentInfo.ServerPath + "' cannot be reached.", unchecked((int)0x80004005));
+            // Modules that connect at once take turns, by an OS lock on a file beside it (as the IKdoLib stand-in
+            // locks its database), so that the first imports the file and the others find it imported.
             lock (s_lock)
+            using (FileStream hold = new FileStream(ImportFile + ".lock", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite))
             {
+                for (bool locked = false; !locked; )
+                    try { hold.Lock(0, 1); locked = true; } catch (IOException) { System.Threading.Thread.Sleep(10); }
                 if (File.Exists(ImportFile))
                 {
                     Use(db =>
