@@ -30,6 +30,8 @@ Public Class KdoRecordsetClass
     Private m_oIndexed As KdoRecordsetClass
     ' The values a new row takes: the "column = value" terms of the SELECT, or the parent of a child recordset.
     Private ReadOnly m_oNewRowValues As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    ' The auto-number key that AddNew took for the new row.
+    Private m_nNewKey As Integer
 
     Public Sub New()
     End Sub
@@ -225,7 +227,10 @@ Public Class KdoRecordsetClass
         For nIndex As Integer = 0 To m_oColumns.Count - 1
             Dim oField As KfxFieldClass = DirectCast(oTable.Field(m_oColumns(nIndex)), KfxFieldClass)
             m_oBuffer(nIndex) = If(oField Is Nothing, DBNull.Value, oField.DefaultValue)
-            If oField IsNot Nothing AndAlso oField.IsAutoNumber Then m_oBuffer(nIndex) = NextKey(oField.Name)
+            If oField IsNot Nothing AndAlso oField.IsAutoNumber Then
+                m_nNewKey = NextKey(oField.Name)
+                m_oBuffer(nIndex) = m_nNewKey
+            End If
             If m_oNewRowValues.ContainsKey(m_oColumns(nIndex)) Then m_oBuffer(nIndex) = m_oNewRowValues(m_oColumns(nIndex))
         Next
         ' A new row of an indexed recordset comes last among the children of its parent.
@@ -237,12 +242,7 @@ Public Class KdoRecordsetClass
 
     Private Function NextKey(ByVal strField As String) As Integer
         Using m_oDatabase.Hold()
-            Dim nMax As Integer = 0
-            Dim oReader As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT " & strField & " FROM " & m_strTable)
-            While Not oReader.IsEOF()
-                If Not IsDBNull(oReader.GetFieldValue(0)) Then nMax = Math.Max(nMax, CInt(oReader.GetFieldValue(0)))
-                oReader.MoveNextRow()
-            End While
+            Dim nMax As Integer = MaxKey(strField)
             ' A batch takes the catalog's next batch ID, which 049's procedures and the support IDs also take and set;
             ' the ID is taken at once, so that a batch that another process enters meanwhile takes the next.
             If String.Equals(m_strTable, "BatchCatalog", StringComparison.OrdinalIgnoreCase) Then
@@ -252,6 +252,17 @@ Public Class KdoRecordsetClass
             End If
             Return nMax + 1
         End Using
+    End Function
+
+    ''' <summary>The highest value of a key column of the table, 0 while it has no rows.</summary>
+    Private Function MaxKey(ByVal strField As String) As Integer
+        Dim nMax As Integer = 0
+        Dim oReader As IDorvolinDataReader = m_oDatabase.Connection.GetDataReader("SELECT " & strField & " FROM " & m_strTable)
+        While Not oReader.IsEOF()
+            If Not IsDBNull(oReader.GetFieldValue(0)) Then nMax = Math.Max(nMax, CInt(oReader.GetFieldValue(0)))
+            oReader.MoveNextRow()
+        End While
+        Return nMax
     End Function
 
     Public Sub CancelUpdate() Implements IKdoRecordset.CancelUpdate
@@ -267,13 +278,18 @@ Public Class KdoRecordsetClass
         If m_eMode = EditMode.AddNew Then
             Dim oNames As New List(Of String)
             Dim oValues As New List(Of String)
-            For Each oField As KfxFieldClass In oTable.Fields
-                Dim nIndex As Integer = m_oColumns.FindIndex(Function(c) String.Compare(c, oField.Name, True) = 0)
-                oNames.Add(oField.Name)
-                oValues.Add(KdoEngine.FormatLiteral(oConnection, If(nIndex >= 0, m_oBuffer(nIndex), oField.DefaultValue)))
-            Next
-            oSQL.AppendFormat("INSERT INTO {0} ({1}) VALUES ({2})", m_strTable, String.Join(", ", oNames.ToArray()), String.Join(", ", oValues.ToArray()))
-            m_oDatabase.Execute(oSQL.ToString(), False)
+            Using m_oDatabase.Hold()
+                For Each oField As KfxFieldClass In oTable.Fields
+                    Dim nIndex As Integer = m_oColumns.FindIndex(Function(c) String.Compare(c, oField.Name, True) = 0)
+                    ' The key that AddNew took is taken anew, under the same hold as the insert, when another
+                    ' process or recordset has entered a row with it since.
+                    If oField.IsAutoNumber AndAlso nIndex >= 0 AndAlso Object.Equals(m_oBuffer(nIndex), m_nNewKey) AndAlso MaxKey(oField.Name) >= m_nNewKey Then m_oBuffer(nIndex) = NextKey(oField.Name)
+                    oNames.Add(oField.Name)
+                    oValues.Add(KdoEngine.FormatLiteral(oConnection, If(nIndex >= 0, m_oBuffer(nIndex), oField.DefaultValue)))
+                Next
+                oSQL.AppendFormat("INSERT INTO {0} ({1}) VALUES ({2})", m_strTable, String.Join(", ", oNames.ToArray()), String.Join(", ", oValues.ToArray()))
+                m_oDatabase.Execute(oSQL.ToString(), False)
+            End Using
             m_oRows.Add(m_oBuffer)
             If m_oIndexed IsNot Nothing Then m_oIndexed.m_oRows.Add(m_oBuffer)
             m_nPosition = m_oRows.Count - 1

@@ -99,6 +99,24 @@ public class CaptureDataObjectsTests : IDisposable
     }
 
     [Fact]
+    public void RowsThatTwoUsersAddAtOnce_TakeKeysOfTheirOwn()
+    {
+        using (var oOther = OpenAgain())
+        using (var oMine = Wrap(m_oDatabase.OpenTableForInsert("Processes")))
+        using (var oTheirs = Wrap(oOther.OpenTableForInsert("Processes")))
+        {
+            // both new rows are begun before either is written
+            oMine.AddNew();
+            oTheirs.AddNew();
+            oMine.set_FieldValue("Name", "Mine");
+            oTheirs.set_FieldValue("Name", "Theirs");
+            oMine.Update();
+            oTheirs.Update();
+            Assert.NotEqual(oMine.get_FieldValueLong("ProcessID"), oTheirs.get_FieldValueLong("ProcessID"));
+        }
+    }
+
+    [Fact]
     public void RolledBackStatementsAreGone_CommittedOnesStay()
     {
         m_oDatabase.BeginTransaction();
