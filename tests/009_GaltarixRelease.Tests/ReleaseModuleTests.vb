@@ -173,6 +173,42 @@ Public Class ReleaseModuleTests
     End Sub
 
     <Fact>
+    Public Sub ModulesStartedAtOnce_ImportTheWaitingFileOnceAndAllStayUp()
+        ' 032, 019 and 009 started together on a server folder of their own, which they find through HKCU (put back at the end).
+        Dim server As String = s_strServer & "-Import"
+        If Directory.Exists(server) Then Directory.Delete(server, True)
+        Directory.CreateDirectory(server)
+        Dim import As String = Path.Combine(server, "ImportBatches.sql")
+        System.IO.File.WriteAllText(import, "INSERT INTO BatchDef (BatchDefID, Name) VALUES (5, 'Imported')")
+        Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Galtarix.RENLETEC.Configuration.AscentInfo.AscentHKCU)
+        Dim oldValue As Object = key.GetValue("ServerPath")
+        key.SetValue("ServerPath", server)
+        key.Flush()
+        Dim modules As New List(Of Process)
+        Try
+            For Each oModule As Type In {GetType(Galtarix.FPView.frmAscent), GetType(Galtarix.OcrFullText.frmAscent), GetType(frmAscent)}
+                modules.Add(Process.Start(New ProcessStartInfo("mono", """" & oModule.Assembly.Location & """ /nologo /wait:1") With {.UseShellExecute = False}))
+            Next
+            Dim until As Date = Now.AddSeconds(60)
+            While System.IO.File.Exists(import) AndAlso Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            ' Time for the others to connect after the first.
+            Threading.Thread.Sleep(5000)
+
+            Assert.True(System.IO.File.Exists(import & ".imported"))
+            Assert.All(modules, Sub(m) Assert.False(m.HasExited))
+        Finally
+            For Each m As Process In modules
+                If Not m.HasExited Then m.Kill()
+            Next
+            If oldValue IsNot Nothing Then key.SetValue("ServerPath", oldValue) Else key.DeleteValue("ServerPath", False)
+            key.Flush()
+            key.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BatchIdComesFromTheCommandLine()
         Assert.True(AppStateHolder.Init("/nologo -B:42", True))
         Assert.Equal(42, AppStateHolder.GetMainForm().GetKcControl().BatchId)
