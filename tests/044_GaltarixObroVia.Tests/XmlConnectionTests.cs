@@ -55,6 +55,10 @@ public class XmlConnectionTests : IDisposable
         Assert.Equal("Zed;", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE ID = 4")));
         Assert.Equal("Root;O'Neil;", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE Active = false ORDER BY ID")));
         Assert.Equal("O'Neil;", Names(oConnection.GetDataReader("SELECT TOP 1 Name FROM Users ORDER BY Name")));
+        // a doubled quote right before the closing quote, as a value that ends in a quote is stored
+        oConnection.Execute("INSERT INTO Users (ID, Name, Active) VALUES (5, 'in ''triage''', 1)", false);
+        oConnection.Execute("INSERT INTO Users (ID, Name, Active) VALUES (6, '''', 1)", false);
+        Assert.Equal("in 'triage';';", Names(oConnection.GetDataReader("SELECT Name FROM Users WHERE ID > 4 ORDER BY ID")));
         oConnection.Close();
 
         var oReopened = new Connection(strFile, null);

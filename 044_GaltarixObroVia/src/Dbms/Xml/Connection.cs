@@ -1614,13 +1614,9 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                         //
                                         // Otherwise, we have a quote-pair within a
                                         // a string literal denoting a single quote, '.
-                                        // So scan it as a single quote and continue
-                                        // scanning the string literal.
+                                        // The loop appends its second quote, so the lexeme
+                                        // keeps both, and tests the character after it.
                                         //
-                                        sbToken.Append((char)chLeastRecentChar);
-                                        // The second quote of a pair is appended so the lexeme
-                                        // keeps both. ElideSingleQuotes removes one later.
-                                        chLeastRecentChar = m_oInput.GetChar();
                                     }
                                     else if (Input.c_chEOS == chLeastRecentChar)
                                     {
@@ -4386,16 +4382,13 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
 
                 /// <summary>
-                /// This trims every leading and trailing single quote, then collapses each doubled
-                /// quote to one. For example, 'it''s' becomes it's. A literal that begins or ends
-                /// with a quote character loses that quote as well, so ''''a becomes a.
+                /// This strips the enclosing single quotes, then collapses each doubled quote to
+                /// one. For example, 'it''s' becomes it's and '''a''' becomes 'a'.
                 /// </summary>
                 public static String ElideSingleQuotes(String strStringLiteral)
                 {
-                    char[] chBrackets = { '\'' };
                     StringBuilder sb = new StringBuilder();
-                    // Trim removes every quote at either end, not just one on each side.
-                    String strTrimInput = strStringLiteral.Trim(chBrackets);
+                    String strTrimInput = strStringLiteral.Substring(1, strStringLiteral.Length - 2);
                     Boolean bLastCharWasQuote = false;
 
                     for (int iIndex = 0; iIndex < strTrimInput.Length; iIndex++)
