@@ -63,6 +63,31 @@ Public Class BatchCatDBClientTests
         m_oClient.DeleteUser(lUser)
         Assert.True(m_oClient.UsersCheck(3, "Invoices"))
     End Sub
+
+    Private Shared Function Listed(ByVal oRights As Galtarix.Collection.IKfxCollection) As String
+        Dim astrRows As New List(Of String)
+        For Each oRow As IRightsRow In oRights
+            astrRows.Add(oRow.RightID & " " & oRow.Name)
+        Next
+        Return String.Join(";", astrRows)
+    End Function
+
+    <Fact>
+    Public Sub AGroupsModulesAndBatchClassesAreListedAsAssignedOrAvailable()
+        m_oClient.AddBatchDefID(3, 3, "Invoices")
+        m_oClient.AddBatchDefID(4, 4, "Orders")
+        Dim lGroup As Integer = m_oClient.AddGroup("Operators", "", False, 0, "", 15)
+        ' as the assigned-users dialog (005) gives a module by its ID and a batch class by its name
+        m_oClient.AddProfileRight(lGroup, 2, Str(4))
+        m_oClient.AddProfileRight(lGroup, 3, "Invoices")
+        Assert.True(m_oClient.DoesProfileHaveRight(lGroup, 2, Str(4)))
+        Assert.Equal("4 Validation", Listed(m_oClient.GetAssignedRights(lGroup, 2)))
+        Assert.Equal("1 Scan;2 Quality Control;7 Export;15000 ACIS", Listed(m_oClient.GetAvailableRights(lGroup, 2)))
+        Assert.Equal("Invoices Invoices", Listed(m_oClient.GetAssignedRights(lGroup, 3)))
+        Assert.Equal("Orders Orders", Listed(m_oClient.GetAvailableRights(lGroup, 3)))
+        Assert.Equal("1 Administration", Listed(m_oClient.GetAvailableRights(lGroup, 1)).Split(";"c)(0))
+    End Sub
+
     Private Function AddBatch(ByVal strName As String, ByVal lBatchDefID As Integer) As Integer
         Return m_oClient.AddBatch(strName, "", lBatchDefID, 1, 2, 5, "ST1", False, "{" & Guid.NewGuid().ToString() & "}", Date.Now, 0, "", "Central Site", "", Date.Now, 0, "", "", "", 0)
     End Function
