@@ -173,6 +173,12 @@ Module Program
                                 oScanSource.UpdateFromRemote(Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID))
                             End Using
                             nStatus = Server.TIDStatus.tidsCompleted
+                        ElseIf CInt(oArgs("action")) = 5 Then
+                            ' The remote site is done with the TID: its cache record (what it uploaded for it) is removed, and its cache once empty.
+                            Dim strCache As String = CacheFolder(CInt(oArgs("cache")))
+                            If Directory.Exists(Path.Combine(strCache, strTID)) Then Directory.Delete(Path.Combine(strCache, strTID), True)
+                            If Directory.Exists(strCache) AndAlso Directory.GetFileSystemEntries(strCache).Length = 0 Then Directory.Delete(strCache)
+                            nStatus = Server.TIDStatus.tidsCompleted
                         ElseIf CInt(oArgs("action")) = 10 Then
                             ' The batch class that the remote site sent (its BatchClass.xml, pubtypes and OcrDict; the TID is its GUID) is published here.
                             If oServer.ImportBatchClassXml(Path.Combine(CacheFolder(CInt(oArgs("cache"))), strTID, "BatchClass.xml"), strTID) > 0 Then nStatus = Server.TIDStatus.tidsCompleted
@@ -221,12 +227,21 @@ Module Program
                     strReply = If(oProfiles.ChangePassword(oArgs("user"), oArgs("old"), oArgs("new")), "1", "0")
                 End Using
             Case "batches"
-                ' The batches in the transfer queue that are routed to the asking remote site, each with its name and batch class;
+                ' The asking remote site's batches that this site is done with (completed in its catalog), by batch GUID, the TID
+                ' of their upload; then the batches in the transfer queue that are routed to it, each with its name and batch class;
                 ' not those it has reported downloaded (BatchDownloading).
                 strReply = "CompletedBatches=" & vbLf
                 Dim oDb As Galtarix.IKdoLib.KdoDatabase = New Galtarix.IKdoLib.KdoDatabaseClass()
                 oDb.Open()
                 Try
+                    Dim oDone As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("SELECT BatchGUID, BatchName FROM BatchCatalog WHERE CreationSiteGUID = @strSiteGUID AND State = @lState", Galtarix.IKdoLib.CommandType.Text)
+                    oDone.AddParameter("strSiteGUID", oArgs("siteguid"))
+                    oDone.AddParameter("lState", CInt(Galtarix.AbsDB.AbsBatchState.eCompleted))
+                    Dim oCompleted As Galtarix.IKdoLib.KdoRecordset = oDone.OpenRecordset()
+                    While Not oCompleted.EOF
+                        strReply &= "CompletedBatches/" & Uri.EscapeDataString(oCompleted.FieldValueString("BatchGUID")) & "=" & Uri.EscapeDataString(oCompleted.FieldValueString("BatchName")) & vbLf
+                        oCompleted.MoveNext()
+                    End While
                     Dim oCmd As Galtarix.IKdoLib.KdoCommand = oDb.GetNewCommand("SELECT BatchGUID, BatchName, BatchDefID FROM BatchCatalog WHERE ProcessID = 15000 AND NextSiteGUID = @strSiteGUID AND InProgressState <> @lState", Galtarix.IKdoLib.CommandType.Text)
                     oCmd.AddParameter("strSiteGUID", oArgs("siteguid"))
                     oCmd.AddParameter("lState", CInt(Galtarix.ACIS.ACISInterface.InProgressStateEnum.BatchDownloading))
