@@ -203,6 +203,13 @@ Public Class SynchronizationTests
         End Sub)
         ' Done there, so gone here.
         Assert.True(m_oRemote.OpenRecordset("SELECT * FROM BatchCatalog WHERE ExternalBatchID = 1").EOF)
+
+        ' Finished there: the next pass is told so, has its cache record removed there and removes its transfer record here.
+        AtCentralSite(Sub(oCentral) oCentral.Execute("UPDATE BatchCatalog SET ProcessID = 0, State = 64 WHERE BatchGUID = '{B1}'", False))
+        RunPass(m_strUrl, New clsACIActivityLog())
+        Assert.True(m_oRemote.OpenRecordset("SELECT * FROM AcisRTransfer").EOF)
+        ' The activity log's lines fill no "%s".
+        Assert.DoesNotContain("%s", File.ReadAllText(Directory.GetFiles(Path.Combine(m_strRemote, "Logs"), "ACIC*")(0)))
     End Sub
 
     <Fact>
