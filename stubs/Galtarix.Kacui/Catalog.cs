@@ -111,10 +111,14 @@ namespace Galtarix.Kacui
                     {
                         int docDefID = Key(Insert(db, "DocumentDef", "BatchDefID", id, "Name", d.Name));
                         foreach (IndexFieldDef f in d.IndexFields)
-                            Insert(db, "IndexFieldDef", "DocDefID", docDefID, "Name", f.Name);
+                            Insert(db, "IndexFieldDef", "DocDefID", docDefID, "Name", f.Name, "FieldTypeName", f.FieldType?.Name ?? "");
                         foreach (FormTypeDef f in d.FormTypes)
                             Insert(db, "FormDef", "DocDefID", docDefID, "Name", f.Name);
                     }
+                    // The field types that its index fields use, once by name among the setup's.
+                    foreach (string type in c.DocumentClasses.SelectMany(d => d.IndexFields).Where(f => f.FieldType != null).Select(f => f.FieldType.Name).Distinct())
+                        if (Rows(db, "SELECT FieldDefID FROM FieldDef WHERE Name = @Name AND PublishedBatchDefID = 0", "Name", type).EOF)
+                            Insert(db, "FieldDef", "Name", type);
                     for (int i = 0; i < c.Queues.Count; i++)
                         Insert(db, "BatchDefQueue", "BatchDefID", id, "Sequence", i + 1, "ProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
                                "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]));

@@ -173,6 +173,14 @@ public class AdminDialogsTests : IDisposable
             oClass.Publish();
             Assert.True(oClass.PublishStatus);
         }
+        // Its setup as 052 exports it takes this site's regional settings, as 048 converts an arriving batch class.
+        string strSetup = Path.Combine(m_strRoot, "Setup.xml");
+        KdoDatabase oSource = new KdoDatabaseClass();
+        oSource.Open();
+        using (var oConverter = new Galtarix.DBCopy.DbXmlConverter())
+            oConverter.ExportSetupToXml(oSource, strSetup, 0, 0);
+        oSource.Close();
+        new Galtarix.DBCopy.RegionalConverter().SetupXMLFileToLocal(strSetup, System.Xml.ValidationType.None);
         string strCab = Path.Combine(m_strRoot, "Classes.cab");
         IAdminDialogCom oCom = new AdminDialogCom();
         int nCount;
