@@ -126,6 +126,37 @@ namespace Galtarix.Kacui
             });
         }
 
+        /// <summary>
+        /// Adds the published batch classes that the setup does not hold (those that another site or a package brought), as the
+        /// suite database holds them: their document classes, index fields, form types, batch fields and image folder.
+        /// </summary>
+        internal static void LoadPublished(Store store)
+        {
+            Use(db =>
+            {
+                foreach (KdoRecordset def in Each(Rows(db, "SELECT * FROM BatchDef WHERE PublishedBatchDefID <> 0")))
+                {
+                    int id = def.get_FieldValueLong("BatchDefID");
+                    if (store.BatchClasses.Any(x => x.ID == id))
+                        continue;
+                    var c = new BatchClassDef { ID = id, Name = def.get_FieldValueString("Name"), Published = true };
+                    c.Settings["1161"] = def.get_FieldValueString("ImageDir");
+                    foreach (KdoRecordset d in Each(Rows(db, "SELECT * FROM DocumentDef WHERE BatchDefID = @ID", "ID", id)))
+                    {
+                        var doc = new DocumentClassDef { Name = d.get_FieldValueString("Name") };
+                        foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM IndexFieldDef WHERE DocDefID = @ID", "ID", d.get_FieldValueLong("DocDefID"))))
+                            doc.IndexFields.Add(new IndexFieldDef { Name = f.get_FieldValueString("Name"), FieldType = new FieldTypeDef { Name = f.get_FieldValueString("FieldTypeName") } });
+                        foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM FormDef WHERE DocDefID = @ID", "ID", d.get_FieldValueLong("DocDefID"))))
+                            doc.FormTypes.Add(new FormTypeDef { Name = f.get_FieldValueString("Name"), DocumentClass = doc });
+                        c.DocumentClasses.Add(doc);
+                    }
+                    foreach (KdoRecordset f in Each(Rows(db, "SELECT * FROM UserFieldDef WHERE BatchDefID = @ID", "ID", id)))
+                        c.BatchFields.Add(new IndexFieldDef { Name = f.get_FieldValueString("Name") });
+                    store.BatchClasses.Add(c);
+                }
+            });
+        }
+
         /// <summary>The installation's modules (the queues a batch class can go through).</summary>
         internal static List<Node> Processes()
         {

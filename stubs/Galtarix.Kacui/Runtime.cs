@@ -38,6 +38,7 @@ namespace Galtarix.Kacui
             {
                 case 72:
                     Store.Current = Catalog.LoadStore();
+                    Catalog.LoadPublished(Store.Current);
                     return new ApplicationApi(Str(Arg(args, 2)));
                 case 73: return null;
                 case 74: Store.LogError(args); return null;

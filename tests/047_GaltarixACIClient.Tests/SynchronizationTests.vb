@@ -340,6 +340,8 @@ Public Class SynchronizationTests
         Assert.Equal(0, CType(New ACINetClient(m_strUrl, "ST1") With {.RemoteSiteGUID = "{R}"}.GetBatchesToDownload()("BatchesToDownload"), Galtarix.ACIS.ACISInterface.ACIProperties).Count)
         Assert.Equal(1, m_oRemote.OpenRecordset("SELECT * FROM BatchField WHERE Value = '4711' AND BatchID = " & oCatalog.FieldValueLong("ExternalBatchID")).RowCount)
         Assert.False(m_oRemote.OpenRecordset("SELECT * FROM BatchDef WHERE Name = 'Invoices'").EOF)
+        ' The module API sees the class that came down: an import module makes a batch of it here.
+        ImportThroughCaptureApi("4712", "b1.tif")
     End Sub
 
     <Fact>
