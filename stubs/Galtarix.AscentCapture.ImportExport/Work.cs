@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Xml;
 using Galtarix.DBCopy;
 using Galtarix.IKdoLib;
 
@@ -22,6 +23,8 @@ namespace Galtarix.AscentCapture.ImportExport
         readonly List<string> m_oNames = new List<string>();
         KdoDatabase m_oDatabase;
         Dictionary<int, BatchDefModifiedData> m_oBatchDefsModified = new Dictionary<int, BatchDefModifiedData>();
+        // The names of the imported package's batch classes by their IDs there.
+        readonly Dictionary<int, string> m_oPackageNames = new Dictionary<int, string>();
 
         public string SourceDirectory { get; set; }
         public string DestinationDirectory { get; set; }
@@ -81,7 +84,7 @@ namespace Galtarix.AscentCapture.ImportExport
         public int GetNewBatchDefIDFromOldName(string strOldName)
         {
             foreach (BatchDefModifiedData oData in m_oBatchDefsModified.Values)
-                if (string.Equals(oData.Name, strOldName, StringComparison.OrdinalIgnoreCase))
+                if (m_oPackageNames.TryGetValue(oData.BatchDefID, out string strName) && string.Equals(strName, strOldName, StringComparison.OrdinalIgnoreCase))
                     return oData.DestID;
             KdoCommand oCommand = m_oDatabase.GetNewCommand("SELECT BatchDefID FROM BatchDef WHERE Name = @Name", CommandType.Text);
             oCommand.AddParameter("Name", strOldName);
@@ -144,6 +147,10 @@ namespace Galtarix.AscentCapture.ImportExport
                         oConverter.MarkXmlSetupObject(strFile, "BatchDef", strName);
                     oConverter.ImportMarkedSetupObjectsKdo(m_oDatabase);
                     m_oBatchDefsModified = new Dictionary<int, BatchDefModifiedData>(oConverter.BatchDefsModified);
+                    XmlDocument oPackage = new XmlDocument();
+                    oPackage.Load(strFile);
+                    foreach (XmlElement oClass in oPackage.SelectNodes("//BatchClass[@BatchDefID]"))
+                        m_oPackageNames[int.Parse(oClass.GetAttribute("BatchDefID"))] = oClass.GetAttribute("Name");
                 }
                 if (ImportBatchClassAssignmentData)
                     using (DbXmlConverter oConverter = new DbXmlConverter())

@@ -143,6 +143,18 @@ public class AdminDialogsTests : IDisposable
         Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
         // The licence server refuses the profile update after the import; the user is told.
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
+
+        // Imported again in Rename mode: the names and IDs of the new copies come back.
+        using (WhenShown<BatchImportDialog>(oDialog =>
+        {
+            Find<RadioButton>(oDialog, "optBCRename").Checked = true;
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            Find<Button>(oDialog, "buttonImport").PerformClick();
+        }))
+            oCom.ShowBatchImportDialog(strCab, new AbsAdminSession(), out nIDs, out strOldNames, out nCount, out bCatalogUpdated, out strNames, out strUsers, out strGroups);
+        List<AbsBatchDef> oCopies = new AbsAdminSession().GetBatchDefColl(2, AbsCollType.AbsCollNames).Where(o => !oImported.Contains(o.Name)).ToList();
+        Assert.Equal(oCopies.Select(o => o.Name), strNames.OrderBy(s => s));
+        Assert.Equal(oCopies.Select(o => o.BatchDefID).OrderBy(n => n), nIDs.OrderBy(n => n));
     }
 
     [Fact]
