@@ -46,6 +46,10 @@ namespace Galtarix.CustomModule.Example
                     processes.set_FieldValue("UniqueID", uniqueID);
                     processes.set_FieldValue("Custom", true);
                     processes.Update();
+                    // The installation's own process is its original process.
+                    KdoCommand own = db.GetNewCommand("UPDATE Processes SET OriginalProcessID = ProcessID WHERE UniqueID = @strUniqueID", CommandType.Text);
+                    own.AddParameter("strUniqueID", uniqueID);
+                    own.Execute(false);
                 }
             }
             finally

@@ -180,8 +180,10 @@ namespace Galtarix.Kacui
                     Insert(db, "BatchDefQueue", "BatchDefID", c.ID, "Sequence", i + 1, "ProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
                            "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]));
                     // The class's published copy of the process, which its batches' queues run.
+                    KdoRecordset process = Rows(db, "SELECT Custom, Program FROM Processes WHERE ProcessID = @ID", "ID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]));
                     Insert(db, "Processes", "Name", c.Queues[i].Name, "UniqueID", Convert.ToString(c.Queues[i].Settings["UniqueID"]), "PublishedBatchDefID", c.ID,
-                           "OriginalProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]));
+                           "OriginalProcessID", Convert.ToInt32(c.Queues[i].Settings["ProcessID"]),
+                           "Custom", process.get_FieldValue("Custom"), "Program", process.get_FieldValueString("Program"));
                 }
             });
         }

@@ -253,6 +253,9 @@ Public Class ServerTests
         Insert(oRemote, "DocumentDef", "DocDefID", 1, "BatchDefID", 3, "PublishedBatchDefID", 3, "Name", "Order")
         Insert(oRemote, "FormDef", "FormDefID", 1, "DocDefID", 1, "PublishedBatchDefID", 3, "Name", "Order form")
         Insert(oRemote, "AsnWorkflowAgent", "BatchDefID", 3, "PublishedBatchDefID", 3, "Sequence", 1, "Name", "Next module", "WorkflowAgentProgID", "Galtarix.Tests.AciNextModuleAgent")
+        ' Its queue of a custom module, process 15001 there, with the class's copy of that process.
+        Insert(oRemote, "BatchDefQueue", "BatchDefID", 3, "Sequence", 1, "ProcessID", 15001, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit")
+        Insert(oRemote, "Processes", "ProcessID", 15002, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit", "Custom", True, "PublishedBatchDefID", 3, "OriginalProcessID", 15001)
         Using oConverter As New DbXmlConverter()
             oConverter.ExportSetupToXml(oRemote, m_strUpload & "BatchClass.xml", 3, 0)
         End Using
@@ -262,6 +265,8 @@ Public Class ServerTests
         ' The installation's configuration, which names the image folder of the published classes.
         Directory.CreateDirectory(Path.Combine(m_strServer, "Config"))
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "setup", "Config", "ACConfig.xml"), Path.Combine(m_strServer, "Config", "ACConfig.xml"))
+        ' Here the module is process 15003.
+        Insert(m_oDatabase, "Processes", "ProcessID", 15003, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit", "Custom", True, "OriginalProcessID", 15003)
 
         Using oServer As New Server()
             Dim nBatchDefID As Integer = oServer.ImportBatchClassXml(m_strUpload & "BatchClass.xml", "{BC2}")
@@ -270,6 +275,9 @@ Public Class ServerTests
             Assert.Equal("Order", m_oDatabase.OpenRecordset("SELECT Name FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("Name"))
             Assert.Equal("Order form", m_oDatabase.OpenRecordset("SELECT Name FROM FormDef WHERE DocDefID = " & m_oDatabase.OpenRecordset("SELECT DocDefID FROM DocumentDef WHERE PublishedBatchDefID = " & nBatchDefID).FieldValue("DocDefID")).FieldValueString("Name"))
             Assert.Equal("Galtarix.Tests.AciNextModuleAgent", m_oDatabase.OpenRecordset("SELECT WorkflowAgentProgID FROM AsnWorkflowAgent WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueString("WorkflowAgentProgID"))
+            ' The queue of the custom module, and the class's copy of it, are this site's process of that module.
+            Assert.Equal(15003, m_oDatabase.OpenRecordset("SELECT ProcessID FROM BatchDefQueue WHERE BatchDefID = " & nBatchDefID).FieldValueLong("ProcessID"))
+            Assert.Equal(15003, m_oDatabase.OpenRecordset("SELECT OriginalProcessID FROM Processes WHERE PublishedBatchDefID = " & nBatchDefID).FieldValueLong("OriginalProcessID"))
 
             ' A file that is not there is named in the error.
             Assert.ThrowsAny(Of Exception)(Function() oServer.ImportBatchClassXml(m_strUpload & "Missing.xml", "{BC3}"))

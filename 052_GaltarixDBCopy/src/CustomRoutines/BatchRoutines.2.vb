@@ -47,7 +47,7 @@ Namespace CustomRoutines
                      "BatchDef.ForwardErrorsProcessID", "BatchDef.SortStartProcessID", "BatchDef.FolderCreationStartProcessID", _
                      "BatchStatistics.ProcessID"
                     CopyQueueProcessID(oOldTable, oNewTable, oColumn)
-                Case "Batch.NextSiteProcessID"
+                Case "Batch.NextSiteProcessID", "BatchDefQueue.ProcessID"
                     CopyTranslatedOriginalProcessID(oOldTable, oNewTable, oColumn)
                 Case "FieldDef.Dictionary"
                     CopyDictionary(oOldTable, oNewTable, oColumn)

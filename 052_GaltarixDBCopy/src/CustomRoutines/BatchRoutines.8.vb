@@ -424,8 +424,9 @@ Partial Friend Class BatchRoutines
         Dim strTranslatedValue As String
         Dim lOldOriginalProcessID As Integer
 
-        ' Conversion from database prior to 7.0 build 119
-        If IsConversion(oOldTable, oNewTable) And (m_oEngine.OldDbVersion >= 22 And m_oEngine.OldDbVersion <= 24) Then
+        ' Conversion from database prior to 7.0 build 119, or a copy into a published batch class
+        If (IsConversion(oOldTable, oNewTable) And (m_oEngine.OldDbVersion >= 22 And m_oEngine.OldDbVersion <= 24)) _
+                Or (IsCopyFromDbToDb(oOldTable, oNewTable) And m_oEngine.DestPubBatchDefID > 0) Then
             strTranslatedValue = oOldTable.ColumnValue(oColumn)
 
             ' An empty value is copied unchanged instead of being translated.
