@@ -464,6 +464,8 @@ Partial Friend Class BatchRoutines
                             & " WHERE ProcessID=" & lOldOriginalProccessID _
                             & m_oEngine.AddBatchWhere(True, GetTable("Processes"), _
                                     ImportExportEngine.tagSourceOrDest.eSourceTable, "", Nothing, Nothing)))
+                    ' A queue whose process the batch class has no copy of keeps its ID.
+                    If oRecordSet.RowCount = 0 Then Return lOldOriginalProccessID
                     strNewUniqueID = m_oEngine.Translator.DestinationDatabase.FormatValue("Processes", "UniqueID", oRecordSet.FieldValue("UniqueID"))
                 End Using
             End If

@@ -583,6 +583,10 @@ Namespace CustomRoutines
                                 ' table is still reported as handled.
                                 m_oEngine.CopyAutomaticTable(oOldParent, oNewParent, "Rights")
                             End If
+                        Case "Processes"
+                            ' The catalog takes its processes as they are; a batch class's import
+                            ' routine is for a batch class's copies of them.
+                            m_oEngine.CopyAutomaticTable(oOldParent, oNewParent, "Processes")
                         Case Else
                             ' If it has been marked as handled then we've got a plan for it but can't find it!
                             Err.Raise(2003, "", My.Resources.ResourceManager.GetString("str" & 2003) & "(" & oChildTable.ImportRoutine & ")")
