@@ -63,6 +63,15 @@ public class AdminDialogsTests : IDisposable
         oRs.Update();
     }
 
+    static void AddRow(KdoDatabase oDb, string strTable, params object[] oNamesAndValues)
+    {
+        KdoRecordset oRs = oDb.OpenTable(strTable);
+        oRs.AddNew();
+        for (int i = 0; i < oNamesAndValues.Length; i += 2)
+            oRs.set_FieldValue((string)oNamesAndValues[i], oNamesAndValues[i + 1]);
+        oRs.Update();
+    }
+
     static T Find<T>(Form oForm, string strName) where T : Control
     {
         return (T)oForm.Controls.Find(strName, true).Single();
@@ -101,6 +110,10 @@ public class AdminDialogsTests : IDisposable
         KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
         AddBatchClass(oDb, "Invoices");
         AddBatchClass(oDb, "Orders");
+        // Invoices has a queue of a custom module, process 15001 here.
+        AddRow(oDb, "Processes", "ProcessID", 15001, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit", "Custom", true);
+        AddRow(oDb, "BatchDefQueue", "BatchDefID", oDb.OpenRecordset("SELECT BatchDefID FROM BatchDef WHERE Name = 'Invoices'").get_FieldValueLong("BatchDefID"),
+               "Sequence", 1, "ProcessID", 15001, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit");
         oDb.Close();
         string strCab = Path.Combine(m_strRoot, "Classes.cab");
         IAdminDialogCom oCom = new AdminDialogCom();
@@ -125,6 +138,8 @@ public class AdminDialogsTests : IDisposable
         Assert.True(File.Exists(strCab), string.Join(" | ", m_oMessages));
 
         KdoDatabase oNew = CreateDatabase(Path.Combine(m_strRoot, "NewServer"));
+        // Here the module is process 15003.
+        AddRow(oNew, "Processes", "ProcessID", 15003, "Name", "Parcel Audit", "UniqueID", "Parcel.Audit", "Custom", true);
         oNew.Close();
         bool bCatalogUpdated;
         using (WhenShown<BatchImportDialog>(oDialog =>
@@ -143,6 +158,10 @@ public class AdminDialogsTests : IDisposable
         Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
         // The licence server refuses the profile update after the import; the user is told.
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
+        // The custom module's queue is this database's process of that module.
+        oNew.Open();
+        Assert.Equal(15003, oNew.OpenRecordset("SELECT ProcessID FROM BatchDefQueue INNER JOIN BatchDef ON BatchDefQueue.BatchDefID = BatchDef.BatchDefID WHERE BatchDef.Name = 'Invoices'").get_FieldValueLong("ProcessID"));
+        oNew.Close();
 
         // Imported again in Rename mode: the names and IDs of the new copies come back.
         using (WhenShown<BatchImportDialog>(oDialog =>

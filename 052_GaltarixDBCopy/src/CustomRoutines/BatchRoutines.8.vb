@@ -437,6 +437,11 @@ Partial Friend Class BatchRoutines
             Else
                 m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
             End If
+        ElseIf oOldTable.IsExternal And oOldTable.TableMap.Name = "BatchDefQueue" Then
+            ' A queue read from a file takes this database's process of its module, found by its UniqueID.
+            strTranslatedValue = m_oEngine.Translator.LookupKeyByValue(GetTable("Processes"), oOldTable.Value("UniqueID"), "")
+            If Len(strTranslatedValue) = 0 Then RaiseCustomModuleMissingError(oOldTable, oNewTable, oOldTable.Value("UniqueID"), False)
+            oNewTable.ColumnValue(oColumn) = strTranslatedValue
         Else
             m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
         End If
