@@ -424,8 +424,9 @@ Partial Friend Class BatchRoutines
         Dim strTranslatedValue As String
         Dim lOldOriginalProcessID As Integer
 
-        ' Conversion from database prior to 7.0 build 119
-        If IsConversion(oOldTable, oNewTable) And (m_oEngine.OldDbVersion >= 22 And m_oEngine.OldDbVersion <= 24) Then
+        ' Conversion from database prior to 7.0 build 119, or a copy into a published batch class
+        If (IsConversion(oOldTable, oNewTable) And (m_oEngine.OldDbVersion >= 22 And m_oEngine.OldDbVersion <= 24)) _
+                Or (IsCopyFromDbToDb(oOldTable, oNewTable) And m_oEngine.DestPubBatchDefID > 0) Then
             strTranslatedValue = oOldTable.ColumnValue(oColumn)
 
             ' An empty value is copied unchanged instead of being translated.
@@ -436,6 +437,11 @@ Partial Friend Class BatchRoutines
             Else
                 m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
             End If
+        ElseIf oOldTable.IsExternal And oOldTable.TableMap.Name = "BatchDefQueue" Then
+            ' A queue read from a file takes this database's process of its module, found by its UniqueID.
+            strTranslatedValue = m_oEngine.Translator.LookupKeyByValue(GetTable("Processes"), oOldTable.Value("UniqueID"), "")
+            If Len(strTranslatedValue) = 0 Then RaiseCustomModuleMissingError(oOldTable, oNewTable, oOldTable.Value("UniqueID"), False)
+            oNewTable.ColumnValue(oColumn) = strTranslatedValue
         Else
             m_oEngine.CopyNormalColumn(oOldTable, oNewTable, oColumn)
         End If
@@ -463,6 +469,8 @@ Partial Friend Class BatchRoutines
                             & " WHERE ProcessID=" & lOldOriginalProccessID _
                             & m_oEngine.AddBatchWhere(True, GetTable("Processes"), _
                                     ImportExportEngine.tagSourceOrDest.eSourceTable, "", Nothing, Nothing)))
+                    ' A queue whose process the batch class has no copy of keeps its ID.
+                    If oRecordSet.RowCount = 0 Then Return lOldOriginalProccessID
                     strNewUniqueID = m_oEngine.Translator.DestinationDatabase.FormatValue("Processes", "UniqueID", oRecordSet.FieldValue("UniqueID"))
                 End Using
             End If
