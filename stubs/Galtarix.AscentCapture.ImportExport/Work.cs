@@ -155,7 +155,7 @@ namespace Galtarix.AscentCapture.ImportExport
                 if (ImportBatchClassAssignmentData)
                     using (DbXmlConverter oConverter = new DbXmlConverter())
                         oConverter.ImportBatchDefRights(m_oDatabase, m_oBatchDefsModified, Path.Combine(ImportFolder, BatchClassRightsFile));
-                TranferredBatchClassNames = m_oBatchDefsModified.Values.Select(o => o.Name).ToArray();
+                TranferredBatchClassNames = m_oBatchDefsModified.Values.Select(o => string.IsNullOrEmpty(o.Name) ? m_oPackageNames[o.BatchDefID] : o.Name).ToArray();
             }
             using (AcisDbXmlConverter oConverter = new AcisDbXmlConverter())
             {

@@ -155,6 +155,7 @@ public class AdminDialogsTests : IDisposable
 
         List<string> oImported = new AbsAdminSession().GetBatchDefColl(2, AbsCollType.AbsCollNames).Select(o => o.Name).ToList();
         Assert.Equal(new[] { "Invoices", "Orders" }, oImported);
+        Assert.Equal(oImported, strNames.OrderBy(s => s));
         Assert.All(nIDs, nID => Assert.NotEqual(0, nID));
         // The licence server refuses the profile update after the import; the user is told.
         Assert.Contains(m_oMessages, s => s.Contains("license server"));
