@@ -443,7 +443,7 @@ Namespace Global.Galtarix.ReleaseLib
 
         Public Sub CopyGaltarixPDFFileToPath(pathName As String) Implements IReleaseData.CopyGaltarixPDFFileToPath
             If GaltarixPDFFileName = String.Empty Then Return
-            IO.File.Copy(GaltarixPDFFileName, Path.Combine(pathName, Hex(UniqueDocumentID).PadLeft(8, "0"c) & ".pdf"), True)
+            IO.File.Copy(GaltarixPDFFileName, Path.Combine(pathName, Hex(UniqueDocumentID).PadLeft(8, "0"c) & ".PDF"), True)
         End Sub
 
         Public Sub CopyGaltarixPDFFile() Implements IReleaseData.CopyGaltarixPDFFile

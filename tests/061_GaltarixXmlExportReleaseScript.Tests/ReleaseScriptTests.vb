@@ -21,7 +21,7 @@ Public Class ReleaseScriptTests
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(_dir, "Batch"))
         _export = Path.Combine(_dir, "Export")
-        For Each name In {"1.tif", "2.tif", "1.txt"}
+        For Each name In {"1.tif", "2.tif", "1.txt", "1.pdf", "2.pdf"}
             File.WriteAllText(Path.Combine(_dir, "Batch", name), "page " & name)
         Next
         Dim batchClass = <BatchClass Name="Invoices" ID="1" TextFileEnabled="0">
@@ -268,6 +268,19 @@ Public Class ReleaseScriptTests
         Assert.Equal("1", xml.Attribute("UniqueDocumentID").Value)
         Assert.Equal({"INV-1001", "Acme"}, xml.Elements("DOCUMENTINDEX").Select(Function(e) e.Value).ToArray())
         Assert.EndsWith("00000001.TIF", xml.Element("EXTERNALFILES").Element("PRIMARYFILE").Attribute("FileName").Value)
+    End Sub
+
+    <Fact>
+    Public Sub GaltarixPdfImageTypeReleasesTheDocumentsPdf()
+        Dim file As New BatchClassFile(BatchClassPath)
+        For Each document In file.Root.Element("Batch").Elements("Document")
+            document.SetAttributeValue("Pdf", "Batch/" & document.Attribute("ID").Value & ".pdf")
+        Next
+
+        Assert.Equal(New KfxReturnValue() {KfxReturnValue.KFX_REL_SUCCESS, KfxReturnValue.KFX_REL_SUCCESS}, ReleaseAll(file, Configure(file, "ImageType", AC_IMAGE_TYPE.GALTARIX_PDF.ToString())).ToArray())
+
+        Assert.Equal({"00000001.PDF", "00000001.xml", "00000002.PDF", "00000002.xml"}, ExportedFiles())
+        Assert.Equal("page 2.pdf", IO.File.ReadAllText(Path.Combine(_export, "00000002.PDF")))
     End Sub
 
     <Fact>
