@@ -116,6 +116,8 @@ Public Class XmlUtil
           End If
           If Not indent Then
             xmlTextWriter.Indentation = 0
+          Else
+            xmlTextWriter.Formatting = Formatting.Indented
           End If
 
           m_oDoc.Save(xmlTextWriter)

@@ -53,7 +53,7 @@ Public Class UtilityTests
     <Fact>
     Public Sub XmlIsSavedWithTheByteOrderMarkOnlyWhenAsked()
         Dim util As New XmlUtil()
-        Dim doc = Function() New XDocument(New XDeclaration("1.0", "utf-8", String.Empty), New XElement("DOCUMENT"))
+        Dim doc = Function() New XDocument(New XDeclaration("1.0", "utf-8", String.Empty), New XElement("DOCUMENT", New XElement("FIELD")))
         Dim withMark As String = Path.Combine(_dir, "bom.xml")
         Dim without As String = Path.Combine(_dir, "nobom.xml")
 
@@ -62,5 +62,6 @@ Public Class UtilityTests
 
         Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, IO.File.ReadAllBytes(withMark).Take(3).ToArray())
         Assert.Equal(AscW("<"), IO.File.ReadAllBytes(without)(0))
+        Assert.Contains(vbLf & "  <FIELD", IO.File.ReadAllText(without))
     End Sub
 End Class
