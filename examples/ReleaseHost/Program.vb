@@ -36,7 +36,7 @@ Module Program
                     If releaseData Is Nothing Then
                         releaseData = New ReleaseData(setupData, batch, document)
                         script.DocumentData = releaseData
-                        If Not Check("OpenScript", script.OpenScript()) Then Return 1
+                        If Not Check("OpenScript", script.OpenScript()) Then failed = True : GoTo Report
                     Else
                         releaseData.SetDocument(batch, document)
                     End If
@@ -46,6 +46,7 @@ Module Program
             If releaseData IsNot Nothing Then Check("CloseScript", script.CloseScript())
         End If
 
+Report:
         For Each line As String In file.ErrorLog.Concat(file.Messages)
             Console.WriteLine(line)
         Next
