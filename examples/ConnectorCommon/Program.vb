@@ -10,6 +10,6 @@ Module Program
         Application.EnableVisualStyles()
         Dim oFile As New BatchClassFile(args(0))
         Dim oSetupData As New ReleaseSetupData(oFile, If(args.Length > 1, args(1), "Invoice"), If(args.Length > 2, args(2), "Example Export"))
-        Application.Run(New SetupForm(oSetupData))
+        Call New SetupForm(oSetupData).ShowDialog()
     End Sub
 End Module
