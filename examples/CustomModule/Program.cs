@@ -59,7 +59,8 @@ namespace Galtarix.CustomModule.Example
             using (var login = new Admin.AdminLogin())
             {
                 Admin.IAdminApplication app = login.Login(Environment.UserName, "");
-                app.CreateFieldType(indexField + " Text");
+                if (!((Admin.FieldTypes)app.FieldTypes).Cast<Admin.IFieldType>().Any(t => string.Equals(t.Name, indexField + " Text", StringComparison.OrdinalIgnoreCase)))
+                    app.CreateFieldType(indexField + " Text");
                 app.CreateDocumentClass(batchClass + " Document");
                 var doc = (Admin.DocumentClass)((Admin.DocumentClasses)app.DocumentClasses)[batchClass + " Document"];
                 Admin.IFieldType text = ((Admin.FieldTypes)app.FieldTypes)[indexField + " Text"];
@@ -124,6 +125,8 @@ namespace Galtarix.CustomModule.Example
                 foreach (IACDataElement doc in root.FindChildElementByName("Documents").FindChildElementsByName("Document"))
                 {
                     IACDataElement field = doc.FindChildElementByName("IndexFields").FindChildElementByAttribute("IndexField", "Name", indexField);
+                    if (field == null)
+                        continue;
                     Console.WriteLine("Batch {0}, document {1}: {2} '{3}' -> '{4}'", batch.Name, doc["OrderNumber"], indexField, field["Value"], value);
                     field["Value"] = value;
                 }
