@@ -356,15 +356,27 @@ namespace Galtarix.AbsDB
             return oBatch;
         }
 
-        /// <summary>Locks a batch that no session holds; the batch goes in progress.</summary>
-        AbsBatch Lock(int nBatchID)
+        /// <summary>
+        /// Locks a batch that no session holds, while it waits in the process's queue (0: any) in one of the states (0: any);
+        /// the batch goes in progress. The row is read and written in one transaction, so no other process locks it in between.
+        /// </summary>
+        AbsBatch Lock(int nBatchID, int nProcessID = 0, int nStates = 0)
         {
-            KdoRecordset oRow = CatalogRow(nBatchID);
-            if (oRow.EOF || oRow.get_FieldValueString("LockID") != "")
-                return null;
-            oRow.set_FieldValue("LockID", m_strLockID);
-            oRow.set_FieldValue("State", cm_nStateInProgress);
-            oRow.Update();
+            Database.BeginTransaction();
+            try
+            {
+                KdoRecordset oRow = CatalogRow(nBatchID);
+                if (oRow.EOF || oRow.get_FieldValueString("LockID") != "" || (nProcessID != 0 && oRow.get_FieldValueLong("ProcessID") != nProcessID)
+                    || (nStates > 0 && (oRow.get_FieldValueLong("State") & nStates) == 0))
+                    return null;
+                oRow.set_FieldValue("LockID", m_strLockID);
+                oRow.set_FieldValue("State", cm_nStateInProgress);
+                oRow.Update();
+            }
+            finally
+            {
+                Database.CommitTransaction();
+            }
             return Open(nBatchID, null);
         }
 
@@ -377,13 +389,7 @@ namespace Galtarix.AbsDB
         }
 
         /// <summary>Locks the batch with that ID when it waits in the process's queue; else Nothing.</summary>
-        public AbsBatch LockBatchWithFilter(int nBatchID, int nProcessID, object oReserved)
-        {
-            KdoRecordset oRow = CatalogRow(nBatchID);
-            if (oRow.EOF || oRow.get_FieldValueLong("ProcessID") != nProcessID)
-                return null;
-            return Lock(nBatchID);
-        }
+        public AbsBatch LockBatchWithFilter(int nBatchID, int nProcessID, object oReserved) => Lock(nBatchID, nProcessID);
 
         /// <summary>Locks the first free batch of the process's queue in one of the states; Nothing when none waits.</summary>
         public AbsBatch LockNextBatch(int nFilterOptions, int nProcessID, int nStates, object oReserved1, object oReserved2) =>
@@ -393,11 +399,11 @@ namespace Galtarix.AbsDB
         public AbsBatch LockNextFltBatch(string strFilter, int nFilterOptions, int nProcessID, int nStates, object oReserved1, object oReserved2)
         {
             const int nFilterOnProcess = 1, nFilterOnStates = 2, nSortOnPriority = 4;
-            foreach (AbsBatchInfo oInfo in GetBatchInfoColl((nFilterOptions & nFilterOnStates) != 0 ? nStates : 0,
-                                                            (nFilterOptions & nFilterOnProcess) != 0 ? nProcessID : 0,
-                                                            (nFilterOptions & nSortOnPriority) != 0, true, strFilter))
+            int nInStates = (nFilterOptions & nFilterOnStates) != 0 ? nStates : 0, nInProcess = (nFilterOptions & nFilterOnProcess) != 0 ? nProcessID : 0;
+            foreach (AbsBatchInfo oInfo in GetBatchInfoColl(nInStates, nInProcess, (nFilterOptions & nSortOnPriority) != 0, true, strFilter))
             {
-                AbsBatch oBatch = Lock(oInfo.BatchID);
+                // Another process may have locked or moved the batch since the list was read.
+                AbsBatch oBatch = Lock(oInfo.BatchID, nInProcess, nInStates);
                 if (oBatch != null)
                     return oBatch;
             }

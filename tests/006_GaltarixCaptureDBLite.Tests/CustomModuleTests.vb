@@ -218,6 +218,25 @@ Public Class CustomModuleTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ModuleProcessesStartedAtOnce_TakeOneBatchEach_AndCloseEachToExportOnce()
+        Dim oScan As ILogin2 = New Login2()
+        oScan.Login()
+        oScan.ValidateUser("Scan", False)
+        For n As Integer = 1 To 8
+            oScan.RuntimeSession.BatchCreate("Invoices", "Batch " & n, 1).BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
+        Next
+        oScan.Logout()
+        ' The modules find the server folder in the registry.
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU).Flush()
+        Dim oModules As New List(Of Diagnostics.Process)
+        For n As Integer = 1 To 8
+            oModules.Add(Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CustomModuleExample.exe") & """ process Invoice.Checker Number " & n) With {.UseShellExecute = False}))
+        Next
+        Assert.All(oModules, Sub(m) Assert.True(m.WaitForExit(120000) AndAlso m.ExitCode = 0))
+        Assert.Equal(8, m_oDatabase.OpenRecordset("SELECT ExternalBatchID FROM BatchCatalog WHERE ProcessID = 7 AND State = 2").RowCount)
+    End Sub
+
     ''' <summary>Scan makes a batch of Invoices and closes it on to the custom module, which takes it up and closes it on.</summary>
     Private Function CheckOneBatch(ByVal strAgentProgId As String) As KdoRecordset
         Insert("BatchDef", "BatchDefID", 7, "Name", "Invoices")
