@@ -109,6 +109,10 @@ namespace Galtarix.Ascent
             }
         }
 
+        /// <summary>Works on the suite's database in one transaction, which no other process comes between.</summary>
+        private static T UseAlone<T>(Func<KdoDatabase, T> work) =>
+            Use(db => { db.BeginTransaction(); T result = work(db); db.CommitTransaction(); return result; });
+
         /// <summary>True when a batch waits in the queue of the module with this process ID.</summary>
         public static bool HasBatchFor(int pid)
         {
@@ -120,7 +124,7 @@ namespace Galtarix.Ascent
         /// <summary>Opens the oldest batch waiting for the module, or returns null.</summary>
         public Batch OpenNextBatch(int pid)
         {
-            return Use(db =>
+            return UseAlone(db =>
             {
                 foreach (int id in ReadyBatches(db, pid))
                     return Open(db, id);
@@ -131,7 +135,7 @@ namespace Galtarix.Ascent
         /// <summary>Opens the batch with this ID when it waits for the module, or returns null.</summary>
         public Batch OpenBatch(int batchID, int pid)
         {
-            return Use(db => ReadyBatches(db, pid).Contains(batchID) ? Open(db, batchID) : null);
+            return UseAlone(db => ReadyBatches(db, pid).Contains(batchID) ? Open(db, batchID) : null);
         }
 
         /// <summary>

@@ -104,15 +104,15 @@ Public Class ReleaseModuleTests
     End Sub
 
     ''' <summary>
-    ''' Batch class Xml (3): released through the XML export into one folder: each document's XML, its
-    ''' pages in one multi-page TIFF and its OCR text.
+    ''' The XML export's setup of batch class Xml, in Xml.xml of the server folder, with these options: into one
+    ''' folder (returned), each document's XML and, when the options say, its pages in one multi-page TIFF and its OCR text.
     ''' </summary>
-    Private Shared Function SetUpXmlExport() As String
-        Dim export As String = Path.Combine(s_strServer, "Export")
-        Dim setupFile As String = Path.Combine(s_strServer, "Xml.xml")
+    Private Shared Function SetUpXmlExport(ByVal server As String, ParamArray options As String()) As String
+        Dim export As String = Path.Combine(server, "Export")
+        Dim setupFile As String = Path.Combine(server, "Xml.xml")
         System.IO.File.WriteAllText(setupFile, "<BatchClass Name='Xml' TextFileEnabled='1'><DocumentClass Name='Invoice'/></BatchClass>")
         Dim setup As New ReleaseSetupData(New BatchClassFile(setupFile), "Invoice", "XML Export")
-        For Each name As String In {"Standard FileName", "Replace if Duplicate", "Enable Image Storage", "Enable OCR Storage"}
+        For Each name As String In options
             setup.CustomProperties.Add(name, "True")
         Next
         setup.CustomProperties.Add("ImageType", "MTIFF_G4")
@@ -120,18 +120,19 @@ Public Class ReleaseModuleTests
         setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageXmlOutputDestination With {.StaticPath = export, .DynamicPath = ""}))
         setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageImageOutputDestination With {.StaticPath = export, .DynamicPath = ""}))
         setup.Links.Add(export, KfxLinkSourceType.KFX_REL_TEXTCONSTANT, DestinationSerializer.Serialize(New StorageOCROutputDestination With {.StaticPath = export, .DynamicPath = ""}))
-        setup.ImageFilePath = s_strServer
+        setup.ImageFilePath = server
         setup.Apply()
-        Insert("BatchDef", "BatchDefID", 3, "Name", "Xml", "ReleaseScript", "Galtarix.Xml.Export.8", "ReleaseSetupFile", setupFile)
-        Insert("DocumentDef", "DocDefID", 3, "BatchDefID", 3, "Name", "Invoice")
-        Insert("FormDef", "FormDefID", 3, "DocDefID", 3, "Name", "Invoice")
-        Insert("BatchDefQueue", "BatchDefID", 3, "Sequence", 1, "ProcessID", 7)
         Return export
     End Function
 
     <Fact>
     Public Sub TwoImportedBatchesAreReleasedThroughTheXmlExportUnderDistinctNames()
-        Dim export As String = SetUpXmlExport()
+        ' Batch class Xml (3), released through the XML export.
+        Dim export As String = SetUpXmlExport(s_strServer, "Standard FileName", "Replace if Duplicate", "Enable Image Storage", "Enable OCR Storage")
+        Insert("BatchDef", "BatchDefID", 3, "Name", "Xml", "ReleaseScript", "Galtarix.Xml.Export.8", "ReleaseSetupFile", Path.Combine(s_strServer, "Xml.xml"))
+        Insert("DocumentDef", "DocDefID", 3, "BatchDefID", 3, "Name", "Invoice")
+        Insert("FormDef", "FormDefID", 3, "DocDefID", 3, "Name", "Invoice")
+        Insert("BatchDefQueue", "BatchDefID", 3, "Sequence", 1, "ProcessID", 7)
         Dim import As String = Path.Combine(s_strServer, "ImportBatches.sql")
         ' Each batch comes in its own import file, imported at the module's next start: documents
         ' of two pages and of one page, each with its OCR text.
@@ -173,31 +174,47 @@ Public Class ReleaseModuleTests
     End Sub
 
     <Fact>
-    Public Sub ModulesStartedAtOnce_ImportTheWaitingFileOnceAndAllStayUp()
-        ' 032, 019 and 009 started together on a server folder of their own, which they find through HKCU (put back at the end).
+    Public Sub ModulesStartedAtOnce_ImportTheWaitingFileOnceAndAllStayUp_EachBatchIsReleasedOnce()
+        ' 032, 019 and four 009 started together on a server folder of their own, which they find through HKCU (put back at the end).
         Dim server As String = s_strServer & "-Import"
         If Directory.Exists(server) Then Directory.Delete(server, True)
         Directory.CreateDirectory(server)
+        ' Batch class Xml (5), released through the XML export, which renames a taken name; 24 batches wait for Export.
+        Dim export As String = SetUpXmlExport(server, "Standard FileName", "Rename if Duplicate")
         Dim import As String = Path.Combine(server, "ImportBatches.sql")
-        System.IO.File.WriteAllText(import, "INSERT INTO BatchDef (BatchDefID, Name) VALUES (5, 'Imported')")
+        Dim lines As New List(Of String) From {
+            "INSERT INTO BatchDef (BatchDefID, Name, ReleaseScript, ReleaseSetupFile) VALUES (5, 'Xml', 'Galtarix.Xml.Export.8', '" & Path.Combine(server, "Xml.xml") & "')",
+            "INSERT INTO DocumentDef (DocDefID, BatchDefID, Name) VALUES (5, 5, 'Invoice')",
+            "INSERT INTO FormDef (FormDefID, DocDefID, Name) VALUES (5, 5, 'Invoice')",
+            "INSERT INTO BatchDefQueue (BatchDefID, Sequence, ProcessID) VALUES (5, 1, 7)"}
+        For id As Integer = 1 To 24
+            lines.Add("INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, BatchDefID, ProcessID, State, CreationDate, ReceivedDate) VALUES (" & id & ", 'Batch', 'Xml', 5, 7, 2, '2026-12-01 10:00:00', '2026-12-01 10:00:00')")
+            lines.Add("INSERT INTO Batch (BatchID, Name, CreateDateTime) VALUES (" & id & ", 'Batch', '2026-12-01 10:00:00')")
+            lines.Add("INSERT INTO BatchDocument (DocID, BatchID, FolderID, OrderNumber, FormDefID) VALUES (" & id & ", " & id & ", NULL, 1, 5)")
+        Next
+        System.IO.File.WriteAllLines(import, lines)
         Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Galtarix.RENLETEC.Configuration.AscentInfo.AscentHKCU)
         Dim oldValue As Object = key.GetValue("ServerPath")
         key.SetValue("ServerPath", server)
         key.Flush()
         Dim modules As New List(Of Process)
         Try
-            For Each oModule As Type In {GetType(Galtarix.FPView.frmAscent), GetType(Galtarix.OcrFullText.frmAscent), GetType(frmAscent)}
-                modules.Add(Process.Start(New ProcessStartInfo("mono", """" & oModule.Assembly.Location & """ /nologo /wait:1") With {.UseShellExecute = False}))
+            For Each oModule As Type In {GetType(Galtarix.FPView.frmAscent), GetType(Galtarix.OcrFullText.frmAscent), GetType(frmAscent), GetType(frmAscent), GetType(frmAscent), GetType(frmAscent)}
+                Dim start As New ProcessStartInfo("mono", """" & oModule.Assembly.Location & """ /nologo /wait:1") With {.UseShellExecute = False}
+                ' A temporary folder of its own, as on a station of its own, else a second instance hands over to the first.
+                start.EnvironmentVariables("TMPDIR") = Directory.CreateDirectory(Path.Combine(server, "Temp" & modules.Count)).FullName
+                modules.Add(Process.Start(start))
             Next
             Dim until As Date = Now.AddSeconds(60)
-            While System.IO.File.Exists(import) AndAlso Now < until
+            While (Not Directory.Exists(export) OrElse Directory.GetFiles(export).Length < 24) AndAlso Now < until
                 Threading.Thread.Sleep(100)
             End While
-            ' Time for the others to connect after the first.
+            ' Time for the others to connect after the first, and for a batch released twice to show.
             Threading.Thread.Sleep(5000)
 
             Assert.True(System.IO.File.Exists(import & ".imported"))
             Assert.All(modules, Sub(m) Assert.False(m.HasExited))
+            Assert.Equal(Enumerable.Range(1, 24).Select(Function(id) id.ToString("X8") & ".xml"), Directory.GetFiles(export).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
         Finally
             For Each m As Process In modules
                 If Not m.HasExited Then m.Kill()
