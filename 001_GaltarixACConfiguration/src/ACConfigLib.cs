@@ -391,15 +391,15 @@ namespace Galtarix.ACConfiguration {
     /// <param name="strData"></param>
     private void WriteXmlFile(string strData) 
     {
+      XmlDocument document = new XmlDocument();
+      document.XmlResolver = null;
+      document.LoadXml(strData);
+
       FileStream file = new FileStream(m_strServerXmlFile, FileMode.Truncate,
         FileAccess.ReadWrite, FileShare.Read);
 
       using (XmlTextWriter textWriter = new XmlTextWriter(file, System.Text.Encoding.UTF8))
       {
-        XmlDocument document = new XmlDocument();
-        document.XmlResolver = null;
-        document.LoadXml(strData);
-
         textWriter.Formatting = Formatting.Indented;
         document.Save(textWriter);
         textWriter.Flush();
@@ -421,7 +421,7 @@ namespace Galtarix.ACConfiguration {
       try
       {
         File.Open(strFile, FileMode.Open,
-          bReadOnly ? FileAccess.Read : FileAccess.ReadWrite, FileShare.ReadWrite);
+          bReadOnly ? FileAccess.Read : FileAccess.ReadWrite, FileShare.ReadWrite).Close();
       }
       catch(Exception)
       {
