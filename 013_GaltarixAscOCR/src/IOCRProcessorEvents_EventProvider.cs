@@ -736,10 +736,26 @@ namespace Galtarix.AscOCR
     }
 
     /// <summary>
-    /// Only suppresses finalization. Advised sinks stay connected until their handlers are removed.
+    /// Unadvises every remaining sink, releases the connection point and suppresses finalization.
     /// </summary>
     public void Dispose()
     {
+      lock (this)
+      {
+        if (m_ConnectionPoint != null)
+        {
+          if (m_aEventSinkHelpers != null)
+          {
+            foreach (IOCRProcessorEvents_SinkHelper sinkLocal in m_aEventSinkHelpers)
+            {
+              m_ConnectionPoint.Unadvise(sinkLocal.m_dwCookie);
+            }
+            m_aEventSinkHelpers = null;
+          }
+          if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
+          m_ConnectionPoint = null;
+        }
+      }
       GC.SuppressFinalize(this);
     }
   }
