@@ -352,7 +352,7 @@ namespace Galtarix.Connector.TotalAgility.Configuration
         private static bool DoesLinkContainField(FieldsLink link, KfxLinkSourceType fieldType, string fieldName)
         {
             return (link.LinkType == fieldType || link.LinkType == KfxLinkSourceType.KfxLinkSourceStaticValue) &&
-                   (fieldName.Contains(link.KCValue));
+                   (link.KCValue.Contains(fieldName));
         }
 
         private static Uri CreateUri(string url)
@@ -549,7 +549,8 @@ namespace Galtarix.Connector.TotalAgility.Configuration
 
         private double GetDoublePropertValue(string key, double defaultValue = 0)
         {
-            if (!double.TryParse(GetStringPropertyValue(key), out var doubleValue))
+            if (!double.TryParse(GetStringPropertyValue(key), System.Globalization.NumberStyles.Float | System.Globalization.NumberStyles.AllowThousands,
+                    System.Globalization.CultureInfo.InvariantCulture, out var doubleValue))
             {
                 doubleValue = defaultValue;
             }
