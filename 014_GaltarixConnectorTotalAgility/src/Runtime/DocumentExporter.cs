@@ -345,7 +345,9 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                 if (multipage)
                 {
                     // extension should be added separately since it can be replaced
-                    fullName = Path.ChangeExtension(fullName, extension);
+                    var baseName = Path.ChangeExtension(Path.Combine(folderName, fileName), extension);
+                    var extPart = Path.GetExtension(baseName);
+                    fullName = baseName.Substring(0, baseName.Length - extPart.Length) + suffix + extPart;
                 }
 
                 // A single-file result (multipage or PDF) is checked as a file; otherwise the name
