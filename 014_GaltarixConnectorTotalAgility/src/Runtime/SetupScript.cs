@@ -122,8 +122,14 @@ namespace Galtarix.Connector.TotalAgility.Runtime
       {
          if (disposing)
          {
-            _dataStorage.Dispose();
-            _serverConnector.Dispose();
+            if (_dataStorage != null)
+            {
+               _dataStorage.Dispose();
+            }
+            if (_serverConnector != null)
+            {
+               _serverConnector.Dispose();
+            }
          }
       }
 
