@@ -276,6 +276,10 @@ namespace Galtarix.Connector.TotalAgility.Runtime
 
         private object ParseComplexValue(string value, string variableName)
         {
+            if (value == null)
+            {
+                return null;
+            }
             // Use ';' as the delimiter. 
             // Other choice would be to retrieve the ListSyntax value from Process Variable Type Info
             const char delimiter = ';';
