@@ -1,6 +1,7 @@
 namespace Galtarix.Connector.TotalAgility.ServiceClient
 {
     using System.Collections.Generic;
+    using System.Linq;
 
     using System.ServiceModel.Channels;
 
@@ -87,12 +88,11 @@ namespace Galtarix.Connector.TotalAgility.ServiceClient
         /// </summary>
         public IEnumerable<FieldSummary> GetDocumentTypeFields(string sessionId, DocumentTypeIdentity documentType, FieldGroupIdentity fieldGroup)
         {
-            // This adds a round trip before the field query. It needs the type to have a field
-            // group whose first entry holds a field; otherwise the indexing throws and the field
-            // query is never sent.
+            // This adds a round trip before the field query. It reads the first field of the
+            // first field group when one exists; otherwise field and name stay null.
             var docType = _webService.GetDocumentType(sessionId, documentType);
-            CaptureField field = docType.FieldGroups[0].Fields[0];
-            string name = field.DisplayName;
+            CaptureField field = docType.FieldGroups?.FirstOrDefault()?.Fields?.FirstOrDefault();
+            string name = field?.DisplayName;
 
             // The field group argument is used only here, not in the lookup above.
             return _webService.GetDocumentTypeFields(sessionId, documentType, fieldGroup);
