@@ -2880,13 +2880,16 @@ namespace Galtarix.Connector.TotalAgility.UI
                 // the stored process, and LoadProcesses then reads that selection.
                 this.LoadProcessCategories();
                 this.LoadProcesses();
-                this._initialUpdate = false;
             }
             catch (Exception ex)
             {
                 // Any failure is rethrown as ExportException, which LogonTAServer treats as a
                 // failed logon.
                 throw new ExportException(String.Format("{0} {1}", Properties.Resources.UnableToLoadProcesses, ex.Message));
+            }
+            finally
+            {
+                this._initialUpdate = false;
             }
         }
 
