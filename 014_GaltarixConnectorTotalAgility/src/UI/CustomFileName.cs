@@ -270,13 +270,9 @@ namespace Galtarix.Connector.TotalAgility.UI
 
                 if(IsTextExportValue(pos.ExportValue) && IsTextExportValue(addExportValue))
                 {
-                    if(prevValue != null)
+                    if(prevValue != null || nextValue != null)
                     {
-                        _exportValues[pos.Index] = MergeExportValues(prevValue, addExportValue);
-                    }
-                    else if(nextValue != null)
-                    {
-                        _exportValues[pos.Index] = MergeExportValues(addExportValue, nextValue);
+                        _exportValues[pos.Index] = MergeExportValues(addExportValue, pos.ExportValue);
                     }
                     else
                     {
@@ -409,7 +405,10 @@ namespace Galtarix.Connector.TotalAgility.UI
             }
 
             SetProgrammaticText(ExportValuesToString(), newCursorPos);
-            FileNameFormatChanged(this, new EventArgs());
+            if(FileNameFormatChanged != null)
+            {
+                FileNameFormatChanged(this, new EventArgs());
+            }
         }
 
         private enum EditMode
