@@ -384,10 +384,11 @@ namespace Galtarix.Connector.TotalAgility.UI
         /// </summary>
         private void OnViewFolders_AfterLabelEdit(object sender, NodeLabelEditEventArgs e)
         {
-            if (string.IsNullOrEmpty(e.Label))
+            if (e.Label == null)
             {
                 // A null label means the edit was ended without a change, so the node keeps its
                 // text.
+                treeViewFolders.LabelEdit = false;
                 return;
             }
             e.CancelEdit = true; //First cancel the change, then if the text is acceptable, apply the change to node text
