@@ -50,8 +50,8 @@ namespace Galtarix.Connector.TotalAgility.UI
 
         /// <summary>
         /// With null setup data nothing is built and no Click handlers are attached. A second Init
-        /// skips the already-filled submenus, but it attaches the delete and text-constant handlers
-        /// again, so those listeners would fire twice.
+        /// skips the already-filled submenus, and the delete and text-constant handlers stay
+        /// attached only once.
         /// </summary>
         public void Init(SetupDataAdapterWrapper setupData)
         {
@@ -60,6 +60,7 @@ namespace Galtarix.Connector.TotalAgility.UI
                 return;
             }
 
+            deleteMenuItem.Click -= DeleteMenuItem_Click;
             deleteMenuItem.Click += DeleteMenuItem_Click;
 
             BuildDocIndexFieldsMenu(setupData);
@@ -70,6 +71,7 @@ namespace Galtarix.Connector.TotalAgility.UI
             // Listeners read the Tag of the sender. For the text constant item, the Tag is its own
             // display text.
             textConstantMenuItem.Tag = textConstantMenuItem.Text;
+            textConstantMenuItem.Click -= TextConstantMenuItem_Click;
             textConstantMenuItem.Click += TextConstantMenuItem_Click;
         }
 
