@@ -53,6 +53,9 @@ namespace Galtarix.AscentCapture.UserInterface
             // Required for Windows Form Designer support
             //
             InitializeComponent();
+            // Assigning CancelButton gives the button a Cancel result; clearing it keeps the dialog
+            // open until the worker thread ends.
+            cmdCancel.DialogResult = DialogResult.None;
             // The cancel-in-progress label sits exactly over the may-take-minutes label, and only
             // one of the two is visible at a time.
             lblCancelInProgress.Location = lblMayTakeMinutes.Location;
