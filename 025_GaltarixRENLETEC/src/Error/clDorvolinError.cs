@@ -232,7 +232,7 @@ namespace Galtarix.RENLETEC.Error
 		{
 			// The ": " separator is added only when there is a module ID, so an empty ID adds no
 			// prefix.
-			if (m_strModuleID.Length > 0)
+			if (!string.IsNullOrEmpty(m_strModuleID))
 				return m_strModuleID + ": ";
 			else
 				return "";
