@@ -258,21 +258,25 @@ namespace Galtarix.DBLookup
                         catch
                         {
                             // Exceptions arise when trying to load with conflicting values, e.g. when assigning an empty STRING to an INTEGER column
+                            dataTable.Clear();
                             dataTable.Columns.Clear();
 
                             // The retry builds the columns from the reader's schema and loads
-                            // whatever rows the reader still holds.
+                            // all result rows again from a fresh execution of the command.
                             var schemaTable = dataReader.GetSchemaTable();
                             foreach (DataRowView schemaRow in schemaTable.DefaultView)
                             {
                                 var sColumnName = schemaRow["ColumnName"].ToString();
-                                // This passes the type of the DataType cell, not the type that
-                                // cell names.
-                                var tColumnType = schemaRow["DataType"].GetType();
+                                // This passes the type that the DataType cell names.
+                                var tColumnType = (Type)schemaRow["DataType"];
                                 dataTable.Columns.Add(sColumnName, tColumnType);
                             }
 
-                            dataTable.Load(dataReader);
+                            dataReader.Close();
+                            using (DbDataReader retryReader = odbcCmd.ExecuteReader())
+                            {
+                                dataTable.Load(retryReader);
+                            }
                         }
                     } // dataReader is disposed here.
                     // Clean up (http://msdn.microsoft.com/en-us/library/ms234705(v=vs.80).aspx)
