@@ -132,9 +132,8 @@ namespace Galtarix.DBLookup
             Type[] knownTypes = new Type[] { typeof(BackendField), typeof(BackendContainer) };
             var dataContractSerializer = new DataContractSerializer(typeof(BackendLibrary), knownTypes);
 
-            // Encoding.Default is the system ANSI code page, so characters outside that code page
-            // change when the data is turned into bytes.
-            var stream = new MemoryStream(Encoding.Default.GetBytes(data));
+            // The data is turned into UTF-8 bytes, which is the encoding the XML reader expects.
+            var stream = new MemoryStream(Encoding.UTF8.GetBytes(data));
             XmlDictionaryReader reader = XmlDictionaryReader.CreateTextReader(stream, new XmlDictionaryReaderQuotas());
 
             return (IBackendLibrary)dataContractSerializer.ReadObject(reader);
