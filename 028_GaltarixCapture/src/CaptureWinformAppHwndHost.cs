@@ -82,6 +82,10 @@ namespace Galtarix.Capture
     {
       // Keeps the WinForms child matching the WPF size; fractional sizes are truncated to whole
       // pixels.
+      if (this.Child == null)
+      {
+        return;
+      }
       this.Child.Width = (int)e.NewSize.Width;
       this.Child.Height = (int)e.NewSize.Height;
     }
