@@ -39,6 +39,10 @@ namespace KCWebDeploy
             {
                 /* if there is a path to an install file, use that */
                 strFile = args[0];
+                command = true;
+                /* the package files lie beside the install file */
+                defaultCapture = Path.GetDirectoryName(Path.GetFullPath(strFile));
+                installFile = Path.GetFileName(strFile);
 
                 /* if a setup.exe was provided, use that */
                 if (args.Length > 1)
@@ -50,11 +54,11 @@ namespace KCWebDeploy
             {
                 /* Gets the latest Capture folder that has the install file */
                 string[] arrDir = Directory.GetDirectories(strTheCurrentPrep, "Capture *", SearchOption.TopDirectoryOnly);
-                // Ordinal sort puts "Capture 10.0" before "Capture 9.0", so the newest folder is
-                // the last one only while versions share a digit count.
+                // Folders are sorted by their version numbers, so "Capture 10.0" follows
+                // "Capture 9.0" and the newest folder is the last one.
                 if (arrDir.Length > 0)
                 {
-                    Array.Sort(arrDir, StringComparer.OrdinalIgnoreCase);
+                    Array.Sort(arrDir, CompareCaptureFolders);
                     // Walking backwards takes the highest-sorting folder that actually holds the
                     // install file, skipping newer folders that lack it.
                     for (int i = arrDir.Length - 1; i >= 0; i--)
@@ -75,8 +79,8 @@ namespace KCWebDeploy
                 strSetupExe = Path.Combine(strTheCurrentPrep, "setup.exe");
             }
 
-            // Only the no-argument search sets command, so passing arguments always falls through
-            // to the usage text.
+            // Arguments or a successful no-argument search set command; otherwise the usage text
+            // is shown.
             if (command == true)
             {
                 /* get the passwords
@@ -405,6 +409,27 @@ namespace KCWebDeploy
 
             /* This saves the resource back to setup.exe */
             ResourceEditor.UpdateResource(strSetupExe, "SETUPCFG", 41, value);
+        }
+
+        private static int CompareCaptureFolders(string x, string y)
+        {
+            MatchCollection mx = Regex.Matches(Path.GetFileName(x), @"\d+");
+            MatchCollection my = Regex.Matches(Path.GetFileName(y), @"\d+");
+            for (int i = 0; i < mx.Count && i < my.Count; i++)
+            {
+                string a = mx[i].Value.TrimStart('0');
+                string b = my[i].Value.TrimStart('0');
+                int c = a.Length != b.Length ? a.Length.CompareTo(b.Length) : string.CompareOrdinal(a, b);
+                if (c != 0)
+                {
+                    return c;
+                }
+            }
+            if (mx.Count != my.Count)
+            {
+                return mx.Count.CompareTo(my.Count);
+            }
+            return StringComparer.OrdinalIgnoreCase.Compare(x, y);
         }
 
         private static string GetSha1Hash(string strInput)
