@@ -704,7 +704,7 @@ namespace Galtarix.AscentCapture.ScanSource
 
                 if (false == bVrsProfileSet)
                 {
-                    using (RegistryKey oCondorSettingsKey = Registry.CurrentUser.OpenSubKey(@"Software\Galtarix\Condor\1.0\Settings"))
+                    using (RegistryKey oCondorSettingsKey = Registry.CurrentUser.OpenSubKey(@"Software\Galtarix\Condor\1.0\Settings", true))
                     {
                         oCondorSettingsKey.SetValue("Active profile name", ProfileName);
                     }
@@ -1185,7 +1185,7 @@ namespace Galtarix.AscentCapture.ScanSource
             InitializeLocalFolder();
 
             // Converts a long path to a short path.
-            StringBuilder sb = new StringBuilder(m_strLocalProfilePath.Length);
+            StringBuilder sb = new StringBuilder(m_strLocalProfilePath.Length + 1);
             ScanSource.GetShortPathName(m_strLocalProfilePath, sb, sb.Capacity);
             m_strLocalProfilePathShort = sb.ToString();
 
