@@ -284,6 +284,7 @@ namespace Galtarix.AdminDialogs
             {
                 Utility.ShowExclamationBox(ex.Message);
                 Utility.LogError(ex.Source, (short)ex.ErrorCode, ex.Message);
+                UnlockBatchClassesAfterExport();
                 this.DialogResult = DialogResult.Abort;
             }
             catch (KfxException ex)
@@ -401,8 +402,8 @@ namespace Galtarix.AdminDialogs
             if (m_oAdminImportSemaphore != null)
             {
                 m_oAdminImportSemaphore.Relinquish();
-                // Cleared so a second call does nothing. Both the lock-failure path and
-                // TransferAndClose call this.
+                // Cleared so a second call does nothing. The lock-failure path, the
+                // missing-class path and TransferAndClose call this.
                 m_oAdminImportSemaphore = null;
             }
         }
