@@ -218,9 +218,12 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
                 {
                     m_oConnection.Close();
                 }
-                // The OleDbConnection is disposed on every Close, so this object cannot be
-                // reopened afterwards; Compact replaces it with a new instance for that reason.
+                // The OleDbConnection is disposed on every Close and replaced by a new instance
+                // with the same connection string, so this object can be reopened afterwards.
+                string strConnection = m_oConnection.ConnectionString;
                 m_oConnection.Dispose();
+                m_oConnection = new OleDbConnection();
+                m_oConnection.ConnectionString = strConnection;
 
                 // Releasing the provider pool and forcing a collection lets Jet drop its lock on
                 // the file before a compact, move or delete.
@@ -582,8 +585,8 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
 
                 if (bWasOpen)
                 {
-                    // A new object is needed because Close disposed the old one. It is reopened
-                    // only if it was open before, so a closed connection stays closed.
+                    // A new object is created from the captured string. It is reopened only if it
+                    // was open before, so a closed connection stays closed.
                     m_oConnection = new OleDbConnection();
                     m_oConnection.ConnectionString = strConnection;
                     m_oConnection.Open();
