@@ -699,9 +699,9 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
 					string strPassword = saPasswordList[nNdx];
 					this.SetConnectionString(RebuildConnectionString(m_strConnectionString, 
                                                                      strPassword));
-					// This calls the raw connection Open, so no lock is taken and no DB2 settings
-					// are applied on this path.
-					m_oConnection.Open();
+					// This calls the full Open, so the lock and DB2 settings are applied as on a
+					// normal open.
+					Open();
 					return strPassword;
 				}
 				catch (Exception oException)
@@ -1004,6 +1004,12 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
 		/// </summary>
 		protected void LockDatabase()
 		{
+			if (m_oDatabaseLocker != null)
+			{
+				m_oDatabaseLocker.Dispose();
+				m_oDatabaseLocker = null;
+			}
+
 			// Create the database locker
 			m_oDatabaseLocker = new DatabaseLocker(ConnectionString);
 
