@@ -99,7 +99,8 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
       ObroViaErrorEnum eActualError = GetObroViaErrorEnum( oException,
                                                        eObroViaErrorEnum );
 
-      if ( eActualError != ObroViaErrorEnum.ObroVia_Err_NetworkIOError )
+      if ( eActualError != ObroViaErrorEnum.ObroVia_Err_NetworkIOError &&
+           eActualError != ObroViaErrorEnum.ObroVia_Err_ServerCommunicationLinkLost )
       {
         // The original error is passed on, not eActualError; Raise maps it again anyway.
         Raise( eObroViaErrorEnum, oException );
@@ -180,7 +181,7 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
       {
         // Check for message indicating Communication link with the server
         // was lost
-        if ( oException.Message.IndexOf( "SQL30082N" ) >= 0 )
+        if ( oException.Message.IndexOf( "SQL30081N" ) >= 0 )
         {
           return ObroViaErrorEnum.ObroVia_Err_ServerCommunicationLinkLost;
         }
