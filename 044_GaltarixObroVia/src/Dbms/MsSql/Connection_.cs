@@ -331,10 +331,20 @@ namespace Galtarix.ObroVia.Dbms.MsSql
             }
             finally
             {
-                // The connection is closed only if this method opened it, so a caller's open
-                // connection is left as it was found.
-                if (!bOpen)
-                    this.Close();
+                try
+                {
+                    if (!Exclusive && !IsSqlSystemDatabase())
+                    {
+                        Execute("ALTER DATABASE " + Name + " SET MULTI_USER WITH NO_WAIT", false);
+                    }
+                }
+                finally
+                {
+                    // The connection is closed only if this method opened it, so a caller's open
+                    // connection is left as it was found.
+                    if (!bOpen)
+                        this.Close();
+                }
             }
             return (arrOut);
         }
@@ -696,14 +706,14 @@ namespace Galtarix.ObroVia.Dbms.MsSql
             Exception exp = null;
 
             // Passwords are tried in list order and the first one that opens is returned. If none
-            // works, the last failure is thrown. Each attempt opens SqlConnection directly, so
-            // ApplySqlServerSettings is not run here.
+            // works, the last failure is thrown. Each attempt opens through OpenInternal, so
+            // ApplySqlServerSettings and TransactionCache.OnOpen run on success.
             foreach(string sPwd in OldStandardPwds)
             {
                 try
                 {
                     SetConnectionString(RebuildConnectionString(m_strConnectionString, sPwd));
-                    m_oConnection.Open();
+                    OpenInternal();
                     return sPwd;
                 }
                 catch (Exception exp1)
