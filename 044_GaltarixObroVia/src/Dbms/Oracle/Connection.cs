@@ -168,6 +168,13 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			}
 			catch(Exception e)
 			{
+				if (m_oDatabaseLocker != null)
+				{
+					m_oDatabaseLocker.Dispose();
+					m_oDatabaseLocker = null;
+				}
+				if (m_oConnection.State != ConnectionState.Closed)
+					m_oConnection.Close();
 				OracleException.Raise(Galtarix.IObroVia.ObroViaErrorEnum.obroViaErrorDorvolinConnection, e);
 			}
 		}
@@ -345,8 +352,8 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 				// that is opened as a reader does not.
 				AddCommand(ref oCommand, oParameterList, oCommand.CommandType == CommandType.StoredProcedure);		
 				oReader = oCommand.ExecuteReader();			
-				// The last list entry is skipped when output values are copied back.
-				RetrieveOutputValues(oCommand, oParameterList, 1);			
+				// No list entry is skipped, because the result-set parameter is not in the list.
+				RetrieveOutputValues(oCommand, oParameterList, 0);			
 				return new DorvolinDataReader(oReader);
 			}
 			catch(Exception e)
@@ -663,7 +670,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			// session settings are redone.
 			bool bIsOpen = IsOpen();
 			if (bIsOpen)
-				m_oConnection.Close();
+				Close();
 
 			m_strConnectionString = strConnectionString;
 			m_oConnection.ConnectionString = m_strConnectionString;
@@ -684,11 +691,11 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			{
 				try
 				{
-					// SetConnectionString changes the live connection; m_oConnection.Open then
-					// skips locking and session setup. The last string tried stays set after
+					// SetConnectionString changes the live connection; Open then takes the lock
+					// and applies session setup. The last string tried stays set after
 					// failure.
 					SetConnectionString(RebuildConnectionString(m_strConnectionString, astrOldPWDs[cPwd]));
-					m_oConnection.Open();
+					Open();
 					return astrOldPWDs[cPwd];
 				}
 				catch (Exception e)
