@@ -172,7 +172,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                 (strError.IndexOf("ORA-12545") >= 0) ||
                 (strError.IndexOf("ORA-12571") >= 0) ||
                 (strError.IndexOf(Errors.OracleConnectionRequestTimeout, StringComparison.InvariantCultureIgnoreCase) >= 0) ||
-                (strError.IndexOf("ORA--1000:") >= 0) )
+                (strError.IndexOf("ORA--01000:") >= 0) )
             {
                 //Connectivity error/generic fail
                 eObroViaErrorEnum = ObroViaErrorEnum.ObroViaErrorNetworkAccessFailed;
@@ -347,7 +347,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
         }
         /// <summary>
         /// Reads only the first error in the collection and formats its number to five digits, so
-        /// 942 becomes "ORA-00942:". A negative number such as -1000 gives "ORA--1000:", which is
+        /// 942 becomes "ORA-00942:". A negative number such as -1000 gives "ORA--01000:", which is
         /// the form one of the connection checks looks for.
         /// </summary>
         private static string ReflectErrorString(Exception oException)
