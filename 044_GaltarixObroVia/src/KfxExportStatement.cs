@@ -89,13 +89,13 @@ namespace Galtarix.ObroVia
         
         public void AddWhereCondition(string strWhereCondition)
 		{
-			// The first condition adds the WHERE keyword and later ones add AND with no leading
-			// space, so each condition is expected to end in a space, e.g. "x=1 " then "y=2" gives
+			// The first condition adds the WHERE keyword and later ones add AND with a space on
+			// each side, e.g. "x=1" then "y=2" gives
 			// "WHERE x=1 AND y=2".
 			if (m_strWhereClause.Length == 0)
 				m_strWhereClause = "WHERE ";
 			else
-				m_strWhereClause += "AND ";
+				m_strWhereClause += " AND ";
 
 			m_strWhereClause += strWhereCondition;
 		}
