@@ -187,10 +187,10 @@ namespace Galtarix.ObroVia
                   // a statement execution error is handled by repeating
                   // the import with transaction cache retry disabled
 
-                  if( IsDianaNodesError(oEx) )
+                  if( !bInTransaction && IsDianaNodesError(oEx) )
                   {
-                     // for this one, just disable caching
-                     // and start over
+                     // for this one, just disable cache retries
+                     // and start over in a new transaction
 
                      Boolean bRetrySetting = oImportConnection.TransactionCacheRetryEnabled;
 
@@ -198,14 +198,25 @@ namespace Galtarix.ObroVia
                      {
                         oImportConnection.TransactionCacheRetryEnabled = false;
 
-                        if( bOverwrite )
+                        oImportConnection.BeginTransaction();
+                        try
                         {
-                           // delete the existing table contents to be imported
-                           DeleteExistingRows(oImportConnection,oDataSet,oColumnValues);
-                        }
+                           if( bOverwrite )
+                           {
+                              // delete the existing table contents to be imported
+                              DeleteExistingRows(oImportConnection,oDataSet,oColumnValues);
+                           }
 
-                        // insert the new rows
-                        InsertDataSetRows(oImportConnection,oDataSet,oColumnValues,oTableConstraints);
+                           // insert the new rows
+                           InsertDataSetRows(oImportConnection,oDataSet,oColumnValues,oTableConstraints);
+
+                           oImportConnection.CommitTransaction();
+                        }
+                        catch
+                        {
+                           oImportConnection.RollbackTransaction();
+                           throw;
+                        }
                      }
                      finally
                      {
@@ -271,12 +282,19 @@ namespace Galtarix.ObroVia
                string strWhereClause = "";
                foreach (DataRow oDataRow in oTable.Rows)
                {
+                  string strRowClause = "";
+                  string strAndDelim = "";
                   foreach (DataColumn oCol in oTable.PrimaryKey)
                   {
                      object oValue = oDataRow[oCol.ColumnName];
                      string formattedValue = oColumnValues.Format(oTable.TableName,oCol.ColumnName,oValue,oConnection.FormatterHelper);
-                     strWhereClause += (strDelim + string.Format("{0} = {1} ",oCol.ColumnName,formattedValue));
-                     strDelim = "AND ";
+                     strRowClause += (strAndDelim + string.Format("{0} = {1} ",oCol.ColumnName,formattedValue));
+                     strAndDelim = "AND ";
+                  }
+                  if( strRowClause.Length > 0 )
+                  {
+                     strWhereClause += (strDelim + "(" + strRowClause + ") ");
+                     strDelim = "OR ";
                   }
                }
 
@@ -660,7 +678,7 @@ namespace Galtarix.ObroVia
 
                   // adjust any datetime values
                   KfxDbDataTypeEnum eDataType = oReader.GetFieldDataType(nField);
-                  if( eDataType == KfxDbDataTypeEnum.KfxDataDateTime )
+                  if( eDataType == KfxDbDataTypeEnum.KfxDataDateTime && outputValue != DBNull.Value )
                   {
                      outputValue = KfxDateTimeParser.AdjustDateTime((DateTime)outputValue);
                   }
