@@ -62,14 +62,14 @@ namespace Galtarix.ObroVia
             case KfxDbDataTypeEnum.KfxDataUniqueIdentifier:
             case KfxDbDataTypeEnum.KfxDataImage:
             case KfxDbDataTypeEnum.KfxDataImageLarge:
-               strValue = m_oKfxSQLFormatHelper.GuidFormat(strValue);
+               strValue = (m_oKfxSQLFormatHelper ?? new DorvolinSqlFormatterHelper()).GuidFormat(strValue);
                break;
 
             case KfxDbDataTypeEnum.KfxDataBit:
             {
                string strBoolean = oValue.ToString().ToLowerInvariant();
                Boolean bValue = (strBoolean != "false" && strBoolean != "0");
-               strValue = m_oKfxSQLFormatHelper.BooleanFormat(bValue);
+               strValue = (m_oKfxSQLFormatHelper ?? new DorvolinSqlFormatterHelper()).BooleanFormat(bValue);
                break;
             }
 
