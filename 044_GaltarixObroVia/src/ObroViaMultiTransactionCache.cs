@@ -157,6 +157,10 @@ namespace Galtarix.ObroVia
       try
       {
         FlushTransactionCache();
+        if ( m_bCommitOccurred == true )
+        {
+          m_oConnection.ConnectionCommitTransaction();
+        }
         // InitTransactionCache only runs after a successful flush. If the flush fails, the cache
         // and its state stay as they were, so a resubmit is still possible.
         InitTransactionCache();
@@ -673,7 +677,6 @@ namespace Galtarix.ObroVia
           // m_bCommitOccurred tells ResubmitTransactionCache to complete the commit after a
           // replay.
           m_bCommitOccurred = true;
-          m_oConnection.ConnectionCommitTransaction();
       }
     }
 
@@ -909,6 +912,7 @@ namespace Galtarix.ObroVia
         // Don't cache until this transaction is committed
         // or rolled back
         ClearTransactionCache();
+        m_bPartialFlushOccurred = true;
 
         // Cache has been cleared and we're no longer caching, so
         // we no longer have the ability to retry.
