@@ -36,7 +36,7 @@ namespace Galtarix.RENLETEC.IO
 
             if (strFullPath.StartsWith(strBeginPart))
             {
-                strAfterBeginPart = strAfterBeginPart.Remove(0, strBeginPart.Length);
+                strAfterBeginPart = strFullPath.Remove(0, strBeginPart.Length);
                 if (strAfterBeginPart.StartsWith(System.IO.Path.DirectorySeparatorChar.ToString()))
                 {
                     strAfterBeginPart = strAfterBeginPart.Remove(0, 1);
