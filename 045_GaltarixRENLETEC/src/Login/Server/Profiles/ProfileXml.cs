@@ -66,6 +66,9 @@ namespace Galtarix.RENLETEC.Login.Server.Profiles
 				int nRightTableType = 0;
 				DataElement oRelationship = null;
 				DataElement oBatchClassDataElement = null;
+				m_oModuleUniqueIdHash.Clear();
+				m_oBatchClassDataelementHash.Clear();
+				m_oRightIdHash.Clear();
 				while (iRelationships.MoveNext())
 					{
 					oRelationship = (DataElement)iRelationships.Current;
