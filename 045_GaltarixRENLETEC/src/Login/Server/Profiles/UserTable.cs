@@ -170,6 +170,7 @@ namespace Galtarix.RENLETEC.Login.Server.Profiles
 
 			private void UpdateIfNeeded()
 			{
+				lock(m_oUserTable)
 				lock(this)
 				{
 					try
