@@ -19,6 +19,7 @@ namespace Galtarix.RENLETEC.Strings
             {
             m_alElements = new ArrayList();
             m_alElements.AddRange(strSource.Split(new char[]{' ', '\t', '\n', '\r'}));
+            this.RemoveEmptyStrings();
             m_strSource = strSource;
             }
     
