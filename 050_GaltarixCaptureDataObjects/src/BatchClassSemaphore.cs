@@ -9,16 +9,39 @@ namespace Galtarix.CaptureDataObjects {
     /// </summary>
     public sealed class BatchClassSemaphore : BaseAdminSemaphore {
         private static Dictionary<int, int> sm_oBatchClassLocks = new Dictionary<int, int>();
+        private static Dictionary<int, BatchClassSemaphore> sm_oBatchClassOwners = new Dictionary<int, BatchClassSemaphore>();
 
         private int m_nBatchClassID;
+        private bool m_bDisposeWhenFreed;
 
         public BatchClassSemaphore() { }
 
         public BatchClassSemaphore(IKdoLib.IKdoDatabase database)
             : base(database) { }
 
+        private void RelinquishOwned() {
+            base.Relinquish();
+            if (m_bDisposeWhenFreed) base.Dispose(true);
+        }
+
+        /// <summary>
+        /// The instance that took the database semaphore keeps its connection until the last
+        /// holder of its ID lets go.
+        /// </summary>
+        protected override void Dispose(bool bIsDisposing) {
+            lock (sm_oBatchClassLocks) {
+                Relinquish();
+                if (sm_oBatchClassOwners.ContainsValue(this)) {
+                    m_bDisposeWhenFreed = true;
+                } else {
+                    base.Dispose(bIsDisposing);
+                }
+            }
+        }
+
         public override void Relinquish() {
             lock (sm_oBatchClassLocks) {
+                if (!Seized) return;
                 Seized = false;
 
                 if (sm_oBatchClassLocks.ContainsKey(this.m_nBatchClassID)) {
@@ -30,7 +53,8 @@ namespace Galtarix.CaptureDataObjects {
                         // The entry is removed at zero, so the next Seize for this ID takes the
                         // database semaphore again.
                         if (sm_oBatchClassLocks[this.m_nBatchClassID] <= 0) {
-                            base.Relinquish();
+                            sm_oBatchClassOwners[this.m_nBatchClassID].RelinquishOwned();
+                            sm_oBatchClassOwners.Remove(this.m_nBatchClassID);
                             sm_oBatchClassLocks.Remove(this.m_nBatchClassID);
                         }
                     }
@@ -63,6 +87,7 @@ namespace Galtarix.CaptureDataObjects {
                 // Added only after SeizeWithName succeeds, so a failed seize leaves no entry and
                 // the next call tries again.
                 sm_oBatchClassLocks.Add(nBatchClassID, 1);
+                sm_oBatchClassOwners[nBatchClassID] = this;
             }
         }
     }
