@@ -9,16 +9,39 @@ namespace Galtarix.CaptureDataObjects {
     /// </summary>
     public sealed class DocumentClassSemaphore : BaseAdminSemaphore {
         private static Dictionary<int, int> sm_oDocClassLocks = new Dictionary<int, int>();
+        private static Dictionary<int, DocumentClassSemaphore> sm_oDocClassOwners = new Dictionary<int, DocumentClassSemaphore>();
 
         private int m_nDocClassID;
+        private bool m_bDisposeWhenFreed;
 
         public DocumentClassSemaphore() { }
 
         public DocumentClassSemaphore(IKdoLib.IKdoDatabase database)
             : base(database) { }
 
+        private void ReleaseDatabaseSemaphore() {
+            base.Relinquish();
+            if (m_bDisposeWhenFreed) base.Dispose(true);
+        }
+
+        /// <summary>
+        /// The instance that took the database semaphore keeps its connection until the last
+        /// holder of its ID lets go.
+        /// </summary>
+        protected override void Dispose(bool bIsDisposing) {
+            lock (sm_oDocClassLocks) {
+                Relinquish();
+                if (sm_oDocClassOwners.ContainsValue(this)) {
+                    m_bDisposeWhenFreed = true;
+                } else {
+                    base.Dispose(bIsDisposing);
+                }
+            }
+        }
+
         public override void Relinquish() {
             lock (sm_oDocClassLocks) {
+                if (!Seized) return;
                 Seized = false;
 
                 if (sm_oDocClassLocks.ContainsKey(this.m_nDocClassID)) {
@@ -30,7 +53,8 @@ namespace Galtarix.CaptureDataObjects {
                         // The entry is removed at zero, so the next Seize for this ID takes the
                         // database semaphore again.
                         if (sm_oDocClassLocks[this.m_nDocClassID] <= 0) {
-                            base.Relinquish();
+                            sm_oDocClassOwners[this.m_nDocClassID].ReleaseDatabaseSemaphore();
+                            sm_oDocClassOwners.Remove(this.m_nDocClassID);
                             sm_oDocClassLocks.Remove(this.m_nDocClassID);
                         }
                     }
@@ -63,6 +87,7 @@ namespace Galtarix.CaptureDataObjects {
                 // Added only after SeizeWithName succeeds, so a failed seize leaves no entry and
                 // the next call tries again.
                 sm_oDocClassLocks.Add(nDocumentClassID, 1);
+                sm_oDocClassOwners[nDocumentClassID] = this;
             }
         }
     }
