@@ -77,33 +77,31 @@ namespace Galtarix.DatabaseMaintenance
             while ( !oTableIterator.IsDone )
             {
                 IKfxTable oNewTableInSchema = (IKfxTable)oTableIterator.Item;
-                // Other tables are walked, but the constraints scanned are still those of
-                // NewTable, so each is revisited once per other table and can be added more than
-                // once.
-                if ( !NewTable.Name.Equals( oNewTableInSchema.Name, StringComparison.InvariantCultureIgnoreCase ) )
+                // Every table in the schema, this one included, is walked once and its own
+                // constraints are scanned, so each foreign key is considered exactly once.
+                KfxTable oExistingTableInSchema = ExistingSchema.Table[ oNewTableInSchema.Name ];
+                oConstraintIterator = new ConstraintIterator( (KfxTable)oNewTableInSchema );
+                oConstraintIterator.First();
+                while ( !oConstraintIterator.IsDone )
                 {
-                    oConstraintIterator = new ConstraintIterator( NewTable );
-                    oConstraintIterator.First();
-                    while ( !oConstraintIterator.IsDone )
+                    IKfxConstraint oConstraint = (IKfxConstraint)oConstraintIterator.Item;
+                    // Second pass keeps existing foreign keys that reference this table and
+                    // reference any field in the widened set.
+                    if ( NewTable.Name.Equals( oConstraint.RefTable, StringComparison.InvariantCultureIgnoreCase ) &&
+                         oExistingTableInSchema != null &&
+                         new ConstraintIterator( oExistingTableInSchema ).Lookup( oConstraint ) != null )
                     {
-                        IKfxConstraint oConstraint = (IKfxConstraint)oConstraintIterator.Item;
-                        // Second pass keeps existing foreign keys that reference this table and
-                        // use any field in the widened set.
-                        if ( NewTable.Name.Equals( oConstraint.RefTable, StringComparison.InvariantCultureIgnoreCase ) &&
-                             this.SchemaObjectExists( oConstraint ) )
+                        for ( int i = 0; i < oConstraint.RefFieldCount; i++ )
                         {
-                            for ( int i = 0; i < oConstraint.FieldCount; i++ )
+                            if ( oFieldList.Contains( oConstraint.RefField[ i ] ) )
                             {
-                                if ( oFieldList.Contains( oConstraint.Field[ i ] ) )
-                                {
-                                    m_oRelatedConstraintsList.Add( oConstraint );
-                                    break;
-                                }
+                                m_oRelatedConstraintsList.Add( oConstraint );
+                                break;
                             }
                         }
-
-                        oConstraintIterator.Next();
                     }
+
+                    oConstraintIterator.Next();
                 }
                 oTableIterator.Next();
             }
