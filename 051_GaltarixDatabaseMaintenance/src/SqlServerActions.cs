@@ -36,8 +36,8 @@ namespace Galtarix.DatabaseMaintenance
         }
 
         /// <summary>
-        /// Returns the first constraint name on the given user table column, or null when none
-        /// exists. The query is not limited to default constraints.
+        /// Returns the first default constraint name on the given user table column, or null when
+        /// none exists.
         /// </summary>
         protected string QueryDefaultConstraintName( string strTableName, string strColumnName )
         {
@@ -50,6 +50,7 @@ namespace Galtarix.DatabaseMaintenance
                 "WHERE Tab.Name = '{0}' " +
                 "AND Tab.Type = 'U' " +
                 "AND SysColumns.Name = '{1}' " +
+                "AND Const.Type = 'D' " +
                 "AND SysColumns.ID = Tab.ID ",
                 EscapeLiteral( strTableName ),
                 EscapeLiteral( strColumnName ) );
