@@ -100,7 +100,7 @@ namespace Galtarix.DatabaseMaintenance.Version10_1
                 // leaves the compression format as it is.
                 if (sKC8Compress == "0")
                 {
-                    Database.Execute("UPDATE AbbyyRecogOpt SET AbbyyRecogOpt.CompressionFormat=1 WHERE AbbyyRecogOpt.ReadOnly=0", false);
+                    Database.Execute("UPDATE AbbyyRecogOpt SET CompressionFormat=1 WHERE RecogOptID IN (SELECT RecogOpt.RecogOptID FROM RecogOpt WHERE RecogOpt.ReadOnly=0)", false);
                 }
             }
             catch (System.Exception exception)
