@@ -194,27 +194,27 @@ namespace Galtarix.DatabaseMaintenance.Version10_1
                                 listPKFKColumns.Add(string.Concat(oKfxTableChanged.Name, ".", oKfxField.Name));
                                 strSql = string.Format(oAlterTable, oKfxTableChanged.Name, oKfxField.Name);
                                 modifyColStatements.Push(strSql);
+                            }
 
-                                for (fieldCount = 0; fieldCount <= oKfxTableChanged.ConstraintCount - 1; fieldCount++)
+                            for (fieldCount = 0; fieldCount <= oKfxTableChanged.ConstraintCount - 1; fieldCount++)
+                            {
+                                oKfxConst = oKfxTableChanged.get_Constraint(fieldCount);
+                                // Primary key and named index constraints covering the column
+                                // have to be dropped before the type change, then recreated.
+                                if (oKfxConst.Type == KfxConstraintType.KfxCONST_INDEXNAME || oKfxConst.Type == KfxConstraintType.KfxCONST_ACPRIMARYKEY || oKfxConst.Type == KfxConstraintType.KfxCONST_PRIMARYKEY)
                                 {
-                                    oKfxConst = oKfxTableChanged.get_Constraint(fieldCount);
-                                    // Primary key and named index constraints covering the column
-                                    // have to be dropped before the type change, then recreated.
-                                    if (oKfxConst.Type == KfxConstraintType.KfxCONST_INDEXNAME || oKfxConst.Type == KfxConstraintType.KfxCONST_ACPRIMARYKEY || oKfxConst.Type == KfxConstraintType.KfxCONST_PRIMARYKEY)
+                                    for (fkFieldsInConstraintCount = 0; fkFieldsInConstraintCount <= oKfxConst.FieldCount - 1; fkFieldsInConstraintCount++)
                                     {
-                                        for (fkFieldsInConstraintCount = 0; fkFieldsInConstraintCount <= oKfxConst.FieldCount - 1; fkFieldsInConstraintCount++)
+                                        if (oKfxConst.get_Field(fkFieldsInConstraintCount).Equals(oKfxField.Name))
                                         {
-                                            if (oKfxConst.get_Field(fkFieldsInConstraintCount).Equals(oKfxField.Name))
+                                            if (!listConstraints.Contains(string.Concat(oKfxTableChanged.Name, ".", oKfxConst.Name)))
                                             {
-                                                if (!listConstraints.Contains(string.Concat(oKfxTableChanged.Name, ".", oKfxConst.Name)))
-                                                {
-                                                    listConstraints.Add(string.Concat(oKfxTableChanged.Name, ".", oKfxConst.Name));
+                                                listConstraints.Add(string.Concat(oKfxTableChanged.Name, ".", oKfxConst.Name));
 
-                                                    strSql = ((IKfxDbms)((IKdoDatabase)Database).Dbms).FormatDropConstraint(oKfxTableChanged, oKfxConst);
-                                                    Execute(strSql);
-                                                    strSql = ((IKfxDbms)((IKdoDatabase)Database).Dbms).FormatAddConstraint(oKfxTableChanged, oKfxConst);
-                                                    recreateFKStatements.Push(strSql);
-                                                }
+                                                strSql = ((IKfxDbms)((IKdoDatabase)Database).Dbms).FormatDropConstraint(oKfxTableChanged, oKfxConst);
+                                                Execute(strSql);
+                                                strSql = ((IKfxDbms)((IKdoDatabase)Database).Dbms).FormatAddConstraint(oKfxTableChanged, oKfxConst);
+                                                recreateFKStatements.Push(strSql);
                                             }
                                         }
                                     }
@@ -250,7 +250,9 @@ namespace Galtarix.DatabaseMaintenance.Version10_1
             {
                 while (!oDbForeignKeys.EOF)
                 {
-                    Execute(string.Format(strSql, oDbForeignKeys.get_FieldValueString("OBJECT_TYPE"), oDbForeignKeys.get_FieldValueString("OBJECT_NAME")));
+                    string strType = oDbForeignKeys.get_FieldValueString("OBJECT_TYPE");
+                    string strBody = strType.EndsWith(" BODY") ? " BODY" : "";
+                    Execute(string.Format(strSql, strType.Substring(0, strType.Length - strBody.Length), oDbForeignKeys.get_FieldValueString("OBJECT_NAME")) + strBody);
                     oDbForeignKeys.MoveNext();
                 }
                 oDbForeignKeys.Close();
