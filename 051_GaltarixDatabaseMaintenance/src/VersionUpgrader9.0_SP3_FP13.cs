@@ -28,7 +28,7 @@ namespace Galtarix.DatabaseMaintenance
 		{
 			// The standard upgrade steps run first, so the column conversion below works on an
 			// already upgraded schema.
-			base.UpgradeData();
+			base.UpgradeTable();
 			// Only Oracle databases get the char-to-varchar column conversion; every other DBMS
 			// stops after the standard upgrade steps.
 			if ( Database.Dbms.DataArchitecture == KfxDbmsType.KFX_DBMS_ORACLE )
