@@ -1,9 +1,11 @@
 using System;
 using System.Drawing;
 using System.Drawing.Imaging;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.ServiceModel;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using System.Xml.Linq;
 using Galtarix.Connector.TotalAgility.Configuration;
@@ -365,5 +367,74 @@ public class ConnectorTests : IDisposable
         Assert.Equal("BOB", read.LoginConfiguration.UserName);
         Assert.Equal(new Uri(Url), read.LoginConfiguration.ServerUrl);
         Assert.Equal("T100", read.TADocumentType);
+
+        // A fractional process version reads back alike where the decimal separator is a comma.
+        config.Process.Version = 1.5;
+        storage.Save(config);
+        storage.ApplyData();
+        var culture = CultureInfo.CurrentCulture;
+        CultureInfo.CurrentCulture = new CultureInfo("de-DE");
+        try
+        {
+            Assert.Equal(1.5, new ScriptDataStorage(new ReleaseSetupData(new BatchClassFile(BatchClassPath), "Invoice", "TA Export")).Load().Process.Version);
+        }
+        finally
+        {
+            CultureInfo.CurrentCulture = culture;
+        }
+    }
+
+    [Fact]
+    public void SetupFieldEvents_ReachAFieldInsideAText()
+    {
+        // The vendor is mapped as a text with an index field; renaming and then deleting the field reach that link.
+        var file = XElement.Load(BatchClassPath);
+        var vendor = file.Descendants("Link").Single(l => (string)l.Attribute("Destination") == "V102");
+        vendor.SetAttributeValue("Source", "VEN6:{@Vendor}");
+        vendor.SetAttributeValue("SourceType", "1");
+        file.Save(BatchClassPath);
+        var script = new SetupScript { SetupData = new ReleaseSetupData(new BatchClassFile(BatchClassPath), "Invoice", "TA Export") };
+        script.OpenScript();
+        Action(script, KfxActionValue.KFX_REL_START);
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, Action(script, KfxActionValue.KFX_REL_INDEXFIELD_RENAME, "Vendor", "Supplier"));
+        Action(script, KfxActionValue.KFX_REL_END);
+        script.CloseScript();
+        Assert.Equal("VEN6:{@Supplier}", (string)Setup.Elements("Link").Single(l => (string)l.Attribute("Destination") == "V102").Attribute("Source"));
+
+        var setupData = new ReleaseSetupData(new BatchClassFile(BatchClassPath), "Invoice", "TA Export");
+        script = new SetupScript { SetupData = setupData };
+        script.OpenScript();
+        Action(script, KfxActionValue.KFX_REL_START);
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, Action(script, KfxActionValue.KFX_REL_INDEXFIELD_DELETE, "Supplier"));
+        var destinations = setupData.Links.Cast<ILink>().Select(l => l.Destination).ToList();
+        Assert.DoesNotContain("V102", destinations);
+        Assert.Contains("V101", destinations);
+    }
+
+    [Fact]
+    public async Task Release_RenamesAFileNameWithADot_ThatTheFolderHoldsAlready()
+    {
+        // Both invoices get the file name "Inv.North"; the second is renamed.
+        var images = Path.Combine(_dir, "Images");
+        var file = XElement.Load(BatchClassPath);
+        var setup = file.Descendants("ReleaseSetup").Single();
+        setup.Elements("CustomProperty").Single(p => (string)p.Attribute("Name") == "ExportImagesToFolder").SetAttributeValue("Value", "True");
+        setup.Add(new XElement("CustomProperty", new XAttribute("Name", "FileNamingType"), new XAttribute("Value", "2")),
+            new XElement("CustomProperty", new XAttribute("Name", "DuplicateNameHandling"), new XAttribute("Value", "1")),
+            new XElement("Link", new XAttribute("Source", images), new XAttribute("SourceType", "1"), new XAttribute("Destination", "Folder Storage#0")),
+            new XElement("Link", new XAttribute("Source", "Inv.{$Region}"), new XAttribute("SourceType", "1"), new XAttribute("Destination", "IMG FileName Storage#0")));
+        file.Save(BatchClassPath);
+        var hosts = Program.Start(Url, Path.Combine(_dir, "Store"));
+        try
+        {
+            var release = Task.Run(() => Release(new BatchClassFile(BatchClassPath)));
+            Assert.Same(release, await Task.WhenAny(release, Task.Delay(TimeSpan.FromSeconds(30))));
+            Assert.All(await release, r => Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, r));
+        }
+        finally
+        {
+            foreach (var host in hosts) host.Close();
+        }
+        Assert.Equal(new[] { "Inv.TIF", "Inv_V1.TIF" }, FilesUnder(images));
     }
 }
