@@ -81,9 +81,11 @@ namespace Galtarix.DatabaseMaintenance
                     {
                         // Builds, for example, "ALTER VIEW V1 COMPILE" from the object's type and
                         // name.
+                        var sType = oRecordset.get_FieldValueString("OBJECT_TYPE");
+                        var sBody = sType.EndsWith(" BODY") ? " BODY" : "";
                         Execute(String.Format(sAlteringSql,
-                                              oRecordset.get_FieldValueString("OBJECT_TYPE"),
-                                              oRecordset.get_FieldValueString("OBJECT_NAME")));
+                                              sType.Substring(0, sType.Length - sBody.Length),
+                                              oRecordset.get_FieldValueString("OBJECT_NAME")) + sBody);
                         oRecordset.MoveNext();
                     }
                     oRecordset.Close();
