@@ -104,6 +104,23 @@ public class UpdaterTests : IDisposable
     }
 
     [Fact]
+    public void UpdateFrom10_0WithKC8CompressionOffSetsTheCompressionOfTheEditableProfilesOnly()
+    {
+        File.WriteAllText(Path.Combine(m_strServer, "Config", "ACConfig.xml"), "<ACConfig><PdfOptions UseKC8Compression=\"0\" /></ACConfig>");
+        Downgrade(Version(30, 0), false);
+        m_oDatabase.Execute("INSERT INTO RecogOpt (RecogOptID, Name, ReadOnly) VALUES (901, 'Editable', 0)", false);
+        m_oDatabase.Execute("INSERT INTO RecogOpt (RecogOptID, Name, ReadOnly) VALUES (902, 'Built in', 1)", false);
+        m_oDatabase.Execute("INSERT INTO AbbyyRecogOpt (RecogOptID) VALUES (901)", false);
+        m_oDatabase.Execute("INSERT INTO AbbyyRecogOpt (RecogOptID) VALUES (902)", false);
+
+        new Galtarix.DatabaseMaintenance.Updater(m_oDatabase).Update(m_oDatabase.ReadSchemaVersion());
+
+        Assert.Equal("1", Value("SELECT CompressionFormat FROM AbbyyRecogOpt WHERE RecogOptID = 901"));
+        Assert.Equal("0", Value("SELECT CompressionFormat FROM AbbyyRecogOpt WHERE RecogOptID = 902"));
+        Assert.Empty(ErrorLogs());
+    }
+
+    [Fact]
     public void UpdateStatisticalDBGivesAnOlderDatabaseTheStatisticsTablesOfTheCurrentVersion()
     {
         Downgrade(Version(32, 0), true);
