@@ -57,6 +57,20 @@ public class ACConfigTests
         Assert.Throws<KfxException>(() => oConfig.Write("<ACConfig/>"));
         Directory.Delete(strServer, true);
     }
+
+    [Fact]
+    public void MalformedWrite_Throws_KeepsTheFile_AndTheNextWriteWorks()
+    {
+        string strServer = NewServer("<ACConfig><ACIServer RemoteSite=\"0\"/></ACConfig>");
+        string strFile = Path.Combine(strServer, "Config", "ACConfig.xml");
+        ACConfig oConfig = new ACConfig();
+        oConfig.Initialize(strServer, "");
+        Assert.Throws<KfxException>(() => oConfig.Write("<ACConfig><ACIServer>"));
+        Assert.Contains("RemoteSite=\"0\"", File.ReadAllText(strFile));
+        oConfig.Write("<ACConfig><ACIServer RemoteSite=\"1\"/></ACConfig>");
+        Assert.Contains("RemoteSite=\"1\"", File.ReadAllText(strFile));
+        Directory.Delete(strServer, true);
+    }
 }
 
 public class ACConfigUtilTests
