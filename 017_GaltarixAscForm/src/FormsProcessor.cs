@@ -35,7 +35,7 @@ namespace Galtarix.AscForm
 	internal sealed partial class _IFormsProcessorEvents_EventProvider
 	{
 		/// <summary>
-		/// The teardown that Dispose runs: every advised sink is unadvised.
+		/// The teardown that Dispose runs: every advised sink is unadvised and the connection point released.
 		/// </summary>
 		private void Finalize()
 		{
@@ -44,6 +44,7 @@ namespace Galtarix.AscForm
 				if (m_ConnectionPoint == null) return;
 				foreach (_IFormsProcessorEvents_SinkHelper sink in m_aEventSinkHelpers)
 					m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+				if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
 				m_ConnectionPoint = null;
 				m_aEventSinkHelpers = null;
 			}
