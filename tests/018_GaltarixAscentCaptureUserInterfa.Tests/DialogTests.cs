@@ -47,6 +47,25 @@ namespace Galtarix.AscentCapture.UserInterface.Tests
         }
 
         [Fact]
+        public void WaitFormStaysOpenAfterCancelUntilTheWorkerEnds()
+        {
+            using (WaitForm oForm = new WaitForm())
+            using (ManualResetEvent oStop = new ManualResetEvent(false))
+            {
+                bool bWorkerDone = false;
+                oForm.CancelEvent += (s, e) => oStop.Set();
+                Button oCancel = Field<Button>(oForm, "cmdCancel");
+                System.Windows.Forms.Timer oTimer = new System.Windows.Forms.Timer { Interval = 200 };
+                oTimer.Tick += (s, e) => { oTimer.Stop(); oCancel.PerformClick(); };
+                oTimer.Start();
+
+                oForm.ShowDialog(null, () => { oStop.WaitOne(10000); Thread.Sleep(500); bWorkerDone = true; });
+
+                Assert.True(bWorkerDone);
+            }
+        }
+
+        [Fact]
         public void DialogPersistRestoresTheCheckStatesSavedForTheForm()
         {
             using (Form oForm = new Form { Name = "DialogPersistTest" })
