@@ -97,6 +97,27 @@ namespace Galtarix.AscentCapture.ScanSource.Tests
         }
 
         [Fact]
+        public void WithoutTheScannerProfileComponentTheActiveProfileGoesToTheRegistry()
+        {
+            const string strCondor = @"HKEY_CURRENT_USER\Software\Galtarix\Condor\1.0\Settings";
+            object oOld = Registry.GetValue(strCondor, "Active profile name", "") ?? "";
+            Registry.SetValue(strCondor, "Active profile name", "");
+            try
+            {
+                using (ScanSource oScanSource = new ScanSource())
+                {
+                    oScanSource.ProfileName = "Color";
+                    oScanSource.SetVRSProfile();
+                }
+                Assert.Equal("Color", Registry.GetValue(strCondor, "Active profile name", null));
+            }
+            finally
+            {
+                Registry.SetValue(strCondor, "Active profile name", oOld);
+            }
+        }
+
+        [Fact]
         public void DatesWithinOneSecondCompareEqual()
         {
             using (ScanSource oScanSource = new ScanSource())
