@@ -178,6 +178,38 @@ public class AdminDialogsTests : IDisposable
     }
 
     [Fact]
+    public void Export_OfABatchClassDeletedMeanwhile_AbortsAndFreesTheOthersLocks()
+    {
+        KdoDatabase oDb = CreateDatabase(Path.Combine(m_strRoot, "Server"));
+        AddBatchClass(oDb, "Invoices");
+        AddBatchClass(oDb, "Orders");
+        oDb.Close();
+        IAdminDialogCom oCom = new AdminDialogCom();
+        int nResult;
+        using (WhenShown<BatchExportDialog>(oDialog =>
+        {
+            Find<Button>(oDialog, "buttonAddAll").PerformClick();
+            oDb.Open();
+            oDb.Execute("DELETE FROM BatchDef WHERE Name = 'Orders'", false);
+            oDb.Close();
+            Find<TextBox>(oDialog, "txtSaveAs").Text = Path.Combine(m_strRoot, "Classes.cab");
+            Find<Button>(oDialog, "buttonExport").PerformClick();
+        }))
+            nResult = oCom.ShowBatchExportDialog(new AbsAdminSession(), out int[] nIDs, out string[] strNames, out int nCount);
+        oCom.CloseExportDialog(true, out string[] strUsers, out string[] strGroups, out string strCabName);
+        Assert.Equal((int)DialogResult.Abort, nResult);
+        oDb.Open();
+        try
+        {
+            Assert.Equal(0, oDb.OpenRecordset("SELECT * FROM Semaphore WHERE SemaphoreName LIKE 'BatchClassID=%'").RowCount);
+        }
+        finally
+        {
+            oDb.Close();
+        }
+    }
+
+    [Fact]
     public void AdministrationMadeBatchClass_ExportedAndImportedIntoANewDatabase_ArrivesOnceWithItsDocumentClass()
     {
         CreateDatabase(Path.Combine(m_strRoot, "Server")).Close();
