@@ -9,16 +9,39 @@ namespace Galtarix.CaptureDataObjects {
     /// </summary>
     public sealed class FolderClassSemaphore : BaseAdminSemaphore {
         private static Dictionary<int, int> sm_oFolderClassLocks = new Dictionary<int, int>();
+        private static Dictionary<int, FolderClassSemaphore> sm_oFolderClassOwners = new Dictionary<int, FolderClassSemaphore>();
 
         private int m_nFolderClassID;
+        private bool m_bDisposeWhenFreed;
 
         public FolderClassSemaphore() { }
 
         public FolderClassSemaphore(IKdoLib.IKdoDatabase database)
             : base(database) { }
 
+        private void RelinquishOwned() {
+            base.Relinquish();
+            if (m_bDisposeWhenFreed) base.Dispose(true);
+        }
+
+        /// <summary>
+        /// The instance that took the database semaphore keeps its connection until the last
+        /// holder of its ID lets go.
+        /// </summary>
+        protected override void Dispose(bool bIsDisposing) {
+            lock (sm_oFolderClassLocks) {
+                Relinquish();
+                if (sm_oFolderClassOwners.ContainsValue(this)) {
+                    m_bDisposeWhenFreed = true;
+                } else {
+                    base.Dispose(bIsDisposing);
+                }
+            }
+        }
+
         public override void Relinquish() {
             lock (sm_oFolderClassLocks) {
+                if (!Seized) return;
                 Seized = false;
 
                 if (sm_oFolderClassLocks.ContainsKey(this.m_nFolderClassID)) {
@@ -30,7 +53,8 @@ namespace Galtarix.CaptureDataObjects {
                         // The entry is removed at zero, so the next Seize for this ID takes the
                         // database semaphore again.
                         if (sm_oFolderClassLocks[this.m_nFolderClassID] <= 0) {
-                            base.Relinquish();
+                            sm_oFolderClassOwners[this.m_nFolderClassID].RelinquishOwned();
+                            sm_oFolderClassOwners.Remove(this.m_nFolderClassID);
                             sm_oFolderClassLocks.Remove(this.m_nFolderClassID);
                         }
                     }
@@ -64,6 +88,7 @@ namespace Galtarix.CaptureDataObjects {
                 // Added only after SeizeWithName succeeds, so a failed seize leaves no entry and
                 // the next call tries again.
                 sm_oFolderClassLocks.Add(nFolderClassID, 1);
+                sm_oFolderClassOwners[nFolderClassID] = this;
             }
         }
     }
