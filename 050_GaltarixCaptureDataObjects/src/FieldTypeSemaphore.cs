@@ -10,16 +10,39 @@ namespace Galtarix.CaptureDataObjects {
     /// </summary>
     public sealed class FieldTypeSemaphore : BaseAdminSemaphore {
         private static Dictionary<int, int> sm_oFieldTypeLocks = new Dictionary<int, int>();
+        private static Dictionary<int, FieldTypeSemaphore> sm_oFieldTypeOwners = new Dictionary<int, FieldTypeSemaphore>();
 
         private int m_nFieldTypeID;
+        private bool m_bDisposeWhenFreed;
 
         public FieldTypeSemaphore() { }
 
         public FieldTypeSemaphore(IKdoLib.IKdoDatabase database)
             : base(database) { }
 
+        private void RelinquishOwned() {
+            base.Relinquish();
+            if (m_bDisposeWhenFreed) base.Dispose(true);
+        }
+
+        /// <summary>
+        /// The instance that took the database semaphore keeps its connection until the last
+        /// holder of its ID lets go.
+        /// </summary>
+        protected override void Dispose(bool bIsDisposing) {
+            lock (sm_oFieldTypeLocks) {
+                Relinquish();
+                if (sm_oFieldTypeOwners.ContainsValue(this)) {
+                    m_bDisposeWhenFreed = true;
+                } else {
+                    base.Dispose(bIsDisposing);
+                }
+            }
+        }
+
         public override void Relinquish() {
             lock (sm_oFieldTypeLocks) {
+                if (!Seized) return;
                 Seized = false;
 
                 if (sm_oFieldTypeLocks.ContainsKey(this.m_nFieldTypeID)) {
@@ -31,7 +54,8 @@ namespace Galtarix.CaptureDataObjects {
                         // The entry is removed at zero, so the next Seize for this ID takes the
                         // database semaphore again.
                         if (sm_oFieldTypeLocks[this.m_nFieldTypeID] <= 0) {
-                            base.Relinquish();
+                            sm_oFieldTypeOwners[this.m_nFieldTypeID].RelinquishOwned();
+                            sm_oFieldTypeOwners.Remove(this.m_nFieldTypeID);
                             sm_oFieldTypeLocks.Remove(this.m_nFieldTypeID);
                         }
                     }
@@ -65,6 +89,7 @@ namespace Galtarix.CaptureDataObjects {
                 // Added only after SeizeWithName succeeds, so a failed seize leaves no entry and
                 // the next call tries again.
                 sm_oFieldTypeLocks.Add(nFieldTypeID, 1);
+                sm_oFieldTypeOwners[nFieldTypeID] = this;
             }
         }
     }
