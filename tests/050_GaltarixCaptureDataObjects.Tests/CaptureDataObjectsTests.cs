@@ -167,4 +167,43 @@ public class CaptureDataObjectsTests : IDisposable
             oBatchClass.Relinquish();
         }
     }
+
+    // another holder can take the name only once the last counted holder of this process let go
+    void AssertFree(string strName)
+    {
+        KdoSemaphore oOther = m_oDatabase.GetSemaphore(SemaphoreType.SemaphoreTypeExplicit, strName);
+        oOther.Seize(true, 0, 0);
+        oOther.Relinquish();
+    }
+
+    [Fact]
+    public void CountedSemaphores_FreeTheDatabaseLock_WhenTheLastHolderLetsGo()
+    {
+        var oFirst = new AdminSemaphore(OpenAgain());
+        var oSecond = new AdminSemaphore(OpenAgain());
+        oFirst.Seize();
+        oSecond.Seize();
+        oFirst.Relinquish();
+        oSecond.Relinquish();
+        oFirst.Dispose();
+        oSecond.Dispose();
+        AssertFree("1");
+
+        // freed in the order taken, as 038's import and export locks are
+        var oBatchClass = new BatchClassSemaphore(OpenAgain());
+        var oAgain = new BatchClassSemaphore(OpenAgain());
+        oBatchClass.Seize(8);
+        oAgain.Seize(8);
+        oBatchClass.Dispose();
+        oAgain.Dispose();
+        AssertFree("BatchClassID=8");
+
+        using (var oDocClass = new DocumentClassSemaphore(OpenAgain()))
+        {
+            oDocClass.Seize(3);
+            using (var oInner = new DocumentClassSemaphore(OpenAgain()))
+                oInner.Seize(3);
+        }
+        AssertFree("DocumentClassID=3");
+    }
 }
