@@ -159,6 +159,34 @@ public class UserTableTests
         Assert.False(oOff.IsProfilesFeatureEnabled());
         Assert.Null(oOff.GetProfileInfoForUser("Ann"));
     }
+
+    /// <summary>A catalog that has not changed since it was first read.</summary>
+    class StillCat : BatchCat, IBatchCat
+    {
+        public Action OnCheck;
+        public new DataElement GetUPRElement(DateTime dtmLastUpdated, ref DateTime dtmCurrent)
+        {
+            if (dtmLastUpdated.Ticks == 0) return base.GetUPRElement(dtmLastUpdated, ref dtmCurrent);
+            Action oCheck = OnCheck;
+            OnCheck = null;
+            if (oCheck != null) oCheck();
+            return null;
+        }
+    }
+
+    [Fact]
+    public void ALogin_AndAProfileCallOnAnotherThread_BothFinish()
+    {
+        StillCat oCat = new StillCat { Xml = Catalog("1").Xml };
+        UserTable oTable = new UserTable(oCat);
+        IUserProfileInfo oUser = oTable.GetProfileInfoForUser("Ann");
+        Thread oMember = new Thread(() => { string s = oUser.UserName; }) { IsBackground = true };
+        // the login holds the table while the profile call starts
+        oCat.OnCheck = () => { oMember.Start(); Thread.Sleep(300); };
+        Thread oLogin = new Thread(() => oTable.ValidateLogin("Ann", "secret", "Scan.exe")) { IsBackground = true };
+        oLogin.Start();
+        Assert.True(oLogin.Join(10000) && oMember.Join(10000));
+    }
 }
 
 public class TextToolTests
@@ -198,6 +226,23 @@ public class TextToolTests
         Assert.Equal("c", oTokens.NextToken());
         Assert.False(oTokens.HasMoreTokens());
         Assert.ThrowsAny<Exception>(() => oTokens.NextToken());
+    }
+
+    [Fact]
+    public void StringTokenizer_WithTheDefaultDelimiters_SkipsEmptyTokens()
+    {
+        StringTokenizer oTokens = new StringTokenizer(" a  b\t\r\n");
+        Assert.Equal(2, oTokens.Count);
+        Assert.Equal("a", oTokens.NextToken());
+        Assert.Equal("b", oTokens.NextToken());
+        Assert.False(oTokens.HasMoreTokens());
+    }
+
+    [Fact]
+    public void Folder_StripPath_OfAPathWithDotDot_GivesThePartAfterTheBeginPart()
+    {
+        string strRoot = Path.GetTempPath();
+        Assert.Equal(Path.Combine("sub", "f.txt"), Folder.StripPath(Path.Combine(strRoot, "x", "..", "dst", "sub", "f.txt"), Path.Combine(strRoot, "dst")));
     }
 
     [Fact]
