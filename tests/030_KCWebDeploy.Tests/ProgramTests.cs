@@ -111,14 +111,24 @@ public class ProgramTests : IDisposable
     }
 
     [Fact]
-    public void AnyArgument_PrintsUsage_AndChangesNothing()
+    public void IniAndSetupExeArguments_WritePasswordsAndHashTheIniIntoSetupExe()
     {
-        string before = ReadSetupCfg();
+        var run = Run("'" + Path.Combine("Capture 1.0", "acinsin.ini") + "' setup.exe", "secret\r");
 
-        var run = Run("acinsin.ini", null);
+        Assert.Contains("Enter the password for svc", run.output);
+        Assert.Contains("acinsin.ini\"\r\n\t\t\tHash=\"" + Sha1(Path.Combine(m_capture, "acinsin.ini")) + "\"", ReadSetupCfg());
+    }
 
-        Assert.Contains("Usage:", run.output);
-        Assert.Equal(before, ReadSetupCfg());
+    [Fact]
+    public void NoArguments_TakesTheCaptureFolderOfTheHighestVersion()
+    {
+        foreach (string version in new[] { "9.0", "10.0" })
+        {
+            Directory.CreateDirectory(m_prep + "/Capture " + version);
+            File.WriteAllText(m_prep + "/Capture " + version + "/acinsin.ini", "[Services]\r\nService1Name=Ocr\r\nService1User=svc" + version + "\r\n");
+        }
+
+        Assert.Contains("Enter the password for svc10.0", Run("", "secret\r").output);
     }
 
     [Fact]
