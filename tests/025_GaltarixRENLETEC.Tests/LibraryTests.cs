@@ -26,6 +26,7 @@ public class ErrorTests
         Assert.Equal("[5] Mod: File a.xml in dir", oExc.MessageWithNumber);
         Assert.Equal(typeof(ErrorTests).FullName, oExc.Source);
         Assert.Equal("no prefix", new KfxException("", 1, "no prefix").Message);
+        Assert.Equal("no module", new KfxException(null, 1, "no module").Message);
 
         COMException oCom = Assert.Throws<COMException>(() => DorvolinException.RethrowAsCOMException(oExc, "Outer"));
         Assert.Equal(unchecked((int)0x800A0005), oCom.ErrorCode);
