@@ -208,7 +208,7 @@ Public Class DorvolinException : Inherits COMException
   ' Get the module ID string for the message header
   Protected Function GetModuleID() As String
     ' Adds ": " only when a module ID is set.
-    If (m_strModuleID.Length > 0) Then
+    If Not String.IsNullOrEmpty(m_strModuleID) Then
       Return m_strModuleID & ": "
     Else
       Return ""
