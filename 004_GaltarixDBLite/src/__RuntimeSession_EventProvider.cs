@@ -110,7 +110,19 @@ namespace Galtarix.DBLite {
     // that we're holding inside our event source helper
     // delegate chains.
     public void Dispose() {
-      // The provider has no finalizer of its own, so there is nothing to run before suppressing it.
+      // Every remaining sink is unadvised and the connection point released.
+      lock (this) {
+        if (m_ConnectionPoint != null) {
+          if (m_aEventSinkHelpers != null) {
+            foreach (__RuntimeSession_SinkHelper Sink in m_aEventSinkHelpers) {
+              m_ConnectionPoint.Unadvise(Sink.m_dwCookie);
+            }
+            m_aEventSinkHelpers = null;
+          }
+          if (Marshal.IsComObject(m_ConnectionPoint)) Marshal.ReleaseComObject(m_ConnectionPoint);
+          m_ConnectionPoint = null;
+        }
+      }
       System.GC.SuppressFinalize(this);
     }
   }
