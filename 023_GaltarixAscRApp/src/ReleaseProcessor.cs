@@ -58,7 +58,7 @@ namespace Galtarix.AscRApp {
         event IReleaseProcessorEvents_RestartEventHandler IReleaseProcessorEvents_Event.Restart { add { add_Restart(value); } remove { remove_Restart(value); } }
 
         /// <summary>
-        /// The teardown that Dispose runs: every advised sink is unadvised.
+        /// The teardown that Dispose runs: every advised sink is unadvised and the connection point released.
         /// </summary>
         private void Finalize() {
             lock (this) {
@@ -68,6 +68,7 @@ namespace Galtarix.AscRApp {
                 foreach (IReleaseProcessorEvents_SinkHelper sink in this.m_aEventSinkHelpers) {
                     this.m_ConnectionPoint.Unadvise(sink.m_dwCookie);
                 }
+                if (Marshal.IsComObject(this.m_ConnectionPoint)) Marshal.ReleaseComObject(this.m_ConnectionPoint);
                 this.m_ConnectionPoint = null;
                 this.m_aEventSinkHelpers = null;
             }
