@@ -176,4 +176,44 @@ public class XmlConnectionTests : IDisposable
         Assert.Equal((int)KfxDbErrors.KFXDB_E_CANNOT_IMPORT_XML, oFailure.ErrorCode & 0xffff);
         Assert.False(oTarget.IsInTransaction());
     }
+
+    [Fact]
+    public void ImportXml_OverwritesEachRowOfATwoColumnKey_AndExportXmlTakesTwoConditionsAndAnEmptyDate()
+    {
+        var oTarget = new Connection(CreateDatabase("target.xml"), null);
+        oTarget.Execute("INSERT INTO Rights VALUES (1, 'Scan')", false);
+        oTarget.Execute("INSERT INTO Rights VALUES (1, 'Export')", false);
+        oTarget.Execute("INSERT INTO Rights VALUES (2, 'Scan')", false);
+        var oImport = new DataSet("Import");
+        var oRights = oImport.Tables.Add("Rights");
+        oRights.Columns.Add("UserID", typeof(int));
+        oRights.Columns.Add("Module", typeof(string));
+        oRights.PrimaryKey = new[] { oRights.Columns["UserID"], oRights.Columns["Module"] };
+        oRights.Rows.Add(1, "Scan");
+        oRights.Rows.Add(1, "Export");
+        string strImport = Path.Combine(m_strFolder, "import.xml");
+        oImport.WriteXml(strImport, XmlWriteMode.WriteSchema);
+        KfxImportExportXml.ImportXml(oTarget, strImport, true, null, null);
+        Assert.Equal("Export;Scan;Scan;", Names(oTarget.GetDataReader("SELECT Module FROM Rights ORDER BY Module")));
+
+        var oSource = new DataSet("BatchRuntime");
+        var oBatches = oSource.Tables.Add("Batches");
+        oBatches.Columns.Add("ID", typeof(int));
+        oBatches.Columns.Add("Closed", typeof(DateTime));
+        oBatches.Rows.Add(1, new DateTime(2024, 5, 1));
+        oBatches.Rows.Add(2, DBNull.Value);
+        oBatches.Rows.Add(3, DBNull.Value);
+        string strSource = Path.Combine(m_strFolder, "source.xml");
+        oSource.WriteXml(strSource, XmlWriteMode.WriteSchema);
+        var oTables = new KfxExportTables();
+        oTables.AddTable("Batches", "ID,Closed");
+        oTables.AddWhereCondition("Closed IS NULL");
+        oTables.AddWhereCondition("ID < 3");
+        string strExport = Path.Combine(m_strFolder, "export.xml");
+        KfxImportExportXml.ExportXml(new Connection(strSource, null), strExport, "Export", oTables, null);
+        var oExported = new DataSet();
+        oExported.ReadXml(strExport, XmlReadMode.ReadSchema);
+        Assert.Equal(1, oExported.Tables["Batches"].Rows.Count);
+        Assert.Equal(DBNull.Value, oExported.Tables["Batches"].Rows[0]["Closed"]);
+    }
 }
