@@ -185,6 +185,13 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
 			}
 			catch (Exception oException)
 			{
+				if (m_oDatabaseLocker != null)
+				{
+					m_oDatabaseLocker.Dispose();
+					m_oDatabaseLocker = null;
+				}
+				if (m_oConnection.State != ConnectionState.Closed)
+					m_oConnection.Close();
 				// Any failure, including a lock failure, surfaces as UnableToOpenConnection unless
 				// it is already a ObroViaException.
 				Db2Exception.Raise(ObroViaErrorEnum.UnableToOpenConnection, oException);
