@@ -625,6 +625,8 @@ namespace Galtarix.ObroVia.Dbms.MsSql
             }
             catch (Exception exp)
             {
+                if (m_oConnection.State != ConnectionState.Closed)
+                    m_oConnection.Close();
                 ObroVia.MsSqlException.Raise(Galtarix.IObroVia.ObroViaErrorEnum.DatabaseOpen, exp); 
             }
         }
