@@ -249,26 +249,26 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                 _releaseData.SendMessage(ex.Message, 1, (KfxInfoReturnValue)1);
                 return (KfxReturnValue)(-3);
             }
-            catch (System.ServiceModel.FaultException ex2)
+            catch (System.ServiceModel.FaultException ex)
             {
                 Logger.LogError("ReleaseData failed on KTA side with error: {0}", new object[1]
                 {
-                    ex2.Message
+                    ex.Message
                 });
-                _releaseData.SendMessage(ex2.Message, 2, (KfxInfoReturnValue)1);
+                _releaseData.SendMessage(ex.Message, 2, (KfxInfoReturnValue)1);
                 return (KfxReturnValue)(-3);
             }
-            catch (Exception ex3)
+            catch (Exception ex)
             {
                 Logger.LogError("ReleaseData failed with error: {0}", new object[1]
                 {
-                    ex3.Message
+                    ex.Message
                 });
                 Logger.LogError("Exception:: {0}", new object[1]
                 {
-                    ex3
+                    ex
                 });
-                _releaseData.SendMessage(ex3.Message, 3, (KfxInfoReturnValue)1);
+                _releaseData.SendMessage(ex.Message, 3, (KfxInfoReturnValue)1);
                 return (KfxReturnValue)(-3);
             }
 
