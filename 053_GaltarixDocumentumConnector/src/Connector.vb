@@ -1565,12 +1565,12 @@ Public Class Connector
 
     Public Function CreateFolder(ByVal folderAttributes As List(Of IBackendField), ByVal strParent As String, ByVal FolderName As String, ByVal FolderObjectType As String) As String Implements IConnector.CreateFolder
 
-        Dim fodId As New ObjectIdentity()
-        fodId.RepositoryName = m_strDocBase
+        Dim folderIdentity As New ObjectIdentity()
+        folderIdentity.RepositoryName = m_strDocBase
 
-        Dim fodObj As New DataObject()
-        fodObj.Identity = fodId
-        fodObj.Type = FolderObjectType
+        Dim folderObject As New DataObject()
+        folderObject.Identity = folderIdentity
+        folderObject.Type = FolderObjectType
         Dim pset As New PropertySet()
         Dim propLst As New List(Of [Property])
 
@@ -1622,7 +1622,7 @@ Public Class Connector
         Next
 
         pset.Properties = propLst
-        fodObj.Properties = pset
+        folderObject.Properties = pset
 
         Dim refshipItem As New ReferenceRelationship()
 
@@ -1630,12 +1630,12 @@ Public Class Connector
         refshipItem.Name = "folder"
         refshipItem.TargetRole = "parent"
 
-        fodObj.Relationships.Add(refshipItem)
+        folderObject.Relationships.Add(refshipItem)
 
         Dim dpkg As New DataPackage()
 
 
-        dpkg.DataObjects.Add(fodObj)
+        dpkg.DataObjects.Add(folderObject)
         Dim result As String = String.Empty
 
         Dim service As IObjectService = DirectCast(GetService(SERVICE_TYPE.OBJECT_SERVICE), IObjectService)
