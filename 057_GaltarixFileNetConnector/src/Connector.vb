@@ -2068,21 +2068,21 @@ Public Class Connector
 
     Private Function GetObjectValueByClassId(ByVal objectValues() As FileNetMtomWs.ObjectValue, _
                                              ByVal classId As String) As FileNetMtomWs.ObjectValue
-        Dim dv As FileNetMtomWs.ObjectValue = Nothing
+        Dim foundValue As FileNetMtomWs.ObjectValue = Nothing
         For Each objValue As FileNetMtomWs.ObjectValue In objectValues
             If objValue.classId = classId Then
-                If dv IsNot Nothing Then
+                If foundValue IsNot Nothing Then
                     _currentException = New ConnectorException(My.Resources.ExceptionTwoObjectValueWithClassID + classId, classId, "")
                     Throw _currentException
                 End If
-                dv = objValue
+                foundValue = objValue
             End If
         Next
-        If dv Is Nothing Then
+        If foundValue Is Nothing Then
             _currentException = New ConnectorException(My.Resources.ExceptionCouldNotFindObjectValue + classId, classId, "")
             Throw _currentException
         End If
-        Return dv
+        Return foundValue
     End Function
 
     Private Sub SetMetaDataFromObjectValue(ByRef metaData As IBackendPropertyCollection, _
