@@ -88,7 +88,7 @@ Partial Friend Class BatchInserter
 				If Not SourceBatchIsAtLeastVersion(iMajor, iMinor) Then
 					bUpdateBatchGUID = True
 				Else
-					If ScriptTest And BatchFileTypeEnum_Renamed = BatchFileTypeEnum.Current_BatchMdb Then
+					If ScriptTest And BatchFileType = BatchFileTypeEnum.Current_BatchMdb Then
 						bUpdateBatchGUID = True
 					End If
 				End If

@@ -482,7 +482,7 @@ Partial Friend Class BatchInserter
         Dim rs As Galtarix.IKdoLib.KdoRecordset
         Dim tz As TimeZone
 
-        Select Case BatchFileTypeEnum_Renamed
+        Select Case BatchFileType
             Case BatchFileTypeEnum.ABF, BatchFileTypeEnum.ARC
             Case Else
                 Exit Sub

@@ -267,7 +267,7 @@ Partial Friend Class BatchInserter
 								End Using
 							End If
 
-							If BatchFileTypeEnum_Renamed = BatchInserter.BatchFileTypeEnum.Current_BatchMdb Then
+							If BatchFileType = BatchInserter.BatchFileTypeEnum.Current_BatchMdb Then
 								CopyBatchFileToAscent()
 							End If
 

@@ -315,7 +315,7 @@ Partial Class BatchInserter
                 ' Script Reader testing; different batch GUIDs make the batch undeletable on Scan/ES
                 If ScriptTest Then
                     ' The GUID and name are replaced only for current-format batch databases.
-                    If BatchFileTypeEnum_Renamed = BatchFileTypeEnum.Current_BatchMdb Then
+                    If BatchFileType = BatchFileTypeEnum.Current_BatchMdb Then
                         m_oCreateInfo.strBatchGUID = m_strTID
                         m_oCreateInfo.strBatchName = Left(ACIGlobal.GenerateGuid(), 31)
                     End If

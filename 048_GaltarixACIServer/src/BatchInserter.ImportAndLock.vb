@@ -346,7 +346,7 @@ Partial Friend Class BatchInserter
         Dim ACversion As Galtarix.IKfxDb.ACVersionsEnum
         Try
 
-            Select Case BatchFileTypeEnum_Renamed
+            Select Case BatchFileType
                 ' A current-format batch MDB is rejected with 4009 when batches are kept in SQL
                 ' Server.
                 Case BatchFileTypeEnum.Current_BatchMdb
@@ -480,7 +480,7 @@ Partial Friend Class BatchInserter
                 Using (New KcRecordset(oKPRs))
 75:                 If oKPRs.EOF Or bBatchClassAlreadyExistsInFolder Then
 80:                     Using oBci As New BatchClassInserter
-                            Select Case BatchFileTypeEnum_Renamed
+                            Select Case BatchFileType
                                 Case BatchFileTypeEnum.Old_BatchMdb
 85:                                 lBatchClassIDInOriginalSite = oBci.ImportOldBatchClassMdbToOriginalSite(m_oKdoDbSource _
                                                                                                             , m_strBatchFolder _

@@ -194,7 +194,7 @@ Partial Friend Class BatchInserter
         End Get
     End Property
 
-    Private ReadOnly Property BatchFileTypeEnum_Renamed() As BatchFileTypeEnum
+    Private ReadOnly Property BatchFileType() As BatchFileTypeEnum
         Get
             ' The type is worked out once and cached. Reading UploadedBatchDataFilePath has the
             ' side effect of copying the data file into the local working folder.
@@ -209,7 +209,7 @@ Partial Friend Class BatchInserter
                 End If
 
             End If
-            BatchFileTypeEnum_Renamed = m_enuBatchFileTypeEnum
+            BatchFileType = m_enuBatchFileTypeEnum
         End Get
     End Property
 
@@ -550,7 +550,7 @@ Partial Friend Class BatchInserter
 20:             m_oBatchKdoDatabase = New KdoDatabase()
 30:             m_oBatchKdoDatabase.ActivatePassword = "<SYSTEM_DB_PASSWORD>"
 
-50:             Select Case BatchFileTypeEnum_Renamed
+50:             Select Case BatchFileType
                     ' XML and older MDB batches are loaded into a separately opened ACIS batch,
                     ' either newly created or reopened by ID, and then imported row by row.
                     Case BatchFileTypeEnum.BatchXML, BatchFileTypeEnum.Old_BatchMdb
