@@ -176,58 +176,58 @@ Public Class BatchPropertiesXML
     ''' </summary>
     Private Function GetRecNodeElementString(ByVal strRECNode As String, ByVal oRecFile As BatchREC) As String
         Dim oCurRoot As DataElement
-        Dim poE_Renamed As DataElement
+        Dim oElement As DataElement
         oCurRoot = New DataElement(strRECNode)
 
         Try
-            poE_Renamed = oCurRoot.CreateChildElement("Version")
-            poE_Renamed.ElementText = oRecFile.Version
-            poE_Renamed = oCurRoot.CreateChildElement("Process")
-            poE_Renamed.ElementText = oRecFile.Process
-            poE_Renamed = oCurRoot.CreateChildElement("State")
-            poE_Renamed.ElementText = oRecFile.State
-            poE_Renamed = oCurRoot.CreateChildElement("Priority")
-            poE_Renamed.ElementText = oRecFile.Priority
-            poE_Renamed = oCurRoot.CreateChildElement("BatchName")
-            poE_Renamed.ElementText = oRecFile.BatchName
+            oElement = oCurRoot.CreateChildElement("Version")
+            oElement.ElementText = oRecFile.Version
+            oElement = oCurRoot.CreateChildElement("Process")
+            oElement.ElementText = oRecFile.Process
+            oElement = oCurRoot.CreateChildElement("State")
+            oElement.ElementText = oRecFile.State
+            oElement = oCurRoot.CreateChildElement("Priority")
+            oElement.ElementText = oRecFile.Priority
+            oElement = oCurRoot.CreateChildElement("BatchName")
+            oElement.ElementText = oRecFile.BatchName
 
-            poE_Renamed = oCurRoot.CreateChildElement("AscentMajor")
-            poE_Renamed.ElementText = oRecFile.AscentVersionMajor
-            poE_Renamed = oCurRoot.CreateChildElement("AscentMinor")
-            poE_Renamed.ElementText = oRecFile.AscentVersionMinor
-            poE_Renamed = oCurRoot.CreateChildElement("RemoteLocalizationID")
-            poE_Renamed.ElementText = oRecFile.RemoteLocalizationID
-            poE_Renamed = oCurRoot.CreateChildElement("RemoteDecimalSymbol")
-            poE_Renamed.ElementText = oRecFile.RemoteDecimalSymbol
-            poE_Renamed = oCurRoot.CreateChildElement("RemoteDateFormat")
-            poE_Renamed.ElementText = oRecFile.RemoteDateFormat
-            poE_Renamed = oCurRoot.CreateChildElement("RemoteTimeFormat")
-            poE_Renamed.ElementText = oRecFile.RemoteTimeFormat
+            oElement = oCurRoot.CreateChildElement("AscentMajor")
+            oElement.ElementText = oRecFile.AscentVersionMajor
+            oElement = oCurRoot.CreateChildElement("AscentMinor")
+            oElement.ElementText = oRecFile.AscentVersionMinor
+            oElement = oCurRoot.CreateChildElement("RemoteLocalizationID")
+            oElement.ElementText = oRecFile.RemoteLocalizationID
+            oElement = oCurRoot.CreateChildElement("RemoteDecimalSymbol")
+            oElement.ElementText = oRecFile.RemoteDecimalSymbol
+            oElement = oCurRoot.CreateChildElement("RemoteDateFormat")
+            oElement.ElementText = oRecFile.RemoteDateFormat
+            oElement = oCurRoot.CreateChildElement("RemoteTimeFormat")
+            oElement.ElementText = oRecFile.RemoteTimeFormat
 
             'published process id
-            poE_Renamed = oCurRoot.CreateChildElement("PublishedProcessID")
-            poE_Renamed.ElementText = oRecFile.PublishedProcessID
+            oElement = oCurRoot.CreateChildElement("PublishedProcessID")
+            oElement.ElementText = oRecFile.PublishedProcessID
 
             'uploaded date time
-            poE_Renamed = oCurRoot.CreateChildElement("UploadedDateTime")
-            poE_Renamed.ElementText = oRecFile.UploadedDateTime
-            poE_Renamed = oCurRoot.CreateChildElement("UploadedUtcDateTime")
-            poE_Renamed.ElementText = oRecFile.UploadedUtcDateTime
-            poE_Renamed = oCurRoot.CreateChildElement("UploadedUtcDateTimeWithMs")
-            poE_Renamed.ElementText = oRecFile.UploadedUtcDateTimeWithMs
+            oElement = oCurRoot.CreateChildElement("UploadedDateTime")
+            oElement.ElementText = oRecFile.UploadedDateTime
+            oElement = oCurRoot.CreateChildElement("UploadedUtcDateTime")
+            oElement.ElementText = oRecFile.UploadedUtcDateTime
+            oElement = oCurRoot.CreateChildElement("UploadedUtcDateTimeWithMs")
+            oElement.ElementText = oRecFile.UploadedUtcDateTimeWithMs
 
             'MCE migration changes
             'Batchdef Guid
-            poE_Renamed = oCurRoot.CreateChildElement("BatchDefGUID")
-            poE_Renamed.ElementText = oRecFile.BatchDefGUID
+            oElement = oCurRoot.CreateChildElement("BatchDefGUID")
+            oElement.ElementText = oRecFile.BatchDefGUID
 
             'Next site process unique id
-            poE_Renamed = oCurRoot.CreateChildElement("NextSiteProcessUniqueID")
-            poE_Renamed.ElementText = oRecFile.NextSiteProcessUniqueID
+            oElement = oCurRoot.CreateChildElement("NextSiteProcessUniqueID")
+            oElement.ElementText = oRecFile.NextSiteProcessUniqueID
 
             'BatchDefsiteGUID
-            poE_Renamed = oCurRoot.CreateChildElement("BatchDefSiteGUID")
-            poE_Renamed.ElementText = oRecFile.BatchDefSiteGuid
+            oElement = oCurRoot.CreateChildElement("BatchDefSiteGUID")
+            oElement.ElementText = oRecFile.BatchDefSiteGuid
         Catch
             DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.GetRecNodeElementString", Erl(), Err.Description, False)
         End Try
