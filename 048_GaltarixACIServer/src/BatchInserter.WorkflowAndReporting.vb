@@ -468,7 +468,7 @@ Partial Friend Class BatchInserter
 
                 recArray.Dispose()
 
-            Catch z_ex As Exception
+            Catch ex As Exception
                 ' Erl() returns the last numeric label passed (100, 200), not a source
                 ' position, so the log only shows which labelled step was reached. Errors are
                 ' logged here and not rethrown, so the caller carries on as if the workflow
@@ -580,7 +580,7 @@ Partial Friend Class BatchInserter
                     End Using
                 End If
 
-            Catch z_ex As Exception
+            Catch ex As Exception
                 ' If anything fails before Update, the batch row keeps its previous next site
                 ' process, queue and state; the error is only logged.
                 Dim sSource As String = "BatchInserter.CallWorkflowAgents (" & Erl() & ")"
@@ -613,7 +613,7 @@ Partial Friend Class BatchInserter
 
 200:                oFS.ImportBatchStats(dtmReceivedAtBatchLevelInExportLocalTime, m_oUnlockInfo.lProcessID, GetModifiedBatchState(), m_oCreateInfo.strBatchDesc, m_oCreateInfo.lPriority, m_oCreateInfo.lExpectedPages, m_oCreateInfo.lExpectedDocs, m_oCreateInfo.lPagesPerDoc, m_oUnlockInfo.lErrorCode, m_oUnlockInfo.strErrorText, m_oCreateInfo.lExternalBatchID, m_oCreateInfo.strBatchName, sTrackingFilename, m_oBatchKdoDatabase)
             End If
-        Catch z_ex As System.Exception
+        Catch ex As System.Exception
             Dim sSource As String = "BatchInserter.ImportBatchStats (" & Erl() & ")"
             If Len(Err.Source) > 0 Then sSource = Err.Source & ";" & sSource
             Call DebugCode.LogError(Err.Number, 0, 0, sSource, Erl(), Err.Description, True)
@@ -641,7 +641,7 @@ Partial Friend Class BatchInserter
                     End Using
                 End Using
             End If
-        Catch z_ex As System.Exception
+        Catch ex As System.Exception
             Dim sSource As String = "BatchInserter.UpdateACISBatch (" & Erl() & ")"
             If Len(Err.Source) > 0 Then sSource = Err.Source & ";" & sSource
             Call DebugCode.LogError(Err.Number, 0, 0, sSource, Erl(), Err.Description, True)
