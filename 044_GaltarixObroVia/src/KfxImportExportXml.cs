@@ -187,7 +187,7 @@ namespace Galtarix.ObroVia
                   // a statement execution error is handled by repeating
                   // the import with transaction cache retry disabled
 
-                  if( !bInTransaction && IsDianaNodesError(oEx) )
+                  if( !bInTransaction && IsStatementExecutionError(oEx) )
                   {
                      // for this one, just disable cache retries
                      // and start over in a new transaction
@@ -237,7 +237,7 @@ namespace Galtarix.ObroVia
          }
       }
 
-      private static Boolean IsDianaNodesError(Exception oEx)
+      private static Boolean IsStatementExecutionError(Exception oEx)
       {
          Boolean bFound = false;
          if( oEx is KfxDbException )
