@@ -246,8 +246,8 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                     ex.Message
                 });
                 // The exception message is what the capture system shows for the document.
-                _releaseData.SendMessage(ex.Message, 1, (KfxInfoReturnValue)1);
-                return (KfxReturnValue)(-3);
+                _releaseData.SendMessage(ex.Message, 1, KfxInfoReturnValue.KFX_REL_DOC_ERROR);
+                return KfxReturnValue.KFX_REL_FATALERROR;
             }
             catch (System.ServiceModel.FaultException ex)
             {
@@ -255,8 +255,8 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                 {
                     ex.Message
                 });
-                _releaseData.SendMessage(ex.Message, 2, (KfxInfoReturnValue)1);
-                return (KfxReturnValue)(-3);
+                _releaseData.SendMessage(ex.Message, 2, KfxInfoReturnValue.KFX_REL_DOC_ERROR);
+                return KfxReturnValue.KFX_REL_FATALERROR;
             }
             catch (Exception ex)
             {
@@ -268,8 +268,8 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                 {
                     ex
                 });
-                _releaseData.SendMessage(ex.Message, 3, (KfxInfoReturnValue)1);
-                return (KfxReturnValue)(-3);
+                _releaseData.SendMessage(ex.Message, 3, KfxInfoReturnValue.KFX_REL_DOC_ERROR);
+                return KfxReturnValue.KFX_REL_FATALERROR;
             }
 
             return KfxReturnValue.KFX_REL_SUCCESS;
