@@ -111,7 +111,8 @@ Friend Module SchemaGenerator
                             System.IO.File.Delete(folder & "\PubTypes\Admin.dtd")
                         End If
                         System.IO.File.Move(folder & "\PubTypes\AcSetup.dtd", folder & "\PubTypes\Admin.dtd")
-                    Catch
+                    Catch ex As Exception
+                        LogError(Err.Number, "SchemaGenerator.ReGenerateSchemaFiles", Erl(), ex.Message)
                     End Try
 
                 End Using
