@@ -106,7 +106,7 @@ Friend Module Utilities
                     ' FormatSBErrorMessage also reads Err.Description, so it must run before Err
                     ' is cleared.
                     Dim strMessage As String = FormatSBErrorMessage(Err.Number)
-                    WriteStatusToLogFile(Erl, strMessage)
+                    WriteStatusToLogFile(Err.Number, strMessage)
 
                     Dim mbCurrentMethod As MethodBase = MethodInfo.GetCurrentMethod()
                     Dim strFunction As String = mbCurrentMethod.DeclaringType.Name & "." & _
@@ -1835,9 +1835,9 @@ Friend Module Utilities
            "   FROM USER_CONSTRAINTS " & _
            "   WHERE CONSTRAINT_NAME = '" & Replace(strConstraintName, "'", "''") & "'"
 
-        Dim oRs As KdoRecordset = oDatabase.OpenRecordset(strSql)
-
-        Return Not oRs.EOF
+        Using oRs As New KdoRecordsetRtc(oDatabase, strSql)
+            Return Not oRs.EOF
+        End Using
 
     End Function
 
@@ -1847,9 +1847,9 @@ Friend Module Utilities
            "   FROM USER_INDEXES " & _
            "   WHERE INDEX_NAME = '" & Replace(strIndexName, "'", "''") & "'"
 
-        Dim oRs As KdoRecordset = oDatabase.OpenRecordset(strSql)
-
-        Return Not oRs.EOF
+        Using oRs As New KdoRecordsetRtc(oDatabase, strSql)
+            Return Not oRs.EOF
+        End Using
 
     End Function
 End Module
