@@ -34,7 +34,7 @@ Partial Friend Class ctlOracle
             Dim oKdoMoveTransaction As KdoMoveTransaction
             oKdoMoveTransaction = New KdoMoveTransaction
             Using oDisposer As New ComDisposer(oKdoMoveTransaction)
-                oKdoMoveTransaction.InitializeOracle(m_strServiceName, txtUserID.Text, txtPassword.Text)
+                oKdoMoveTransaction.InitializeOracle(m_strServiceName, m_strUserID, txtPassword.Text)
                 Using frmDataArchitecture As New frmDataArchitecture
                     frmDataArchitecture.DoMove(oKdoMoveTransaction)
                 End Using
