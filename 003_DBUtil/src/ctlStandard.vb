@@ -32,7 +32,11 @@ Partial Friend Class ctlStandard
 				Using oDisposer As New ComDisposer(oMover)
 					oMover.InitializeACSystem()
 					oArchFrm = New frmDataArchitecture
-					oArchFrm.DoMove(oMover)
+					Try
+						oArchFrm.DoMove(oMover)
+					Finally
+						oArchFrm.Dispose()
+					End Try
 				End Using
 				Return True
 			Else
