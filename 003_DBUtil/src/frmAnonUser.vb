@@ -68,7 +68,7 @@ Friend Class frmAnonUser
             ' If no user names were returned, get the original
             ' value of Servers combo back
             If avAnonNames.Count = 0 Then
-                ShowMsgBox(My.Resources.Resources.ErrCantGetUsers, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxSetForeground)
+                ShowMsgBox(My.Resources.Resources.ErrCantGetUsers, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
                 ' Restoring the previous index raises this handler again, which reloads that
                 ' entry's users.
                 cboServers.SelectedIndex = m_lLastSelected
