@@ -76,7 +76,10 @@ Partial Friend Class frmDataArchitecture
         ' returns.
         drResult = ShowDialog()
         ' Cancel comes from closing the window without using the button. The button itself only
-        ' ever returns OK or Abort.
+        ' ever returns OK or Abort, and once the move has ended its result is used instead.
+        If drResult = Windows.Forms.DialogResult.Cancel AndAlso btnCancel.DialogResult <> Windows.Forms.DialogResult.None Then
+            drResult = btnCancel.DialogResult
+        End If
         If drResult = Windows.Forms.DialogResult.Cancel Then
             Throw New OperationCanceledException
         ElseIf drResult = Windows.Forms.DialogResult.Abort Then
