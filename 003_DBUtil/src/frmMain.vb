@@ -865,7 +865,12 @@ Friend Class frmMain
             ' The batch was removed after the list was loaded, so the list is reloaded and its
             ' first row selected.
             ShowMsgBox(My.Resources.BIFBatchHasBeenDeleted, MsgBoxStyle.Exclamation)
-            InitBIETab(oBIE)
+            oBIE = New BatchInfoEditor
+            Try
+                InitBIETab(oBIE)
+            Finally
+                oBIE.Dispose()
+            End Try
             lstBIE.Focus()
             If lstBIE.Items.Count > 0 Then
                 lstBIE.Items.Item(0).Selected = True
@@ -1029,7 +1034,7 @@ Friend Class frmMain
 
     Private Sub optType_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optTypeAll.CheckedChanged, optTypeSystem.CheckedChanged, optTypeBatch.CheckedChanged
 
-        If Not ParentForm Is Nothing Then
+        If Created Then
             Try
                 Dim opt As RadioButton
                 opt = CType(eventSender, RadioButton)
