@@ -59,7 +59,7 @@ Friend Class FormChangePsw
             MessageBox.Show(My.Resources.strInvalidPassword, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtNewPwd.SelectAll()
             e.Cancel = True
-        ElseIf txtConfirmPwd.Text <> txtNewPwd.Text Then
+        ElseIf Not String.Equals(txtConfirmPwd.Text, txtNewPwd.Text, StringComparison.Ordinal) Then
             MessageBox.Show(My.Resources.strConfirmFailed, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtConfirmPwd.SelectAll()
             e.Cancel = True
