@@ -129,6 +129,7 @@ Friend Class FormProfilesSetup : Inherits System.Windows.Forms.Form
         checkEnableUserProfiles.Checked = m_oPFData.EnableUserProfiles
         m_bLinkedProfiles = False
         m_bUnconnectedProfiles = False
+        RefreshForm()
         CheckLinkedProfiles()
         RefreshForm()
         ' RefreshForm selects the stored default group in the combo, which raises
@@ -588,9 +589,10 @@ Friend Class FormProfilesSetup : Inherits System.Windows.Forms.Form
 
         Dim oAdminUsers As Collection.IKfxCollection = m_oPFData.GetAdminUsers
 
-        Dim oFormEnableUserProfiles As New FormEnableUserProfiles()
-        oFormEnableUserProfiles.ParentAppTitle = m_sParentAppTitle
-        Return oFormEnableUserProfiles.PromptUserIDPassword(m_oPFData, oAdminUsers)
+        Using oFormEnableUserProfiles As New FormEnableUserProfiles()
+            oFormEnableUserProfiles.ParentAppTitle = m_sParentAppTitle
+            Return oFormEnableUserProfiles.PromptUserIDPassword(m_oPFData, oAdminUsers)
+        End Using
 
     End Function
 
