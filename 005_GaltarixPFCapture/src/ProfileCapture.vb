@@ -269,7 +269,7 @@ Public Class ProfileCapture
                 End If
             End If
 
-            Dim oForm As New FormLogin
+            Using oForm As New FormLogin
             oForm.RememberUserID = Not bHideLastLogonUserID
             oForm.UserId = sUserID
             ' The dialog shows again after a failed validation or a password change. The loop
@@ -334,6 +334,7 @@ Public Class ProfileCapture
             ' CR: 224041 04/13/2005 - Property to indicate if user canceled
             ' the user profile dialog.
             m_bUserCanceled = DialogResult.Cancel = oForm.DialogResult
+            End Using
         Else
             If m_oCurrentPFData.ValidateUser(sUserID, sPwd) Then
                 If UsingSharedDataProfile() Then
@@ -454,7 +455,7 @@ Public Class ProfileCapture
 
         oUserInfo = m_oCurrentPFData.GetUserInfoByID(sID)
         If oUserInfo IsNot Nothing Then
-            Dim oForm As FormChangePsw = New FormChangePsw
+            Using oForm As FormChangePsw = New FormChangePsw
             oForm.UserId = sID
             oForm.UserName = oUserInfo.Name
             While DialogResult.OK = oForm.ShowDialog
@@ -479,6 +480,7 @@ Public Class ProfileCapture
                     End If
                 End If
             End While
+            End Using
         Else
             sNote = String.Format(strUserNotFound, sID)
             MessageBox.Show(sNote, KfxResourceManager.ReplaceProductTokens(strChangePassword), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -639,11 +641,13 @@ Public Class ProfileCapture
         ' Dispose closes it.
         If (m_oTempReportingSession Is Nothing) Then
             oTempSessionInfo = New Galtarix.Capture.ReportingCom.SessionInfo()
-            m_oTempReportingSession = New Galtarix.Capture.ReportingCom.AdminSession()
+            Dim oNewSession As Galtarix.Capture.ReportingCom.Interfaces.IAdminSession = New Galtarix.Capture.ReportingCom.AdminSession()
             InitLoginInfo()
-            oTempSessionInfo.Station = m_oLoginInfo.Station
-            oTempSessionInfo.SiteId = m_oLoginInfo.SiteID
-            oTempSessionInfo.SiteName = m_oLoginInfo.SiteName
+            If m_oLoginInfo IsNot Nothing Then
+                oTempSessionInfo.Station = m_oLoginInfo.Station
+                oTempSessionInfo.SiteId = m_oLoginInfo.SiteID
+                oTempSessionInfo.SiteName = m_oLoginInfo.SiteName
+            End If
             If (m_lProcessID = -1) Then
                 'For Admin Module handling
                 oTempSessionInfo.ModuleId = strAdminModuleID
@@ -660,7 +664,8 @@ Public Class ProfileCapture
                     oTempSessionInfo.ModuleName = oProcessResultSet.Name
                 End Using
             End If
-            m_oTempReportingSession.Open(oTempSessionInfo)
+            oNewSession.Open(oTempSessionInfo)
+            m_oTempReportingSession = oNewSession
         End If
         oTempSessionInfo = m_oTempReportingSession.SessionInfo
         ' The user is stamped only while the session's UserId is empty. Once filled, later
