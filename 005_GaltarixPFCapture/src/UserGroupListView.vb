@@ -10,7 +10,7 @@ Public Class UserGroupListView
         ' OnKeyPress so KeyPress handlers see Delete, and returning True stops default
         ' processing.
         If msg.Msg = 256 And keyData = Keys.Delete Then
-            OnKeyPress(New KeyPressEventArgs(Keys.Delete.ToString))
+            OnKeyPress(New KeyPressEventArgs(ChrW(127)))
             Return True
         Else
             Return MyBase.ProcessCmdKey(msg, keyData)
