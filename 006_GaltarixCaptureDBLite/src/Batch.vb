@@ -1683,7 +1683,7 @@ Partial Public Class Batch
         ' Make a final call to CreateChildBatch2 which will fail and throw an exception if there is an error
         ' Note, if we hit this line, then the original method should fail with an exception, therefore
         ' the original method will never have the chance to return a value.
-        Return oParentBatch.CreateChildBatch2(oParentBatch.BatchDef, strBatchName, nProcessID, strGUID)
+        Return oParentBatch.CreateChildBatch2(oBatchClass, strBatchName, nProcessID, strGUID)
     End Function
 
     Private Function GetChildBatchName(ByVal strParentBatchName As String) As String
