@@ -235,13 +235,17 @@ Public Class Login2
 		' This check uses a throwaway profile with the shared model off. It does not touch
 		' m_oProfile, the process id or process rights.
 		Dim oTempProfile As ProfileCapture = New ProfileCapture
-		oTempProfile.SharedUserProfileModel = False
-		oTempProfile.EnableSingleSignOn = False
-		oTempProfile.InitProfileCapture()
-		Dim bResult As Boolean = oTempProfile.ValidateUser(False, strUsername, strPassword)
-		' The temporary profile is logged out and disposed before a failure is thrown.
-		oTempProfile.Logout()
-		oTempProfile.Dispose()
+		Dim bResult As Boolean
+		Try
+			oTempProfile.SharedUserProfileModel = False
+			oTempProfile.EnableSingleSignOn = False
+			oTempProfile.InitProfileCapture()
+			bResult = oTempProfile.ValidateUser(False, strUsername, strPassword)
+		Finally
+			' The temporary profile is logged out and disposed before a failure is thrown.
+			oTempProfile.Logout()
+			oTempProfile.Dispose()
+		End Try
 		oTempProfile = Nothing
 		If bResult = False Then
 			Throw New LoginException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidUser)), KfxDbError.KfxDbInvalidUser)
