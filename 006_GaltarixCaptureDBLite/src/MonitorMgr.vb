@@ -190,6 +190,7 @@ Public Class MonitorMgr
 		' which doesn't have UI. otherwise always create this hidden window
 		' to listen to some window messages.
 		If Not (wnd = IntPtr.Zero) Then
+			If Not (m_NativeWnd Is Nothing) Then m_NativeWnd.ReleaseHandle()
 			m_NativeWnd = New NativeWndListener(wnd)
 		End If
 	End Sub
@@ -293,7 +294,7 @@ Public Class MonitorMgr
 				' generate an event to the user to dispaly the timeout condition
 				RaiseEvent OnSessionTimeOut(tevt)
 				' if the event isn't intervened by user to cancel the timeout operation
-				If (tevt.Processed.Equals(False)) Then
+				If (tevt.Processed.Equals(False)) AndAlso Not (m_NativeWnd Is Nothing) Then
 					' tell the client to display a message
 					SendMessage(m_NativeWnd.Handle, 1174, CType(nMinutesTimeOut, IntPtr), CType(0, IntPtr))
 				End If
@@ -368,6 +369,14 @@ Public Class MonitorMgr
 				Using (m_Hook)
 					m_Hook.EndHook()
 				End Using
+				m_Timer1.Enabled = False
+				m_Timer2.Enabled = False
+				m_Timer1.Dispose()
+				m_Timer2.Dispose()
+				If Not (m_NativeWnd Is Nothing) Then
+					m_NativeWnd.ReleaseHandle()
+					m_NativeWnd = Nothing
+				End If
 			End If
 		End If
 		Me.m_bDisposedValue = True
