@@ -222,8 +222,11 @@ Friend Class PublishCheck
 
     Try
       ' The resource name is "str" followed by 351 plus the query ID, for example "str355" for
-      ' query 4. The bracketed text is kept only when this lookup throws.
-      strMsg = My.Resources.ResourceManager.GetString("str" & (nErrorMessageStart + nQueryID))
+      ' query 4. The bracketed text is kept when this lookup throws or finds no resource.
+      Dim strRes As String = My.Resources.ResourceManager.GetString("str" & (nErrorMessageStart + nQueryID))
+      If strRes IsNot Nothing Then
+        strMsg = strRes & If(strInfo = "", "", " " & strInfo)
+      End If
     Catch e As Exception
     End Try
 
