@@ -38,8 +38,8 @@ Public Class PublishedBatchClassCollection
   Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IPublishedBatchClass _
     Implements IPublishedBatchClassCollection.Item
     Get
-      ' Items are added without keys, so only an Integer 1-based position works here. Passing a
-      ' name as the key throws.
+      ' Items are added keyed by name, so an Integer 1-based position or the batch class name
+      ' works here.
       Return CType(m_Col.Item(vntIndexKey), IPublishedBatchClass)
     End Get
   End Property
@@ -109,7 +109,7 @@ Public Class PublishedBatchClassCollection
     ' returns this stored value.
     oNewPBC.Name = strName
 
-    m_Col.Add(oNewPBC)
+    m_Col.Add(oNewPBC, strName)
   End Sub
 
 #End Region

@@ -297,6 +297,8 @@ Public Class CustomModuleTests
             oNames.Add(oClass.Name)
         Next
         Assert.Equal({"Invoices", "Letters"}, oNames.OrderBy(Function(n) n))
+        ' A module finds a published batch class by its name.
+        Assert.Equal("Letters", oScan.RuntimeSession.PublishedBatchClassCollection(False).Item("Letters").Name)
         Dim oBatch As IBatch = oScan.RuntimeSession.BatchCreate("Letters", "Post", 1)
         oBatch.ExtractRuntimeACDataElement(0).FindChildElementByName("Batch").FindChildElementByName("BatchFields").FindChildElementByAttribute("BatchField", "Name", "Sender")("Value") = "Bank"
         oBatch.BatchClose(KfxDbState.KfxDbBatchReady, KfxDbQueue.KfxDbQueueNext, 0, "")
