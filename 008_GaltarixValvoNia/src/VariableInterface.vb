@@ -571,7 +571,7 @@ Public Class VariableInterface
                 If Span.Hours > 0 Then
                     strPlus = "+"
                 End If
-                strValue = String.Format("({0}{1}{2}{3:D2})", strPlus, Span.Hours, info.TimeSeparator, Span.Minutes)
+                strValue = String.Format("({0}{1}{2}{3:D2})", strPlus, Span.Hours, info.TimeSeparator, Math.Abs(Span.Minutes))
                 GoTo GETOUT
 
             ' Precedence: admin session, then an explicit batch ID above zero, then the
@@ -914,14 +914,15 @@ GETOUT:
                         m_oOpsSession.BeginTransaction()
                         On Error Resume Next
                         uf.Value = sFieldValue
+                        Dim oWriteErr As Exception = Err.GetException()
                         On Error GoTo 0
                         ' A failed write cancels the transaction and re-raises the same error,
                         ' so the caller sees the original COM failure.
-                        If Err.Number = 0 Then
+                        If oWriteErr Is Nothing Then
                             m_oOpsSession.EndTransaction()
                         Else
                             m_oOpsSession.CancelTransaction()
-                            Err.Raise(Err.Number, Err.Source, Err.Description, Err.HelpFile, Err.HelpContext)
+                            Throw oWriteErr
                         End If
 
                     End If
