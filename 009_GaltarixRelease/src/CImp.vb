@@ -55,6 +55,7 @@ Friend Class CImp
         Try
             bSuccess = CType(releaseProcessor, IBatchProcessor).ProcessBatch(aSession, lBatch)
         Catch ex As Exception
+            bSuccess = False
         End Try
         StopRun()
         Return bSuccess
