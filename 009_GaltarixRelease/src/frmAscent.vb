@@ -74,7 +74,7 @@ Partial Public Class frmAscent
         Dim oStatusBarColor As Color = ColorTranslator.FromOle(ThemeInfo.GetStatusBarBackground(nThemeID))
 
         BackColor = oColor 'Change the form's backColor
-        statusStrip.BackColor = oColor
+        statusStrip.BackColor = oStatusBarColor
         statusStrip.Renderer = New CustomStatusStripRenderer()
         txtBatchClass.BackColor = oColor
         txtBatchName.BackColor = oColor
