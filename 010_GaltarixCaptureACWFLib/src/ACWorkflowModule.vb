@@ -33,6 +33,7 @@ Public Class ACWorkflowModule
         m_lProcessID = 0
         m_strName = strName
         m_strModuleID = strModuleID
+        m_oDefaultSite = DirectCast(oDefaultSite, ACWorkflowSite)
     End Sub
 
     '    ' Build this object and set the properties based primarily on a record containing
