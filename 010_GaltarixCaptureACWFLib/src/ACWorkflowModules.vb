@@ -95,7 +95,7 @@ Public Class ACWorkflowModules
 
                 ' This match replaces any module already found by name.
                 If strUpper.Equals("ACIRSA.exe", StringComparison.CurrentCultureIgnoreCase) Then
-                    oModule = m_oAcisModule
+                    Return m_oAcisModule
                 End If
 
                 If oModule Is Nothing Then
