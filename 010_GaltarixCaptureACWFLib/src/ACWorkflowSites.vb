@@ -102,8 +102,8 @@ Public Class ACWorkflowSites
     ' This method loads all sites available to getter from the site object store. 
     '   This must be called before any of the index properties of this object are used.
     Private Sub InternalInit()
-        ' Lazy load. Item, ItemByGuid and GetEnumerator call this, but Count does not, so Count is
-        ' 0 until one of them has run.
+        ' Lazy load. Item, ItemByGuid, Count and GetEnumerator call this before reading the
+        ' collections.
         Dim strSQL As String
 
         ' If already done, then don't need to do it again. 
@@ -205,6 +205,7 @@ Public Class ACWorkflowSites
     ''' <include file='InlineDocumentation.xml' path='ItemGroup/ACWorkflowSites/Count/*'/ >
     Public ReadOnly Property Count() As Integer Implements Galtarix.Capture.SDK.Workflow.IACWorkflowSites.Count
         Get
+            InternalInit()
             Count = m_oIndexedColl.Values.Count
         End Get
     End Property
