@@ -101,7 +101,7 @@ Public Class CustomFileNameInput
         Dim strDisplayText As String
 
         'Trim leading spaces
-        If 0 < m_oExportValuesList.Count Then
+        If 0 < m_oExportValuesList.Count AndAlso m_oExportValuesList(0).SourceType = KfxLinkSourceType.KFXLINK_SOURCE_USER_INPUT Then
             oFirstExportValue = m_oExportValuesList(0)
             strDisplayText = oFirstExportValue.GetDisplayedText()
             strNewDisplayText = LTrim(strDisplayText)
@@ -114,7 +114,7 @@ Public Class CustomFileNameInput
         End If
 
         'Trim trailing spaces
-        If 0 < m_oExportValuesList.Count Then
+        If 0 < m_oExportValuesList.Count AndAlso m_oExportValuesList(m_oExportValuesList.Count - 1).SourceType = KfxLinkSourceType.KFXLINK_SOURCE_USER_INPUT Then
             oLastExportValue = m_oExportValuesList(m_oExportValuesList.Count - 1)
             strDisplayText = oLastExportValue.GetDisplayedText()
             strNewDisplayText = RTrim(strDisplayText)
@@ -539,8 +539,8 @@ Public Class CustomFileNameInput
     ''' <summary>
     ''' Skipped when there is no error provider or the box is disabled. Each constant is limited to
     ''' 128 characters and checked for illegal characters, and the first failure stops the check.
-    ''' Variables count toward the non-empty check, though their text is not checked. Calling
-    ''' GetExportValues trims the list and rewrites the box as a side effect.
+    ''' Variables count toward the non-empty check, though their text is not checked. The list is
+    ''' trimmed and the box rewritten as a side effect.
     ''' </summary>
     Private Sub txtFileNameFormat_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtFileNameFormat.Validating
         Dim oExportValue As ExportValue
@@ -551,7 +551,11 @@ Public Class CustomFileNameInput
             Return
         End If
 
-        For Each oExportValue In GetExportValues()
+        TrimExportValues()
+        m_bProgrammaticTextChanged = True
+        txtFileNameFormat.Text = ExportValuesToString()
+        m_bProgrammaticTextChanged = False
+        For Each oExportValue In m_oExportValuesList
             strDisplayedText = oExportValue.GetDisplayedText()
             If oExportValue.SourceType = KfxLinkSourceType.KFXLINK_SOURCE_USER_INPUT Then
                 If strDisplayedText.Length > 128 Then
@@ -571,16 +575,21 @@ Public Class CustomFileNameInput
             e.Cancel = True
             Return
         End If
+        m_oErrorProvider.SetError(txtFileNameFormat, String.Empty)
     End Sub
 
     Private Sub btnShowExportValuesMenu_Enter(ByVal sender As Object, ByVal e As EventArgs) _
         Handles btnShowExportValuesMenu.Enter
-        AddExportValuesMenuEventHandlers()
+        If Not m_oExportValuesMenu Is Nothing Then
+            AddExportValuesMenuEventHandlers()
+        End If
     End Sub
 
     Private Sub btnShowExportValuesMenu_Leave(ByVal sender As Object, ByVal e As EventArgs) _
         Handles btnShowExportValuesMenu.Leave
-        RemoveExportValuesMenuEventHandlers()
+        If Not m_oExportValuesMenu Is Nothing Then
+            RemoveExportValuesMenuEventHandlers()
+        End If
     End Sub
 
     Private Sub btnShowExportValuesMenu_Click(ByVal sender As Object, ByVal e As EventArgs) _
