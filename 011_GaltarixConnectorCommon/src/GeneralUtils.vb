@@ -92,14 +92,14 @@ Public Module GeneralUtils
     End Function
 
     ''' <summary>
-    ''' Loads the specified assembly from the current folder
+    ''' Loads the specified assembly from the folder of this assembly
     ''' </summary>
     ''' <param name="strName">Assembly name to load. For example, 'Galtarix.SDK.CaptureInfo.dll'</param>
-    ''' <returns>Loaded assembly or Nothing if the assembly is not in the current folder</returns>
+    ''' <returns>Loaded assembly or Nothing if the assembly is not in the folder of this assembly</returns>
     Public Function LoadAssembly(ByVal strName As String) As Assembly
-        ' This resolves against the process working directory, not the folder of this assembly
-        ' as GetHelpFilePath does.
-        Dim strCurrentFolder As String = System.Environment.CurrentDirectory
+        ' This resolves against the folder of this assembly, as GetHelpFilePath does, not the
+        ' process working directory.
+        Dim strCurrentFolder As String = IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
         Dim strAssemblyPath As String = String.Format("{0}\{1}", strCurrentFolder, strName)
         Dim oAssembly As System.Reflection.Assembly = Nothing
 
