@@ -228,6 +228,17 @@ Public Class CustomFileName
 
     Private Sub RemoveRow()
         linksPanel.Controls.Clear()
+        If _row IsNot Nothing Then
+            RemoveHandler _row.sourceTextChanged, AddressOf RowTextChangedHandler
+            RemoveHandler _row.sourceUserTextChanged, AddressOf RowUserTextChangedHandler
+            RemoveHandler _row.sourceChanged, AddressOf RowChangedHandler
+            RemoveHandler _row.sourceBeforeChange, AddressOf RowBeforeChangeHandler
+            RemoveHandler _row.sourceAfterChange, AddressOf RowAfterChangeHandler
+            RemoveHandler _row.sourceCancelChange, AddressOf RowAfterCancelHandler
+            RemoveHandler _row.menuCancelled, AddressOf MenuCancelledHandler
+            _row.Dispose()
+            _row = Nothing
+        End If
     End Sub
 #End Region
 
