@@ -15,6 +15,7 @@ Public Class LinksContextMenu
     'global level variables
     Private _releaseSetupData As IReleaseSetupDataNet
     Private _itemClicked As Boolean
+    Private _itemMouseDown As Boolean
 
     Private _customMenuCaption() As String
 
@@ -325,6 +326,13 @@ Public Class LinksContextMenu
     Private Sub ContextMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim menuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
+        ' A click with no mouse press on a pickable item comes from the keyboard. Mono closes the
+        ' menu before it raises Click, so a click after the close is not kept for the next opening.
+        If menuItem.Tag IsNot Nothing AndAlso Not _itemMouseDown AndAlso Me.Visible Then
+            _itemClicked = True
+        End If
+        _itemMouseDown = False
+
         RaiseEvent menuItemChosen(menuItem)
     End Sub
 
@@ -337,6 +345,7 @@ Public Class LinksContextMenu
     Private Sub MenuMouseDownHandler(ByVal sender As Object, ByVal e As MouseEventArgs)
         ' Only a left-button press counts as a pick. A right-button press leaves the close to be
         ' reported as a cancel.
+        _itemMouseDown = True
         If e.Button = MouseButtons.Left Then
             _itemClicked = True
         End If
@@ -349,12 +358,13 @@ Public Class LinksContextMenu
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub TAPLinksContextMenu_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles Me.Closed
-        ' menuCancelled fires when the menu closes without a left-button press on a pickable item.
-        ' The flag is reset so each opening starts fresh.
+        ' menuCancelled fires when the menu closes without a left-button press or keyboard pick on a
+        ' pickable item. The flags are reset so each opening starts fresh.
         If Not _itemClicked Then
             RaiseEvent menuCancelled()
         End If
         _itemClicked = False
+        _itemMouseDown = False
     End Sub
 
     ' Build Custom Previous Items

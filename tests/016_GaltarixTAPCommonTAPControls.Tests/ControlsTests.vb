@@ -61,6 +61,25 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LinksMenuReportsACloseWithoutAPickAfterAPick()
+        Using setup As New ReleaseSetupDataAdapter(New BatchClassFixture().Setup())
+            Dim menu As New LinksContextMenu(New System.ComponentModel.Container())
+            menu.SetupData = setup
+            Dim cancels As Integer = 0
+            AddHandler menu.menuCancelled, Sub() cancels += 1
+            menu.Show(New System.Drawing.Point(0, 0))
+            CType(menu.Items("Batch Fields"), ToolStripMenuItem).DropDownItems(0).PerformClick()
+            menu.Close()
+            ' Whether the pick's own close counts depends on when the platform raises Click; the next
+            ' close without a pick is a cancel.
+            Dim before As Integer = cancels
+            menu.Show(New System.Drawing.Point(0, 0))
+            menu.Close()
+            Assert.Equal(before + 1, cancels)
+        End Using
+    End Sub
+
     Private Shared Function Names(item As ToolStripMenuItem) As String()
         Return item.DropDownItems.OfType(Of ToolStripItem)().Select(Function(i) i.Name).ToArray()
     End Function
