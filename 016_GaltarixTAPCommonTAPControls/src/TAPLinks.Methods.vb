@@ -106,6 +106,8 @@ Partial Public Class TAPLinks
                 RefreshPaging(_iCurrentPage, _iMaxPage)
                 ' 4. Adjust Link Panel
                 AdjustSize(linksPanel)
+                ' The rebuilt page holds its own control for the new row, which is its last one.
+                _row = CType(linksPanel.Controls(linksPanel.Controls.Count - 1), TAPLinksRow)
                 SetSelectedRow(_row)
                 logicalRow.RowTop = _row.Top
                 logicalRow.RowHeight = _row.Height
@@ -121,9 +123,9 @@ Partial Public Class TAPLinks
                 ' The first row turns TabStop on, which the constructor left off.
                 Me.TabStop = True
             Else
-                ' Stacks under the last panel control. Controls keep their add order, so the last
-                ' one is the lowest.
-                iRowTop = linksPanel.Controls(linksPanel.Controls.Count - 1).Bottom + _VERTICAL_SPACING
+                ' Stacks under the lowest panel control. Moving rows changes their Top, so add
+                ' order does not give the lowest one.
+                iRowTop = linksPanel.Controls.Cast(Of Control)().Max(Function(c) c.Bottom) + _VERTICAL_SPACING
             End If
             logicalRow.RowTop = iRowTop
             logicalRow.RowHeight = _row.Height
