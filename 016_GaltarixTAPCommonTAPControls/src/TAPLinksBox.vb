@@ -430,14 +430,14 @@ Public Class TAPLinksBox
 
     ''' <summary>
     ''' Called from ValueBox.Leave and before the menu is shown. It trims the text, stores it in
-    ''' Source and makes the box read-only again.
+    ''' Source and makes a single-type box read-only again.
     ''' </summary>
     Friend Sub FinishTextConstantEdit()
         _isEditMode = False
 
         ValueBoxText = ValueBox.Text.Trim
 
-        ValueBox.ReadOnly = Not _isEditMode
+        ValueBox.ReadOnly = _isSingleType AndAlso Not _isEditMode
         ValueBox.Cursor = Cursors.Arrow
     End Sub
 
