@@ -85,9 +85,9 @@ Public Class AppStateHolder
             Dim strInstanceId As String = match.Groups("id").Value
             Dim lInst As Integer = AscentInfo.InstanceID
 
-            Integer.TryParse(strInstanceId, lInst)
-
-            AscentInfo.InstanceID = lInst
+            If Integer.TryParse(strInstanceId, lInst) Then
+                AscentInfo.InstanceID = lInst
+            End If
 
 
             Dim bDisplayLogo As Boolean = True
