@@ -67,6 +67,7 @@ Friend Class CImp
     End Function
 
     Private Sub StopRun()
+        bCancel = False
         ResetBatch()
     End Sub
 
