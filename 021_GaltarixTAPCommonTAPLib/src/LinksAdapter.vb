@@ -80,6 +80,7 @@ Public Class LinksAdapter
             CheckDisposed()
             _links.Remove(Key)
         Catch exc As System.Exception
+            Throw
         End Try
     End Sub
 
