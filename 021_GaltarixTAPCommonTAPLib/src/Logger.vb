@@ -135,13 +135,13 @@ Public Class Logger
 
 		Dim currentNode As XPathNavigator = nodeIt.Current
 		' initializeData holds the log file path; the directory is everything before the last
-		' backslash, e.g. "C:\Logs\release.log" gives "C:\Logs". The path must contain a
-		' backslash.
+		' backslash or slash, e.g. "C:\Logs\release.log" gives "C:\Logs". A bare file name
+		' uses the current directory.
 		logOutputDir = currentNode.GetAttribute("initializeData", "")
 
 		If (Not (logOutputDir.Equals(String.Empty))) Then
-			Dim posOfSlash As Integer = logOutputDir.LastIndexOf("\")
-			Dim logDirName As String = logOutputDir.Substring(0, posOfSlash)
+			Dim posOfSlash As Integer = logOutputDir.LastIndexOfAny(New Char() {"\"c, "/"c})
+			Dim logDirName As String = If(posOfSlash < 0, ".", logOutputDir.Substring(0, posOfSlash))
 
 			' Check if the path is present
 			Try
