@@ -524,6 +524,8 @@ Namespace Mockup
                             ' returns -1.
                             __idx = __sourceFileName.LastIndexOf("\")
                             __name = __sourceFileName.Substring(__idx + 1, __sourceFileName.Length - __idx - 1)
+                        Else
+                            Continue For
                         End If
                     Else
                         ' UseOriginalFileName still takes the name from FileName, not from
