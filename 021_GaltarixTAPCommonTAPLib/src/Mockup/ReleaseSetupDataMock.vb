@@ -380,7 +380,7 @@ Namespace Mockup
                                             ByVal ErrorMessage As String, _
                                             ByVal CodeModule As String, _
                                             ByVal LineNumber As Integer) As String
-            Return String.Format("Exception(%d, %d, %d, Message: %s, Module: %s, Line: %d.", _
+            Return String.Format("Exception({0}, {1}, {2}, Message: {3}, Module: {4}, Line: {5}.", _
                                  Err1, Err2, Err3, ErrorMessage, CodeModule, LineNumber)
         End Function
         Public Sub LogError(ByVal Err1 As Integer, _
