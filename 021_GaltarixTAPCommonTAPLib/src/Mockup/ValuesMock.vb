@@ -69,9 +69,9 @@ Public Class ValuesMock
     Or TypeOf (key) Is UInt32 _
     Or TypeOf (key) Is UInt16 Then
       ' key is integer type
-      Dim nKey As ULong = CType(key, ULong)
-      ' Values above Int32.MaxValue cannot index the list, so they count as not found.
-      If nKey > Int32.MaxValue Then
+      Dim nKey As Decimal = CType(key, Decimal)
+      ' Values above Int32.MaxValue or below 1 cannot index the list, so they count as not found.
+      If nKey > Int32.MaxValue Or nKey < 1 Then
         Return Nothing
       Else
         Dim keyi As Integer = CType(key, Integer)
