@@ -45,7 +45,7 @@ Public Class TextFilesMock : Implements ITextFilesNet
             If System.IO.Directory.Exists(Directory) = True Then
 
 
-                sourceName = file.FileName
+                sourceName = tFile.FileName
                 lastPeriodIndex = sourceName.LastIndexOf("\")
 
                 ' The destination is the DocumentID in hex, padded to eight characters, plus
@@ -53,7 +53,7 @@ Public Class TextFilesMock : Implements ITextFilesNet
                 ' Without an extension the name has none. Files sharing a DocumentID and
                 ' extension overwrite each other.
                 padded = PadFileName(Hex(tFile.DocumentID)) _
-                             + GetFileExtension(file.FileName)
+                             + GetFileExtension(tFile.FileName)
 
                 destinationName = Directory + "\" + padded
                 System.IO.File.Copy(sourceName, destinationName, True)
@@ -143,9 +143,9 @@ Public Class TextFilesMock : Implements ITextFilesNet
             TypeOf Key Is UInteger Or _
             TypeOf Key Is UShort Then
             Dim i As Integer
-            Dim l = CULng(Key)
-            ' Larger values return Nothing here rather than overflowing in CInt.
-            If l > Integer.MaxValue Then
+            Dim l = CDec(Key)
+            ' Larger values and values below 1 return Nothing here rather than overflowing.
+            If l > Integer.MaxValue Or l < 1 Then
                 Return Nothing
             End If
             i = CInt(Key) - 1
