@@ -33,12 +33,15 @@ Public Class ImpersonateUser
 	Private Shared m_TokenHandle As New IntPtr(0)
 
 	''' <summary>
-	''' Because the handle is Shared, finalizing any instance ends an impersonation that another
-	''' instance started.
+	''' Because the handle is Shared, finalizing any instance tries to end an impersonation that
+	''' another instance started; a failure there is ignored.
 	''' </summary>
 	Protected Overrides Sub Finalize()
 		If Not m_TokenHandle.Equals(IntPtr.Zero) Then
-			Undo()
+			Try
+				Undo()
+			Catch
+			End Try
 		End If
 	End Sub
 
@@ -73,6 +76,7 @@ Public Class ImpersonateUser
 
 			tempWindowsIdentity = New WindowsIdentity(m_TokenHandle)
 			m_wndImpersonatedUser = tempWindowsIdentity.Impersonate()
+			tempWindowsIdentity.Dispose()
 
 		Catch theException As Exception
 			Console.WriteLine("Exception occurred. " + theException.Message)
