@@ -888,7 +888,7 @@ Public Class ProfileData
                         sUserID = oLoginIdentity.Name
                     End Using
                 ElseIf sUserID.Length > 2 Then
-                    Dim oTripleDES_CP As New TripleDESCryptoServiceProvider()
+                    Using oTripleDES_CP As New TripleDESCryptoServiceProvider()
                     Dim arrIV(oTripleDES_CP.IV.Length - 1) As Byte
                     oTripleDES_CP.IV = arrIV
 
@@ -906,9 +906,12 @@ Public Class ProfileData
 
                     Dim abBase64 As Byte() = Convert.FromBase64String(sUserID.Substring(2))
 
-                    Dim oCryptoStream As New CryptoStream(New MemoryStream(abBase64), oTripleDES_CP.CreateDecryptor, CryptoStreamMode.Read)
-                    Dim oStrReader As New StreamReader(oCryptoStream, System.Text.Encoding.Unicode)
+                    Using oCryptoStream As New CryptoStream(New MemoryStream(abBase64), oTripleDES_CP.CreateDecryptor, CryptoStreamMode.Read)
+                    Using oStrReader As New StreamReader(oCryptoStream, System.Text.Encoding.Unicode)
                     sUserID = oStrReader.ReadToEnd()
+                    End Using
+                    End Using
+                    End Using
 
                 End If
 
@@ -1509,15 +1512,21 @@ Public Class ProfileData
                     Else
 
                         If IsUsingWinNTProvider() Then
-                            Dim oRootDSE As DirectoryEntry = New DirectoryEntry("LDAP://rootDSE")
-                            Dim oDomain1 As DirectoryEntry = New DirectoryEntry("LDAP://" + oRootDSE.Properties("defaultNamingContext")(0).ToString())
-                            Dim search As DirectorySearcher
-                            search = New DirectorySearcher(oDomain1, "(sAMAccountName=" + oADUser.Name + ")")
+                            Using oRootDSE As DirectoryEntry = New DirectoryEntry("LDAP://rootDSE")
+                            Using oDomain1 As DirectoryEntry = New DirectoryEntry("LDAP://" + oRootDSE.Properties("defaultNamingContext")(0).ToString())
+                            Using search As DirectorySearcher = New DirectorySearcher(oDomain1, "(sAMAccountName=" + oADUser.Name + ")")
                             Dim res As SearchResult
                             res = search.FindOne()
-                            Dim userDirEntry As DirectoryEntry
-                            userDirEntry = New DirectoryEntry(res.Path)
-                            oUserGroups = m_oNetSecurity.GetUserGroups(userDirEntry)
+                            If res Is Nothing Then
+                                oUserGroups = New List(Of String)
+                            Else
+                                Using userDirEntry As DirectoryEntry = New DirectoryEntry(res.Path)
+                                    oUserGroups = m_oNetSecurity.GetUserGroups(userDirEntry)
+                                End Using
+                            End If
+                            End Using
+                            End Using
+                            End Using
 
                         Else
                             oUserGroups = m_oNetSecurity.GetUserGroups(oADUser)
