@@ -1,10 +1,10 @@
 Public Class RecordNotFoundException
     Inherits Exception
     ''' <summary>
-    ''' The default message is the strNestedTransactionsNotSupported resource text.
+    ''' The default message states that the record was not found.
     ''' </summary>
     Public Sub New()
-        Me.New(My.Resources.Resources.strNestedTransactionsNotSupported)
+        Me.New("The record was not found.")
     End Sub
 
     Public Sub New(message As String)
