@@ -149,6 +149,7 @@ Friend Module SharedMethods
         Catch ex As Exception
             m_oProfileDataLog.Log(Erl(), String.Format("SearchUserDirectoryEntry: SearchUserDirectoryEntry Exception message: {0}", ex.Message), "<--")
         End Try
+        adSearcher.Dispose()
         m_oProfileDataLog.Log(-1, "SearchUserDirectoryEntry", "<--")
         Return adEntry
     End Function
@@ -198,6 +199,7 @@ Friend Module SharedMethods
                 For Each authtype As AuthenticationTypes In AuthTypes
                     dirRoot = New DirectoryEntry(String.Format(sConnect, sDomain), sUser, sPassword, authtype)
                     adEntry = SearchUserDirectoryEntry(dirRoot, sUser)
+                    dirRoot.Dispose()
                     If Not adEntry Is Nothing Then
                         m_oProfileDataLog.Log(-1, "GetUserDirectoryEntry: GetUserDirectoryEntry=NotNothing", "<--")
                         Return adEntry
@@ -246,6 +248,8 @@ Friend Module SharedMethods
                         ' TryCast gives Nothing if the underlying object is not a DirectoryEntry.
                         adEntry = TryCast(findPrincipal.GetUnderlyingObject(), DirectoryEntry)
                     End If
+                    ps.Dispose()
+                    pc.Dispose()
                 Else
                     ' Binds to the process user's domain, not sDomain. The filter still uses
                     ' sUser.
@@ -265,11 +269,12 @@ Friend Module SharedMethods
                     ' With at most one result, FindAll here behaves like FindOne.
                     adSearcher.SizeLimit = 1
 
-                    Dim oSearchResults As SearchResultCollection = adSearcher.FindAll()
+                    Using oSearchResults As SearchResultCollection = adSearcher.FindAll()
 
-                    If oSearchResults.Count > 0 Then
-                        adEntry = oSearchResults.Item(0).GetDirectoryEntry()
-                    End If
+                        If oSearchResults.Count > 0 Then
+                            adEntry = oSearchResults.Item(0).GetDirectoryEntry()
+                        End If
+                    End Using
                 End If
                 m_oProfileDataLog.Log(-1, If(adEntry IsNot Nothing, "GetUserDirectoryEntry2 return NotNothing: no password available", "GetUserDirectoryEntry2 return Nothing: no password available"), "")
 
@@ -284,6 +289,7 @@ Friend Module SharedMethods
             For Each authtype As AuthenticationTypes In AuthTypes
                 dirRoot = New DirectoryEntry(String.Format(sConnect, sDomain), sUser, sPassword, authtype)
                 adEntry = SearchUserDirectoryEntry(dirRoot, sUser)
+                dirRoot.Dispose()
                 If Not adEntry Is Nothing Then
                     m_oProfileDataLog.Log(-1, "GetUserDirectoryEntry2 return NotNothing ", "<--")
                     Return adEntry
