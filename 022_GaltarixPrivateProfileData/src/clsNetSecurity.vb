@@ -76,12 +76,11 @@ Friend Class clsNetSecurity
         Return oNetDomains
     End Function
     Public Function GetNetUsers(ByVal strDomain As String) As Global.System.DirectoryServices.DirectoryEntries
-        Using oDomainDE As Global.System.DirectoryServices.DirectoryEntry _
+        Dim oDomainDE As Global.System.DirectoryServices.DirectoryEntry _
             = New Global.System.DirectoryServices.DirectoryEntry(String.Format("WinNT://{0}", strDomain))
             ' Restricts enumeration of the children to objects of the "user" class.
             oDomainDE.Children.SchemaFilter.Add("user")
             Return oDomainDE.Children
-        End Using
     End Function
     ''' <summary>
     ''' Each group is returned as a NetUser item, which is why the result type is a user
@@ -117,7 +116,7 @@ Friend Class clsNetSecurity
         m_oProfileDataLog.Log(-1, "GetUserGroups", "-->")
         Try
             m_oProfileDataLog.Log("UserEntry Invoke Groups")
-            Dim searcher As Global.System.DirectoryServices.DirectorySearcher _
+            Using searcher As Global.System.DirectoryServices.DirectorySearcher _
                 = New Global.System.DirectoryServices.DirectorySearcher(userEntry)
             ' Base scope reads only the user object itself, not its subtree.
             searcher.SearchScope = Global.System.DirectoryServices.SearchScope.Base
@@ -156,6 +155,7 @@ Friend Class clsNetSecurity
                 Catch exGD As Exception
                 End Try
             Next groupDN
+            End Using
         Catch ex As Exception
             m_oProfileDataLog.Log(String.Format("InvokeGroups exception: {0}", ex.Message))
         End Try
