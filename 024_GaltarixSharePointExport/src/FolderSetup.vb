@@ -486,7 +486,9 @@ Public Class FolderSetup
           '++ SPO-20
           ' ** Identify whether the attributes are mismatched : Deleted or Changed or Added.
           ' ++
-          bFolderLinkedContentMismatch = [ctype].Fields.Count < definitions.Count
+          If [ctype].Fields.Count < definitions.Count Then
+            bFolderLinkedContentMismatch = True
+          End If
 
           names = [ctype].Fields.Select(Function(t As IBackendField) String.Empty).ToList()
           For ndx = 0 To [ctype].Fields.Count - 1
