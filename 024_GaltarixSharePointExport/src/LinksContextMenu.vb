@@ -29,8 +29,11 @@ Public Class LinksContextMenu : Inherits ContextMenuStrip
     Set(ByVal Value As IReleaseSetupDataNet)
       _releaseSetupData = Value
       ' Assigning Nothing leaves the current items in place. BuildMenu adds to Items without
-      ' clearing them first.
-      If Not _releaseSetupData Is Nothing Then BuildMenu()
+      ' clearing them first, so they are cleared here.
+      If Not _releaseSetupData Is Nothing Then
+        Me.Items.Clear()
+        BuildMenu()
+      End If
     End Set
   End Property
 
