@@ -255,6 +255,7 @@ Public Class LoginForm
 
                 ' Do not perform login
                 performLogin = False
+                _setup.BreakLinks = False
                 Return
             Else
                 performLogin = True
@@ -460,7 +461,7 @@ Public Class LoginForm
         ElseIf (radCustomCredentials.Checked) Then
             usernameTextBox.Enabled = True
             passwordTextBox.Enabled = True
-            domainTextBox.Enabled = True
+            domainTextBox.Enabled = Not _isReleaseTime
             EnableOK()
         End If
     End Sub
