@@ -771,9 +771,9 @@ Partial Public Class Release
         .CopyGaltarixPDFFileToPath(_releaseWorkingFolder)
         documentPath = GetSourcePath()
 
-        ' A PDF document fails if it has no pages at all. It also fails if it has image pages but
-        ' no PDF was produced in the working folder.
-        If .ImageFiles.Count = 0 Or (Not File.Exists(documentPath) And DocumentContainsImages()) Then
+        ' A PDF document fails if no PDF was produced in the working folder and it has either no
+        ' pages at all or image pages.
+        If Not File.Exists(documentPath) And (.ImageFiles.Count = 0 Or DocumentContainsImages()) Then
           TAPLib.Logger.Log(My.Resources.GaltarixPdfFileNotFound, False, TAPLib.Logger.TraceLevel.Error)
           _releaseData.SendMessage(My.Resources.GaltarixPdfFileNotFound, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
           Return False
