@@ -169,7 +169,10 @@ Public Class Setup
     Public Function ShowLoginRuntimeForm() As DialogResult
         ' Initiate the login.
         _loginRuntimeForm = New LoginForm(_loginRuntime, Me, False)
-        Dim form As DialogResult = _loginRuntimeForm.ShowDialog()
+        Dim form As DialogResult
+        Using _loginRuntimeForm
+            form = _loginRuntimeForm.ShowDialog()
+        End Using
         _loginRuntimeForm = Nothing
         Return form
     End Function
@@ -497,6 +500,9 @@ Public Class Setup
                                        selectedDestination.LibraryId, "")
                     _dirty = True
                 End If
+                If selectedDestination.FolderNames <> FolderPath Then
+                    _dirty = True
+                End If
                 FolderPath = selectedDestination.FolderNames
             End If
             Return form
@@ -719,7 +725,7 @@ Public Class Setup
             res = SubsiteURL.ToString
         End If
         res += LibraryDisplayName
-        If Not FolderPath Is String.Empty Then
+        If Not String.IsNullOrEmpty(FolderPath) Then
             res += "/" + FolderPath
         End If
         res = res.Replace("/", " > ")
