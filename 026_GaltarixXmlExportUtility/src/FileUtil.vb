@@ -215,7 +215,7 @@ Public Class FileUtil : Implements IFileUtil
     ''' <returns>A file stream after opening file</returns>
     ''' <remarks></remarks>
     Public Function ObtainLock(ByVal filePath As String) As System.IO.FileStream Implements IFileUtil.ObtainLock
-        ' The file is reserved first so that OpenRead does not fail for a missing file. If the
+        ' The file is reserved first so that opening it does not fail for a missing file. If the
         ' file already exists, it is opened and used as the lock. The reservation list is only
         ' a local and is discarded.
         Dim oReservedFiles As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
@@ -236,7 +236,7 @@ Public Class FileUtil : Implements IFileUtil
     ''' <returns>True in all cases</returns>
     ''' <remarks></remarks>
     Public Function ReleaseLock(ByVal oStream As IO.FileStream) As Boolean Implements IFileUtil.ReleaseLock
-        ' The stream must be closed before the delete. OpenRead does not share delete access,
+        ' The stream must be closed before the delete. The lock stream does not share delete access,
         ' so deleting the file while it is open fails.
         If Not (oStream Is Nothing) Then
             oStream.Close()
@@ -250,7 +250,7 @@ Public Class FileUtil : Implements IFileUtil
     ''' </summary>
     Private Function LockOpening(ByRef oStream As System.IO.FileStream, ByVal filePath As String) As Boolean
         Try
-            oStream = System.IO.File.OpenRead(filePath)
+            oStream = New System.IO.FileStream(filePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None)
         Catch ex As IO.IOException
             Throw New RetryingFileException(ex.Message.Trim, ex)
         End Try
@@ -297,11 +297,11 @@ Public Class FileUtil : Implements IFileUtil
     ''' <remarks></remarks>
     Private Function RawMove(ByVal strSourcePath As String, ByVal strDestinationFile As String, ByVal bOverwrite As Boolean) As Boolean
         Try
-            ' File.Move throws if the destination exists, so the destination is deleted first.
-            ' If the move then fails, the old destination is already gone.
+            ' File.Move throws if the destination exists, so the source is copied over the
+            ' destination and then deleted. If the copy fails, the old destination is kept.
             If True = bOverwrite Then
-                System.IO.File.Delete(strDestinationFile)
-                System.IO.File.Move(strSourcePath, strDestinationFile)
+                System.IO.File.Copy(strSourcePath, strDestinationFile, True)
+                System.IO.File.Delete(strSourcePath)
             Else
                 System.IO.File.Move(strSourcePath, strDestinationFile)
             End If
@@ -316,7 +316,15 @@ Public Class FileUtil : Implements IFileUtil
         Return False
     End Function
     Private Function RawReadAllText(ByVal strFile As String) As String
-        Return IO.File.ReadAllText(strFile)
+        Try
+            Return IO.File.ReadAllText(strFile)
+        Catch ex As System.IO.IOException
+            If IsNetworkErrorCode(ex, strFile) Then
+                Throw New RetryingFileException(ex.Message.Trim, ex)
+            Else
+                Throw
+            End If
+        End Try
     End Function
     ''' <summary>
     ''' File.Delete does not throw for a missing file, so True covers that case too.
@@ -472,12 +480,12 @@ Public Class FileUtil : Implements IFileUtil
     End Function
     Public Function RepareExtension(ByVal strFileName As String, ByVal strImgExtension As String) As String Implements IFileUtil.RepareExtension
         ' This replaces the extension. For example, "C:\out\img.tif" with "PNG" gives
-        ' "C:\out\img.PNG". A bare file name has an empty folder part, so the result starts
-        ' with "\".
+        ' "C:\out\img.PNG". A bare file name has an empty folder part, so the result is
+        ' a bare name too.
         Dim _filename = IO.Path.GetFileNameWithoutExtension(strFileName)
         Dim _folder = IO.Path.GetDirectoryName(strFileName)
 
-        Return (String.Format("{0}\{1}.{2}", _folder, _filename, strImgExtension))
+        Return IO.Path.Combine(If(_folder, String.Empty), String.Format("{0}.{1}", _filename, strImgExtension))
     End Function
 
 End Class
