@@ -41,7 +41,7 @@ Public Class UNCSupport
   Private Const ERROR_EXTENDED_ERROR As Int32 = &H4B8
   Private Const ERROR_INVALID_ADDRESS As Int32 = &H1E7
   Private Const ERROR_INVALID_PARAMETER As Int32 = &H57
-  Private Const ERROR_INVALID_PASSWORD As Int32 = &H4C0
+  Private Const ERROR_INVALID_PASSWORD As Int32 = &H56
   Private Const ERROR_MORE_DATA As Int32 = &HEA
   Private Const ERROR_NO_MORE_ITEMS As Int32 = &H103
   Private Const ERROR_NO_NET_OR_BAD_PATH As Int32 = &H4B3
