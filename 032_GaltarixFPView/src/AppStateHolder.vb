@@ -92,8 +92,9 @@ Public Class AppStateHolder
             Dim oInstanceMatch As Match = Regex.Match(CmdLine, "[/-]instance:(?<id>\d+)", RegexOptions.IgnoreCase)
             Dim strInstance As String = oInstanceMatch.Groups("id").Value
             Dim nInstanceID As Int32 = AscentInfo.InstanceID
-            Int32.TryParse(strInstance, nInstanceID)
-            AscentInfo.InstanceID = nInstanceID
+            If Int32.TryParse(strInstance, nInstanceID) Then
+                AscentInfo.InstanceID = nInstanceID
+            End If
 
             Dim bIsInstallCommand As Boolean = False
             Dim bIsNoBoostCommand As Boolean = False
