@@ -340,8 +340,11 @@ Public Class frmAscent
     Private Sub StartBatch()
         Dim bClose As Boolean
         StartRun()
-        bClose = m_oImp.StartBatch(BatchId())
-        StopRun()
+        Try
+            bClose = m_oImp.StartBatch(BatchId())
+        Finally
+            StopRun()
+        End Try
         ' A True result from m_oImp.StartBatch closes the control.
         If bClose Then RaiseEvent Close()
     End Sub
