@@ -54,7 +54,7 @@ Public Class DorvolinException : Inherits COMException
 
   ' Constructor which contains a DorvolinException
   Public Sub New(ByVal strModuleID As String, ByVal oExc As DorvolinException)
-    MyBase.New(oExc.Message, oExc)
+    MyBase.New(oExc.MessageUnformatted, oExc)
     ' This base constructor takes no error code, so HResult is set afterwards from the wrapped
     ' error.
     HResult = CalcHResult(oExc.Error)
