@@ -224,6 +224,7 @@ Friend Class clsFileCache
 
 		Catch ex As Exception
 			oBatch.AutomaticSeparationAndFormID = bAutomaticSeparationAndFormID
+			oBatch.SingleDocProcessing = bSingleDocProcessing
 
 			Throw
 		End Try
