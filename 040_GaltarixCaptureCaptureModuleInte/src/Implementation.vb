@@ -304,6 +304,7 @@ Public NotInheritable Class Implementation
             End If
          Finally
             If pUnknown <> IntPtr.Zero Then Marshal.Release(pUnknown)
+            If pApiBase <> IntPtr.Zero Then Marshal.Release(pApiBase)
          End Try
       End If
       Return bResult
