@@ -101,8 +101,13 @@ Public NotInheritable Class Implementation
 			Return m_oApiInterface
 		End Get
 		Set(ByVal value As Galtarix.Kacui.IOleApiBase)
-			' This adds a reference that is held in m_pUnknown until Dispose releases it.
+			' This adds a reference that is held in m_pUnknown until the next set or Dispose
+			' releases it.
+			Dim pPrevious As IntPtr = m_pUnknown
 			m_pUnknown = Marshal.GetIUnknownForObject(value)
+			If pPrevious <> IntPtr.Zero Then
+				Marshal.Release(pPrevious)
+			End If
 			If m_pUnknown <> IntPtr.Zero Then
 				m_oApiInterface = value
 			End If
