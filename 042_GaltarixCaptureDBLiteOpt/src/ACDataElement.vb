@@ -77,11 +77,11 @@ Public Class ACDataElement
     End Function
 
     ''' <summary>
-    ''' Strips a trailing "UTC" as matched by EndsWith, which is case-sensitive:
+    ''' Strips a trailing "UTC", matched ignoring case:
     ''' "StartDateTimeUTC" gives "StartDateTime".
     ''' </summary>
     Private Function GetOriginalAttributeName(ByVal strAttributeName As String) As String
-        If strAttributeName.EndsWith("UTC") Then
+        If strAttributeName.EndsWith("UTC", StringComparison.OrdinalIgnoreCase) Then
             Return strAttributeName.Substring(0, strAttributeName.Length - 3)
         Else
             Return strAttributeName
@@ -100,7 +100,7 @@ Public Class ACDataElement
     ''' <summary>
     ''' Converts a database time to this machine's local time. With no database, or a
     ''' mono-time-zone architecture, dt is returned unchanged. The local offset used is the one
-    ''' in effect now, not at dt.
+    ''' in effect at dt, not now.
     ''' </summary>
     Private Function CalcDateTimeWithTimeZone(dt As Date) As Date
         Dim conn As ACDataConnection = m_oACDataTable.ACDataConnection
@@ -110,7 +110,7 @@ Public Class ACDataElement
         ' Convert from DB TimeZone to UTC time zone.
         Dim dtUtc As Date = dt.AddMinutes(-conn.DbTimeOffset)
         ' convert from UTC time zone to local time zone
-        Return dtUtc.AddMinutes(TimeZoneInfo.Local.GetUtcOffset(Date.UtcNow).TotalMinutes)
+        Return dtUtc.AddMinutes(TimeZoneInfo.Local.GetUtcOffset(Date.SpecifyKind(dtUtc, DateTimeKind.Utc)).TotalMinutes)
     End Function
 
 #End Region
@@ -511,7 +511,7 @@ Public Class ACDataElement
         ' The new row's parent key is this element's extraction key.
         Dim oNewRs As Galtarix.IKdoLib.IKdoRecordset = m_oACDataTable.ACDataConnection.ACBatchEditor.CreateElement(m_strExtractionKeyValue, oChildACDataTable, ePageType, oSourceElementRS, strGUID)
         oChildACDataTable.KdoRecordset = oNewRs
-        If oNewRs Is Nothing Or oNewRs.RowCount = 0 Then
+        If oNewRs Is Nothing OrElse oNewRs.RowCount = 0 Then
             Dim strErrorMess As String = Utility.GetErrorMessage(ACDataElementErrorValue.ErrUnexpectedError, "ACBatchEditor returned an empty recordset for CreateChildElement.")
             Throw New SDK.Data.OptimizedCustomModuleException(strErrorMess, ACDataElementErrorValue.ErrUnexpectedError)
         End If
@@ -1605,7 +1605,9 @@ Public Class ACDataElement
                 CopyIndexFields(oFolder, CType(oNewSourceFolderIFColl, ACDataElementCollection))
             End If
 
-            CopyChildObjects(oFolder, oSourceFolderCusstomRS, "FolderCustomStorageStrings", "FolderCustomStorageString")
+            Using New CaptureDataObjects.KcRecordset(oSourceFolderCusstomRS)
+                CopyChildObjects(oFolder, oSourceFolderCusstomRS, "FolderCustomStorageStrings", "FolderCustomStorageString")
+            End Using
         End Using
         Dim oDocuments As SDK.Data.IACDataElement = oFolder.FindChildElementByName("Documents")
         Dim SourceDoc As ACDataElement
