@@ -882,7 +882,7 @@ Friend Class ACDataTable
             Throw New OptimizedCustomModuleException(strError, ACDataElementErrorValue.ErrBadParameter)
         End If
 
-        Return BuildWhereClause & " AND " & m_oACDataConnection.KdoDatabase.CreateWhereComparison(Me.KfxTable.Name, oKfxField.Name, m_oACDataConnection.KdoDatabase.FormatCommandValue(Me.KfxTable.Name, oKfxField.Name, strExtractionKeyValue, oCommand))
+        Return BuildWhereClause & If(Len(BuildWhereClause) = 0, " WHERE ", " AND ") & m_oACDataConnection.KdoDatabase.CreateWhereComparison(Me.KfxTable.Name, oKfxField.Name, m_oACDataConnection.KdoDatabase.FormatCommandValue(Me.KfxTable.Name, oKfxField.Name, strExtractionKeyValue, oCommand))
 
     End Function
     ''' <summary>
