@@ -185,9 +185,11 @@ Friend Class ACDataTranslator
     ''' the element is already cached, so callers must call this only after a cache miss.
     ''' </summary>
     Private Function RetrieveSpecificTableMap(strElementName As String, strSchemaTable As String) As ElementToTableMap
-        Dim oKfxTable As New KfxTableWrapper(m_oKfxSchema.Table(strSchemaTable))
+        Dim oTemp As KfxTable = m_oKfxSchema.Table(strSchemaTable)
+        Dim oKfxTable As New KfxTableWrapper(oTemp)
         Dim oElementToTableMap As New ElementToTableMap()
         oElementToTableMap.Init(oKfxTable)
+        If Marshal.IsComObject(oTemp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oTemp)
         m_oElementToTableMapCache.Add(strElementName, oElementToTableMap)
         Return oElementToTableMap
     End Function
