@@ -74,6 +74,7 @@ Friend Class ElementToTableMap
             m_oMandatoryColl = New Dictionary(Of String, KfxFieldWrapper)(System.StringComparer.OrdinalIgnoreCase)
             ' Only BatchPage and BatchDocument have mandatory columns. Every other table gets an
             ' empty collection.
+            Try
             Select Case (m_oKfxTable.TableNameEnum)
                 Case CustomTableName.BatchPage
                     strKey = "ColorImage"
@@ -92,6 +93,11 @@ Friend Class ElementToTableMap
                     strKey = "FormDefID"
                     AddMandatoryColumn(strKey)
             End Select
+            Catch
+                ' Drop the partly built collection so the next read builds it again.
+                m_oMandatoryColl = Nothing
+                Throw
+            End Try
 
             Return m_oMandatoryColl
 
