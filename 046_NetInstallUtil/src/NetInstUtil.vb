@@ -328,8 +328,8 @@ Friend Module NetInstUtil
 
         strCurrentVersion = ReadRegStringValue(cm_strKCRegKey, "CurrentVersion")
 
-        ' A missing or unparseable version means no check. Parsing uses the current culture.
-        If Not Double.TryParse(strCurrentVersion, dCurrentVersion) Then
+        ' A missing or unparseable version means no check. Parsing uses the invariant culture.
+        If Not Double.TryParse(strCurrentVersion, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dCurrentVersion) Then
             Return False
         End If
 
@@ -387,15 +387,17 @@ Friend Module NetInstUtil
         Dim ret As Long = 0
 
         ' Up to five attempts, one second apart. A positive return ends the loop, and a
-        ' non-positive one retries silently; after the fifth such return the sub ends without
-        ' raising. Only an exception on the fifth attempt is rethrown. Worst case is about five
-        ' seconds.
+        ' non-positive one retries; after the fifth such return a warning is logged and the sub
+        ' ends without raising. Only an exception on the fifth attempt is rethrown. Worst case is
+        ' about five seconds.
         For i As Short = 1 To maxRetries
             Try
                 ' copy the source file over the destination file
                 ret = Win32Wrapper.CopyFile(sourceFileName, destinationFileName, 0)
                 If (ret > 0) Then
                     Exit For
+                ElseIf (i = maxRetries) Then
+                    AppendToLog(String.Format("ReplaceFile: Copy '{0}' to '{1}' failed after {2} attempts.", sourceFileName, destinationFileName, maxRetries), True)
                 End If
             Catch ex As Exception
                 AppendToLog(String.Format("ReplaceFile: {0} - Copy '{1}' to '{2}' warning:", i, sourceFileName, destinationFileName))
@@ -699,10 +701,9 @@ Friend Module NetInstUtil
 
                         If Not bExclude Then
                             regValueKind = oSourceKey.GetValueKind(strValueName)
-                            ' For REG_EXPAND_SZ, GetValue returns the data with environment
-                            ' variables already expanded, so the copy stores the expanded text
-                            ' under the same kind.
-                            oValueData = oSourceKey.GetValue(strValueName)
+                            ' For REG_EXPAND_SZ, the data is read without expanding environment
+                            ' variables, so the copy keeps the original text under the same kind.
+                            oValueData = oSourceKey.GetValue(strValueName, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
 
                             oTargetKey.SetValue(strValueName, oValueData, regValueKind)
                         End If
@@ -734,7 +735,7 @@ Friend Module NetInstUtil
             Dim strMachineName As String = System.Environment.MachineName
             AppendToLog(String.Format("ServerPath: [{0}], MachineName: [{1}], Unregister:[{2}:{3}]", strSREPath, strMachineName, strUnregister, bUnregister))
             Dim bIsSRELocalHost As Boolean = False
-            bIsSRELocalHost = strSREPath.Contains(strMachineName)
+            bIsSRELocalHost = (Not String.IsNullOrEmpty(strSREPath)) AndAlso strSREPath.Contains(strMachineName)
 
             Dim strRegAsmDirectory As String = ReadRegStringValue("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full", "InstallPath")
             If String.IsNullOrEmpty(strRegAsmDirectory) Then
