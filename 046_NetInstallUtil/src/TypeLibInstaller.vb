@@ -106,6 +106,11 @@ Public Class TypeLibInstaller
             ' UnRegister.
             If Not (m_oTlbAttrPtr = Nothing) Then
                 m_oTLB.ReleaseTLibAttr(m_oTlbAttrPtr)
+                m_oTlbAttrPtr = IntPtr.Zero
+            End If
+            If Not (m_oTLB Is Nothing) Then
+                Marshal.ReleaseComObject(m_oTLB)
+                m_oTLB = Nothing
             End If
         End If
         m_bDisposed = True
