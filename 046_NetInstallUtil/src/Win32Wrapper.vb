@@ -10,7 +10,7 @@ Friend Class Win32Wrapper
     Public Shared Function CopyFile _
        (ByVal lpExistingFileName As String, _
         ByVal lpNewFileName As String, _
-        ByVal bFailIfExists As Int64) As Int64
+        ByVal bFailIfExists As Integer) As Integer
         ' Managed in place of kernel32: nonzero on success, 0 on failure.
         Try
             System.IO.File.Copy(lpExistingFileName, lpNewFileName, bFailIfExists = 0)
@@ -23,21 +23,21 @@ Friend Class Win32Wrapper
     ''' <summary>
     ''' These flags can be combined with Or and passed as dwFlags to MoveFileEx.
     ''' </summary>
-    Public Const MOVEFILE_COPY_ALLOWED As Int64 = &H2 '0x00000002 
-    Public Const MOVEFILE_CREATE_HARDLINK As Int64 = &H10 '0x00000010 
-    Public Const MOVEFILE_REPLACE_EXISTING As Int64 = &H1 '0x00000001 
-    Public Const MOVEFILE_WRITE_THROUGH As Int64 = &H8 '0x00000008 
+    Public Const MOVEFILE_COPY_ALLOWED As Integer = &H2 '0x00000002 
+    Public Const MOVEFILE_CREATE_HARDLINK As Integer = &H10 '0x00000010 
+    Public Const MOVEFILE_REPLACE_EXISTING As Integer = &H1 '0x00000001 
+    Public Const MOVEFILE_WRITE_THROUGH As Integer = &H8 '0x00000008 
 
     Public Shared Function MoveFile _
      (ByVal lpExistingFileName As String, _
-      ByVal lpNewFileName As String) As Long
+      ByVal lpNewFileName As String) As Integer
         Return MoveFileEx(lpExistingFileName, lpNewFileName, 0)
     End Function
 
     Public Shared Function MoveFileEx _
      (ByVal lpExistingFileName As String, _
       ByVal lpNewFileName As String, _
-      ByVal dwFlags As Long) As Long
+      ByVal dwFlags As Integer) As Integer
         Try
             If (dwFlags And MOVEFILE_REPLACE_EXISTING) <> 0 AndAlso System.IO.File.Exists(lpNewFileName) Then
                 System.IO.File.Delete(lpNewFileName)
@@ -55,8 +55,8 @@ Friend Class Win32Wrapper
     ''' </summary>
     Public Shared Function GetShortPathName _
         (ByVal lpszLongPath As String, _
-         ByRef sShortPath As System.Text.StringBuilder, _
-         ByVal cchBuffer As Long) As Long
+         ByVal sShortPath As System.Text.StringBuilder, _
+         ByVal cchBuffer As Integer) As Integer
         If Not System.IO.File.Exists(lpszLongPath) AndAlso Not System.IO.Directory.Exists(lpszLongPath) Then
             Return 0
         End If
