@@ -132,6 +132,7 @@ Friend Class ACIClientSettings
                         ' Passes a count of 10 and a delay of 1000 so other holders can
                         ' release it before this call fails.
                         oSemaphore.Sieze(oDb, SEMAPHORE_COUNT, SEMAPHORE_DELAY)
+                        Try
                         oXmlDoc.load(strFileName)
                         ' A load failure leaves no child nodes, so the parser's error code,
                         ' reason and line number are raised.
@@ -146,6 +147,9 @@ Friend Class ACIClientSettings
                             parse_Central(CType(oXmlDoc.selectSingleNode("//CentralSite"), IXMLDOMElement))
                             parse_RSAStations(oXmlDoc.selectNodes("//RSAStations/RSAStation"))
                         End If
+                        Finally
+                            oSemaphore.Relinquish()
+                        End Try
                     End If
                 End Using
             Catch ex As Exception
