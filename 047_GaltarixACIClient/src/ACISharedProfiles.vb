@@ -136,10 +136,13 @@ Friend Class ACISharedProfiles
                 oInetClient.Action(11, strTID, 5, bInteractive, nCacheID, Nothing)
                 m_strLastTID = strTID
             End If
-            DeleteFolder(strUploadSourceFolder)
         Catch ex As Exception
             m_bHasError = True
             LogError(Err.Number, 0, 0, "ACISharedProfiles.SendIfNeeded", Erl(), Err.Description, False)
+        Finally
+            If Not String.IsNullOrEmpty(strUploadSourceFolder) Then
+                DeleteFolder(strUploadSourceFolder)
+            End If
         End Try
     End Sub
 
