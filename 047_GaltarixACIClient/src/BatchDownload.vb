@@ -336,8 +336,7 @@ Friend Class BatchDownload
 
             If bBatchHasBeenFullyDownloaded And Not bTryDownload Then
                 ' Insert batch into ACSystem with correct path
-                InsertBatch(strBatchGUID, strLocalBatchFolder, bBatchHasBeenUpdated, False)
-                GetBatch = True
+                GetBatch = (InsertBatch(strBatchGUID, strLocalBatchFolder, bBatchHasBeenUpdated, False) > 0)
                 Exit Function
             End If
 
