@@ -86,7 +86,7 @@ Public Class BatchUpload
          m_oActivityLog = oActivityLog
          m_oNetWorkController = oNetWorkController
 
-         ' -1 means the batch could not be locked. Otherwise the result is 1 while the server
+         ' -1 means the batch could not be locked or was released after a handled error. Otherwise the result is 1 while the server
          ' still holds the batch, or 0 once it is finished or stopped.
          m_oAbsBatch = LockBatchForStatusCheck(lBatchID)
          If m_oAbsBatch Is Nothing Then
@@ -110,6 +110,7 @@ Public Class BatchUpload
          unlock_AbsBatch(512, Err.Number, Err.Description)
          If (Not m_oActivityLog Is Nothing) Then m_oActivityLog.LogWrite(4901, Err.Number, Err.Description, GetCurrentAciNetClientSiteName)
          HandleError(ex, disposedValue, Err.Number, , , THIS_METHOD, Erl, Err.Description, bThrow)
+         Return -1
       End Try
       Return CheckBatchStatusFromServer()
    End Function
@@ -355,8 +356,9 @@ Public Class BatchUpload
                Try
                   bFinished = TryUpload(nFileCacheID, bDialogsVisible, oKdoDbACSystem)
                Catch ex As Exception
+                  oEx = ex
                   ' With central-site affinity, an upload failure marks that site failed and
-                  ' rethrows at once, with no retry. Without affinity the exception is dropped
+                  ' rethrows at once, with no retry. Without affinity the exception is kept
                   ' here and the retry check below decides.
                   If m_bCentralSiteAffinity = True Then
                      MarkedSiteFailed(oKdoDbACSystem)
@@ -376,7 +378,7 @@ Public Class BatchUpload
             If Not bFinished Or Not bDone Then
                ' Another pass is allowed only while no more than m_nMaxRetrySeconds have passed
                ' since dtStart and the client's last HTTP error is a web exception. With 120, a
-               ' pass failing 121 seconds in rethrows the last exception saved from ServerNotify.
+               ' pass failing 121 seconds in rethrows the last exception saved from TryUpload or ServerNotify.
                If DateDiff(DateInterval.Second, dtStart, Now) <= m_nMaxRetrySeconds And WebExceptionCodes.IsWebException(m_oInetClient.LastHttpError) Then
                Else
                   Throw oEx
@@ -718,6 +720,7 @@ Public Class BatchUpload
             Catch ex2 As Exception
             End Try
             LogException(ex, THIS_METHOD, Erl)
+            Throw
          End Try
       End Using
    End Sub
@@ -1016,6 +1019,7 @@ Public Class BatchUpload
       Catch ex As Exception
          m_oActivityLog.StatusWrite(4921, ex.Message)
          LogException(ex, THIS_METHOD)
+         Throw
       End Try
    End Sub
 
