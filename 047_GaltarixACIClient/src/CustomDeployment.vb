@@ -86,9 +86,9 @@ Friend Class CustomDeployment
 				If ACIFileHelper.DoesFileExist(strVersionFile) Then
 					ACIFileHelper.MoveFile(strVersionFile, strChangedFileName)
 				End If
-			Next
 
-			ChangeFileNames(strStartDir, strFileName, strChangeName)
+				ChangeFileNames(strStartDir, strFileName, strChangeName)
+			Next
 		End If
 	End Sub
 
