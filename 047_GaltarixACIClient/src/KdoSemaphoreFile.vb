@@ -79,6 +79,7 @@ Friend Class KdoSemaphoreFile
             Err.Raise(lErrNum, THIS_FILE, strErrDesc)
         End If
 
+        Call Relinquish()
         m_oSemaphore = New IKdoLib.KdoSemaphore
         m_oSemaphore.Create(oKdoDb, IKdoLib.SemaphoreType.adSemFile, m_strFile, m_strOwner)
         m_oSemaphore.Seize(True, CInt(nRetryCount), lRetryDelay)
