@@ -165,13 +165,16 @@ Public Class Logger
         Dim nVal As Integer
         Dim strColor As String
 
-        For nLine As Integer = 0 To 15
-            strLines = LogReadStatus(nLine)
+        Dim strAll() As String = Split(LogReadStatus(15), Environment.NewLine)
+        For nLine As Integer = UBound(strAll) To 0 Step -1
+            strLines = strAll(nLine)
             If Len(strLines) > 0 Then
                 nStart = InStr(1, strLines, "(") + 1
                 nEnd = InStr(nStart, strLines, ")")
                 If (nStart > 0) And (nEnd > nStart) Then
-                    nVal = CInt(Mid(strLines, nStart, nEnd - nStart))
+                    If Not Integer.TryParse(Mid(strLines, nStart, nEnd - nStart), nVal) Then
+                        nVal = -1
+                    End If
                 Else
                     nVal = -1
                 End If
@@ -219,6 +222,8 @@ Public Class Logger
                     swLogWrite.WriteLine(strLine)
                 End Using
                 Exit While
+            Catch ex As Exception When TypeOf ex Is System.IO.DirectoryNotFoundException OrElse TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is Security.SecurityException
+                Throw
             Catch
                 intMaxTries -= 1
                 If intMaxTries > 0 Then
