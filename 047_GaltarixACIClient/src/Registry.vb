@@ -23,7 +23,7 @@ Friend Module Registry
     Private m_strDSRegistryLocation As String
     ''' <summary>
     ''' Resolves the settings key once and caches it. The "4.0" subkey is preferred when it exists,
-    ''' otherwise the base key is used. An empty string is returned when neither exists.
+    ''' otherwise the base key is used. When neither exists the base key path is returned uncached.
     ''' </summary>
     Private ReadOnly Property DSRegistryLocation() As String
         Get
@@ -40,11 +40,12 @@ Friend Module Registry
                         Return m_strDSRegistryLocation
                     End If
                 End Using
+                m_strDSRegistryLocation = ""
             Else
                 Return m_strDSRegistryLocation
             End If
 
-            Return ""
+            Return absDSRegistryLocation
 
         End Get
     End Property
