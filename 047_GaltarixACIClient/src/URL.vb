@@ -161,7 +161,7 @@ Public Class URL
 					Me.Protocol = Left(strInput, lIndex)
 				End If
 
-				lPrevIndex = InStr(lIndex, strInput, "//")
+				lPrevIndex = InStr(Math.Max(lIndex, 1), strInput, "//")
 				If lPrevIndex > 0 Then
 					lPrevIndex = lPrevIndex + 2
 				Else
@@ -171,7 +171,7 @@ Public Class URL
 				' earlier value.
 				m_lPort = 0
 				lIndex = InStr(lPrevIndex, strInput, "/")
-				Me.Host = Mid(strInput, lPrevIndex, Math.Abs(lIndex - lPrevIndex))
+				Me.Host = Mid(strInput, lPrevIndex, If(lIndex = 0, Len(strInput), Math.Abs(lIndex - lPrevIndex)))
 				If lIndex = 0 Then
 					Me.Path = ""
 				Else
