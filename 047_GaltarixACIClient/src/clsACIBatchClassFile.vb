@@ -161,8 +161,20 @@ Friend Class clsACIBatchClassFile
                     oSubNode = oDoc.createElement("BatchClass")
                     oNode.appendChild(oSubNode)
 
+                    oAttNode = oDoc.createAttribute("PublishedBatchDefID")
+                    oAttNode.nodeValue = oBclass.PublishedBatchDefID
+                    oSubNode.attributes.setNamedItem(oAttNode)
+
                     oAttNode = oDoc.createAttribute("ID")
                     oAttNode.nodeValue = oBclass.BatchClassId
+                    oSubNode.attributes.setNamedItem(oAttNode)
+
+                    oAttNode = oDoc.createAttribute("BatchDefGUID")
+                    oAttNode.nodeValue = oBclass.BatchDefGUID
+                    oSubNode.attributes.setNamedItem(oAttNode)
+
+                    oAttNode = oDoc.createAttribute("CustomChanged")
+                    oAttNode.nodeValue = oBclass.CustomChanged
                     oSubNode.attributes.setNamedItem(oAttNode)
 
                     For Each oAscentFile In oBclass.AscentFiles
