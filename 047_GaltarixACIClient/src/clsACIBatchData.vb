@@ -158,11 +158,12 @@ Friend Class clsACIBatchData
                                         ErrorCodes.GetString(
                                             ErrorCodes.Cases.
                                             NoSuchFolder, "OcrDict\"))
-                                End If
-                                intIndex = intIndex + Len("OcrDict\")
+                                Else
+                                    intIndex = intIndex + Len("OcrDict\")
 
-                                ACIFileHelper.CopyFile(
-                                    strDictionary, strFolder & Mid(strDictionary, intIndex))
+                                    ACIFileHelper.CopyFile(
+                                        strDictionary, strFolder & Mid(strDictionary, intIndex))
+                                End If
                             End If
                         End If
                         .MoveNext()
@@ -633,6 +634,7 @@ Friend Class clsACIBatchData
 
         Catch ex As Exception
             ACIErrorString.LogError(Err.Number, , , "clsACIBatchData.XmlExport", Erl(), Err.Description)
+            Throw
         End Try
     End Sub
 
