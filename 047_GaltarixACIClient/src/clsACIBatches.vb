@@ -329,7 +329,8 @@ Public Class clsACIBatches
                                  Optional ByVal bDialogsVisible As Boolean = True)
         Try
             ' A new tracking object per call; the Using disposes it even when Send throws.
-            Using m_oTracking As New clsACITracking()
+            Using oTracking As New clsACITracking()
+                m_oTracking = oTracking
 
                 ' propogate stop synchronization 
                 m_oTracking.StopSynchronization = Me.StopSynchronization
@@ -382,7 +383,7 @@ Public Class clsACIBatches
             Using oAbsLogin As New ComDisposer(CType(oACILogin, Galtarix.AbsDB.AbsLogin))
                 CType(oACILogin, Galtarix.AbsDB.AbsLogin).Login("", "")
 
-                If (Err.Number = 438) Then
+                If (Err.Number = 0 Or Err.Number = 438) Then
 
                     oOpsSession = CType(oACILogin, Galtarix.AbsDB.AbsLogin).OpenOpsSession(8)
                     Using oAbsOpsSession As New ComDisposer(oOpsSession)
@@ -402,7 +403,11 @@ Public Class clsACIBatches
             ' response; the downloaded content is not read here.
             strFullpath = Path.GetTempFileName
 
-            m_oNetWorkController.PrimaryAciNetClient.GetFile(strRemotePagesUrl, strFullpath, strFullpath)
+            Try
+                m_oNetWorkController.PrimaryAciNetClient.GetFile(strRemotePagesUrl, strFullpath, strFullpath)
+            Finally
+                File.Delete(strFullpath)
+            End Try
 
         End If
     End Sub
