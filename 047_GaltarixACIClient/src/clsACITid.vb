@@ -798,12 +798,13 @@ Friend Class clsACITid
 
             Dim oKDB As IKdoLib.KdoDatabase = getKdoDatabase()
             Dim oKRS As IKdoLib.KdoRecordset = oKDB.OpenRecordset("SELECT COUNT(*) AS RecordCount FROM AcisRTransfer")
-
-            If (oKRS.FieldValueShort(0) <> 0) Then
-                Return True
-            Else
-                Return False
-            End If
+            Using clsKRS As KcRecordset = New KcRecordset(oKRS)
+                If (oKRS.FieldValueShort(0) <> 0) Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
 
         Catch ex As Exception
             Call ACIErrorString.LogError(Err.Number, _
