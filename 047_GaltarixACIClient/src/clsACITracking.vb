@@ -163,7 +163,11 @@ Friend Class clsACITracking
 			strSQL = Replace(strSQL, "%2", GetStatsDatabase().FormatValue("StatsBatchModule", "TransferID", ""))
 			strSQL = Replace(strSQL, "%3", GetStatsDatabase().FormatValue("StatsBatchModule", "ModuleCloseUniqueID", "ACIRSA.exe"))
 
-			Dim nCount As Integer = CInt(GetStatsDatabase().OpenRecordset(strSQL).FieldValueLong("RecordCount"))
+			Dim nCount As Integer
+			Dim koRecordset As KdoRecordset = GetStatsDatabase().OpenRecordset(strSQL)
+			Using New KcRecordset(koRecordset)
+				nCount = CInt(koRecordset.FieldValueLong("RecordCount"))
+			End Using
 			If nCount <> 0 Then
 				Return True
 			End If
@@ -174,7 +178,10 @@ Friend Class clsACITracking
 			strSQL = Replace(strSQL, "%1", GetStatsDatabase().FormatValue("StatsModuleLaunch", "Orphaned", False))
 			strSQL = Replace(strSQL, "%2", GetStatsDatabase().FormatValue("StatsModuleLaunch", "CompletedTID", ""))
 
-			nCount = CInt(GetStatsDatabase().OpenRecordset(strSQL).FieldValueLong("RecordCount"))
+			koRecordset = GetStatsDatabase().OpenRecordset(strSQL)
+			Using New KcRecordset(koRecordset)
+				nCount = CInt(koRecordset.FieldValueLong("RecordCount"))
+			End Using
 			If nCount <> 0 Then
 				Return True
 			End If
@@ -537,6 +544,7 @@ Friend Class clsACITracking
 
                                 nCacheID = m_oTID.GetCacheNumber(oInetClient, eTransferType, strStatsGUID, True)
                                 StatsUpload(oInetClient, eStatsType, strStatsGUID, strUploadSourceFolder, nCacheID, bDlgVisible)
+                                DeleteFolder(strUploadSourceFolder)
                                 bFound = True
                                 ' On the error path no lock was taken, so Relinquish is only
                                 ' called when a seize really happened.
@@ -739,7 +747,7 @@ Friend Class clsACITracking
                     m_oTID.DeleteTID(strTID)
                 End If
                 oStopwatch.Stop()
-                nSecondsToHandleinOneTransaction = nSecondsToHandleinOneTransaction + CInt(oStopwatch.Elapsed.TotalSeconds)
+                nSecondsToHandleinOneTransaction = CInt(oStopwatch.Elapsed.TotalSeconds)
                 i += 1
             End While
 
