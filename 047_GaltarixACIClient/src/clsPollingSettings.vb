@@ -211,7 +211,11 @@ Public Class clsPollingSettings
                 setCentralControl(oDb, CentralControl)
 
                 ' Save may throw a warning that should not return an ACIError code
-                Save(oDb)
+                If CentralControl Then
+                    Save(oDb)
+                Else
+                    Save(oDb, AscentInfo.StationIDRaw)
+                End If
 
 
             Catch e As System.Exception
@@ -405,7 +409,7 @@ Public Class clsPollingSettings
             ' Valid combinations are 1. dd hh, 
             '                        2. hh,  and 
             '                        3. hh mm.
-            If (Len(strOldRegValue) > 5) Or (Len(strOldRegValue) < 3) Then
+            If (Len(strOldRegValue) > 6) Or (Len(strOldRegValue) < 3) Then
                 ' No ACIS_R settings in registry
                 Registry.ClearRemoteSiteRegSettings()
                 Exit Sub
