@@ -181,8 +181,6 @@ Partial Public Class RemoteSiteUpgrade
 
         Dim selfacisr As New AcisRProperties
 
-        ' Modify AcisRProperty table if old style Central values are detected
-        If (Len(strCentralSiteGUID) > 0 And Len(strCentralURL) > 0 And Len(strCentralSiteName) > 0) Then
             ' Copy entries into new AcisRProperty table
             oRsSrcAcisRProperty = oKdoDbSrouce.OpenTable("AcisRProperty")
             Using New Galtarix.DBCopy.KcRecordset(oRsSrcAcisRProperty)
@@ -202,6 +200,8 @@ Partial Public Class RemoteSiteUpgrade
                 End Using
             End Using
 
+        ' Modify AcisRProperty table if old style Central values are detected
+        If (Len(strCentralSiteGUID) > 0 And Len(strCentralURL) > 0 And Len(strCentralSiteName) > 0) Then
             ' Add new entry into AcisRCentralSite table
             oCmd = oKdoDbDest.GetNewCommand("procAddAcisRCentralSite", Galtarix.IKdoLib.CommandType.kdoProcedure)
             Using New Galtarix.DBCopy.KcCommand(oCmd)
