@@ -145,15 +145,17 @@ Public Module ACIFileHelper
 
         fld.Path = strDestFilename
         fld.PopDir()
-        kfs.CreateDirectory(fld.Path)
-        Try
-            kfs.CopyFile(strSrcFilename, strDestFilename)
-            ' This runs only if the copy succeeded, so a failed copy never loses the source. A
-            ' failed delete leaves both copies, because KillFile does not raise.
-            KillFile(strSrcFilename)
-        Catch e As Exception
-            LogError(Err.Number, 0, 0, "FileHelper.MoveFile", 0, Err.Description, True)
-        End Try
+        Using New ComDisposer(kfs)
+            kfs.CreateDirectory(fld.Path)
+            Try
+                kfs.CopyFile(strSrcFilename, strDestFilename)
+                ' This runs only if the copy succeeded, so a failed copy never loses the source. A
+                ' failed delete leaves both copies, because KillFile does not raise.
+                KillFile(strSrcFilename)
+            Catch e As Exception
+                LogError(Err.Number, 0, 0, "FileHelper.MoveFile", 0, Err.Description, True)
+            End Try
+        End Using
     End Sub
 
     Public Function DoesFileExist(ByRef strFileName As String) As Boolean
@@ -226,10 +228,11 @@ Public Module ACIFileHelper
         Dim strFile1 As String
         Dim strFile2 As String
         Try
-            With New Galtarix.KfxFileSys.KfxRobustFilesystemClass
-                strFile1 = .ReadFile(strFileName1)
-                strFile2 = .ReadFile(strFileName2)
-            End With ' kfs
+            Dim kfs As Galtarix.KfxFileSys.KfxRobustFilesystem = New Galtarix.KfxFileSys.KfxRobustFilesystemClass
+            Using New ComDisposer(kfs)
+                strFile1 = kfs.ReadFile(strFileName1)
+                strFile2 = kfs.ReadFile(strFileName2)
+            End Using ' kfs
 
             FileCompare = StrComp(strFile2, strFile1, CompareMethod.Text)
 
@@ -320,8 +323,9 @@ Public Module ACIFileHelper
         If Not String.IsNullOrEmpty(sPath) Then
             ' A final period becomes ": " so the path reads as part of the sentence. For
             ' example, "Access is denied." with "C:\a.txt" gives "Access is denied: C:\a.txt".
-            If sErrMsg.EndsWith(".") Then
-                sErrMsg = sErrMsg.Substring(0, sErrMsg.Length - 1) & ": "
+            Dim sTrimmed As String = sErrMsg.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+            If sTrimmed.EndsWith(".") Then
+                sErrMsg = sTrimmed.Substring(0, sTrimmed.Length - 1) & ": "
             End If
             Err.Raise(errNum, THIS_FILE, sErrMsg & sPath)
 
