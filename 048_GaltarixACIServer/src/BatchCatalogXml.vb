@@ -159,6 +159,7 @@ Public Class BatchCatalogXml
             End Using
         Catch ex As Exception
             Call DebugCode.LogError(Err.Number, 0, 0, "BatchCatalogXml.ExportToXML(" & Erl() & ")", Erl(), Err.Description, True)
+            Return False
         End Try
         Return True
     End Function
