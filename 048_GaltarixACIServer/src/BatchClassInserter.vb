@@ -187,6 +187,7 @@ Friend Class BatchClassInserter
         Dim lBatchClassId As Integer
 
         Try
+            SeizeMutex()
 30:             ConvertToLocalFormat()
 50:             OpenAdminDBForACISInsert()
 
@@ -214,6 +215,7 @@ Friend Class BatchClassInserter
             LogAndReRaiseError("ImportOldBatchClassToOriginalSite", lErrNumber, lErl, strErrDescription)
         Finally
             ReleaseKdoObject(m_oAdminDB)
+            ReleaseMutex()
         End Try
 
         Return lBatchClassId
@@ -629,6 +631,7 @@ Friend Class BatchClassInserter
             Dim oRec As KdoRecordset = m_oAdminDB.OpenRecordset(strSQL)
             Using oRS As New KcRecordset(oRec)
                 With oRec
+                    .Edit()
                     .FieldValue("SiteID") = ServerMain.SiteInfo.SiteID
                     .FieldValue("SiteGUID") = ServerMain.SiteInfo.SiteGUID
 100:                    .Update()
