@@ -506,8 +506,10 @@ Partial Friend Class BatchInserter
                         End Using
                     End If
                 End Using
+            Else
+                ACIGlobal.ReleaseKdoObject(oKPRs)
             End If
-            ' Else is not required, oKPRs is retrieved correctly, LastPublished and OriginalbatchClassID correct upon EOF 
+            ' oKPRs is retrieved again below, LastPublished and OriginalbatchClassID correct upon EOF 
             ' Assign correct batchclass id (from public folder or the original folder)
             If m_BatchInserterFlags.BatchClassImported Then
 95:             m_oCreateInfo.lBatchClassId = lBatchClassIDInOriginalSite
