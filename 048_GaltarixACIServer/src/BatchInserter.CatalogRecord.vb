@@ -90,6 +90,10 @@ Partial Friend Class BatchInserter
 					End Using
 				End If
 			Catch ex As Exception
+				Dim lErrNumber As Integer = Err.Number
+				Dim strErrSource As String = Err.Source
+				Dim strErrDescription As String = Err.Description
+				Dim lErrLine As Integer = Erl()
 				Try
 					' Deletes the catalog entry added above so a failed rename leaves no entry
 					' pointing at the old name. Cleanup errors are swallowed so the rename error
@@ -103,7 +107,7 @@ Partial Friend Class BatchInserter
 				Catch ex1 As Exception
 				End Try
 
-				Err.Raise(Err.Number, Err.Source & ";" & "BatchInserter.CreateBatchCatalogRecord (" & CStr(Erl()) & ")", Err.Description)
+				Err.Raise(lErrNumber, strErrSource & ";" & "BatchInserter.CreateBatchCatalogRecord (" & CStr(lErrLine) & ")", strErrDescription)
 			End Try
 
 		Finally
@@ -158,7 +162,7 @@ Partial Friend Class BatchInserter
 				Dim oRecordset As KdoRecordset = GetBatchRow()
 				' "#" is only a placeholder; the real text is set below before Execute.
 				Dim oCommand As KdoCommand = m_oKdoDbACSystem.GetNewCommand("#", IKdoLib.CommandType.TextTable)
-				Using oKcRecordset As New Galtarix.DBCopy.KcRecordset(oRecordset)
+				Using oKcRecordset As New Galtarix.DBCopy.KcRecordset(oRecordset), oKcCommand As New Galtarix.DBCopy.KcCommand(oCommand)
 					' CDate throws on a null CreateDateTime, which ends up in the outer handler
 					' and is raised.
 					Dim date1 As Date = CDate(oRecordset.FieldValue("CreateDateTime"))
@@ -169,7 +173,7 @@ Partial Friend Class BatchInserter
 
 10:				eBatchState = m_oUnlockInfo.lState
 20:				lProcessID = m_oUnlockInfo.lProcessID
-30:				If lProcessID = ACSysDBProcIdEnums.eProcID_nothing Then
+30:				If lProcessID = ACSysDBProcIdEnums.eProcID_nothing AndAlso eBatchState <> AbsBatchState.eSuspended Then
 40:					eBatchState = AbsBatchState.NTS_Validating
 50:
 				ElseIf eBatchState = AbsBatchState.eSuspended Then
