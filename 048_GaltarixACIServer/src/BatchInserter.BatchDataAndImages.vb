@@ -96,6 +96,7 @@ Partial Friend Class BatchInserter
 				If bUpdateBatchGUID Then
 					oRS.FieldValue("BatchGUID") = m_oCreateInfo.strBatchGUID
 					oRS.Update()
+					oRS.Edit()
 
 					oRS.FieldValue("AcisPUtilSignature") = True
 					SetPageSignatures()
