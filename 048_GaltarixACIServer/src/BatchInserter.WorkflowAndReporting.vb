@@ -335,9 +335,8 @@ Partial Friend Class BatchInserter
 
         ' Open a Report Interface session
         m_oRuntimeSession.OpenSession(sessinfo)
-        bainfo.ClassDescription = m_oCreateInfo.strBatchDesc
         bainfo.ClassName = m_oCreateInfo.strBatchClassName
-        bainfo.Description = m_oCreateInfo.strDescription
+        bainfo.Description = m_oCreateInfo.strBatchDesc
         bainfo.Id = m_oCreateInfo.strBatchGUID
         bainfo.Name = m_oCreateInfo.strBatchName
         bainfo.Priority = m_oCreateInfo.lPriority
@@ -401,10 +400,11 @@ Partial Friend Class BatchInserter
 
     Private Sub CallWorkflowBatchOpen()
         Using objectErrorHandler As New KDBLog
+            Dim recArray As IKdoRecordsetArray = Nothing
+            Dim OpenReportSession As BatchSession = Nothing
             Try
-                Dim recArray As IKdoRecordsetArray
                 recArray = New KdoRecordsetArray
-                Dim OpenReportSession As BatchSession = CreateReportingSession()
+                OpenReportSession = CreateReportingSession()
                 Dim editSession As Galtarix.Capture.ReportingCom.Interfaces.IBatchEditSession = Nothing
 
                 If OpenReportSession IsNot Nothing Then
@@ -465,8 +465,10 @@ Partial Friend Class BatchInserter
                 ' can reuse them. recArray is disposed only after the report is closed, so
                 ' they stay open while it reads them.
                 CloseSession(OpenReportSession, recArray)
+                OpenReportSession = Nothing
 
                 recArray.Dispose()
+                recArray = Nothing
 
             Catch ex As Exception
                 ' Erl() returns the last numeric label passed (100, 200), not a source
@@ -476,15 +478,18 @@ Partial Friend Class BatchInserter
                 Dim sSource As String = "BatchInserter.CallWorkflowBatchOpen (" & Erl() & ")"
                 If Len(Err.Source) > 0 Then sSource = Err.Source & ";" & sSource
                 Call DebugCode.LogError(Err.Number, 0, 0, sSource, Erl(), Err.Description, True)
+            Finally
+                If OpenReportSession IsNot Nothing Then m_oRuntimeSession.CloseSession()
+                If recArray IsNot Nothing Then recArray.Dispose()
             End Try
         End Using
     End Sub
 
     Private Sub CallWorkflowAgents()
         Using objectErrorHandler As New KDBLog
+            Dim recArray As IKdoRecordsetArray = Nothing
+            Dim OpenReportSession As BatchSession = Nothing
             Try
-
-                Dim recArray As IKdoRecordsetArray
                 Dim lNewSiteProcID As Integer
                 Dim rec As Galtarix.IKdoLib.KdoRecordset
 
@@ -494,7 +499,7 @@ Partial Friend Class BatchInserter
                     Dim bFlag As Boolean = True ' In fact, there is no flag distinguish the batch is remote/insert, skip first enter workflow agent by default.
 
                     recArray = New KdoRecordsetArray
-                    Dim OpenReportSession As BatchSession = CreateReportingSession()
+                    OpenReportSession = CreateReportingSession()
                     Dim editSession As Galtarix.Capture.ReportingCom.Interfaces.IBatchEditSession = Nothing
 
                     If OpenReportSession IsNot Nothing Then
@@ -549,7 +554,9 @@ Partial Friend Class BatchInserter
                     End If
 
                     CloseSession(OpenReportSession, recArray)
+                    OpenReportSession = Nothing
                     recArray.Dispose()
+                    recArray = Nothing
 
                     objectErrorHandler.StringLog("Route batch to " & m_oUnlockInfo.strNextSiteName & " based on workflow agent")
 
@@ -586,6 +593,9 @@ Partial Friend Class BatchInserter
                 Dim sSource As String = "BatchInserter.CallWorkflowAgents (" & Erl() & ")"
                 If Len(Err.Source) > 0 Then sSource = Err.Source & ";" & sSource
                 Call DebugCode.LogError(Err.Number, 0, 0, sSource, Erl(), Err.Description, True)
+            Finally
+                If OpenReportSession IsNot Nothing Then m_oRuntimeSession.CloseSession()
+                If recArray IsNot Nothing Then recArray.Dispose()
             End Try
         End Using
     End Sub
