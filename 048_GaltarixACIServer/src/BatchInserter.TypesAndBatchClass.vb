@@ -337,6 +337,7 @@ Partial Class BatchInserter
 
                                     'Loop all RelSetupCustomProps record
                                     cmd = m_oBatchKdoDatabase.GetNewCommand("procGetBatchCustomPropertOrdBy", Galtarix.IKdoLib.CommandType.cmdCmdSPROC)
+                                    Using KcCmdBatch As New KcCommand(cmd)
                                     Using KcBatchParam As New KcParameter(cmd.AddParameter("BatchID", CObj(m_oCreateInfo.lExternalBatchID), DataTypeEnum.kdoTypeLong, ParameterType.kdoParamInput))
                                         Dim rsBatch As KdoRecordset
                                         rsBatch = cmd.OpenRecordset()
@@ -389,6 +390,7 @@ Partial Class BatchInserter
                                                 rs.MoveNext()
                                             End While
                                         End Using
+                                    End Using
                                     End Using
                                 End If
                             End Using
