@@ -391,7 +391,7 @@ Partial Friend Class BatchInserter
                 CInt(Left(strACVersion, nDotPos - 1))
             m_oCreateInfo.nAscentMinor =
                 CInt(
-                    Mid(strACVersion, nDotPos + 1, InStr(nDotPos + 1, strACVersion, ".")))
+                    Split(Mid(strACVersion, nDotPos + 1), ".")(0))
 
 
             m_oCreateInfo.strBatchGUID = CStr(m_strTID)
@@ -504,7 +504,9 @@ Partial Friend Class BatchInserter
 
 90:         LockBatchForInsert(bBatchExistsInLocalSystem)
 
-20:         CloseDatabase(m_oKdoDbSource)
+20:         If BatchFileType <> BatchFileTypeEnum.Current_BatchMdb Then
+                CloseDatabase(m_oKdoDbSource)
+            End If
 
         Catch ex As Exception
 
