@@ -76,9 +76,9 @@ Public Class BatchPropertiesXML
             oACIProperties.AddString("REC", strProperties)
             'Write the XML file for Image and Rec files.
 
-            SaveBatchProperties(oACIProperties, strXmlFile & absACISBatchPropertiesFile)
-            ' SaveBatchProperties logs and swallows its own errors, so True here does not confirm
-            ' the file was written.
+            Dim oDataElement As DataElement = New ACIPropertiesToXML().ToDataElement(oACIProperties, cm_strBatchPropertiesNode)
+            oDataElement.Save(strXmlFile & absACISBatchPropertiesFile)
+            ' A failed save goes to the Catch below, so True here confirms the file was written.
             ExportBatchProperties = True
 
         Catch ex As Exception
@@ -92,7 +92,7 @@ Public Class BatchPropertiesXML
     'Get the string value for Files tag, which represents the Files metadata.
     Private Function GetFilesNodeElementString(ByVal strPath As String, ByVal strFiles As String) As String
         'Empty path means copying files to FTP upload location
-        If Len(strPath) > 0 Then Return "<Files Path=" & Chr(34) & strPath & Chr(34) & ">" + vbCrLf + strFiles + vbCrLf + "</Files>" Else Return "<Files" & ">" + vbCrLf + strFiles + vbCrLf + "</Files>"
+        If Len(strPath) > 0 Then Return "<Files Path=" & Chr(34) & EscapeXMLSpecialCharacters(strPath) & Chr(34) & ">" + vbCrLf + strFiles + vbCrLf + "</Files>" Else Return "<Files" & ">" + vbCrLf + strFiles + vbCrLf + "</Files>"
     End Function
 
     'Get the string value for File tag, which represents a file and its metadata.
@@ -134,9 +134,9 @@ Public Class BatchPropertiesXML
         Catch
             DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.GetFileElementString", Erl(), Err.Description, False)
         End Try
-        ' Reached when the file is missing or reading it fails. The template is returned with its
-        ' placeholders unfilled.
-        Return strBlankFileNode
+        ' Reached when the file is missing or reading it fails. An empty string is returned so
+        ' no entry is written.
+        Return String.Empty
     End Function
 
     'Get all the files information for the specified folder.
@@ -160,6 +160,7 @@ Public Class BatchPropertiesXML
                             sbFilesListXml.Append(GetFileElementString(strRootPath, oFile))
                         End If
                     Catch ex As Exception
+                        DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.GetFilesListXmlString", Erl(), Err.Description, False)
                     End Try
                 Next oFile
             End If
@@ -261,10 +262,10 @@ Public Class BatchPropertiesXML
             Dim fileElement As XmlFileElement
             oFileElements = oFiles.FindAllChildElementsByName("File")
             fileElement = New XmlFileElement
-            Try
-                ' The Try encloses the whole loop, so the first error stops all remaining entries
-                ' without logging.
-                For Each oFileElement As DataElement In oFileElements
+            ' Each entry has its own Try, so an error is logged and the remaining entries
+            ' are still processed.
+            For Each oFileElement As DataElement In oFileElements
+                Try
                     fileElement.SetXmlString(oFileElement.GetXmlString(False))
                     Dim strRelativeFilePath As String
                     Dim strSrcFilePath As String
@@ -285,15 +286,15 @@ Public Class BatchPropertiesXML
                             ACIFileHelper.CopyFile(strSrcFilePath, strDestFilePath)
                         End If
                     Else
-                        ' Keyed by source path. A duplicate key throws, which ends the loop
-                        ' through the inner Catch. CopyMissingFiles checks this collection to
+                        ' Keyed by source path. A duplicate key throws, which is logged and skips
+                        ' only this entry. CopyMissingFiles checks this collection to
                         ' avoid copying these files again.
                         oColExisting.Add(strSrcFilePath, strSrcFilePath)
                     End If
-                Next oFileElement
-            Catch
-                'We are not interested in the error.
-            End Try
+                Catch
+                    DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.CopyChangedFiles", Erl(), Err.Description, False)
+                End Try
+            Next oFileElement
         Catch
             DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.CopyChangedFiles", Erl(), Err.Description, False)
         End Try
@@ -308,8 +309,8 @@ Public Class BatchPropertiesXML
             colFiles = New Microsoft.VisualBasic.Collection
             oFolder.FillDirectoryCollection(colFiles)
             If colFiles.Count > 0 Then
-                Try
-                    For Each strFilePath As String In colFiles
+                For Each strFilePath As String In colFiles
+                    Try
                         Dim strRelativePath As String
                         Dim attribs As Integer
                         Dim bExistingFile As Boolean
@@ -334,10 +335,10 @@ Public Class BatchPropertiesXML
                                 End If
                             End If
                         End If
-                    Next strFilePath
-                Catch
-                    'We are not interested in the error.
-                End Try
+                    Catch
+                        DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.CopyMissingFiles", Erl(), Err.Description, False)
+                    End Try
+                Next strFilePath
             End If 'colFiles.count > 0
         Catch
             DebugCode.LogError(Err.Number, 0, 0, "clsBatchPropertiesXml.CopyMissingFilesToUploadFolder", Erl(), Err.Description, False)
