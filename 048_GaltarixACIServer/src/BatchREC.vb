@@ -175,8 +175,8 @@ Public Class BatchREC
         End Set
     End Property
     ''' <summary>
-    ''' Reads the first record of strFileName into the fields below. Failures while opening or
-    ''' reading are caught here and are not passed on to the caller.
+    ''' Reads the first record of strFileName into the fields below. A failure while opening or
+    ''' reading closes the file, is logged and is raised to the caller.
     ''' </summary>
     Public Sub ReadOldRecFile(ByRef strFileName As String)
 
@@ -229,6 +229,11 @@ Public Class BatchREC
         Catch ex As Exception
             lErrNum = Err.Number
             strErrDesc = Err.Description
+            Try
+                FileClose(bf)
+            Catch
+            End Try
+            LogError(lErrNum, 0, 0, "clsBatchRec.ReadOldRecFile", 0, strErrDesc, True)
         Finally
             ' The log object is disposed whether or not the read succeeded.
             If oLog IsNot Nothing Then
