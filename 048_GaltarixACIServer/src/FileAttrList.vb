@@ -101,8 +101,8 @@ Public Class FileAttrList
                             oAtrNode.nodeValue = .Name
                             oFilNode.attributes.setNamedItem(oAtrNode)
                             oAtrNode = oXmlDoc.createAttribute(XML_ATTR)
-                            ' 1 is FileAttributes.ReadOnly. On apply it replaces all other
-                            ' attributes of the file.
+                            ' 1 is FileAttributes.ReadOnly. On apply it is added to the
+                            ' file's other attributes.
                             oAtrNode.nodeValue = CStr(1)     ' This is how ReadOnly is stored!
                             oFilNode.attributes.setNamedItem(oAtrNode)
                         End If
@@ -171,9 +171,9 @@ Public Class FileAttrList
                     Case XML_FILE
                         strFile = oXmlNodeItm.attributes.getNamedItem(XML_NAME).text
                         nAttr = CType(oXmlNodeItm.attributes.getNamedItem(XML_ATTR).text, Int32)
-                        ' SetAttributes replaces the whole attribute set, so Attr 1 leaves only
-                        ' ReadOnly.
-                        System.IO.File.SetAttributes(oFolder.Path & strFile, CType(nAttr, System.IO.FileAttributes))
+                        ' The stored attributes are added to the file's current attributes, so
+                        ' Attr 1 sets ReadOnly and keeps the others.
+                        System.IO.File.SetAttributes(oFolder.Path & strFile, System.IO.File.GetAttributes(oFolder.Path & strFile) Or CType(nAttr, System.IO.FileAttributes))
                     Case Else
                         ' An unknown element raises error 380. It is caught below, so the
                         ' remaining entries in this list are skipped.
