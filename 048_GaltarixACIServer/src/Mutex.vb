@@ -118,13 +118,15 @@ Public Class Mutex
             Dim i As Integer, nRes As Integer
             For i = lRetryCount To 0 Step -1 ' Allow for retry count
                 nRes = WaitForSingleObject(m_lMutex, lWaitTime)
+                ' An abandoned wait still gives this thread ownership of the mutex
+                If nRes = WAIT_ABANDONED Then nRes = WAIT_OBJECT_0
                 ' Break the loop if we found the token (nRes = 0)
                 ' or the initial call returns an error
                 If nRes <> WAIT_TIMEOUT And nRes <> WAIT_ABANDONED Then
                     Exit For
                 Else
 
-                    ' Mutex is in use or abandoned, so loop back around
+                    ' Mutex is in use, so loop back around
                     ' and try again
                     ' This event should never happen in ACI (the only
                     '  users of this mutex are time sensitive)
