@@ -281,7 +281,7 @@ Public Class Server
     ''' with no work, and any other ID raises 4002.
     ''' </summary>
     Public Sub CleanupAction(strTID As String, lActionID As Integer, strACVersion As String, strBatchFolder As String)
-        Dim oBatchInsert As BatchInserter
+        Dim oBatchInsert As BatchInserter = Nothing
 
         Try
             ' ----- Clear any previous messages
@@ -307,7 +307,7 @@ Public Class Server
 
                     ' ----- Retrieve the Error message
 50:                 m_strErrorMsg = oBatchInsert.ErrorMsg
-                Case ActionFunctions.afImportTracking, ActionFunctions.afImportDeletedBatchStats, ActionFunctions.afImportModuleLaunchStats
+                Case ActionFunctions.afImportTracking, ActionFunctions.afImportDeletedBatchStats, ActionFunctions.afImportModuleLaunchStats, ActionFunctions.afImportStatsAdminAudit
                     ' ----- Tracking imports don't have special cleanup
                 Case Else
 60:                 Err.Raise(4002, , My.Resources.ResourceManager.GetString("str" & CStr(4002)))
@@ -320,6 +320,10 @@ Public Class Server
 
             ' ----- Log and clear the error
             DebugCode.LogError(Err.Number, 0, 0, Err.Source, Erl, Err.Description, True)
+        Finally
+            If oBatchInsert IsNot Nothing Then
+                oBatchInsert.Dispose()
+            End If
         End Try
 
     End Sub
@@ -340,6 +344,7 @@ Public Class Server
             m_bRetainImages = False
             m_strBatchImageDir = ""
             m_strBatchDefGUID = ""
+            m_strBatchClassName = ""
             ' The workflow controller is shared with later batches on this instance.
             If m_oWorkflow Is Nothing Then
 50:             m_oWorkflow = New Capture.ACWFLib.ACWorkflowController
@@ -604,6 +609,8 @@ Public Class Server
             m_lBatchID = 0
             m_bRetainImages = False
             m_strBatchImageDir = ""
+            m_strBatchDefGUID = ""
+            m_strBatchClassName = ""
             Using oBatchInsert As New BatchInserter(m_oWorkflow)
 75:             oBatchInsert.BatchesInSqlServer = BatchesInSqlServer
 
@@ -625,6 +632,9 @@ Public Class Server
 
 96:             m_strBatchImageDir = oBatchInsert.BatchImageDir
 
+                m_strBatchDefGUID = oBatchInsert.BatchDefGUID
+                m_strBatchClassName = oBatchInsert.BatchClassName
+
                 ' ----- Retrieve the Warning message
 100:            m_strWarningMsg = oBatchInsert.WarningMsg
 
@@ -634,6 +644,8 @@ Public Class Server
                 ' ----- Retrieve the Error message
 120:            m_strErrorMsg = oBatchInsert.ErrorMsg
             End Using
+
+            nTIDStatus = TIDStatus.tidsCompleted
 
 
         Catch oExcept As Exception
@@ -651,7 +663,7 @@ Public Class Server
             DebugCode.LogError(Err.Number, 0, 0, strLogPrefix, Erl, Err.Description, True)
         End Try
 
-        Return TIDStatus.tidsCompleted
+        Return nTIDStatus
     End Function
 
     ''' <summary>
