@@ -35,10 +35,12 @@ Friend Class Stats
             oDocumentStatsCommand = oBatchDatabase.GetNewCommand("funcDocumentStats", IKdoLib.CommandType.kCMDTypeTable)
             Using oRsDocStatsCommand As New DBCopy.KcCommand(oDocumentStatsCommand)
                 oRsDocStats = oBatchDatabase.OpenCommandRecordset(oDocumentStatsCommand)
+                Using oRsDocStatsRecordset As New DBCopy.KcRecordset(oRsDocStats)
 
                 oDocumentPageStatsCommand = oBatchDatabase.GetNewCommand("funcDocumentPageStats", IKdoLib.CommandType.kCMDTypeTable)
                 Using oRsPageStatsCommand As New DBCopy.KcCommand(oDocumentPageStatsCommand)
                     oRsPageStats = oBatchDatabase.OpenCommandRecordset(oDocumentPageStatsCommand)
+                    Using oRsPageStatsRecordset As New DBCopy.KcRecordset(oRsPageStats)
 
                     oFormAndDocNamesCommand = oBatchDatabase.GetNewCommand("funcFormAndDocNames", IKdoLib.CommandType.kCMDTypeTable)
                     Using oRsFormAndDocNamesCommand As New DBCopy.KcCommand(oFormAndDocNamesCommand)
@@ -47,6 +49,7 @@ Friend Class Stats
                         oLoosePageStatsCommand = oBatchDatabase.GetNewCommand("funcLoosePageStats", IKdoLib.CommandType.kCMDTypeTable)
                         Using oRsLoosePageStatsCommand As New DBCopy.KcCommand(oLoosePageStatsCommand)
                             oRsLoosePageStats = oBatchDatabase.OpenCommandRecordset(oLoosePageStatsCommand)
+                            Using oRsLoosePageStatsRecordset As New DBCopy.KcRecordset(oRsLoosePageStats)
 
                             oXmlConverter = GetNewConverter()
 
@@ -80,8 +83,11 @@ Friend Class Stats
                                 ' empty, no form type rows are written.
                                 If (Len(strNewStatsRecords) <> 0) Then AddAllFormTypeRecords(oStatsDatabase, strNewStatsRecords, oRsDocStats, oRsPageStats, oRsNames, oRsLoosePageStats)
                             End Using
+                            End Using
                         End Using
                     End Using
+                    End Using
+                End Using
                 End Using
             End Using
             ' Committed only after the form type rows, so the batch record and its form type rows
