@@ -12,7 +12,7 @@ Public Class XmlFileElement
 	Private Const THIS_FILE As String = "XmlFileElement"
 	
 	Const cm_strFile As String = "File"
-	Const cm_strFullPath As String = "FullPathSetXmlString"
+	Const cm_strFullPath As String = "FullPath"
 	Const cm_strName As String = "Name"
 	Const cm_strLastUpdate As String = "LastUpdate"
 	Const cm_strSize As String = "Size"
