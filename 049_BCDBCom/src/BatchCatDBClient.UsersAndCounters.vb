@@ -27,11 +27,13 @@ Partial Public Class BatchCatDBClient
 
         Using oCommand As New KcCommand(InitCommand("procSetInProgressInfo"))
             Using oExternalBatchID As New KcParameter(AddIntegerParameter(oCommand, "lExternalBatchID", lExternalBatchID))
-                Using oProcessID As New KcParameter(AddIntegerParameter(oCommand, "lInProgressState", lInProgressState))
-                    Using oInProgressString As New KcParameter(AddStringParameter(oCommand, "strInProgressString", strInProgressString, 255))
+                Using oProcessID As New KcParameter(AddIntegerParameter(oCommand, "lProcessID", lProcessID))
+                    Using oInProgressState As New KcParameter(AddIntegerParameter(oCommand, "lInProgressState", lInProgressState))
+                        Using oInProgressString As New KcParameter(AddStringParameter(oCommand, "strInProgressString", strInProgressString, 255))
 
-                        oCommand.Execute(False)
+                            oCommand.Execute(False)
 
+                        End Using
                     End Using
                 End Using
             End Using
@@ -316,7 +318,7 @@ Partial Public Class BatchCatDBClient
     Public Sub ChangeUserPassword(strUserID As String, strOldPassword As String, strNewPassword As String) Implements IBatchCatDBClient.ChangeUserPassword
 
         Using oCommand As New KcCommand(InitCommand("procChangeUserPassword_V10"))
-            Using oUserID As New KcParameter(AddStringParameter(oCommand, "strUserID", strUserID, 32))
+            Using oUserID As New KcParameter(AddStringParameter(oCommand, "strUserID", strUserID, 128))
                 Using oOldPwd As New KcParameter(AddStringParameter(oCommand, "strOldPassword", strOldPassword, 80))
                     Using oNewPwd As New KcParameter(AddStringParameter(oCommand, "strNewPassword", strNewPassword, 80))
                         oCommand.Execute(False)
