@@ -48,6 +48,7 @@ Partial Public Class BatchCatDBClient
             End Using
         End Using
 
+        Return lErrorNumber
     End Function
 
     Function GetDomains() As Galtarix.Collection.IKfxCollection Implements IBatchCatDBClient.GetDomains
