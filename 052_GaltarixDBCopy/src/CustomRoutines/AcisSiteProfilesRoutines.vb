@@ -325,9 +325,9 @@ Friend Class AcisSiteProfilesRoutines
 
         ' When no query parameter is needed, no rows are copied, but the deletion above has
         ' already happened.
+        m_oCallStack.EnterTable(oTableMap.ExtName)
         If bQP Then
 
-            m_oCallStack.EnterTable(oTableMap.ExtName)
             ' Now open a childtable
             oChildTable = oOldParent.OpenChild(oTableMap, strQP)
 
