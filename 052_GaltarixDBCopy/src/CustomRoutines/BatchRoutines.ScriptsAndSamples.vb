@@ -71,8 +71,10 @@ Partial Friend Class BatchRoutines
                     strSQL = "DELETE FROM " & strTable
                 End If
             End If
-            strSQL = strSQL & m_oEngine.AddBatchWhere(bUseBatchWhere, otblMap, ImportExportEngine.tagSourceOrDest.eDestTable, "", Nothing, Nothing)
-            m_oEngine.DestinationMdb.Execute((strSQL), True)
+            If Len(strSQL) > 0 Then
+                strSQL = strSQL & m_oEngine.AddBatchWhere(bUseBatchWhere, otblMap, ImportExportEngine.tagSourceOrDest.eDestTable, "", Nothing, Nothing)
+                m_oEngine.DestinationMdb.Execute((strSQL), True)
+            End If
         End If
 
         m_oCallStack.ExitTable()
