@@ -25,7 +25,7 @@ Partial Class BatchRoutines
             If oNewTable.IsExternal Then
                 ' Copying to AsrSmall or Web Retrieval
 
-                If bIsBatchStatsTable Then
+                If bIsBatchStatsTable AndAlso strProcID <> "" Then
                     'Since AsrSmall DB doesn't have QueueProcessID in BatchStats table,
                     'Store the OriginalProcessID so that it can be used to fetch the QueueProcessID
                     'while transferring data to AsrSmall DB from Retrieval DB. 
@@ -51,8 +51,10 @@ Partial Class BatchRoutines
                         'In case of Galtarix Capture 10.0 the primary key for the Processes table has been changed from the ProcessId to OriginalProcessId.
                         'Now all the tables entries with Processes FK (i.e. ProcessId) will have the same OriginalProcessId. Hence to distinguish between 
                         'two different batch definitions whose tables entries are having the same OriginalProcessId (FK), use ProcessId only 
-                        i = CInt(strProcID)
-                        strProcID = GetNewProcessIDFromOldOriginalProcessID(i, oNewTable)
+                        If strProcID <> "" Then
+                            i = CInt(strProcID)
+                            strProcID = GetNewProcessIDFromOldOriginalProcessID(i, oNewTable)
+                        End If
                     Else
                         'In KC 5, the PK for the Processes table has been changed from a long to a GUID so you cant use the OriginalProcessID as the TranslateKey in ImportExportEngine
                         Using oKRS As New KcRecordset(m_oEngine.Translator.DestinationDatabase.OpenRecordset("SELECT ProcessID FROM Processes WHERE OriginalProcessID=" & m_oEngine.DestinationMdb.FormatValue("Processes", "OriginalProcessID", strProcID) & m_oEngine.AddBatchWhere(True, m_oTableMapCollection("Processes"), ImportExportEngine.tagSourceOrDest.eDestTable, "", Nothing, Nothing)))
