@@ -264,6 +264,7 @@ Namespace CustomRoutines
             ' Make the normal query
             strSQL = m_oEngine.BuildQuery(oTableMap, oOldParent, bRowRestriction)
             If Not bRowRestriction Then
+                m_oEngine.Translator.IndexFieldParentContext = eContext
                 Return
             End If
             m_oCallStack.EnterTable(oTableMap.ExtName)
