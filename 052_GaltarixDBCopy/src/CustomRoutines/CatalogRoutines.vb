@@ -1053,7 +1053,9 @@ Namespace CustomRoutines
 
                         ' oNewTable is ByRef, so the caller now holds the filtered
                         ' TranslationTable recordset.
-                        oNewTable = oNewTable.OpenChild(oNewTable.TableMap, strSelectCommand)
+                        Dim oNewTranslationTable As IBaseTable = oNewTable.OpenChild(oNewTable.TableMap, strSelectCommand)
+                        oNewTable.Dispose()
+                        oNewTable = oNewTranslationTable
                         If oNewTable.IsEOF Then
                             bNewRow = True
                             ' New Row
