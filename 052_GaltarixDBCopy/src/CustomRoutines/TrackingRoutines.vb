@@ -451,9 +451,9 @@ Namespace CustomRoutines
                 If Len(strInProcessTID) <> 0 And Len(strCompletedTID) <> 0 And StrComp(strInProcessTID, strCompletedTID) <> 0 Then
                     strNewModuleLaunchID = GetCentralModuleLaunchIDFromDB(oNewTable, CInt(strOldModuleLaunchID), strTID, strRemoteStationID, strRemoteModuleLaunchStartDate)
 
-                    ' Val of the empty string returned when no mapping exists is zero, so such a
-                    ' row is skipped with warning 4003 rather than inserted.
-                    If Val(strNewModuleLaunchID) = 0 Then
+                    ' The empty string returned when no mapping exists makes such a row be
+                    ' skipped with warning 4003 rather than inserted.
+                    If Len(strNewModuleLaunchID) = 0 Then
                         transferMethod = ImportExportEngine.TransferModes.SkipDuplicates
                         m_oEngine.RaiseWarning(Replace(Replace(My.Resources.ResourceManager.GetString("str" & CStr(4003)), "%1", "AcisC5ModuleLaunch"), "%2", oOldTable.Value("ModuleLaunchID")))
                     Else
