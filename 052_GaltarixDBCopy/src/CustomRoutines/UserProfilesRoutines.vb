@@ -319,7 +319,12 @@ Friend Class UserProfilesRoutines
 
                 Using oKdoPar As New KcParameter(oKdoCmd.AddIntegerParameter("ProcessID", oOldTable.ColumnValue(oColumn), Galtarix.IKdoLib.ParameterType.ptInput))
                     Using oKdoRs As New KcRecordset(oKdoCmd.OpenRecordset())
-                        oNewTable.ColumnValue(oColumn) = oKdoRs.FieldValueString("UniqueID")
+                        If Not (oKdoRs.EOF) Then
+                            oNewTable.ColumnValue(oColumn) = oKdoRs.FieldValueString("UniqueID")
+                        Else
+                            Err.Raise(2015, , My.Resources.ResourceManager.GetString( _
+                            "str" & CStr(2015)) & " (" & oOldTable.ColumnValue(oColumn) & ")")
+                        End If
                     End Using
                 End Using
             End Using
