@@ -902,7 +902,9 @@ ErrorExit:
         ' The rights transfers build their own engine and routines instead of calling
         ' InitializeEngine. They have no error handler, so errors reach the caller without
         ' HandleError logging or rollback.
+        Dim oSavedMap As Galtarix.DBCopy.Schema.TableMapCollection = m_oTableMapCollection
         SetupTableMap(db.Schema, oRoutines)
+        If Not m_oImportExportEngine Is Nothing Then m_oImportExportEngine.Dispose()
         m_oImportExportEngine = New ImportExportEngine
         With m_oImportExportEngine
             .CustomRoutines = oRoutines
@@ -912,6 +914,7 @@ ErrorExit:
             .DataDefinitionType = m_eDataDefType
 
         End With
+        m_oTableMapCollection = oSavedMap
 
         oRoutines.Engine = m_oImportExportEngine
 
@@ -925,7 +928,9 @@ ErrorExit:
         Dim oRoutines As New Galtarix.DBCopy.CustomRoutines.BatchDefRightsRoutines
         oRoutines.BatchDefModifiedCollection = oCollBatchDefs
 
+        Dim oSavedMap As Galtarix.DBCopy.Schema.TableMapCollection = m_oTableMapCollection
         SetupTableMap(db.Schema, oRoutines)
+        If Not m_oImportExportEngine Is Nothing Then m_oImportExportEngine.Dispose()
         m_oImportExportEngine = New ImportExportEngine
         With m_oImportExportEngine
             .CustomRoutines = oRoutines
@@ -934,6 +939,7 @@ ErrorExit:
             .TransferMode = m_eTransferMode
             .DataDefinitionType = m_eDataDefType
         End With
+        m_oTableMapCollection = oSavedMap
 
         oRoutines.Engine = m_oImportExportEngine
 
@@ -1070,6 +1076,7 @@ ErrorExit:
             ByVal oSchema As KfxSchema, _
             ByVal strPath As String)
 
+        Dim eSavedDataDefType As ImportExportEngine.DataDefType = m_eDataDefType
         Try
         Dim oAcisDbXmlConverter As AcisDbXmlConverter
 
@@ -1093,18 +1100,19 @@ ErrorExit:
         ExportDataDefinition(Nothing, strPath & "AcBatch.dtd", c_strRuntime)
         ExportDataDefinition(Nothing, strPath & "AcDocs.dtd", c_strRuntimeDocuments)
 
-        ' m_eDataDefType stays HtmlDoc after this method, so GetNamesFromXml throws until
-        ' DataDefinitionType is set again.
+        ' The type in use before this method is restored once the HTML files are written.
         m_eDataDefType = ImportExportEngine.DataDefType.KfxAcHtmlDoc
         ExportDataDefinition(Nothing, strPath & "AcSetup.htm", c_strSetup)
         ExportDataDefinition(Nothing, strPath & "AcBatch.htm", c_strRuntime)
         ExportDataDefinition(Nothing, strPath & "AcDocs.htm", c_strRuntimeDocuments)
+        m_eDataDefType = eSavedDataDefType
 
         Cleanup()
 
         Exit Sub
 
         Catch
+        m_eDataDefType = eSavedDataDefType
         HandleError()
         End Try
     End Sub
@@ -1151,9 +1159,8 @@ ErrorExit:
             .MappingSchema = oSchema
             .CallStack = m_oCallStack
 
-            ' This replaces the shared map with one holding only the routine's MapRoots. Setup
-            ' skips building when a map exists, so later calls on this object use this reduced
-            ' map.
+            ' This replaces the shared map with one holding only the routine's MapRoots. The
+            ' rights methods restore the previous map once their engine holds this one.
             m_oTableMapCollection = New Galtarix.DBCopy.Schema.TableMapCollection
             Dim strRoot As String
             For Each strRoot In oRoutines.MapRoots
