@@ -75,7 +75,7 @@ Friend Class HtmlDump
       On Error GoTo ErrHandler
 
       Dim oKfxFileSys As KfxRobustFilesystem
-      Dim strHtml As String = "<DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 3.2//EN"">" & vbCrLf & _
+      Dim strHtml As String = "<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 3.2//EN"">" & vbCrLf & _
                                "<HTML>" & vbCrLf & _
                                "<Head>" & vbCrLf & _
                                "   <TITLE>" & oTable.ExtName & "</Title>" & vbCrLf & _
