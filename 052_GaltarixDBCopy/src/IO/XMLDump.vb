@@ -92,7 +92,7 @@ Friend Class XmlDump
             m_oXDocument = New System.Xml.XmlDocument()
 
             'Add the process instruction.
-            m_oXDocument.CreateProcessingInstruction("xml", "version=""1.0"" encoding=""UTF-8""")
+            m_oXDocument.AppendChild(m_oXDocument.CreateProcessingInstruction("xml", "version=""1.0"" encoding=""UTF-8"""))
 
         End If
 
