@@ -173,7 +173,7 @@ Partial Friend Class XmlDumpTable
 
     Public Overrides ReadOnly Property DBVersion() As Integer
         Get
-            Return Value("DatabaseVersion")
+            Return CInt(Val(Value("DatabaseVersion")))
         End Get
     End Property
 End Class
