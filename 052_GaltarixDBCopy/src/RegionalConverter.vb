@@ -781,7 +781,7 @@ L0:
         Dim strSql As String
         ' Nothing selects every batch class with a non-empty endorser string. Otherwise one
         ' BatchDefID condition per ID is joined with OR, as in TranslateReleaseLinkDB.
-        If (oBatchClassIDs Is Nothing) Then
+        If (oBatchClassIDs Is Nothing OrElse oBatchClassIDs.Count = 0) Then
             strSql = "SELECT BatchDefID,EAFormatString FROM BatchDef WHERE LEN(EAFormatString)>0"
         Else
             Dim batchID As String
@@ -1308,6 +1308,7 @@ L0:
                     '70:
                     If TranslateValue(strText, oFieldDefCollection.Item(rst.FieldValueLong("FieldDefID")), bToUniversal, False, _
                         bNeedNumericConversion, bNeedDateConversion, bNeedTimeConversion) Then
+                        rst.Edit()
                         rst.FieldValue("Text") = strText
                         '75:
                         rst.Update()
