@@ -348,10 +348,10 @@ L00100:
         End If
         ' The batch condition is appended to both the exact query and the fallback query.
         strLikeWhere = strLikeWhere & Engine.AddBatchWhere(True, oTableMap, eSourceOrDest)
-        On Error GoTo 0
 
         galtarixDb = oDb.OpenRecordset(strRows & strLikeWhere)
         oRecordset = New KcRecordset(galtarixDb)
+        On Error GoTo 0
 
         Using oRecordset
             'Get the data
