@@ -385,6 +385,7 @@ Module modUtilites
                         End Using
 
                         bLoadedOk = True
+                        oLastError = Nothing
                     Catch xmlEx As XmlException
                         Dim exError As New KfxException("DBCopy", xmlEx)
                         If Not bFixingDefaultValues AndAlso exError.Error = -2146233088 AndAlso eValidationType = ValidationType.DTD Then
