@@ -245,7 +245,7 @@ Public Class Connector
 
         Catch ex As Exception
             Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
-            Return Nothing
+            Throw
         End Try
         Return arrDataObj
     End Function
@@ -425,7 +425,7 @@ Public Class Connector
                     Dim updatedPkg As DataPackage = objectService.Update(New DataPackage(vDocDataObj), Nothing)
                     Exit Do
                 Catch ex As Exception
-                    If IsRetryException(ex) Then
+                    If IsRetryException(ex) AndAlso i < 50 Then
                         Thread.Sleep(100)
                     Else
                         Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
@@ -876,6 +876,7 @@ Public Class Connector
         End If
         m_strDocBase = docbase
         m_strSiteUrl = siteURL.AbsoluteUri
+        uriSiteURL = siteURL
 
         Dim serviceFactory As ServiceFactory = ServiceFactory.Instance
         m_oServiceContext = InitializeContext(m_strUserName, m_strPassword, m_strDocBase, TransferMode.BASE64)
@@ -951,6 +952,7 @@ Public Class Connector
                     activityInfo.AddCookies(connection.GetCookies())
                 Catch ex As Exception
                     Logger.Log(ex, False, Logger.TraceLevel.Error)
+                    Throw
                 End Try
                 contentProfile.ActivityInfo = activityInfo
         End Select
@@ -1857,7 +1859,7 @@ Public Class Connector
                 Catch ex As Exception
                     If Not IsRetryException(ex) Then
                         Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
-                        listEmbItemId.Add(DocId)
+                        If Not String.IsNullOrEmpty(DocId) Then listEmbItemId.Add(DocId)
                         DeleteDocuments(listEmbItemId)
                         listEmbItemId.Clear()
                         Throw New CreateDocumentException(My.Resources.ERR_CREATEDOCFAILED, ex)
@@ -1994,7 +1996,7 @@ Public Class Connector
                             Exit Do
 
                         Catch ex As Exception
-                            If IsRetryException(ex) Then
+                            If IsRetryException(ex) AndAlso i < 50 Then
 
                                 Thread.Sleep(100)
                             Else
@@ -2138,9 +2140,12 @@ Public Class Connector
                         Select Case attrMeta.Type
                             Case IBackendField.TypeEnum.ArrayOfBooleans, IBackendField.TypeEnum.ArrayOfStrings, IBackendField.TypeEnum.ArrayOfIntegers, _
                                 IBackendField.TypeEnum.ArrayOfDoubles, IBackendField.TypeEnum.ArrayOfDates
+                                Dim idxArr As Integer = dmObjLocal.Properties.Properties.IndexOf(attr)
+                                attr = Nothing
                                 If Not SupportArrayDataType(attrMeta, attr) Then
                                     Throw New Exception(String.Format("Cannot convert the type to {0}", attrMeta.Type.ToString()))
                                 End If
+                                dmObjLocal.Properties.Properties(idxArr) = attr
                             Case IBackendField.TypeEnum.Boolean
                                 DirectCast(attr, BooleanProperty).Value = CBool(attrMeta.Value)
                             Case IBackendField.TypeEnum.Integer, IBackendField.TypeEnum.Double
