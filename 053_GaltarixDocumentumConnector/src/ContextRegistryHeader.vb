@@ -40,8 +40,8 @@ Public Class ContextRegistryHeader
     Protected Overrides Sub OnWriteStartHeader(writer As XmlDictionaryWriter, messageVersion As System.ServiceModel.Channels.MessageVersion)
         ' Binds the "wsse" prefix to the same namespace that OnWriteHeaderContents uses for its
         ' child element.
-        writer.WriteXmlnsAttribute("wsse", "http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd")
         MyBase.OnWriteStartHeader(writer, messageVersion)
+        writer.WriteXmlnsAttribute("wsse", "http://docs.oasis-open.org/wss/2004/01/oasis-200401-wss-wssecurity-secext-1.0.xsd")
     End Sub
 
 End Class
