@@ -114,11 +114,18 @@ Public Class Release
 
             ' find and if not exist create
             Dim nRetry As Integer = 0
+            Dim nDoneSteps As Integer = 0
             While True
                 Try
-                    CreateDocument(_releaseWorkingFolder)
-                    SendToLifecycle()
-                    StartWorkflow()
+                    If nDoneSteps < 1 Then
+                        CreateDocument(_releaseWorkingFolder)
+                        nDoneSteps = 1
+                    End If
+                    If nDoneSteps < 2 Then
+                        SendToLifecycle()
+                        StartWorkflow()
+                        nDoneSteps = 2
+                    End If
                     SendToDistribution()
                     If nRetry > 0 Then
                         If IsWriteRetryToLog() Then
@@ -315,6 +322,7 @@ Public Class Release
         Dim newFolderID As String = String.Empty
         Dim strCabinet As String = String.Empty
         Dim newtmpFolder As String = String.Empty
+        Dim createdFolderID As String = String.Empty
 
         _vDocStore = False
         strNoExcetion = CustomPropsUtil.ReadCustomProperty(_releaseData.CustomProperties, "Storage Virtual Docs")
@@ -383,7 +391,9 @@ Public Class Release
                 End If
 
                 If String.IsNullOrEmpty(pathForQuery) Then
-                    _connector.DestroyFolder(newtmpFolder)
+                    If Not String.IsNullOrEmpty(newtmpFolder) AndAlso newtmpFolder = createdFolderID Then
+                        _connector.DestroyFolder(newtmpFolder)
+                    End If
                     Throw New System.Exception(My.Resources.Resources.RES_MSG_BLANK_FOLDER)
                 End If
 
@@ -401,6 +411,7 @@ Public Class Release
                         While True
                             Try
                                 newtmpFolder = _connector.CreateFolder(coll, pathForFind, newFolderID, strFolderType)
+                                createdFolderID = newtmpFolder
                                 If nRetry > 0 Then
                                     If IsWriteRetryToLog() Then
                                         Logger.Log(String.Format("Retry Release: [{0}] times. ", nRetry), False, Logger.TraceLevel.Error)
@@ -968,7 +979,7 @@ Public Class Release
 
                     primaryImageFilePath = _releaseData.ImageFiles.ReleasedDirectory
                     bReadyEDocs = True
-                    If String.IsNullOrEmpty(primaryImageFilePath) AndAlso Not IO.File.Exists(primaryImageFilePath) AndAlso
+                    If String.IsNullOrEmpty(primaryImageFilePath) OrElse Not IO.File.Exists(primaryImageFilePath) OrElse
                         Not IO.Path.GetExtension(primaryImageFilePath).ToLower = ".pdf" Then
                         imageDocumentPart = New BackendDocumentPart(String.Empty, String.Empty, String.Empty, "binary")
                     Else
@@ -1251,7 +1262,7 @@ Public Class Release
                 Case 0
                     Dim b As Boolean
                     For i As Integer = 0 To StrArray.Length - 1
-                        If Not Integer.TryParse(StrArray(i), b) Then
+                        If Not Boolean.TryParse(StrArray(i), b) AndAlso Not Integer.TryParse(StrArray(i), b) Then
                             Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_BOOLEAN, oValue))
                         End If
                     Next
