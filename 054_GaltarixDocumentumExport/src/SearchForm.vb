@@ -88,8 +88,8 @@ Partial Public Class SearchForm
 
                 ' Attributes whose name contains "object_name" anywhere are never offered, and
                 ' empty names are skipped.
-                If lDocAttr(i).Contains("object_name") = False Then
-                    If Not String.IsNullOrEmpty(lDocAttr(i)) Then
+                If Not String.IsNullOrEmpty(lDocAttr(i)) Then
+                    If lDocAttr(i).Contains("object_name") = False Then
                         Me.lstAttributes.Items.Add(lDocAttr(i))
                     End If
                 End If
