@@ -246,6 +246,8 @@ Partial Public Class SetupForm
             'Writing the Dynamic workflow selcted
             If _optDynWorkflow_1.Checked Then
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Dynamic Workflow Selected", "True")
+            Else
+                CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Dynamic Workflow Selected", "")
             End If
 
             'Write Links from control.
@@ -274,6 +276,8 @@ Partial Public Class SetupForm
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing User Count", CStr(lstUsers.Items.Count))
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Instructions", txtInstructions.Text)
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Priotity", cboPriority.Text)
+            Else
+                CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing User Count", "0")
             End If
 
             bCancel = False
@@ -393,8 +397,11 @@ Partial Public Class SetupForm
                 If bCancel <> True Then
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
+                Else
+                    m_bIsOKbuttonClicked = False
                 End If
             Else
+                m_bIsOKbuttonClicked = False
                 Me.DialogResult = Windows.Forms.DialogResult.None
             End If
         Else
