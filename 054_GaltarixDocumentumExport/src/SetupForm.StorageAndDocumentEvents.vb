@@ -190,11 +190,15 @@ Partial Public Class SetupForm
                     ' level holds at least one node. Links at the removed node's level and below
                     ' are dropped.
                     For nInx = nLevle To nMaxLevel
+                        Dim lstRemove As New System.Collections.Generic.List(Of String)
                         For Each tmpLink In m_oSetupData.Links
                             If tmpLink.Destination.Contains("SO:_" & nInx) Then
-                                m_oSetupData.Links.Remove(tmpLink.Destination)
+                                lstRemove.Add(tmpLink.Destination)
                             End If
                         Next tmpLink
+                        For Each strDest As String In lstRemove
+                            m_oSetupData.Links.Remove(strDest)
+                        Next
                     Next
 
                     tvwStorageLoc.Nodes.Remove(tvwStorageLoc.Nodes.Find(tvwStorageLoc.SelectedNode.Name, True)(0))
@@ -302,10 +306,14 @@ Partial Public Class SetupForm
                     ' clear link table of existing links
                     lksStorage.RemoveAllRows()
                     ' remove all links with folder object types
+                    Dim lstRemove As New System.Collections.Generic.List(Of String)
                     For Each tmpLink In m_oSetupData.Links
                         If tmpLink.Destination.Contains("SO:_") Then
-                            m_oSetupData.Links.Remove(tmpLink.Destination)
+                            lstRemove.Add(tmpLink.Destination)
                         End If
+                    Next
+                    For Each strDest As String In lstRemove
+                        m_oSetupData.Links.Remove(strDest)
                     Next
                 End If
                 fraException.Enabled = False
