@@ -153,8 +153,8 @@ Partial Public Class SetupForm
         If Not m_bAppLoading Then
             If chkCurrVersion.CheckState <> CheckState.Checked Then
                 ' Current version may be unchecked only when a symbolic label is entered. Length
-                ' is tested without trimming, so a label of only spaces passes here.
-                If txtSymVersion.Text.Length < 1 Then
+                ' is tested after trimming, so a label of only spaces does not pass here.
+                If txtSymVersion.Text.Trim().Length < 1 Then
                     ' Don't warn the user for not enter the symbolic version, if the form is loading first
                     MessageBox.Show(My.Resources.RES_MSG_SYMBOLIC_LABEL, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK,
                                     MessageBoxIcon.Warning)
@@ -983,8 +983,7 @@ Partial Public Class SetupForm
     ' ----------------------------
     Private Sub SettingsVerify(ByRef IncorrectData As Boolean)
         ' Tabs are verified in tab order, and the first failure skips the rest. An exception is
-        ' reported here without setting IncorrectData, so the caller sees whatever the tab
-        ' routines had set.
+        ' reported here and sets IncorrectData, so the caller does not save.
         Try
             StorageTabVerify(IncorrectData)
             If IncorrectData Then
@@ -1008,6 +1007,7 @@ Partial Public Class SetupForm
             End If
             GeneralTabVerify(IncorrectData)
         Catch ex As Exception
+            IncorrectData = True
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
         End Try
