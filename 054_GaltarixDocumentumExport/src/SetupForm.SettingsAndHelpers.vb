@@ -313,6 +313,7 @@ Partial Public Class SetupForm
             'Apply changes
             m_oSetupData.Apply()
         Catch ex As Exception
+            bCancel = True
             MessageBox.Show(ex.Message, My.Resources.RELEASE_SCRIPT_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Logger.Log(ex.ToString(), False, Logger.TraceLevel.Error)
         End Try
@@ -372,7 +373,7 @@ Partial Public Class SetupForm
         ElseIf p2 = 0 Then
             Return String.Empty
         Else
-            Return p1.Substring(nPos - p2 - 1)
+            Return p1.Substring(nPos - p2)
         End If
     End Function
 
