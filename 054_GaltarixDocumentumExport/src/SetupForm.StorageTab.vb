@@ -82,7 +82,8 @@ Partial Public Class SetupForm
 
                 '// Unchecked.
             Else
-                Dim nNumberOfStorageFolderLevels As Int16 = CType(CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "Storage Folder Levels"), Int16)
+                ' The stored value counts the root as well, so there is one subfolder level fewer.
+                Dim nNumberOfStorageFolderLevels As Int16 = CType(CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "Storage Folder Levels"), Int16) - 1S
                 ReDim m_bFolderAttrLinked(nNumberOfStorageFolderLevels)
                 ' Slot 0 stands for the root. SetFolderObjectTypeIdx grows the array so that each
                 ' index equals a tree level.
