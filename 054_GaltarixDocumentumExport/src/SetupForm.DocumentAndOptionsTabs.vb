@@ -356,6 +356,8 @@ Partial Public Class SetupForm
                     m_oSetupData.Links("Object Type Links").SourceType = KfxLinkSourceType.TYPE_CONSTANT
                 End Try
 
+            Else
+                CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Document Dynamic Object Type Checked", String.Empty)
             End If
 
             bCancel = False
