@@ -21,11 +21,15 @@ Partial Public Class SetupForm
             CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Options Link Ascent Values", _optPermissionSet_0.Checked)
 
             'Save permissions
+            Dim permissionDests As New List(Of String)
             For Each oLink As Link In m_oSetupData.Links
                 ' Every link whose destination contains "Permission Links" is removed before the
                 ' single permission link is written again below.
-                If oLink.Destination.Contains("Permission Links") Then m_oSetupData.Links.Remove(oLink.Destination)
+                If oLink.Destination.Contains("Permission Links") Then permissionDests.Add(oLink.Destination)
             Next oLink
+            For Each sDest As String In permissionDests
+                m_oSetupData.Links.Remove(sDest)
+            Next sDest
 
             Try
                 ' Only the first row of lksPermissions is saved. If Add throws, the catch rewrites
@@ -178,12 +182,16 @@ Partial Public Class SetupForm
             'Remove any existing PDF link
             With m_oSetupData
                 Dim oLink As Link
+                Dim pdfDests As New List(Of String)
                 For Each oLink In .Links
                     ' The comparison is ordinal and case-sensitive, so only destinations beginning
                     ' with exactly "PDF" are removed.
                     If oLink.Destination.StartsWith("PDF", StringComparison.Ordinal) Then
-                        .Links.Remove(oLink.Destination)
+                        pdfDests.Add(oLink.Destination)
                     End If
+                Next
+                For Each sDest As String In pdfDests
+                    .Links.Remove(sDest)
                 Next
             End With
 
