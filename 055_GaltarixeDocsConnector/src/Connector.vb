@@ -752,6 +752,7 @@ End Function
                    ' does not match CMSEDIT. All other [CMS...] sections are skipped.
                    If InStr(1, "*CMSEDIT*CMSCHECKBOX*", "*" & strCmsData & "*") > 0 Then
                        strName = ""
+                       strIsReadOnly = "N"
                        strHomeColumn = ""
                        strCmsKey = ""
                        strFtbName = ""
@@ -780,6 +781,7 @@ End Function
                            If nLinePos = 0 Then
                                nLinePos = InStr(1, strCmsField, Chr(10))
                            End If
+                           If nLinePos = 0 Then nLinePos = Len(strCmsField.TrimEnd(Chr(13))) + 1
                            strLine = Left(strCmsField, nLinePos - 1)
                            If Len(strLine) > 0 Then
                                ' Every non-empty line must contain "=". The key is the text
@@ -1182,14 +1184,15 @@ End Function
                If Not String.IsNullOrEmpty(strNewFileName) Then
                    Dim lpos As Short
                    Dim strName, strExt As String
-                   ' A new file name must contain "." when given. Only the first dot counts, so
+                   ' A new file name without "." is used whole. Only the first dot counts, so
                    ' "OCR_p1.v2.pdf" gives the label "V2.PDF".
                    lpos = InStr(strNewFileName, ".")
+                   If lpos = 0 Then lpos = Len(strNewFileName) + 1
                    strName = Mid(strNewFileName, 1, lpos - 1)
                    ' File names starting with OCR use their uppercased extension as the label.
                    ' For example, "OCR_page1.pdf" gives "PDF". All other names get the next label
                    ' in sequence.
-                   If strName.StartsWith(Connector.DOC_OCR) Then
+                   If strName.StartsWith(Connector.DOC_OCR) And lpos <= Len(strNewFileName) Then
                        strExt = Mid(strNewFileName, lpos + 1, Len(strNewFileName))
                        strAttachmentID = UCase(strExt)
                    Else
@@ -1341,9 +1344,11 @@ End Function
                            Dim val As String
                            val = Trim(CStr(oSearch.GetPropertyValue(DOC_VERSION_LABEL)))
                            ' If the first label in label order is PR1, the same search runs
-                           ' again. Rows are walked until a numeric label or the last row, so PR1
+                           ' again. Rows are walked until a hex label or the last row, so PR1
                            ' never feeds the increment.
                            If val = Connector.DOC_PR1 Then
+                               oSearch.ReleaseResults()
+                               ReleaseCOMObject(oSearch)
                                oSearch = Nothing
                                oSearch = New PCDClient.PCDSearch
                                With oSearch
@@ -1363,17 +1368,18 @@ End Function
                                        .NextRow()
                                        nRows -= 1
                                        val = Trim(CStr(oSearch.GetPropertyValue(DOC_VERSION_LABEL)))
-                                       If IsNumeric(val) Or nRows = 0 Then bHasValueAttachLabelstring = False
+                                       If Integer.TryParse(val, System.Globalization.NumberStyles.HexNumber, Nothing, Nothing) Or nRows = 0 Then bHasValueAttachLabelstring = False
                                    Loop
                                End With
                            End If
 
-                           If IsNumeric(val) Then
-                               ' A numeric label is read as hex and incremented, then padded
+                           Dim nHexLabel As Integer
+                           If Integer.TryParse(val, System.Globalization.NumberStyles.HexNumber, Nothing, nHexLabel) Then
+                               ' A hex label is read and incremented, then padded
                                ' below. For example, "009" becomes "00A" and "019" becomes "01A".
-                               strAttachmentID = Hex(CInt("&H" & val) + 1)
+                               strAttachmentID = Hex(nHexLabel + 1)
                            Else
-                               ' A non-numeric label falls back to the label this connector
+                               ' A label that is not hex falls back to the label this connector
                                ' handed out last in the current release, read as a decimal number
                                ' plus one. For example, "004" becomes "005". With none handed out
                                ' yet, "000" is used.
@@ -1549,6 +1555,7 @@ End Function
                    If .ErrNumber = 0 Then
                        Return True
                    Else
+                       Return False
                    End If
                End With
 
@@ -1682,7 +1689,7 @@ End Function
 
        ''' <summary>
        ''' Creates the profile, grants access, and unlocks. It returns the new document number, 0
-       ''' when a property is rejected or APP_ID is FOLDER, or a negative error code when trustees
+       ''' when a property is rejected or APP_ID is FOLDER, and throws when trustees
        ''' fail.
        ''' </summary>
        Private Function CreateDocument(ByVal strDocumentName As String, ByVal strAuthor As String, ByRef oPropertyList As List(Of IBackendProperty), ByRef oSecurityList As List(Of IBackendSecurity), ByRef lVersionID As Integer, ByRef strVersionLabel As String) As Integer
@@ -1789,10 +1796,9 @@ End Function
                            ' The new document is unlocked only after its trustees are stored.
                            MakeDocumentAvailable(CreateDocument, True)
                        Else
-                           ' A trustee failure returns the negative error number in place of a
-                           ' document number. Callers treat only DocumentNumber > 0 as a created
-                           ' document.
+                           ' A trustee failure stops creation with the server's error.
                            CreateDocument = .ErrNumber
+                           ThrowException(.ErrDescription)
                        End If
 
                    Else    ' Create Docuemnt fails.
@@ -2201,7 +2207,7 @@ End Function
                                End If
                            Loop
                            result.Add(New BackendGroup() With {.ID = CType(groupID, Integer), .Name = groupName, .Code = code})
-                           groupName = String.Empty : groupID = String.Empty 'TAP 150
+                           groupName = String.Empty : groupID = String.Empty : code = String.Empty 'TAP 150
                        Loop
                    End With
                ElseIf searchResult.ErrNumber = -2147221064 Then
@@ -2684,8 +2690,8 @@ End Function
 
 	''' <summary>
 	''' Adds one attachment version and writes the file into it. Any failure, including an
-	''' exception, removes version lVersionNumber of the document and returns False instead of
-	''' throwing.
+	''' exception, removes version lVersionNumber of the document. An exception is then
+	''' rethrown, and other failures return False.
 	''' </summary>
 	Private Function CreateAttachment(ByVal strFileName As String, ByVal m_strAuthor As String, ByVal lDocumentNumber As Integer, ByVal strDocName As String, ByVal lVersionNumber As Integer, ByVal strVersionLabel As String, Optional ByRef strNewFileName As String = "") As Boolean
 		Dim lAttachVersion As Integer
@@ -2702,6 +2708,7 @@ End Function
 			End If
 		Catch Ex As Exception
 			RemoveDocument(lDocumentNumber, lVersionNumber)
+			Throw
 		End Try
 		Return False
 	End Function
@@ -2731,6 +2738,9 @@ End Function
 					Exit While
 				End If
 			Catch ex As Exception
+				iRetryIndex += 1
+				If iRetryIndex >= Connector.MAX_TIME_UPDATE_RETRY Then Throw
+				System.Threading.Thread.Sleep(1000)
 			End Try
 		End While
 	End Sub
