@@ -500,7 +500,7 @@ End Class
 ''' </summary>
 Public Class CreateDocumentException
     Inherits ConnectorException
-    Implements ConnectorInterface.IObjectStoreNotFoundException
+    Implements ConnectorInterface.IConnectorException
 
 #Region " New "
 
