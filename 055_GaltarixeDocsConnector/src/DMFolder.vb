@@ -69,8 +69,14 @@ Public Class DMFolder
 
                 If Not String.IsNullOrEmpty(oPcdDoc.ErrDescription) Then
                     ' The server description is used as the format string, so {0} and {1} in
-                    ' it are replaced by the folder and parent names.
-                    Throw New ConnectorException(String.Format(oPcdDoc.ErrDescription, strFolderName, strParentFolderName))
+                    ' it are replaced by the folder and parent names. A description that is not a
+                    ' valid format string is used as it is.
+                    Dim strMessage As String = oPcdDoc.ErrDescription
+                    Try
+                        strMessage = String.Format(oPcdDoc.ErrDescription, strFolderName, strParentFolderName)
+                    Catch exFormat As FormatException
+                    End Try
+                    Throw New ConnectorException(strMessage)
                 Else
                     Throw New ConnectorException(String.Format(My.Resources.Resources.UNABLETOADDSUBFOLDER, strFolderName, strParentFolderName))
                 End If
@@ -285,6 +291,7 @@ Public Class DMFolder
 
             End If
 
+            m_oDicFolders = Nothing
             strDocNumber = CStr(oPcdDoc.GetReturnProperty("%OBJECT_IDENTIFIER"))
 
             ' With no identifier returned, trustees are not set and the method returns 0.
@@ -375,10 +382,13 @@ Public Class DMFolder
                     oPcdDoc2.SetProperty("DOCNUMBER", CStr(lDocNumber))
                     oPcdDoc2.SetProperty("VERSION_TYPE", "R")
                     iRetVal = oPcdDoc2.Create()
-                    oPcdDoc2 = Nothing
-                    ' The result is ignored, so a failed public step does not fail the
-                    ' creation.
-                    MakeFolderPublic(lDocNumber, True)
+                    Dim bRootCreated As Boolean = (oPcdDoc2.ErrNumber = 0)
+                    ReleaseCOMObject(oPcdDoc2)
+                    ' The entry is tried once more only if the first create failed. The result
+                    ' is ignored, so a failed public step does not fail the creation.
+                    If Not bRootCreated Then
+                        MakeFolderPublic(lDocNumber, True)
+                    End If
 
                 End If
 
@@ -807,9 +817,9 @@ Public Class DMFolder
     Public Function GetFolders(ByRef lParentID As Integer, ByRef bRootFolderOnly As Boolean) As List(Of IBackendFolder)
         'Return all folders of the current profile
 
-        If Not m_oDicFolders Is Nothing Then
-            ' The cached list is returned whenever top-level folders have been cached,
-            ' whatever lParentID and bRootFolderOnly are. A dictionary without key 0 is
+        If bRootFolderOnly AndAlso Not m_oDicFolders Is Nothing Then
+            ' For root-only calls the cached list is returned whenever top-level folders
+            ' have been cached, whatever lParentID is. A dictionary without key 0 is
             ' dropped, so the search runs again.
             If m_oDicFolders.Keys.Contains(0) Then
                 Return CType(m_oDicFolders(0), List(Of IBackendFolder))
@@ -939,6 +949,7 @@ Public Class DMFolder
             If oPcdDoc.ErrNumber <> 0 Then
                 Throw New Exception(oPcdDoc.ErrNumber.ToString & " " & oPcdDoc.ErrDescription.ToString)
             End If
+            m_oDicFolders = Nothing
         Finally
             ReleaseCOMObject(oPcdDoc)
         End Try
