@@ -128,13 +128,13 @@ Public Class ActionEventHandler
             fieldText = "{@" & fieldName & "}"
         End If
 
-        Dim linksWithField = From link In m_oSetupData.Links
-                             Where (link.SourceType = KfxLinkSourceType.KFX_REL_BATCHFIELD Or
+        Dim linksWithField = (From link In m_oSetupData.Links
+                             Where (link.SourceType = fieldType Or
                                    link.SourceType = KfxLinkSourceType.KFX_REL_TEXTCONSTANT) AndAlso
                                    link.Source.Contains(fieldText)
-                             Select link
+                             Select link).ToList()
 
-        ' linksWithField is a deferred query. Count runs it once and For Each runs it again.
+        ' linksWithField is a list built once, so removing links below does not change it.
         If linksWithField.Count > 0 Then
             m_bIndexDeleteDirty = True
         End If
