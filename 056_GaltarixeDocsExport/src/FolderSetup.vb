@@ -874,7 +874,8 @@ Public Class FolderSetup
     Private Sub LoadTAPLinksFieldsFromCache(ByRef oFolder As IBackendFolder)
         Dim strProfileName As String = oFolder.ProfileName
         For Each oRow As TAPLinksRow In FolderLinkRows
-            Dim oProperty As IBackendProperty = oFolder.Propeties.FirstOrDefault(Function(x As IBackendProperty) x.Name = oRow.Destination.DisplayName)
+            Dim oProperty As IBackendProperty = oFolder.Propeties.FirstOrDefault(Function(x As IBackendProperty) x.Name = oRow.Destination.DisplayName _
+                                                                                                                Or Me.FolderRequiredAttributePrefix & x.Name = oRow.Destination.DisplayName)
             ' A row with no property of the same display name marks the tab changed and adds
             ' the profile's missing properties to the folder. The row itself stays as
             ' ClearAllSourceTapRows left it.
