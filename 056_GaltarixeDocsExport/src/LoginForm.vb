@@ -186,7 +186,7 @@ Partial Public Class LoginForm
     Protected Friend Overrides Function GetHelpId() As String
         Try
             ' Any registry error is swallowed and the standard help page is returned.
-            Dim reg As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Galtarix\Installed Products\Galtarix Express", True)
+            Using reg As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Galtarix\Installed Products\Galtarix Express", False)
 
             If Not (reg Is Nothing) Then
                 Dim installPath As String = CStr(reg.GetValue("InstallPath", String.Empty))
@@ -194,6 +194,7 @@ Partial Public Class LoginForm
                     Return "..\..\All_Shared\t_loggingon_kxp.html"
                 End If
             End If
+            End Using
         Catch ex As Exception
         End Try
 
