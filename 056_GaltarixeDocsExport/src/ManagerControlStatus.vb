@@ -15,26 +15,26 @@ Public Class ManagerControlStatus
     Public Sub RegisterGroup(ByVal strControlGroup As String)
         Dim strKey As String = strControlGroup.Trim.ToUpper()
         If (Not m_oGroupNameList.Contains(strKey)) Then
-            m_oControlNameList.Add(strKey)
+            m_oGroupNameList.Add(strKey)
         End If
     End Sub
     Public Sub UnRegisterGroup(ByVal strControlGroup As String)
         Dim strKey As String = strControlGroup.Trim.ToUpper()
         If (m_oGroupNameList.Contains(strKey)) Then
-            Dim oList = From oItem As String In m_oControlNameList Where oItem.StartsWith(strKey + ";")
+            Dim oList = (From oItem As String In m_oControlNameList Where oItem.StartsWith(strKey + ";")).ToList()
             If Not (oList Is Nothing) Then
                 For Each strItem As String In oList
                     m_oControlNameList.Remove(strItem)
                 Next
             End If
-            m_oControlNameList.Remove(strKey)
+            m_oGroupNameList.Remove(strKey)
         End If
     End Sub
     Public Sub RegisterItem(ByVal strControlItem As String, ByVal strControlGroup As String)
         ' For example, group " Main " and item "btnA" give the key "MAIN;BTNA".
         Dim strKey As String = strControlGroup.Trim.ToUpper() + ";" + strControlItem.Trim.ToUpper()
         If (Not m_oControlNameList.Contains(strKey)) Then
-            If (m_oControlNameList.Contains(";" + strControlItem.Trim.ToUpper())) Then
+            If (m_oControlNameList.Any(Function(oItem) oItem.EndsWith(";" + strControlItem.Trim.ToUpper()))) Then
                 Throw New DuplicateNameException(String.Format(My.Resources.Resources.CONTROL_EXISTED, strControlItem))
             End If
             m_oControlNameList.Add(strKey)
@@ -89,7 +89,7 @@ Public Class ManagerControlStatus
         If (String.IsNullOrEmpty(strProcessingGroup)) Then
             Return False
         Else
-            If (Not strProcessingGroup.Contains(strKey)) Then
+            If (Not strProcessingGroup.Split("*"c).Skip(1).Contains(strControlItem.Trim.ToUpper())) Then
                 m_oGroupProcessingLeader.Remove(strProcessingGroup)
                 strProcessingGroup = strProcessingGroup + strKey
                 m_oGroupProcessingLeader.Add(strProcessingGroup)
@@ -101,10 +101,10 @@ Public Class ManagerControlStatus
     Public Function IsFinishProcessed(ByVal strControlGroup) As Boolean
         Dim strPrefix As String = strControlGroup.Trim.ToUpper
         Dim oList = From oItem As String In m_oControlNameList _
-                    Where oItem.Contains(strPrefix + ";")
+                    Where oItem.StartsWith(strPrefix + ";")
 
         Dim strProcessingGroup As String = (From oTempItem As String In m_oGroupProcessingLeader _
-                                                   Where oTempItem.StartsWith(strPrefix)).FirstOrDefault()
+                                                   Where oTempItem.StartsWith(strPrefix + ";")).FirstOrDefault()
 
         ' A group with no started item counts as finished.
         If (String.IsNullOrEmpty(strProcessingGroup)) Then Return True
@@ -128,7 +128,7 @@ Public Class ManagerControlStatus
                     Where oItem.Contains(strPrefix + ";")
 
         Dim strProcessingGroup As String = (From oTempItem As String In m_oGroupProcessingLeader _
-                                                   Where oTempItem.StartsWith(strPrefix)).FirstOrDefault()
+                                                   Where oTempItem.StartsWith(strPrefix + ";")).FirstOrDefault()
 
         If (String.IsNullOrEmpty(strProcessingGroup)) Then Return True
 
