@@ -207,8 +207,9 @@ Public Class ProfileHelper
 
     Private Function GetRegistryKey(ByRef strKey As String, ByRef strValue As String) As String
         Dim oRegistry As RegistryKey = Microsoft.Win32.Registry.LocalMachine
-        oRegistry = oRegistry.OpenSubKey(strKey)
-        Return oRegistry.GetValue(strValue).ToString()
+        Using oSubKey As RegistryKey = oRegistry.OpenSubKey(strKey)
+            Return oSubKey.GetValue(strValue).ToString()
+        End Using
     End Function
 #End Region
 End Class
