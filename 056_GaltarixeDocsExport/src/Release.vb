@@ -574,7 +574,7 @@ Partial Public Class Release
                                 If Not String.IsNullOrEmpty(strError) Then Throw New Exception(strError)
                             Else
                                 If String.IsNullOrEmpty(CStr(oItem.Value)) Then Return False
-                                If oItem.Value.Length > iLength Then
+                                If oItem.Value.Length > iLength And iLength > 0 Then
                                     Throw New Exception(String.Format(My.Resources.RELEASESTRINGTOOLONG, strPrompt, iLength))
                                 End If
                             End If
@@ -615,7 +615,7 @@ Partial Public Class Release
 
         If iPos > 0 Then
             If strFormat.IndexOf(";Y;", iPos) > 0 And strFormat.IndexOf(";N;") > 0 Then
-                If iPos + 4 = strFormat.Length Then bYesNo = True
+                If iPos + 5 = strFormat.Length Then bYesNo = True
             End If
 
             Dim strValues As String = oAttribtue.Values.Replace("&", "")
