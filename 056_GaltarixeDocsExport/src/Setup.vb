@@ -196,6 +196,7 @@ Public Class Setup
         Finally
             If Not m_oWaitForm Is Nothing Then
                 m_oWaitForm.Hide()
+                m_oWaitForm.Dispose()
                 m_oWaitForm = Nothing
             End If
             ' This runs on every exit path, including the early exit after a cancelled login.
