@@ -719,6 +719,7 @@ Public Class SetupForm
 
     Private Sub lstGroupUser_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGroupUser.DoubleClick
         SecuritySetupTab.RemoveSelectedItemInUserGroup()
+        EnableAppyButton()
     End Sub
 
     ''' <summary>
