@@ -239,14 +239,15 @@ Public Class Connector
         CleanupManagedCode()
         Try
             'add the assembly without a strong name to be resolved.
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveHandler
             AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveHandler
             Dim bindElements As New BindingElementCollection()
             If url.StartsWith("https://") Then
-                'ssl is used, override the remote certificate validation callback so that a valid certificate
-                ' is accepted independent of the certificate authority.
+                'ssl is used, the remote certificate validation callback accepts only a certificate
+                ' that validates without any policy errors.
                 System.Net.ServicePointManager.ServerCertificateValidationCallback = _
                     Function(sender As Object, certificate As X509Certificate, chain As X509Chain, policyErrors As SslPolicyErrors) _
-                        (policyErrors And Not SslPolicyErrors.RemoteCertificateChainErrors) = SslPolicyErrors.None
+                        policyErrors = SslPolicyErrors.None
                 Dim httpsBinding As New System.ServiceModel.Channels.HttpsTransportBindingElement
                 httpsBinding.TransferMode = System.ServiceModel.TransferMode.StreamedRequest
                 httpsBinding.MaxReceivedMessageSize = 2147483647
@@ -1283,7 +1284,8 @@ Public Class Connector
             End If
             Return resultSet.Object.ToList()
         Catch ex As Exception
-            Return Nothing
+            _currentException = New ConnectorException(My.Resources.ExceptionFailedToGetDoc, "", "", ex)
+            Throw _currentException
         End Try
     End Function
 
@@ -1590,11 +1592,12 @@ Public Class Connector
             End If
             If typeKeyName.StartsWith(".") Then
                 foundExt = True
-                Dim typeKey As Microsoft.Win32.RegistryKey = classesRoot.OpenSubKey(typeKeyName)
-                Dim mimeType As String = typeKey.GetValue("Content Type")
-                If mimeType <> "" Then
-                    _mimeTypes.Add(typeKeyName, mimeType)
-                End If
+                Using typeKey As Microsoft.Win32.RegistryKey = classesRoot.OpenSubKey(typeKeyName)
+                    Dim mimeType As String = typeKey.GetValue("Content Type")
+                    If mimeType <> "" Then
+                        _mimeTypes.Add(typeKeyName, mimeType)
+                    End If
+                End Using
             End If
         Next
     End Sub
@@ -1603,7 +1606,7 @@ Public Class Connector
         Dim result As FileNetMtomWs.DependentObjectType()
         Dim index As Integer
 
-        ReDim result(list.Count)
+        ReDim result(list.Count - 1)
         For index = 0 To (list.Count - 1)
             result(index) = CType(list(index), FileNetMtomWs.DependentObjectType)
         Next
@@ -1631,7 +1634,7 @@ Public Class Connector
         Dim result As FileNetMtomWs.ModifiablePropertyType()
         Dim index As Integer
 
-        ReDim result(list.Count)
+        ReDim result(list.Count - 1)
         For index = 0 To (list.Count - 1)
             result(index) = CType(list(index), FileNetMtomWs.ModifiablePropertyType)
         Next
