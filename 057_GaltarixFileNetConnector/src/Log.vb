@@ -61,6 +61,11 @@ Public Class Log
             Return
         End If
 
+        If type <> LogType.Debug And
+            LevelRank(type) < LevelRank(m_Mode) Then
+            Return
+        End If
+
         logFileName = GetLogFileName(type)
 
         Dim logStream As New StreamWriter(logPath & logFileName, True)
@@ -70,11 +75,27 @@ Public Class Log
 
     End Sub
 
+    Private Shared Function LevelRank(ByVal t As LogType) As Integer
+        Select Case t
+            Case LogType.Debug
+                Return 0
+            Case LogType.Message
+                Return 1
+            Case LogType.Error
+                Return 2
+            Case LogType.Fatal
+                Return 3
+            Case Else
+                Return Integer.MaxValue
+        End Select
+    End Function
+
     Public Shared Function GetServerPath() As String
         Dim ascentKey As RegistryKey = GetAscentRegistryKey()
 
         Dim serverPath As String _
             = ascentKey.GetValue("ServerPath", "").ToString()
+        ascentKey.Close()
 
         Return serverPath
     End Function
@@ -87,6 +108,7 @@ Public Class Log
 
         Dim serverPath As String _
             = ascentKey.GetValue("ServerPath", "").ToString()
+        ascentKey.Close()
 
         Return serverPath & "\Logs\"
     End Function
@@ -135,6 +157,8 @@ Public Class Log
 
         Catch
             Return LogType.Error
+        Finally
+            reg.Close()
         End Try
 
         Return type
@@ -146,10 +170,15 @@ Public Class Log
     ''' </summary>
     Public Shared Function GetAscentRegistryKey() As RegistryKey
         Dim reg As RegistryKey = Registry.LocalMachine
-        reg = reg.OpenSubKey(REGISTRY_KEY_SOFTWARE)
-        reg = reg.OpenSubKey(REGISTRY_KEY_GALTARIX)
-        reg = reg.OpenSubKey(REGISTRY_KEY_ASCENT)
-        reg = reg.OpenSubKey(REGISTRY_KEY_VERSION)
+        Dim parent As RegistryKey = reg.OpenSubKey(REGISTRY_KEY_SOFTWARE)
+        reg = parent.OpenSubKey(REGISTRY_KEY_GALTARIX)
+        parent.Close()
+        parent = reg
+        reg = parent.OpenSubKey(REGISTRY_KEY_ASCENT)
+        parent.Close()
+        parent = reg
+        reg = parent.OpenSubKey(REGISTRY_KEY_VERSION)
+        parent.Close()
 
         Return reg
     End Function
@@ -157,7 +186,9 @@ Public Class Log
     Public Shared Function GetStationID() As String
         Dim ascentKey As RegistryKey = GetAscentRegistryKey()
         ' Stations without a StationID value all write to files starting with unknown_.
-        Return ascentKey.GetValue("StationID", "unknown").ToString()
+        Dim stationID As String = ascentKey.GetValue("StationID", "unknown").ToString()
+        ascentKey.Close()
+        Return stationID
     End Function
 
     ''' <summary>
