@@ -100,7 +100,7 @@ Public Class ActionEventHandler
                     result = KfxReturnValue.KFX_REL_SUCCESS
 
                 Else
-                    OnUpgrade()
+                    result = OnUpgrade()
 
                 End If
 
@@ -288,7 +288,7 @@ Public Class ActionEventHandler
                     ' 8.1 folder links have destinations starting with "FL" followed by the
                     ' FCP index.
                     Dim folderLinks = From tlink In m_oSetupData.Links
-                        Where tlink.Destination Like ("FL" & CStr(intKey) & "*")
+                        Where tlink.Destination Like ("FL" & CStr(intKey) & "[!0-9]*")
                         Select tlink.Source, tlink.Destination, tlink.SourceType
 
                     ' source string getting modified
