@@ -63,9 +63,6 @@ Friend Class BrowseFoldersForm
             ' Only a folder whose first child is a dummy ("D" key) is read from the backend. Once
             ' loaded, its children have "L" keys, so expanding it again makes no further call.
             If Mid(expandedNode.FirstNode.Name, 1, Len(KEY_PREFIX_DUMMY)) = KEY_PREFIX_DUMMY Then
-                ' Remove the dummy node...
-                tvwWorkTree.Nodes.Remove(expandedNode.FirstNode)
-
                 ' Get our path...
                 m_strFolderPath = expandedNode.FullPath & "\"
                 ' Mid is 1-based, so starting at Len of the display prefix keeps that prefix's
@@ -75,6 +72,9 @@ Friend Class BrowseFoldersForm
                 m_strFolderPath = Mid(m_strFolderPath, Len(m_strDisplayFolderPath))
 
                 Dim oStringList As IStringList = m_oBackend.GetSubfolderNames(m_strFolderPath)
+
+                ' Remove the dummy node...
+                tvwWorkTree.Nodes.Remove(expandedNode.FirstNode)
 
                 If oStringList.Count > 0 Then
                     Dim i As Short
