@@ -119,7 +119,8 @@ Public Class DestinationSetup
                     ' its first property's value is restored.
                     FolderClass = m_FolderClassList.Item(0)
                     symbolicNames = (From t In FolderClass.PropertyClasses Select String.Empty).ToList()
-                    symbolicNames(0) = FolderDefinition.FirstOrDefault(Function(f) f.Name = FolderClass.PropertyClasses(0).SymbolicName).Source
+                    Dim firstLink = FolderDefinition.FirstOrDefault(Function(f) f.Name = FolderClass.PropertyClasses(0).SymbolicName)
+                    If Not firstLink Is Nothing Then symbolicNames(0) = firstLink.Source
                 End If
 
                 ' isMessageDisplayed limits the load to one error message across all levels.
