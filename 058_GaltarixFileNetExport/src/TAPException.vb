@@ -57,7 +57,7 @@ End Class
 ''' <summary>
 ''' Raised when the separator between multiple values is invalid.
 ''' </summary>
-Friend Class MultiValueSeparatorInvalidException
+<Serializable()> Friend Class MultiValueSeparatorInvalidException
 	Inherits TAPLibException
 	Public Sub New(ByVal strMessage As String)
 		MyBase.New(strMessage)
