@@ -153,11 +153,15 @@ Public Class DBCopyTests
         Directory.CreateDirectory(strPath)
         Using oConverter As New DbXmlConverter()
             oConverter.SchemaGenerate(m_oDb.Schema, strPath)
+            ' The converter's own definition type (DTD) holds again for the next export.
+            oConverter.ExportSetupDataDefinition(m_oDb, Path.Combine(strPath, "Next.dtd"))
         End Using
         Assert.Contains("<!ELEMENT BatchClass", File.ReadAllText(Path.Combine(strPath, "AcSetup.dtd")))
         Assert.Contains("<!ELEMENT Document", File.ReadAllText(Path.Combine(strPath, "AcDocs.dtd")))
         Assert.Contains("BatchClass", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
+        Assert.StartsWith("<!DOCTYPE HTML", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
         Assert.True(File.Exists(Path.Combine(strPath, "BatchCat.dtd")))
+        Assert.Contains("<!ELEMENT BatchClass", File.ReadAllText(Path.Combine(strPath, "Next.dtd")))
     End Sub
 
     <Fact>
