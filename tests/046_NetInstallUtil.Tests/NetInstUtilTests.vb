@@ -118,6 +118,7 @@ Public Class NetInstUtilTests
         SetKCValue("Custom", "kept")
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(KCKey & "\Modules")
             key.SetValue("Scan", "1")
+            key.SetValue("Images", "%HOME%\Images", RegistryValueKind.ExpandString)
         End Using
 
         Assert.Equal(0, Run("-MSI_backup"))
@@ -142,6 +143,9 @@ Public Class NetInstUtilTests
 
         Assert.Equal("kept", GetValue(KCKey, "Custom"))
         Assert.Equal("1", GetValue(KCKey & "\Modules", "Scan"))
+        Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(KCKey & "\Modules")
+            Assert.Equal("%HOME%\Images", key.GetValue("Images", Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames))
+        End Using
         Assert.Equal(Path.Combine(m_root, "server"), GetValue(KCKey, "ServerPath"))
         Assert.Equal("<ACConfig old=""1""/>", File.ReadAllText(Path.Combine(m_root, "server/Config/ACConfig.xml")))
         Assert.Equal("<ACConfig new=""1""/>", File.ReadAllText(Path.Combine(m_root, "server/Config/ACConfig.bak")))
