@@ -49,6 +49,7 @@ Public Class ConnectorTests
         Assert.True(m_oConnector.IsConnected)
         Assert.Equal({"DEMO"}, Connector.GetDocBaseList(SITE))
         Assert.Equal("1234", m_oConnector.DocBaseID)
+        Assert.Equal(SITE, m_oConnector.SiteUrl)
         Dim ex As Exception = Record.Exception(Sub() Call New Connector().Connect("alice", "wrong", "DEMO", New Uri(SITE), False))
         Assert.IsType(Of System.ServiceModel.FaultException)(ex)
         Assert.Contains("DM_SESSION_E_AUTH_FAIL", ex.Message)
@@ -112,6 +113,17 @@ Public Class ConnectorTests
         Assert.Equal(strNew, m_oConnector.FindDocumentInFolder("gx_invoice", "/Invoices/Acme", " invoice_number='INV-1'"))
         Dim oCurrent As XElement = oVersions.Single(Function(o) CStr(o.@id) = strNew)
         Assert.Equal("page two", File.ReadAllText(Path.Combine(m_strStore, "DEMO", "content", oCurrent.<content>.@file)))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateReplacesTheValuesOfARepeatingAttribute()
+        Dim oDocument As BackendDocument = NewDocument("INV-4", Image("4.tif", "four"))
+        oDocument.MetaData.Add(New BackendField("keywords", New String() {"old", "older"}, IBackendField.TypeEnum.ArrayOfStrings, ","))
+        Dim strDoc As String = m_oConnector.CreateDocument(oDocument, "gx_invoice", "0c0004d200000001", "", 0, "", 0, False)
+        Dim oUpdate As BackendDocument = NewDocument("INV-4", Image("5.tif", "five"))
+        oUpdate.MetaData.Add(New BackendField("keywords", New String() {"new"}, IBackendField.TypeEnum.ArrayOfStrings, ","))
+        Assert.True(m_oConnector.UpdateDocument(oUpdate, strDoc, "gx_invoice", "", 0, "", 0))
+        Assert.Equal({"new"}, Repository().Elements("object").Single(Function(o) CStr(o.@id) = strDoc).<keywords>.Select(Function(k) k.Value))
     End Sub
 
     <Fact>
