@@ -251,12 +251,16 @@ Partial Public Class SetupForm
             End If
 
             'Write Links from control.
+            Dim lstRemove As New List(Of String)
             For Each objLinkSource In m_oSetupData.Links
                 ' Existing routing links are removed first so the single link added below does not
                 ' pile up on repeated saves.
                 If objLinkSource.Destination.Contains("Routing Links") Then
-                    m_oSetupData.Links.Remove(objLinkSource.Destination)
+                    lstRemove.Add(objLinkSource.Destination)
                 End If
+            Next
+            For Each strDest As String In lstRemove
+                m_oSetupData.Links.Remove(strDest)
             Next
             m_oSetupData.Links.Add(lksRouting.Source.Text, CType(1, Galtarix.ReleaseLib.KfxLinkSourceType), "Routing Links")
             If _optDynWorkflow_0.Checked Then
