@@ -300,10 +300,14 @@ Partial Public Class SetupForm
             'Save document information
             'Save Document links
             Dim src As Link
+            Dim lstRemove As New List(Of String)
             For Each src In m_oSetupData.Links
                 If src.Destination.StartsWith("Document Links") Then
-                    m_oSetupData.Links.Remove(src.Destination)
+                    lstRemove.Add(src.Destination)
                 End If
+            Next
+            For Each strDest As String In lstRemove
+                m_oSetupData.Links.Remove(strDest)
             Next
             For i = 0 To lksDocument.Rows.Count - 1
                 Try
@@ -340,10 +344,14 @@ Partial Public Class SetupForm
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Document Dynamic Object Type Checked", "True")
 
                 'Remove existing links
+                lstRemove.Clear()
                 For Each src In m_oSetupData.Links
                     If src.Destination.Contains("Object Type Links") Then
-                        m_oSetupData.Links.Remove(src.Destination)
+                        lstRemove.Add(src.Destination)
                     End If
+                Next
+                For Each strDest As String In lstRemove
+                    m_oSetupData.Links.Remove(strDest)
                 Next
 
                 'Save Dynamic Object Type links
