@@ -71,6 +71,21 @@ Public Class ConnectorTests
     End Sub
 
     <Fact>
+    Public Sub AFormWithoutBlankLinesParsesAndOnlyItsReadOnlyFieldIsReadOnly()
+        ' Sections follow each other on the next line, so each section's last line has no line break of its own.
+        Using conn As New OdbcConnection("Driver=SQLite3;Database=" & Path.Combine(m_strStore, "DEMO", "DOCSADM.db"))
+            conn.Open()
+            Using cmd As New OdbcCommand("INSERT INTO FORMS (SYSTEM_ID, FORM_NAME, FORM_TITLE, FORM_TYPE, PRIMARY_FORM, REQUIRED, FORM_DEFINITION) VALUES (3, 'MEMO_PROF', 'Memo Profile', 'P', 'N', 'DOCNAME', ?)", conn)
+                cmd.Parameters.AddWithValue("def", String.Join(vbCrLf, "[FORM]", "NAME=MEMO_PROF", "[CMSEDIT]", "NAME=DOCNAME", "PROMPT=&Name:", "MAXCHARS=60", "INFO=0,8044", "[CMSEDIT]", "NAME=SUBJECT", "PROMPT=&Subject:", "MAXCHARS=40", ""))
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+
+        Dim fields As List(Of IBackendFormDefinition) = LoggedIn("ALICE", "alice-pw").GetProfileFields("MEMO_PROF")
+        Assert.Equal({"DOCNAME:Y:True:60;", "SUBJECT:N:False:40;"}, fields.Select(Function(f) f.Column & ":" & f.IsReadOnly & ":" & f.Required & ":" & f.Format))
+    End Sub
+
+    <Fact>
     Public Sub FoldersAreCreatedFoundNamedAndWalked()
         Dim oFolders As DMFolder = LoggedIn("BOB", "bob-pw").FolderInterface
         ' BOB's primary group may not create folders; ALICE's may create public ones too.
