@@ -329,4 +329,12 @@ Public Class ServerTests
             Assert.Equal(0, oServer.ExternalBatchID)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CleanupAction_OfTheAdminAuditImport_HasNothingToUndo()
+        Using oServer As New Server()
+            oServer.CleanupAction("TID1", 15, "11.0", m_strUpload)
+            Assert.Equal("", oServer.ErrorMsg)
+        End Using
+    End Sub
 End Class
