@@ -162,4 +162,12 @@ Public Class BatchCatDBClientTests
         Next
         Assert.Equal(New String() {"Quality Control", "Validation"}, astrNames.ToArray())
     End Sub
+
+    <Fact>
+    Public Sub AUserWithAnIDOfMoreThan32CharactersChangesItsPassword()
+        Dim strUserID As String = "accounts.payable.night.operator.02"
+        m_oClient.AddUser(strUserID, "old-pw", "Night operator", "", False, 0, "", False, 15)
+        m_oClient.ChangeUserPassword(strUserID, "old-pw", "new-pw")
+        Assert.True(m_oClient.CheckUserPassword(strUserID, "new-pw"))
+    End Sub
 End Class
