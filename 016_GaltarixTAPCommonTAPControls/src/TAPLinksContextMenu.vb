@@ -12,6 +12,7 @@ Public Class TAPLinksContextMenu
 
     Private _tapLinks As TAPLinks
     Private _itemClicked As Boolean
+    Private _itemMouseDown As Boolean
     Event menuItemChosen(ByVal menuItem As System.Windows.Forms.ToolStripMenuItem)
     Event menuCancelled()
     Private bLoaded As Boolean = False
@@ -406,6 +407,12 @@ Public Class TAPLinksContextMenu
     ''' </summary>
     Private Sub ContextMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim MenuItem As System.Windows.Forms.ToolStripMenuItem = CType(sender, System.Windows.Forms.ToolStripMenuItem)
+        ' A click with no mouse press on a selectable entry comes from the keyboard. Mono closes the
+        ' menu before it raises Click, so a click after the close is not kept for the next opening.
+        If MenuItem.Tag IsNot Nothing AndAlso Not _itemMouseDown AndAlso Me.Visible Then
+            _itemClicked = True
+        End If
+        _itemMouseDown = False
         RaiseEvent menuItemChosen(MenuItem)
     End Sub
 
@@ -415,6 +422,7 @@ Public Class TAPLinksContextMenu
     ''' handler, so pressing on them does not stop the cancel event.
     ''' </summary>
     Private Sub MenuMouseDownHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        _itemMouseDown = True
         If e.Button = MouseButtons.Left Then
             _itemClicked = True
         End If
@@ -422,14 +430,16 @@ Public Class TAPLinksContextMenu
 
 
     ''' <summary>
-    ''' Runs on every close. A close counts as a cancel unless a left button press landed on a
-    ''' selectable entry first. The flag is then cleared so the next opening starts as not chosen.
+    ''' Runs on every close. A close counts as a cancel unless a left button press or a keyboard
+    ''' pick landed on a selectable entry first. The flags are then cleared so the next opening
+    ''' starts as not chosen.
     ''' </summary>
     Private Sub TAPLinksContextMenu_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles MyBase.Closed
         If Not _itemClicked Then
             RaiseEvent menuCancelled()
         End If
         _itemClicked = False
+        _itemMouseDown = False
     End Sub
 
 
