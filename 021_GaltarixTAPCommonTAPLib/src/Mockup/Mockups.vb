@@ -111,11 +111,11 @@ Public Class BatchFieldsMock
                TypeOf Key Is ULong Or _
                TypeOf Key Is UInteger Or _
                TypeOf Key Is UShort Then
-            Dim value = CType(Key, ULong)
+            Dim value = CType(Key, Decimal)
 
             ' This check runs before the Integer conversion below, so a large Long, UInteger
             ' or ULong key yields Nothing rather than an overflow.
-            If value > Integer.MaxValue Then
+            If value > Integer.MaxValue Or value < 1 Then
                 Return Nothing
             End If
 
@@ -242,11 +242,11 @@ Namespace Mockup
                    TypeOf Key Is ULong Or _
                    TypeOf Key Is UInteger Or _
                    TypeOf Key Is UShort Then
-                Dim value = CType(Key, ULong)
+                Dim value = CType(Key, Decimal)
 
                 ' Values above Integer.MaxValue give Nothing, which Item and Remove turn into
                 ' ArgumentException.
-                If value > Integer.MaxValue Then
+                If value > Integer.MaxValue Or value < 1 Then
                     Return Nothing
                 End If
 
@@ -601,11 +601,11 @@ Namespace Mockup
                 TypeOf Key Is ULong Or _
                 TypeOf Key Is UInteger Or _
                 TypeOf Key Is UShort Then
-                Dim value = CType(Key, ULong)
+                Dim value = CType(Key, Decimal)
 
                 ' Guards the Integer conversion below. Keys above Integer.MaxValue are treated as
                 ' not found.
-                If value > Integer.MaxValue Then
+                If value > Integer.MaxValue Or value < 1 Then
                     Return Nothing
                 End If
 
@@ -975,11 +975,11 @@ Namespace Mockup
                    TypeOf Key Is ULong Or _
                    TypeOf Key Is UInteger Or _
                    TypeOf Key Is UShort Then
-                Dim value = CType(Key, ULong)
+                Dim value = CType(Key, Decimal)
 
                 ' Keeps the Integer conversion below from overflowing for large unsigned or Long
                 ' keys.
-                If value > Integer.MaxValue Then
+                If value > Integer.MaxValue Or value < 1 Then
                     Return Nothing
                 End If
 
@@ -1156,11 +1156,11 @@ Namespace Mockup
                    TypeOf key Is ULong Or _
                    TypeOf key Is UInteger Or _
                    TypeOf key Is UShort Then
-                Dim value = CType(key, ULong)
+                Dim value = CType(key, Decimal)
 
                 ' Values above Integer.MaxValue are treated as not found, so the Integer
                 ' conversion below cannot overflow for them.
-                If value > Integer.MaxValue Then
+                If value > Integer.MaxValue Or value < 1 Then
                     Return Nothing
                 End If
 
