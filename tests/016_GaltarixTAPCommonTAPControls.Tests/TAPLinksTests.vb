@@ -48,4 +48,21 @@ Public Class TAPLinksTests
             Assert.Contains("Title", missing.Details)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ARowAddedAfterAMoveGoesBelowTheLowestRow()
+        Using setup As New ReleaseSetupDataAdapter(New BatchClassFixture().Setup()), form As New Form()
+            Dim links As New TAPLinks()
+            form.Controls.Add(links)
+            form.Show()
+            links.Init(setup)
+            links.AddRow("Title", "a")
+            links.AddRow("Author", "b")
+            links.MoveRowDown(links.FindRowByDestinationDisplayName("Title"))
+            links.AddRow("Subject", "c")
+
+            Dim title As TAPLinksRow = links.FindRowByDestinationDisplayName("Title")
+            Assert.True(links.FindRowByDestinationDisplayName("Subject").Top >= title.Bottom)
+        End Using
+    End Sub
 End Class
