@@ -75,6 +75,9 @@ Public Class SetupControlsTests
             oInput.SetExportValues(New List(Of ExportValue))
             Assert.False(oForm.ValidateChildren())
             Assert.Equal("A file name is required.", oErrors.GetError(txtBox))
+            oInput.SetExportValues(New List(Of ExportValue) From {New ExportValue("a")})
+            Assert.True(oForm.ValidateChildren())
+            Assert.Equal("", oErrors.GetError(txtBox))
         End Using
     End Sub
 
