@@ -514,4 +514,20 @@ Public Class SynchronizationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RemoteSiteUpgrade_ConvertAcisRProperty_KeepsTheSettingsOfASiteWithoutOldCentralValues()
+        ' The database before the upgrade (in the second server folder) holds this site's settings, but no old-style central site values.
+        AtCentralSite(Sub(oOld)
+                          Insert(oOld, "AcisRProperty", "Name", "RSAStation0", "Value", "ST1")
+                          Insert(oOld, "AcisRProperty", "Name", "CentralControl", "Value", "1")
+                      End Sub)
+        AtCentralSite(Sub(oOld) Call New RemoteSiteUpgrade().ConvertAcisRProperty(oOld, m_oRemote))
+
+        Dim oProperties As KdoRecordset = m_oRemote.OpenRecordset("SELECT * FROM AcisRProperty ORDER BY Name")
+        Assert.Equal(2, oProperties.RowCount)
+        Assert.Equal("1", oProperties.FieldValueString("Value"))
+        oProperties.MoveNext()
+        Assert.Equal("ST1", oProperties.FieldValueString("Value"))
+    End Sub
+
 End Class
