@@ -41,9 +41,11 @@ Public NotInheritable Class Implementation
          Return m_oApiInterface
       End Get
       Set(ByVal Value As IOleApiBase)
-         ' GetIUnknownForObject adds a reference. m_pUnknown holds it until Dispose releases
-         ' it.
+         ' GetIUnknownForObject adds a reference. m_pUnknown holds it until the next set or
+         ' Dispose releases it.
+         Dim pPrevious As IntPtr = m_pUnknown
          m_pUnknown = Marshal.GetIUnknownForObject(Value)
+         If pPrevious <> IntPtr.Zero Then Marshal.Release(pPrevious)
          ' The interface is kept only when a non-zero pointer was obtained.
          If m_pUnknown <> IntPtr.Zero Then m_oApiInterface = Value
       End Set
