@@ -21,4 +21,10 @@ Public Class DorvolinExceptionTests
         Assert.Same(inner, outer.InnerException)
         Assert.Equal(GetType(DorvolinExceptionTests).FullName, New LicensingException("x", 7, Me).Source)
     End Sub
+
+    <Fact>
+    Public Sub WrappingFormatsTheInnerTextOnceUnderTheNewModule()
+        Dim inner As New DorvolinException("Inner", 1, "File {0}", New Object() {"a{1}.xml"})
+        Assert.Equal("Outer: File a{1}.xml", New DorvolinException("Outer", inner).Message)
+    End Sub
 End Class
