@@ -51,6 +51,16 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
+    Public Sub MoveWithOverwriteKeepsTheDestinationWhenTheSourceIsMissing()
+        Dim destination As String = Path.Combine(_dir, "out.xml")
+        IO.File.WriteAllText(destination, "<DOCUMENT/>")
+
+        Assert.ThrowsAny(Of Exception)(Sub() Call New FileUtil().Move(Path.Combine(_dir, "missing.xml"), destination, True))
+
+        Assert.Equal("<DOCUMENT/>", IO.File.ReadAllText(destination))
+    End Sub
+
+    <Fact>
     Public Sub XmlIsSavedWithTheByteOrderMarkOnlyWhenAsked()
         Dim util As New XmlUtil()
         Dim doc = Function() New XDocument(New XDeclaration("1.0", "utf-8", String.Empty), New XElement("DOCUMENT", New XElement("FIELD")))
