@@ -147,6 +147,20 @@ Public Class SharePointExportTests
         Assert.Contains(file.Messages, Function(m) m.Contains("refused the login"))
     End Sub
 
+    <Fact>
+    Public Sub ReleaseDoc_UploadsThePdfOfAPdfDocumentWithoutPageFiles()
+        Dim file = MakeBatchClass("secret", "R-1")
+        file.Root.Descendants("CustomProperty").Single(Function(p) p.Attribute("Name").Value = "Image_Type").SetAttributeValue("Value", "GALTARIX_PDF")
+        Dim document = file.Root.Element("Batch").Element("Document")
+        document.Element("Page").Remove()
+        IO.File.WriteAllText(Path.Combine(_work, "Batch", "1.pdf"), "pdf 1")
+        document.SetAttributeValue("Pdf", "Batch/1.pdf")
+
+        Assert.Equal(New KfxReturnValue() {KfxReturnValue.KFX_REL_SUCCESS}, Release(file).ToArray())
+
+        Assert.Equal("pdf 1", IO.File.ReadAllText(Path.Combine(_siteFolder, "Invoices", "Acme", "INV-1.pdf")))
+    End Sub
+
 
     ''' <summary>
     ''' Drives the setup dialogs as a user would: a wrong password first, then the right one with
