@@ -19,6 +19,17 @@ Public Class SkipQualityControlAgent
     End Sub
 End Class
 
+''' <summary>An agent that notes how many sites it may route to and the name of the one whose GUID it knows.</summary>
+<ComVisible(True), ProgId("Galtarix.Tests.RemoteSiteAgent")>
+Public Class RemoteSiteAgent
+    Implements IACWorkflowAgent
+
+    Public Sub ProcessWorkflow(ByRef oWorkflowData As IACWorkflowData) Implements IACWorkflowAgent.ProcessWorkflow
+        Dim oSites As IACWorkflowSites = oWorkflowData.AvailableRemoteSites
+        oWorkflowData.BatchCustomStorageString("Sites") = oSites.Count & " " & oSites.Item("{8F0C3A52-6B1D-4E7A-9C21-3D5E7F901A2B}").Name
+    End Sub
+End Class
+
 ' The tests work on the system database of a server folder that the registry names (HKCU ServerPath).
 Public Class WorkflowAgentTests
     Implements IDisposable
@@ -78,6 +89,18 @@ Public Class WorkflowAgentTests
         Assert.Equal(4, lNextProcess)
         Dim oStorage As KdoRecordset = m_oDatabase.OpenRecordset("SELECT Value FROM BatchCustomStorage WHERE BatchID = 5")
         Assert.Equal("Validation", oStorage.FieldValueString("Value"))
+    End Sub
+
+    <Fact>
+    Public Sub Agent_CountsTheSitesAndFindsOneByItsGuid()
+        Insert("AcisCSite", "SiteGUID", "{5C0E6F1A-2B7D-4E39-9A41-7D2F0C8B1E63}", "SiteName", "Central Site", "PrimarySite", True)
+        Insert("AcisCSite", "SiteGUID", "{8F0C3A52-6B1D-4E7A-9C21-3D5E7F901A2B}", "SiteName", "Branch")
+        Insert("AsnWorkflowAgent", "BatchDefID", 7, "Sequence", 1, "Name", "Sites", "WorkflowAgentProgID", "Galtarix.Tests.RemoteSiteAgent")
+        Dim lNextState, lNextQueue, lNextProcess, lErrorCode As Integer, strErrorText As String = ""
+        RunAgents(lNextState, lNextQueue, lNextProcess, lErrorCode, strErrorText)
+
+        Assert.Equal("", strErrorText)
+        Assert.Equal("2 Branch", m_oDatabase.OpenRecordset("SELECT Value FROM BatchCustomStorage WHERE BatchID = 5").FieldValueString("Value"))
     End Sub
 
     <Fact>
