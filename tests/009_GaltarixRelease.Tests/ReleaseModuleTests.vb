@@ -226,6 +226,16 @@ Public Class ReleaseModuleTests
     End Sub
 
     <Fact>
+    Public Sub ABatchNotWaitingForTheModule_IsNotReportedAsReleased()
+        Assert.True(AppStateHolder.Init("/b:79 /nologo", True))
+        Dim kc As frmAscent = AppStateHolder.GetMainForm().GetKcControl()
+        Dim bClosed As Boolean = False
+        AddHandler kc.Close, Sub() bClosed = True
+        kc.Start()
+        Assert.False(bClosed)
+    End Sub
+
+    <Fact>
     Public Sub BatchIdComesFromTheCommandLine()
         Assert.True(AppStateHolder.Init("/nologo -B:42", True))
         Assert.Equal(42, AppStateHolder.GetMainForm().GetKcControl().BatchId)
