@@ -102,11 +102,13 @@ Public Class AppStateHolder
 
             InitializeApplicationState()
 
-            ' With "/instance:3" InstanceID becomes 3. Without the switch TryParse fails and
-            ' still writes 0 into InstanceID.
+            ' With "/instance:3" InstanceID becomes 3. Without the switch it keeps its value.
             Dim m As Match = Regex.Match(CmdLine, "[/-]instance:(?<id>\d+)", RegexOptions.IgnoreCase)
             ' Override the AscentInfo.InstanceID value?
-            Integer.TryParse(m.Groups("id").Value, AscentInfo.InstanceID)
+            Dim lInst As Integer
+            If Integer.TryParse(m.Groups("id").Value, lInst) Then
+                AscentInfo.InstanceID = lInst
+            End If
 
             Dim serviceInstanceID As String = String.Empty
             Dim noBoostSpecified As Boolean = False
