@@ -80,7 +80,7 @@ Public Class frmAscent
     Dim colormain As Color = ColorTranslator.FromOle(ThemeInfo.GetFormBackground(nThemeID))
     Dim clrStatusBar As Color = ColorTranslator.FromOle(ThemeInfo.GetStatusBarBackground(nThemeID))
     Me.BackColor = colormain
-    statusStrip.BackColor = colormain
+    statusStrip.BackColor = clrStatusBar
 
     statusStrip.Renderer = New CustomStatusStripRenderer()
     Me.txtBatchClass.BackColor = colormain
