@@ -118,7 +118,7 @@ Public Class frmAscent
         Dim statusBarBackColor As Color = ColorTranslator.FromOle(ThemeInfo.GetStatusBarBackground(nThemeID))
 
         Me.BackColor = formBackColor
-        statusStrip.BackColor = formBackColor
+        statusStrip.BackColor = statusBarBackColor
         statusStrip.Renderer = New CustomStatusStripRenderer()
 
         txtBatchClass.BackColor = formBackColor
