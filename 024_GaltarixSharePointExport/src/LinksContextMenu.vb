@@ -4,12 +4,13 @@ Imports Galtarix.ReleaseLib
 ''' <summary>
 ''' Context menu of link sources: document index fields, folder index fields grouped by folder
 ''' class, batch fields and capture values (batch variables). It raises menuItemChosen for a clicked
-''' item, or menuCancelled when the menu closes without a left-click on a leaf item.
+''' item, or menuCancelled when the menu closes without a left-click or keyboard pick on a leaf item.
 ''' </summary>
 Public Class LinksContextMenu : Inherits ContextMenuStrip
 
   Private _releaseSetupData As IReleaseSetupDataNet
   Private _itemClicked As Boolean
+  Private _itemMouseDown As Boolean
   Private _customMenuCaption() As String
 
   Public Delegate Sub menuItemChosenEventHandler(ByVal menuItem As ToolStripMenuItem)
@@ -219,12 +220,20 @@ Public Class LinksContextMenu : Inherits ContextMenuStrip
   Private Sub ContextMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
     Dim clickedItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
+    ' A click with no mouse press on a pickable item comes from the keyboard. Mono closes the
+    ' menu before it raises Click, so a click after the close is not kept for the next opening.
+    If clickedItem.Tag IsNot Nothing AndAlso Not _itemMouseDown AndAlso Me.Visible Then
+      _itemClicked = True
+    End If
+    _itemMouseDown = False
+
     ' Root and folder class items also use this handler, so the event can carry an item with no
     ' Tag.
     RaiseEvent menuItemChosen(clickedItem)
   End Sub
 
   Private Sub MenuMouseDownHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    _itemMouseDown = True
     ' Only the left button sets the flag.
     If e.Button = System.Windows.Forms.MouseButtons.Left Then
       ' This is a left-click. Set the flag saying the item was clicked.
@@ -243,8 +252,9 @@ Public Class LinksContextMenu : Inherits ContextMenuStrip
       ' No menu item was clicked. Raise the menuCancelled event.
       RaiseEvent menuCancelled()
     End If
-    ' Regardless, make sure the clicked flag is set correctly
+    ' Regardless, make sure the flags are set correctly
     _itemClicked = False
+    _itemMouseDown = False
   End Sub
 
 End Class
