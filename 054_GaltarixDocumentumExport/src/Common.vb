@@ -44,10 +44,11 @@ Public Class LinksContextMenu
 #Region "Private Data"
     Private _releaseSetupData As IReleaseSetupDataNet
     ''' <summary>
-    ''' Set by a left MouseDown on a leaf item. It is read and cleared in the Closed handler, so it
-    ''' only describes the latest open of the menu.
+    ''' Set by a left MouseDown or a keyboard pick on a leaf item. It is read and cleared in the
+    ''' Closed handler, so it only describes the latest open of the menu.
     ''' </summary>
     Private _itemClicked As Boolean
+    Private _itemMouseDown As Boolean
     Private _customMenuCaption As String()
 #End Region
 
@@ -272,6 +273,10 @@ Public Class LinksContextMenu
         ' Only ToolStripMenuItems are wired to this handler. Any other sender would throw an
         ' InvalidCastException here.
         menuItem = CType(sender, ToolStripMenuItem)
+        ' A click with no mouse press on a leaf item comes from the keyboard. Mono closes the
+        ' menu before it raises Click, so a click after the close is not kept for the next opening.
+        If menuItem.Tag IsNot Nothing AndAlso Not _itemMouseDown AndAlso Me.Visible Then _itemClicked = True
+        _itemMouseDown = False
         RaiseEvent menuItemChosen(menuItem)
 
     End Sub
@@ -285,8 +290,8 @@ Public Class LinksContextMenu
     ''' <remarks></remarks>
     '''-------------------------------------------------------------------------------- 
     Private Sub MenuMouseDownHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        ' Only the left button counts as a pick. Choosing an item with the keyboard leaves the
-        ' flag False.
+        _itemMouseDown = True
+        ' Only the left button counts as a mouse pick.
         If e.Button = Windows.Forms.MouseButtons.Left Then _itemClicked = True
     End Sub
 
@@ -299,7 +304,7 @@ Public Class LinksContextMenu
     ''' <remarks></remarks>
     '''-------------------------------------------------------------------------------- 
     Private Sub TAPLinksContextMenu_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles MyBase.Closed
-        ' With no left press recorded since the last close, the close counts as a cancel.
+        ' With no left press or keyboard pick recorded since the last close, the close counts as a cancel.
         If Not Me._itemClicked Then
             ' Menu closed due to cancellation
             RaiseEvent menuCancelled()
@@ -307,6 +312,7 @@ Public Class LinksContextMenu
 
         ' Cleared after every close so the next opening starts unmarked.
         Me._itemClicked = False
+        Me._itemMouseDown = False
 
     End Sub
 
