@@ -13,10 +13,11 @@ Public Class LinksContextMenu : Inherits Windows.Forms.ContextMenuStrip
     ''' </summary>
     Private _releaseSetupData As IReleaseSetupDataNet
     ''' <summary>
-    ''' Set by a left mouse down on a leaf item and read and reset when the menu closes, which
-    ''' separates a pick from a cancel.
+    ''' Set by a left mouse down or a keyboard pick on a leaf item and read and reset when the
+    ''' menu closes, which separates a pick from a cancel.
     ''' </summary>
     Private _itemClicked As Boolean
+    Private _itemMouseDown As Boolean
     Private _customMenuCaption() As String
 
     ''' <summary>
@@ -234,6 +235,13 @@ Public Class LinksContextMenu : Inherits Windows.Forms.ContextMenuStrip
         ' this handler.
         Dim menuItem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 
+        ' A click with no mouse press on a leaf item comes from the keyboard. Mono closes the
+        ' menu before it raises Click, so a click after the close is not kept for the next opening.
+        If menuItem.Tag IsNot Nothing AndAlso Not _itemMouseDown AndAlso Me.Visible Then
+            _itemClicked = True
+        End If
+        _itemMouseDown = False
+
         RaiseEvent menuItemChosen(menuItem)
     End Sub
 
@@ -244,6 +252,7 @@ Public Class LinksContextMenu : Inherits Windows.Forms.ContextMenuStrip
     '''<param name="sender">Sender who threw event</param>
     '''<param name="e">Return information about the event</param>
     Private Sub MenuMouseDownHandler(ByVal sender As System.Object, ByVal e As MouseEventArgs)
+        _itemMouseDown = True
         ' A right or middle button press does not count as a selection.
         If e.Button = Windows.Forms.MouseButtons.Left Then
             _itemClicked = True
@@ -256,14 +265,15 @@ Public Class LinksContextMenu : Inherits Windows.Forms.ContextMenuStrip
     '''<param name="sender">Sender who threw event</param>
     '''<param name="e">Return information about the event</param>
     Private Sub TAPLinksContextMenu_Closed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosedEventArgs) Handles Me.Closed
-        ' MouseDown comes before the close, so a left-button pick on a field is not reported
-        ' as cancelled. A keyboard pick does not set the flag.
+        ' A left-button or keyboard pick on a field recorded before the close is not reported
+        ' as cancelled.
         If Not _itemClicked Then
             RaiseEvent menuCancelled()
         End If
 
         ' Reset so the next time the menu opens it starts unmarked.
         _itemClicked = False
+        _itemMouseDown = False
     End Sub
 #End Region
 
