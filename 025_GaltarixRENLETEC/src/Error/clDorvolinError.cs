@@ -67,7 +67,7 @@ namespace Galtarix.RENLETEC.Error
             m_oaMessageArguments = oArgArray;
         }
         public DorvolinException(string strModuleID, DorvolinException oExc)
-            : base(oExc.Message, oExc)
+            : base(oExc.MessageUnformatted, oExc)
         {
             m_strModuleID = strModuleID;
             m_nError = oExc.Error;
