@@ -35,6 +35,13 @@ public class ErrorTests
     }
 
     [Fact]
+    public void Wrapping_FormatsTheInnerTextOnceUnderTheNewModule()
+    {
+        DorvolinException oInner = new KfxException("Inner", 1, "File {0}", KfxResourceManager.GetObjArray("a{1}.xml"));
+        Assert.Equal("Outer: File a{1}.xml", new KfxException("Outer", oInner).Message);
+    }
+
+    [Fact]
     public void ResourceIds_ResolveToTheModulesStrings_AndAMissingIdSaysSo()
     {
         ChildNotFoundException oExc = new ChildNotFoundException(this, "Users", "Name=Ann");
