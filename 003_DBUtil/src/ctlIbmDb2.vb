@@ -38,7 +38,7 @@ Partial Friend Class ctlIbmDb2
             Dim oKdoMoveTransaction As KdoMoveTransaction
             oKdoMoveTransaction = New KdoMoveTransaction
             Using oDisposer As New ComDisposer(oKdoMoveTransaction)
-                oKdoMoveTransaction.InitializeIbmDb2(m_strServerName, m_strDatabaseName, txtUserID.Text, txtPassword.Text)
+                oKdoMoveTransaction.InitializeIbmDb2(m_strServerName, m_strDatabaseName, m_strUserID, txtPassword.Text)
                 Using frmDataArchitecture As New frmDataArchitecture
                     frmDataArchitecture.DoMove(oKdoMoveTransaction)
                 End Using
