@@ -243,11 +243,11 @@ Public Class ProfileCaptureTests
     End Function
 
     ''' <summary>On the change password dialog: enters the new password and its confirmation and presses OK.</summary>
-    Private Shared Function NewPassword(ByVal strPassword As String) As Func(Of Form, Boolean)
+    Private Shared Function NewPassword(ByVal strPassword As String, Optional ByVal strConfirmation As String = Nothing) As Func(Of Form, Boolean)
         Return Function(oForm)
                    If oForm.Name <> "FormChangePsw" Then Return False
                    Find(Of TextBox)(oForm, "txtNewPwd").Text = strPassword
-                   Find(Of TextBox)(oForm, "txtConfirmPwd").Text = strPassword
+                   Find(Of TextBox)(oForm, "txtConfirmPwd").Text = If(strConfirmation, strPassword)
                    PostClick(oForm, "cmdOK")
                    Return True
                End Function
@@ -303,6 +303,25 @@ Public Class ProfileCaptureTests
             oCapture.Logout()
         End Using
         Assert.Equal("The new password must be at least four characters long.", strWarning)
+    End Sub
+
+    <Fact>
+    Public Sub ChangePasswordWarnsAboutAConfirmationThatDiffersInLetterCase()
+        Dim strWarning As String = Nothing
+        Using oCapture As ProfileCapture = NewCapture()
+            Answer(ChangePasswordAtLogin("jdoe"),
+                   NewPassword("secret", "SECRET"),
+                   Function(oForm)
+                       If oForm.Name = "FormChangePsw" OrElse oForm.Name = "FormLogin" Then Return False
+                       strWarning = CStr(oForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm))
+                       oForm.Close()
+                       Return True
+                   End Function,
+                   LogIn("jdoe"))
+            Assert.True(oCapture.ValidateUser(bShowUI:=True))
+            oCapture.Logout()
+        End Using
+        Assert.Equal("The new password and its confirmation do not match.", strWarning)
     End Sub
 
     <Fact>
