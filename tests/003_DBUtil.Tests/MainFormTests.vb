@@ -188,6 +188,21 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub RepairAndCompactTabListsOnlyTheSystemDatabasesWhenSystemIsChosen()
+        Dim oDb As Galtarix.IKdoLib.KdoDatabase = Database()
+        oDb.Execute("INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ClassName, CreationDate, ReceivedDate, BatchDefID, ProcessID, State, Priority) VALUES (3, 'Invoices 3', 'Invoices', '2026-12-15', '2026-12-15', 1, 1, 1, 5)", False)
+        oDb.Close()
+
+        OpenMainForm()
+        Answer()
+        Field(Of TabControl)("tabMain").SelectedIndex = 4
+        Field(Of RadioButton)("optTypeSystem").Checked = True
+        Dim astrListed As String() = Field(Of ListView)("lstDBInfo").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+        Assert.Contains("ACSystem", astrListed)
+        Assert.DoesNotContain("Invoices 3", astrListed)
+    End Sub
+
+    <Fact>
     Public Sub BatchInfoEditorListsTheBatchesAndChangesTheReleaseFoldersOfOne()
         ' Batch class Invoices (document class Invoice, released by a setup) with two batches.
         Dim oDb As Galtarix.IKdoLib.KdoDatabase = Database()
@@ -281,6 +296,39 @@ Public Class MainFormTests
 
             Assert.Contains("The standard database is in place.", astrMessages(0))
             Assert.Contains("127.0.0.1", astrMessages(1))
+            Assert.True(New Galtarix.ObroVia.KfxConfig().IsAscentCaptureInstance)
+        Finally
+            If oPrevious Is Nothing Then
+                Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(strBoostKey, False)
+            Else
+                Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strBoostKey).SetValue("Enabled", oPrevious)
+            End If
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseTabKeepsAMoveThatEndedWhenItsDialogIsClosedByTheTitleBar()
+        Const strBoostKey As String = "Software\Galtarix Image Products\Ascent Capture\3.0\Security Boost"
+        Dim oPrevious As Object = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strBoostKey)?.GetValue("Enabled")
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey(strBoostKey).SetValue("Enabled", 0)
+        Try
+            OpenMainForm()
+            WriteConfig("127.0.0.1")
+            Field(Of RadioButton)("optDBSqlServer").Checked = True
+            Field(Of RadioButton)("optDBStandard").Checked = True
+            Dim astrMessages As New List(Of String)
+            ' Once the move has ended, the dialog is closed by its title bar's close box instead of its button.
+            Answer(Press("Yes"),
+                   Function(oForm)
+                       If oForm.Name <> "frmDataArchitecture" Then Return False
+                       If AllControls(oForm).OfType(Of Button)().First().DialogResult = DialogResult.None Then Return False
+                       oForm.Close()
+                       Return True
+                   End Function,
+                   Press("OK", astrMessages))
+            Click("btnDBApply_Click")
+
+            Assert.Contains("127.0.0.1", astrMessages(0))
             Assert.True(New Galtarix.ObroVia.KfxConfig().IsAscentCaptureInstance)
         Finally
             If oPrevious Is Nothing Then
