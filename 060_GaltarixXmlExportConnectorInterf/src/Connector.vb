@@ -124,11 +124,11 @@ Public Class Connector
         strNewName = oDoc.SourceFileName
       End If
 
-      ' OCR parts are checked first, so they always go to OcrPath, even when they are also single
-      ' images or eDocs.
+      ' OCR parts are checked first, so they always go to OcrPath, into the document's folder when
+      ' they are also single images or eDocs, as BuildFileElement records them.
       If oDoc.DocType = DocumentType.OCR Then
         ' Save the OCR in the corresponding folder
-        SaveImage(oDoc.SourcePath & oDoc.SourceFileName & "." & oDoc.Extension, oBackendDocument.OcrPath, strNewName)
+        SaveImage(oDoc.SourcePath & oDoc.SourceFileName & "." & oDoc.Extension, If(oDoc.IsSingleImageOrEDoc, oBackendDocument.OcrPath & "\" & oBackendDocument.FileName & "\", oBackendDocument.OcrPath), strNewName)
       ElseIf oDoc.IsSingleImageOrEDoc Then
         ' Single images and eDocs are stored in a folder named after the document
         SaveImage(oDoc.SourcePath & oDoc.SourceFileName & "." & oDoc.Extension, oBackendDocument.ImagePath & "\" & oBackendDocument.FileName & "\", strNewName)
@@ -187,7 +187,7 @@ Public Class Connector
         Me.m_oDirectoryUtil.CreateDirectory(strPath)
         ' write schema content to the file
         SupportWriteSchema(strFile, "<!ELEMENT DOCUMENT (EXTERNALFILES, OCRTEXTFILES, DOCUMENTINDEX*, TABLEINDEX*, FOLDERINDEX*, BATCHINDEX*, KOFAXVALUE*, TEXTCONSTANT*)>" & _
-                           vbCrLf & "<!ATTLIST DOCUMENT UniqueDocumentID CDATA #OPTIONAL>" & _
+                           vbCrLf & "<!ATTLIST DOCUMENT UniqueDocumentID CDATA #IMPLIED>" & _
                            vbCrLf & "<!ELEMENT EXTERNALFILES (PRIMARYFILE, SECONDARYFILE)>" & _
                            vbCrLf & "<!ELEMENT PRIMARYFILE EMPTY>" & _
                            vbCrLf & "<!ATTLIST PRIMARYFILE FileName CDATA #REQUIRED>" & _
@@ -198,14 +198,14 @@ Public Class Connector
                            vbCrLf & "<!ATTLIST OCRTEXTFILE FileName CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT DOCUMENTINDEX (#PCDATA)>" & _
                            vbCrLf & "<!ATTLIST DOCUMENTINDEX Name CDATA #REQUIRED>" & _
-                           vbCrLf & "<!ELEMENT TABLEINDEX (ROW)>" & _
+                           vbCrLf & "<!ELEMENT TABLEINDEX (ROW+)>" & _
                            vbCrLf & "<!ATTLIST TABLEINDEX Name CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT ROW (TABLEFIELD+)>" & _
                            vbCrLf & "<!ELEMENT TABLEFIELD (#PCDATA)>" & _
                            vbCrLf & "<!ATTLIST TABLEFIELD Name CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT FOLDERINDEX (FOLDERFIELD+)>" & _
                            vbCrLf & "<!ATTLIST FOLDERINDEX Name CDATA #REQUIRED>" & _
-                           vbCrLf & "<!ELEMENT FOLDERFIELD EMPTY>" & _
+                           vbCrLf & "<!ELEMENT FOLDERFIELD (#PCDATA)>" & _
                            vbCrLf & "<!ATTLIST FOLDERFIELD Name CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT BATCHINDEX (#PCDATA)>" & _
                            vbCrLf & "<!ATTLIST BATCHINDEX Name CDATA #REQUIRED>" & _
@@ -478,7 +478,7 @@ Public Class Connector
       m_oXmlUtil.Save(m_oDoc, strFilePath, oDocument.Indent, oDocument.ProduceByteOrderMark, oDocument.Encoding.ToString())
     Else
       ' Transform Xml file if Xslt file is specified
-      If oDocument.IsTransformed Then
+      If oDocument.IsTransformed AndAlso Not String.IsNullOrEmpty(oDocument.XsltContent) Then
         Transform(oDocument, strFilePath, docElements)
         Exit Sub
       End If
@@ -543,6 +543,7 @@ Public Class Connector
       End If
     ElseIf (existTempDoc) Then
       m_oFileUtil.Move(strFileName & ".temp", strFileName, False)
+      existDoc = True
     End If
 
     If existDoc Then
@@ -569,7 +570,7 @@ Public Class Connector
     ' Every DOCUMENT already in the merged file must carry UniqueDocumentID, because the attribute
     ' is read without a null check. When the same ID is exported again, its DOCUMENT is replaced
     ' in place rather than added a second time.
-    Dim elementInFile As XElement = (From element In resultElement.Elements(IIf(bXSD, galtarixNs + "DOCUMENT", CType("DOCUMENT", XName))) Select element).
+    Dim elementInFile As XElement = (From element In resultElement.Elements() Where element.Name.LocalName = "DOCUMENT" Select element).
       Where(Function(elem) CType(elem.Attribute("UniqueDocumentID").Value, Double) = iUniqueDocumentID).FirstOrDefault()
     If Not elementInFile Is Nothing Then
       elementInFile.ReplaceWith(oRoot)
@@ -639,6 +640,7 @@ Public Class Connector
       Exit Sub
     End If
 
+    Dim strExtension As String = If(String.IsNullOrEmpty(oDocument.CustomExtension), "xml", oDocument.CustomExtension)
     Dim omitXmlDeclation As Boolean = False
     Dim myWriters As XmlWriter = Nothing
     Dim outputString As New StringBuilder()
@@ -663,7 +665,7 @@ Public Class Connector
 
       ' An extension other than "xml" means the output is not an XML file, so no declaration is
       ' written.
-      If Not (oDocument.CustomExtension.ToLower().Equals("xml")) Then
+      If Not (strExtension.ToLower().Equals("xml")) Then
         xws.OmitXmlDeclaration = True
         omitXmlDeclation = True
       End If
@@ -698,6 +700,8 @@ Public Class Connector
 
           xtrans.Transform(m_oRoot.CreateReader(), Nothing, myWriters)
           omitXmlDeclation = True
+        Else
+          Throw
         End If
       End Try
     Finally
@@ -713,7 +717,7 @@ Public Class Connector
     Dim fileContent As [String] = outputString.ToString()
     ' The merged-file path is taken only when the output is XML, because the result has to be
     ' parsed and merged.
-    If Not (String.IsNullOrEmpty(oDocument.SingleXmlFileName)) And oDocument.CustomExtension.ToLower().Equals("xml") Then
+    If Not (String.IsNullOrEmpty(oDocument.SingleXmlFileName)) And strExtension.ToLower().Equals("xml") Then
       ' handle for transform in single xml file
       Dim strPath As String = oDocument.XmlPath
       Dim strName As String = oDocument.SingleXmlFileName
@@ -904,14 +908,14 @@ Public Class Connector
     ' match counts only if its parent is BATCHVALUES, and the method returns that parent.
     Dim batchGuid As String = Me.GetGaltarixValueByName(docElements, "Batch GUID")
     If Not batchGuid Is Nothing Then
-      existBatchValuesElement = (From element In documents.Descendants("KOFAXVALUE")
+      existBatchValuesElement = (From element In documents.Descendants(If(bXSD, galtarixNs + "KOFAXVALUE", XName.Get("KOFAXVALUE", "")))
                                  Select element).
                                  Where(Function(element) element.Attribute("Name").Value = "Batch GUID" And element.Value = batchGuid And element.Parent.Name.LocalName = "BATCHVALUES").FirstOrDefault()
     End If
     If existBatchValuesElement Is Nothing Then
       Dim batchName As String = Me.GetGaltarixValueByName(docElements, "Batch Name")
       If Not batchName Is Nothing Then
-        existBatchValuesElement = (From element In documents.Descendants("KOFAXVALUE")
+        existBatchValuesElement = (From element In documents.Descendants(If(bXSD, galtarixNs + "KOFAXVALUE", XName.Get("KOFAXVALUE", "")))
                                    Select element).
                                  Where(Function(element) element.Attribute("Name").Value = "Batch Name" And element.Value = batchName And element.Parent.Name.LocalName = "BATCHVALUES").FirstOrDefault()
       End If
