@@ -236,10 +236,11 @@ Public Class ActionEventHandler
                 newStringToAdd = String.Format("<ContainerName>{0}</ContainerName>", newValue)
                 strDestination = itm.Destination.Replace(latestOldStringToDelete, newStringToAdd)
                 strSource = itm.Source
+                Dim eSourceType As KfxLinkSourceType = itm.SourceType
 
                 'set the source to the new value
                 m_oSetupData.Links.Remove(itm.Destination)
-                m_oSetupData.Links.Add(strSource, KfxLinkSourceType.SourceValue, strDestination)
+                m_oSetupData.Links.Add(strSource, eSourceType, strDestination)
             Next
         End If
 
