@@ -897,6 +897,7 @@ Public Class BackendSetupForm
 
         MessageBox.Show(My.Resources.Resources.InvalidExtension, My.Resources.Resources.ConnectorName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         ' The user has already seen the message, and the exception stops the caller.
+        strCheckingResult = My.Resources.Resources.InvalidExtension
         Throw New CustomExtensionException(strCheckingResult)
       End If
 
@@ -910,12 +911,12 @@ Public Class BackendSetupForm
   ''' <param name="strSource"></param>
   Public Function GetText(ByVal strSource As String) As String
     Dim firstElement As Integer = 0
-    Dim lastElement As Integer = 0
+    Dim lastElement As Integer = -1
     Dim sReturnValue As String = String.Empty
     ' The loop stops as soon as either brace search returns -1. strSource must not be Nothing,
     ' because IndexOf on it throws. A string with no braces at all, such as "abc", comes back
     ' unchanged.
-    While firstElement >= 0 And lastElement >= 0
+    Do
       Dim previousLast As Integer = lastElement
       firstElement = strSource.IndexOf("{"c, (previousLast + 1))
       If firstElement > previousLast Then
@@ -930,7 +931,7 @@ Public Class BackendSetupForm
       Else
         sReturnValue = strSource
       End If
-    End While
+    Loop While firstElement >= 0 And lastElement >= 0
     Return sReturnValue
   End Function
 
