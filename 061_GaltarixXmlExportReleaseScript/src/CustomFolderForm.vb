@@ -471,12 +471,13 @@ Partial Public Class CustomFolderForm
     ''' <remarks></remarks>
     Private Sub TypePathToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TypePathToolStripMenuItem.Click
         ' Use this to add or preset
-        Dim pathDialog As PathDialog = New PathDialog(tvwCustomFolder.Nodes(0).Text)
-        If (pathDialog.ShowDialog(Me) = DialogResult.OK) Then
-            ' Only the node text changes here. StaticFolder picks up the new root the next time
-            ' Path is read.
-            tvwCustomFolder.Nodes(0).Text = pathDialog.DirectoryPath
-        End If
+        Using pathDialog As PathDialog = New PathDialog(tvwCustomFolder.Nodes(0).Text)
+            If (pathDialog.ShowDialog(Me) = DialogResult.OK) Then
+                ' Only the node text changes here. StaticFolder picks up the new root the next time
+                ' Path is read.
+                tvwCustomFolder.Nodes(0).Text = pathDialog.DirectoryPath
+            End If
+        End Using
     End Sub
 
     ''' <summary>
