@@ -5,6 +5,7 @@ Imports Galtarix.TAPCommon.TAPLib
 ''' Derives from TAPLibException, so handlers of the base type also catch it. Each constructor hands
 ''' its arguments unchanged to the matching base constructor.
 ''' </summary>
+<Serializable()>
 Friend Class MultiValueSeparatorInvalidException
     Inherits TAPLibException
 #Region "IMPLEMENTATION"
