@@ -50,9 +50,9 @@ Public Class PathDialog
         ' Otherwise the browser keeps its last selection.
         Dim tempPath As String = Me.txtPath.Text.Trim()
         If IO.Directory.Exists(tempPath) Then
-            ' Trailing backslashes are removed before seeding SelectedPath, for example
-            ' "D:\Export\\" becomes "D:\Export".
-            While tempPath.EndsWith("\")
+            ' Trailing backslashes are removed before seeding SelectedPath, except the one after a
+            ' drive letter, for example "D:\Export\\" becomes "D:\Export".
+            While tempPath.EndsWith("\") AndAlso Not tempPath.EndsWith(":\")
                 tempPath = tempPath.Remove(tempPath.Length - 1)
             End While
             Me.FolderBrowserDialog1.SelectedPath = tempPath
@@ -71,9 +71,9 @@ Public Class PathDialog
         ' Trimming first means a whitespace-only entry becomes an empty string, and the loop below
         ' then does nothing.
         Dim tempPath As String = Me.txtPath.Text.Trim()
-        ' Every trailing backslash is removed, so the caller never gets a path ending in a
-        ' separator. For example, "D:\Export\ " becomes "D:\Export".
-        While tempPath.EndsWith("\")
+        ' Every trailing backslash is removed except the one after a drive letter, so a drive
+        ' root stays a root. For example, "D:\Export\ " becomes "D:\Export".
+        While tempPath.EndsWith("\") AndAlso Not tempPath.EndsWith(":\")
             tempPath = tempPath.Remove(tempPath.Length - 1)
         End While
 
