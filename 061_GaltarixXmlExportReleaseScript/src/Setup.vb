@@ -179,6 +179,8 @@ Public Class Setup
                         Case DialogResult.Abort
                             lReturn = KfxReturnValue.KFX_REL_ERROR
                     End Select
+                Else
+                    lReturn = KfxReturnValue.KFX_REL_ERROR
                 End If
 
             End Using
@@ -271,7 +273,8 @@ Public Class Setup
 
         Catch ex As Exception
 
-            ' Any load failure is swallowed here. ShowForm then skips the dialog.
+            ' Any load failure is reported here. ShowForm then skips the dialog and returns an error.
+            MessageBox.Show(ex.Message, My.Resources.ConnectorName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 
 
@@ -496,7 +499,7 @@ Public Class Setup
         Dim links As IEnumerable(Of ILink)
 
         ' Links that take the field directly as their source are dropped outright.
-        links = m_oSetupData.Links.Where(Function(l) l.SourceType = fieldType AndAlso l.Source = fieldName).Select(Function(l) l)
+        links = m_oSetupData.Links.Where(Function(l) l.SourceType = fieldType AndAlso l.Source = fieldName).Select(Function(l) l).ToList()
 
         If links.Count() > 0 Then
 
@@ -519,7 +522,7 @@ Public Class Setup
         ' Text-constant links embed fields as {$name} or {@name}, so a deleted or renamed
         ' field is also stripped from every constant that mentions it in its source or its
         ' destination. For other source types the raw field name is searched.
-        links = m_oSetupData.Links.Where(Function(l) l.SourceType = KfxLinkSourceType.KFX_REL_TEXTCONSTANT AndAlso (l.Source.Contains(fieldName) Or l.Destination.Contains(fieldName))).Select(Function(l) l)
+        links = m_oSetupData.Links.Where(Function(l) l.SourceType = KfxLinkSourceType.KFX_REL_TEXTCONSTANT AndAlso (l.Source.Contains(fieldName) Or l.Destination.Contains(fieldName))).Select(Function(l) l).ToList()
 
         If links.Count() > 0 Then
 
