@@ -97,6 +97,9 @@ Public Class StorageFolderItem
                 Dim iEndIndex As Integer = -1
                 If FolderPath.StartsWith("\\") Then
                     iEndIndex = FolderPath.IndexOf("\", 3)
+                    If iEndIndex = -1 Then
+                        iEndIndex = FolderPath.Length
+                    End If
                 Else
                     iEndIndex = FolderPath.IndexOf("\", 0)
                     If iEndIndex = -1 Then
