@@ -23,8 +23,8 @@ Public Class TabGeneral
     End Sub
 
     Friend Function GetDefaultReleaseWorkingFolder() As String
-        ' When the local application data path resolves empty, the temp path is used instead.
-        If System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) <> "" Then
+        ' When the common application data path resolves empty, the temp path is used instead.
+        If System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) <> "" Then
             Return System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\Galtarix"
         Else
             Return System.IO.Path.GetTempPath()
