@@ -144,7 +144,7 @@ Public Class TabImage
             End If
 
         Else
-            m_oSetupData.ImageType = m_oBackend.ImageType.Type
+            If m_oBackend.ImageType IsNot Nothing Then m_oSetupData.ImageType = m_oBackend.ImageType.Type
             ' With storage off, the stored types are reset to no image and unknown, whatever the
             ' combo boxes show.
             CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "ImageType", AC_IMAGE_TYPE.NONE.ToString())
