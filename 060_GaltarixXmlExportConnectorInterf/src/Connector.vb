@@ -188,12 +188,12 @@ Public Class Connector
         ' write schema content to the file
         SupportWriteSchema(strFile, "<!ELEMENT DOCUMENT (EXTERNALFILES, OCRTEXTFILES, DOCUMENTINDEX*, TABLEINDEX*, FOLDERINDEX*, BATCHINDEX*, KOFAXVALUE*, TEXTCONSTANT*)>" & _
                            vbCrLf & "<!ATTLIST DOCUMENT UniqueDocumentID CDATA #IMPLIED>" & _
-                           vbCrLf & "<!ELEMENT EXTERNALFILES (PRIMARYFILE, SECONDARYFILE)>" & _
+                           vbCrLf & "<!ELEMENT EXTERNALFILES (PRIMARYFILE*, SECONDARYFILE*)>" & _
                            vbCrLf & "<!ELEMENT PRIMARYFILE EMPTY>" & _
                            vbCrLf & "<!ATTLIST PRIMARYFILE FileName CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT SECONDARYFILE EMPTY>" & _
                            vbCrLf & "<!ATTLIST SECONDARYFILE FileName CDATA #REQUIRED>" & _
-                           vbCrLf & "<!ELEMENT OCRTEXTFILES (OCRTEXTFILE)>" & _
+                           vbCrLf & "<!ELEMENT OCRTEXTFILES (OCRTEXTFILE*)>" & _
                            vbCrLf & "<!ELEMENT OCRTEXTFILE EMPTY>" & _
                            vbCrLf & "<!ATTLIST OCRTEXTFILE FileName CDATA #REQUIRED>" & _
                            vbCrLf & "<!ELEMENT DOCUMENTINDEX (#PCDATA)>" & _
