@@ -117,8 +117,8 @@ Public Class ActionEventHandler
     ''' literal whose destination ends up empty is not re-added.
     ''' </summary>
     Public Sub OnFieldDelete(ByVal fieldName As String, ByVal fieldType As KfxLinkSourceType)
-        Dim oMatchedLink = From l As ILink In m_oSetupData.Links Where l.SourceType = fieldType AndAlso l.Source = fieldName
-        Select l
+        Dim oMatchedLink = (From l As ILink In m_oSetupData.Links Where l.SourceType = fieldType AndAlso l.Source = fieldName
+        Select l).ToList()
         If oMatchedLink.Count > 0 Then
             m_bIndexDeleteDirty = True
             For Each itm In oMatchedLink
@@ -133,8 +133,8 @@ Public Class ActionEventHandler
         ElseIf (fieldType = KfxLinkSourceType.SourceValue) Then
             fieldName = "{@" & fieldName & "}"
         End If
-        oMatchedLink = From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(fieldName) Or l.Destination.Contains(fieldName))
-        Select l
+        oMatchedLink = (From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(fieldName) Or l.Destination.Contains(fieldName))
+        Select l).ToList()
         If oMatchedLink.Count > 0 Then
             m_bIndexDeleteDirty = True
             For Each itm In oMatchedLink
@@ -162,8 +162,8 @@ Public Class ActionEventHandler
     ''' </summary>
     Public Sub OnFieldRename(ByVal oldValue As String, ByVal newValue As String, ByVal fieldType As KfxLinkSourceType)
 
-        Dim oMatchedLink = From l As ILink In m_oSetupData.Links Where l.SourceType = fieldType AndAlso l.Source = oldValue
-        Select l
+        Dim oMatchedLink = (From l As ILink In m_oSetupData.Links Where l.SourceType = fieldType AndAlso l.Source = oldValue
+        Select l).ToList()
 
         If oMatchedLink.Count > 0 Then
             For Each itm In oMatchedLink
@@ -185,8 +185,8 @@ Public Class ActionEventHandler
             oldValue = "{@" & oldValue & "}"
             newValue = "{@" & newValue & "}"
         End If
-        oMatchedLink = From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(oldValue) Or l.Destination.Contains(oldValue))
-        Select l
+        oMatchedLink = (From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(oldValue) Or l.Destination.Contains(oldValue))
+        Select l).ToList()
         If oMatchedLink.Count > 0 Then
             For Each itm In oMatchedLink
                 Dim newSource As String
@@ -219,11 +219,11 @@ Public Class ActionEventHandler
 
         ' Only destinations that deserialize to DocumentAttributeDestination, with ContainerType 2
         ' and the old container name, are matched.
-        Dim oMatchedComplexLink = From l As ILink In m_oSetupData.Links Let o = DestinationSerializer.Deserialize(l.Destination)
+        Dim oMatchedComplexLink = (From l As ILink In m_oSetupData.Links Let o = DestinationSerializer.Deserialize(l.Destination)
                                          Where TypeOf o Is DocumentAttributeDestination
                                  Let d = CType(o, DocumentAttributeDestination)
                                  Where d.ContainerType = 2 And d.ContainerName = oldValue
-                                         Select l
+                                         Select l).ToList()
 
         If oMatchedComplexLink.Count > 0 Then
             For Each itm In oMatchedComplexLink
@@ -254,8 +254,8 @@ Public Class ActionEventHandler
             latestNewStringToAdd = "{@" & newValue & "}"
         End If
 
-        Dim oMatchedStaticLinks = From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(oldStringToDelete) Or l.Destination.Contains(oldStringToDelete))
-        Select l
+        Dim oMatchedStaticLinks = (From l As ILink In m_oSetupData.Links Where l.SourceType = KfxLinkSourceType.SourceLiteral AndAlso (l.Source.Contains(oldStringToDelete) Or l.Destination.Contains(oldStringToDelete))
+        Select l).ToList()
         If oMatchedStaticLinks.Count > 0 Then
             For Each itm In oMatchedStaticLinks
                 Dim newSource As String
