@@ -66,15 +66,16 @@ Public Class SetupForm
 
         End If
 
-        Dim objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, Me.tabDefaultStorageSettings.Text)
-        If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            'set final path retun from custom folder form
-            Me.txtDefaultStorageFolder.Text = objCustomFolderFrm.Path
-            ' Text and Tag are replaced together so the shown path and the stored item stay in
-            ' step. Cancelling the dialog leaves both and the dirty flag untouched.
-            txtDefaultStorageFolder.Tag = objCustomFolderFrm.StorageFolderItem
-            EnableAppyButton()
-        End If
+        Using objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, Me.tabDefaultStorageSettings.Text)
+            If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                'set final path retun from custom folder form
+                Me.txtDefaultStorageFolder.Text = objCustomFolderFrm.Path
+                ' Text and Tag are replaced together so the shown path and the stored item stay in
+                ' step. Cancelling the dialog leaves both and the dirty flag untouched.
+                txtDefaultStorageFolder.Tag = objCustomFolderFrm.StorageFolderItem
+                EnableAppyButton()
+            End If
+        End Using
     End Sub
 
     Public Property IsGaltarixExpress() As Boolean
@@ -285,12 +286,13 @@ Public Class SetupForm
             storageFolderItem = New StorageFolderItem(txtXMLOutput.Text, String.Empty, "\")
         End Try
 
-        Dim objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, Me.tabStorageSetting.Text)
-        If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtXMLOutput.Text = objCustomFolderFrm.Path
-            txtXMLOutput.Tag = objCustomFolderFrm.StorageFolderItem
-            EnableAppyButton()
-        End If
+        Using objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, Me.tabStorageSetting.Text)
+            If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                txtXMLOutput.Text = objCustomFolderFrm.Path
+                txtXMLOutput.Tag = objCustomFolderFrm.StorageFolderItem
+                EnableAppyButton()
+            End If
+        End Using
     End Sub
 
 
@@ -308,12 +310,13 @@ Public Class SetupForm
             storageFolderItem = New StorageFolderItem(txtImageOutput.Text, String.Empty, "\")
         End Try
 
-        Dim objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.ImageStorage)
-        If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtImageOutput.Text = objCustomFolderFrm.Path
-            txtImageOutput.Tag = objCustomFolderFrm.StorageFolderItem
-            EnableAppyButton()
-        End If
+        Using objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.ImageStorage)
+            If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                txtImageOutput.Text = objCustomFolderFrm.Path
+                txtImageOutput.Tag = objCustomFolderFrm.StorageFolderItem
+                EnableAppyButton()
+            End If
+        End Using
     End Sub
 
     Private Sub btnCustomBrowseOCR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCustomBrowseOCR.Click
@@ -331,12 +334,13 @@ Public Class SetupForm
         End Try
 
 
-        Dim objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.OcrStorage)
-        If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtOCROutput.Text = objCustomFolderFrm.Path
-            txtOCROutput.Tag = objCustomFolderFrm.StorageFolderItem
-            EnableAppyButton()
-        End If
+        Using objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.OcrStorage)
+            If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                txtOCROutput.Text = objCustomFolderFrm.Path
+                txtOCROutput.Tag = objCustomFolderFrm.StorageFolderItem
+                EnableAppyButton()
+            End If
+        End Using
     End Sub
 
     Private Sub lksCustomXMLAttribute_RowTextChanged(ByVal row As Galtarix.TAPCommon.TAPControls.TAPLinksRow)
@@ -494,12 +498,13 @@ Public Class SetupForm
             storageFolderItem = New StorageFolderItem(txtSchemaOutput.Text, String.Empty, "\")
         End Try
 
-        Dim objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.SchemaStorage)
-        If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtSchemaOutput.Text = objCustomFolderFrm.Path
-            txtSchemaOutput.Tag = objCustomFolderFrm.StorageFolderItem
-            EnableAppyButton()
-        End If
+        Using objCustomFolderFrm As New CustomFolderForm(oSetupData, storageFolderItem, My.Resources.SchemaStorage)
+            If objCustomFolderFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                txtSchemaOutput.Text = objCustomFolderFrm.Path
+                txtSchemaOutput.Tag = objCustomFolderFrm.StorageFolderItem
+                EnableAppyButton()
+            End If
+        End Using
     End Sub
 
     Private Sub rbnReplaceDuplicate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnReplaceDuplicate.CheckedChanged, rbnRenameDuplicate.CheckedChanged, rbnErrorDuplicate.CheckedChanged
