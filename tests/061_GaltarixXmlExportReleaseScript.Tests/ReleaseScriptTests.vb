@@ -257,6 +257,41 @@ Public Class ReleaseScriptTests
     End Sub
 
     <Fact>
+    Public Sub ContainerRenameKeepsTheSourceTypeOfItsFieldLinks()
+        Dim setup = Configure(New BatchClassFile(BatchClassPath))
+        setup.Links.Add("Total", KfxLinkSourceType.KFX_REL_INDEXFIELD, DestinationSerializer.Serialize(New DocumentAttributeDestination With {.Name = "3", .Order = 3, .ContainerName = "Lines", .ContainerType = 2}))
+        Dim script As New KfxReleaseSetupScript With {.SetupData = setup}
+
+        Assert.Equal(KfxReturnValue.KFX_REL_SUCCESS, script.ActionEvent(KfxActionValue.KFX_REL_FOLDERCLASS_RENAME, "Lines", "Items"))
+
+        Dim link = setup.Links.Cast(Of ILink)().Single(Function(l) l.Source = "Total")
+        Assert.Equal(KfxLinkSourceType.KFX_REL_INDEXFIELD, link.SourceType)
+        Assert.Contains("<ContainerName>Items</ContainerName>", link.Destination)
+    End Sub
+
+    <Fact>
+    Public Sub RunUIReportsASavedSetupThatCannotBeLoaded()
+        ' The saved setup has no "Number Retry", which the Default Storage tab cannot load.
+        Configure(New BatchClassFile(BatchClassPath)).Apply()
+        Dim script As New KfxReleaseSetupScript With {.SetupData = New ReleaseSetupData(New BatchClassFile(BatchClassPath), "Invoice", "XML Export")}
+        Dim boxes As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box Is Nothing Then Return
+                boxes.Add(box.Text)
+                box.Close()
+            End Sub
+        timer.Start()
+        Dim result = script.RunUI()
+        timer.Stop()
+
+        Assert.Equal(KfxReturnValue.KFX_REL_ERROR, result)
+        Assert.Single(boxes)
+    End Sub
+
+    <Fact>
     Public Sub ReleaseDocWritesTheXmlAndCopiesTheImageOfEachDocument()
         Dim file As New BatchClassFile(BatchClassPath)
 
