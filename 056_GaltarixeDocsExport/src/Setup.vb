@@ -230,7 +230,7 @@ Public Class Setup
             Return True
         Catch ex As Exception
             Logger.Log(ex.Message, True, Logger.TraceLevel.Verbose)
-            Return False
+            Throw
         End Try
 
 
