@@ -844,33 +844,34 @@ Public Class SetupForm
         If FolderSetupTab Is Nothing Then Exit Sub 'This for unit test case
         Try
             btnBrowse.Enabled = False
-            Dim browseFoldersForm As New BrowseFoldersForm()
-            Dim path As String
-            ' A new root clears the whole folder tree and its rows, so an existing tree needs
-            ' confirmation first.
-            If folderTreeView.Subfolders.Nodes.Count > 0 Then
-                Dim Dr As DialogResult = MessageBox.Show(My.Resources.Resources.BrowseToFolder, My.Resources.Resources.ReleaseScriptName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
-                If Dr <> DialogResult.Yes Then
-                    Exit Sub
+            Using browseFoldersForm As New BrowseFoldersForm()
+                Dim path As String
+                ' A new root clears the whole folder tree and its rows, so an existing tree needs
+                ' confirmation first.
+                If folderTreeView.Subfolders.Nodes.Count > 0 Then
+                    Dim Dr As DialogResult = MessageBox.Show(My.Resources.Resources.BrowseToFolder, My.Resources.Resources.ReleaseScriptName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
+                    If Dr <> DialogResult.Yes Then
+                        Exit Sub
+                    End If
                 End If
-            End If
-            path = browseFoldersForm.ShowForm(m_oSetup.Connector, Me)
+                path = browseFoldersForm.ShowForm(m_oSetup.Connector, Me)
 
-            If (Not String.IsNullOrEmpty(path)) Then
-                ' Backslashes are shown as " > ", so "Root\Sub" displays as "Root > Sub". The
-                ' selected folder itself is kept in Tag. An empty path, such as a cancelled
-                ' browse, changes nothing.
-                txtRootPath.Text = path.Replace("\", " > ")  'display to the screen
-                Me.txtRootPath.Tag = browseFoldersForm.SelectedRootFolder
-                Me.folderTreeView.Subfolders.Nodes.Clear()
-                Me.folderTreeView.Enabled = Not String.IsNullOrEmpty(txtRootPath.Text)
-                If FolderSetupTab IsNot Nothing Then
-                    FolderSetupTab.EnableFolderDefControls()
+                If (Not String.IsNullOrEmpty(path)) Then
+                    ' Backslashes are shown as " > ", so "Root\Sub" displays as "Root > Sub". The
+                    ' selected folder itself is kept in Tag. An empty path, such as a cancelled
+                    ' browse, changes nothing.
+                    txtRootPath.Text = path.Replace("\", " > ")  'display to the screen
+                    Me.txtRootPath.Tag = browseFoldersForm.SelectedRootFolder
+                    Me.folderTreeView.Subfolders.Nodes.Clear()
+                    Me.folderTreeView.Enabled = Not String.IsNullOrEmpty(txtRootPath.Text)
+                    If FolderSetupTab IsNot Nothing Then
+                        FolderSetupTab.EnableFolderDefControls()
+                    End If
+
+                    FolderSetupTab.RemoveAllRows()
+                    EnableAppyButton()
                 End If
-
-                FolderSetupTab.RemoveAllRows()
-                EnableAppyButton()
-            End If
+            End Using
         Finally
             btnBrowse.Enabled = True
         End Try
