@@ -8,6 +8,7 @@ Imports System.Runtime.Serialization
 ''' Raised by GeneralSetup.VerifyData when the server date format box is checked but the format is
 ''' empty or fails the parse check.
 ''' </summary>
+<Serializable()> _
 Friend Class SvrSysFormatException : Inherits TAPLibException
 
     Public Sub New(ByVal strMessage As String)
