@@ -71,7 +71,7 @@ Public Class GeneralSetup : Inherits TabSetup
     ''' <remarks>call this method only if you are sure the setup data doesn't have a folder value yet.</remarks>
     Public Function GetDefaultReleaseWorkingFolder() As String
         ' An empty folder path from the framework sends the result to the temp folder.
-        If (Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) <> "") Then
+        If (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) <> "") Then
             GetDefaultReleaseWorkingFolder = _
                    Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\" +  _
                    My.Resources.COMPANY_NAME
