@@ -61,7 +61,7 @@ Public Class GeneralSetup
     End Sub
 
     Friend Function GetDefaultReleaseWorkingFolder() As String
-        If Not Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) = "" Then
+        If Not Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) = "" Then
             Return Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Galtarix"
         Else
             Return IO.Path.GetTempPath()
