@@ -254,7 +254,7 @@ Partial Public Class SetupForm
     ''' </summary>
     ''' <remarks></remarks>
     Friend Function GetDefaultReleaseWorkingFolder() As String
-        If System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) = "" Then
+        If System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) = "" Then
             Debug.Fail("No application data path")
             Return Path.GetTempPath()
         Else
