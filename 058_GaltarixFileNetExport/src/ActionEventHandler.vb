@@ -163,9 +163,9 @@ Public Class ActionEventHandler
         End If
 
         ' Matching is by substring, so a token inside a longer constant counts as a reference.
-        Dim myLinks = From l In m_oSetupData.Links
+        Dim myLinks = (From l In m_oSetupData.Links
             Where (l.SourceType = fieldType Or l.SourceType = KfxLinkSourceType.KFX_REL_TEXTCONSTANT) AndAlso l.Source.Contains(fieldReference)
-            Select l
+            Select l).ToList()
 
         If myLinks.Count > 0 Then
             m_bIndexDeleteDirty = True
@@ -329,9 +329,9 @@ Public Class ActionEventHandler
         'Convert the document links (destinations that begin with DA) as per new version.
         If (m_oSetupData.Links.Count <> 0) Then
             ' 8.1 document links start with "DA"; the part after "::" is the symbolic name.
-            Dim docLinks = From tlink In m_oSetupData.Links
+            Dim docLinks = (From tlink In m_oSetupData.Links
                 Where tlink.Destination Like "DA*"
-                Select tlink.Source, tlink.Destination, tlink.SourceType
+                Select tlink.Source, tlink.Destination, tlink.SourceType).ToList()
             For Each docLink In docLinks
                 strSrc = connectorData.ConvertSourceFromV81ToV82(docLink.Source, CStr(docLink.SourceType))
                 strDest = connectorData.GetDestinationFromLink(docLink.Destination)
