@@ -114,7 +114,7 @@ Public Class DocumentSetup
                                 _docDestination.Id, fc.ilink.SourceType, fc.ilink.Source, fc.ilink.Destination))
         Dim OLinkData3 As IEnumerable(Of Tuple(Of String, ReleaseLib.KfxLinkSourceType, String, String))
         ' Union compares tuples by value, so identical links are applied once.
-        OLinkData3 = OLinkData.Union(OLinkData2)
+        OLinkData3 = OLinkData.Union(OLinkData2).ToList()
         For Each OLinkDat In OLinkData3
             Dim OTAPLinksRow = _docTAPLinks.Rows.FirstOrDefault(Function(r) r.Destination.ID = OLinkDat.Item1)
             ' A link with no matching row and an empty source carries nothing and is dropped from
