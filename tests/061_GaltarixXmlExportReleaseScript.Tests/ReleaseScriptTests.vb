@@ -143,6 +143,19 @@ Public Class ReleaseScriptTests
         Assert.Single(destinations.OfType(Of StorageXmlOutputDestination)())
     End Sub
 
+    ''' <summary>A timer that closes each message box it finds and adds its caption to boxes.</summary>
+    Private Function MessageBoxCloser(boxes As List(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                If box Is Nothing Then Return
+                boxes.Add(box.Text)
+                box.Close()
+            End Sub
+        Return timer
+    End Function
+
     ''' <summary>Applies a new setup with OCR output checked; returns the captions of the message boxes it showed.</summary>
     Private Function ApplyWithOcrOutput(textFileEnabled As String) As List(Of String)
         Dim root = XElement.Load(BatchClassPath)
@@ -152,14 +165,7 @@ Public Class ReleaseScriptTests
         Dim script As New KfxReleaseSetupScript With {.SetupData = New ReleaseSetupData(New BatchClassFile(BatchClassPath), "Invoice", "XML Export")}
         Dim boxes As New List(Of String)
         ' The boxes come up inside the click, so a second timer closes them.
-        Dim boxTimer As New Timer With {.Interval = 200}
-        AddHandler boxTimer.Tick,
-            Sub()
-                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                If box Is Nothing Then Return
-                boxes.Add(box.Text)
-                box.Close()
-            End Sub
+        Dim boxTimer = MessageBoxCloser(boxes)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick,
             Sub()
@@ -275,14 +281,7 @@ Public Class ReleaseScriptTests
         Configure(New BatchClassFile(BatchClassPath)).Apply()
         Dim script As New KfxReleaseSetupScript With {.SetupData = New ReleaseSetupData(New BatchClassFile(BatchClassPath), "Invoice", "XML Export")}
         Dim boxes As New List(Of String)
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick,
-            Sub()
-                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                If box Is Nothing Then Return
-                boxes.Add(box.Text)
-                box.Close()
-            End Sub
+        Dim timer = MessageBoxCloser(boxes)
         timer.Start()
         Dim result = script.RunUI()
         timer.Stop()
