@@ -13,6 +13,7 @@ namespace Galtarix.AscentCapture.BatchNotification
         private Timer m_timer;
         private int m_pid;
         private int m_busy;
+        private readonly object m_checking = new object();
 
         public event BatchAvailableEventHandler BatchAvailableEventHandler;
 
@@ -79,6 +80,8 @@ namespace Galtarix.AscentCapture.BatchNotification
                 s_listening.Remove(this);
             if (timer != null)
                 timer.Dispose();
+            // A look at the queues under way ends before the notifier counts as stopped.
+            lock (m_checking) { }
         }
 
         /// <summary>Whether a batch of the suite's database is ready and free in the queue of the process.</summary>
@@ -115,7 +118,10 @@ namespace Galtarix.AscentCapture.BatchNotification
                 return;
             try
             {
-                if (m_timer != null && (Galtarix.Ascent.Session.HasBatchFor(m_pid) || CatalogHasBatchFor(m_pid)))
+                bool available;
+                lock (m_checking)
+                    available = m_timer != null && (Galtarix.Ascent.Session.HasBatchFor(m_pid) || CatalogHasBatchFor(m_pid));
+                if (available)
                     BatchAvailableEventHandler?.Invoke();
             }
             finally
