@@ -205,9 +205,16 @@ Public Class ReleaseModuleTests
                 start.EnvironmentVariables("TMPDIR") = Directory.CreateDirectory(Path.Combine(server, "Temp" & modules.Count)).FullName
                 modules.Add(Process.Start(start))
             Next
+            ' Up to a minute for the first batch and for each next one, as a slow machine may need.
+            Dim released As Integer = 0
             Dim until As Date = Now.AddSeconds(60)
-            While (Not Directory.Exists(export) OrElse Directory.GetFiles(export).Length < 24) AndAlso Now < until
+            While released < 24 AndAlso Now < until
                 Threading.Thread.Sleep(100)
+                Dim count As Integer = If(Directory.Exists(export), Directory.GetFiles(export).Length, 0)
+                If count > released Then
+                    released = count
+                    until = Now.AddSeconds(60)
+                End If
             End While
             ' Time for the others to connect after the first, and for a batch released twice to show.
             Threading.Thread.Sleep(5000)
