@@ -596,17 +596,16 @@ Public Class Connector
   Private Function CreateNewBatchValuesAndRemoveFromDocument(ByVal oDocument As XElement) As XElement
     Dim newBatchValuesElement As XElement = New XElement(XName.Get("BATCHVALUES", ""))
     newBatchValuesElement.Add("")
-    Dim result As XElement = newBatchValuesElement
     ' A snapshot is taken because elements are removed inside the loop, and removing from the live
     ' Elements() sequence while iterating it would skip items.
     Dim elements As XElement() = oDocument.Elements().ToArray()
     For Each element In elements
       If Me.IsBatchValueElement(element) Then
         element.Remove()
-        result.Add(element)
+        newBatchValuesElement.Add(element)
       End If
     Next
-    Return result
+    Return newBatchValuesElement
   End Function
 
   Private Function IsBatchValueElement(element As XElement) As Boolean
@@ -737,12 +736,11 @@ Public Class Connector
         ' element, or Parse throws.
         Dim docElement As New XElement(XName.Get("DOCUMENT", ""))
         docElement.Add("")
-        Dim document As XElement = docElement
         Dim uniqueDocumentID As New XAttribute("UniqueDocumentID", oDocument.UniqueDocumentID)
-        document.Add(uniqueDocumentID)
+        docElement.Add(uniqueDocumentID)
         Dim transformedElement As XElement = XElement.Parse(fileContent)
-        document.Add(transformedElement)
-        PreMergeDocuments(m_oDoc, document, strPath, strFileName, oDocument.UniqueDocumentID, docElements)
+        docElement.Add(transformedElement)
+        PreMergeDocuments(m_oDoc, docElement, strPath, strFileName, oDocument.UniqueDocumentID, docElements)
         m_oXmlUtil.Save(m_oDoc, strFilePath, oDocument.Indent, oDocument.ProduceByteOrderMark, oDocument.Encoding.ToString())
       Finally
         If oFileStream IsNot Nothing Then
