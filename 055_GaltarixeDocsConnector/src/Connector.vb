@@ -1454,7 +1454,7 @@ End Function
 				.AddSearchCriteria(DOC_DOCNUMBER, CStr(lDocumentID))
 				.AddReturnProperty(DOC_VERSION_LABEL)
 				.AddReturnProperty(DOC_VERSION_ID)
-				.AddOrderByProperty(DOC_VERSION_ID, CType(0, Integer))
+				.AddOrderByProperty(DOC_VERSION_ID, 0)
 				.Execute()
 			End With
                If oSearch.ErrNumber = 0 Then
@@ -1914,7 +1914,7 @@ End Function
 						.KeywordID = CreateKeyword(.Keyword)
 						.ExistedKeyword = (.KeywordID <> 0)
 					End If
-					tmp &= CStr(.Keyword & ";")
+					tmp &= .Keyword & ";"
 				End With
 			Next CurrentKeyword
 			If tmp.Length > 0 Then
