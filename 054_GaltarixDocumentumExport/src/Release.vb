@@ -80,7 +80,7 @@ Public Class Release
             _connector = _login.Connector
             Return True
         Catch ex As LoginException
-            _releaseData.SendMessage(ex.Message, 0, CType(1, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
             Logger.Log(ex.ToString, 0, False, Logger.TraceLevel.Error)
         End Try
         Return False
@@ -158,11 +158,11 @@ Public Class Release
                 End Try
             End While
 
-            Return CType(0, KfxReturnValue)
+            Return KfxReturnValue.KFX_REL_SUCCESS
         Catch ex As Exception
             Logger.Log(ex.ToString, False, Logger.TraceLevel.Error)
-            _releaseData.SendMessage(ex.Message, 0, CType(1, KfxInfoReturnValue))
-            Return CType(-1, KfxReturnValue)
+            _releaseData.SendMessage(ex.Message, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
+            Return KfxReturnValue.KFX_REL_ERROR
         Finally
             RemoveRootWorkingFolder(_releaseWorkingFolder)
         End Try
@@ -238,7 +238,7 @@ Public Class Release
 
         Catch ex As Exception
             Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
         End Try
     End Sub
 
@@ -306,7 +306,7 @@ Public Class Release
             End If
         Catch ex As Exception
             Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
         End Try
     End Sub
 
@@ -476,7 +476,7 @@ Public Class Release
                     Else
                         newtmpFolder = CustomPropsUtil.ReadCustomProperty(_releaseData.CustomProperties, "Options Exception ID")
 
-                        _releaseData.SendMessage(My.Resources.Resources.DOCUMENT_ROUTED, 0, CType(0, KfxInfoReturnValue))
+                        _releaseData.SendMessage(My.Resources.Resources.DOCUMENT_ROUTED, 0, KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
                     End If
 
                 End If
@@ -587,10 +587,10 @@ Public Class Release
 
             End If
         Catch ex As WorkFlowException
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
             Logger.Log(ex.Message, False, Logger.TraceLevel.Warning)
         Catch ex As Exception
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
             Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
 
@@ -781,7 +781,7 @@ Public Class Release
             'Get workflow information
             _connector.SendToWorkflow(_workflow, _docID)
         Catch ex As Exception
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
             Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
     End Sub
@@ -806,7 +806,7 @@ Public Class Release
             _lifecycleID = CustomPropsUtil.ReadCustomProperty(_releaseData.CustomProperties, "Routing Lifecycle ID")
             _connector.SendToLifecycle(_docID, _lifecycleID, _lifeState, _lifeAlias)
         Catch ex As Exception
-            _releaseData.SendMessage(ex.Message, Erl(), CType(0, KfxInfoReturnValue))
+            _releaseData.SendMessage(ex.Message, Erl(), KfxInfoReturnValue.KFX_REL_DOC_MESSAGE)
             Logger.Log(ex.Message, False, Logger.TraceLevel.Error)
         End Try
     End Sub
