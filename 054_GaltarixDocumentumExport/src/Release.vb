@@ -1266,8 +1266,7 @@ Public Class Release
                             Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_BOOLEAN, oValue))
                         End If
                     Next
-                    Dim fld As New BackendField(strCustomAttrName, ConvertArray(Of Boolean)(StrArray), IBackendField.TypeEnum.Boolean_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, ConvertArray(Of Boolean)(StrArray), IBackendField.TypeEnum.Boolean_Repeating, _splitter)
 
                 Case 1
                     Dim i As Integer
@@ -1276,11 +1275,9 @@ Public Class Release
                             Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_INTEGER, oValue))
                         End If
                     Next
-                    Dim fld As New BackendField(strCustomAttrName, ConvertArray(Of Integer)(StrArray), IBackendField.TypeEnum.Integer_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, ConvertArray(Of Integer)(StrArray), IBackendField.TypeEnum.Integer_Repeating, _splitter)
                 Case 2
-                    Dim fld As New BackendField(strCustomAttrName, StrArray, IBackendField.TypeEnum.String_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, StrArray, IBackendField.TypeEnum.String_Repeating, _splitter)
 
                 Case 4
                     Dim d As Date = Date.Now
@@ -1292,8 +1289,7 @@ Public Class Release
                             Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_DATETIME, oValue))
                         End If
                     Next
-                    Dim fld As New BackendField(strCustomAttrName, String.Join(_splitter, StrArray), IBackendField.TypeEnum.DateTime_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, String.Join(_splitter, StrArray), IBackendField.TypeEnum.DateTime_Repeating, _splitter)
 
                 Case 5
                     Dim dNumber As Double
@@ -1302,12 +1298,10 @@ Public Class Release
                             Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_DOUBLE, oValue))
                         End If
                     Next
-                    Dim fld As New BackendField(strCustomAttrName, ConvertArray(Of Double)(StrArray), IBackendField.TypeEnum.Double_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, ConvertArray(Of Double)(StrArray), IBackendField.TypeEnum.Double_Repeating, _splitter)
 
                 Case Else
-                    Dim fld As New BackendField(strCustomAttrName, StrArray, IBackendField.TypeEnum.String_Repeating, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, StrArray, IBackendField.TypeEnum.String_Repeating, _splitter)
 
             End Select
 
@@ -1317,15 +1311,12 @@ Public Class Release
             End If
             Select Case nRepeatingCode
                 Case 0
-                    Dim fld As New BackendField(strCustomAttrName, CBool(oValue), IBackendField.TypeEnum.Boolean, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, CBool(oValue), IBackendField.TypeEnum.Boolean, _splitter)
 
                 Case 1
-                    Dim fld As New BackendField(strCustomAttrName, CInt(oValue), IBackendField.TypeEnum.Integer, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, CInt(oValue), IBackendField.TypeEnum.Integer, _splitter)
                 Case 2
-                    Dim fld As New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.String, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.String, _splitter)
 
                 Case 4
                     Dim d As Date = Date.Now
@@ -1336,16 +1327,13 @@ Public Class Release
                         Throw New System.Exception(String.Format(My.Resources.Resources.ERR_INVALID_SINGLEDATETIME, oValue))
                     End If
 
-                    Dim fld As New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.DateTime, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.DateTime, _splitter)
 
                 Case 5
-                    Dim fld As New BackendField(strCustomAttrName, CDbl(oValue), IBackendField.TypeEnum.Double, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, CDbl(oValue), IBackendField.TypeEnum.Double, _splitter)
 
                 Case Else
-                    Dim fld As New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.String, _splitter)
-                    Return fld
+                    Return New BackendField(strCustomAttrName, oValue, IBackendField.TypeEnum.String, _splitter)
             End Select
 
         End If
