@@ -176,7 +176,7 @@ Public Class Login
                 _password = ascentPassword
             End If
         End If
-        _docbase = CStr(Galtarix.TAPCommon.TAPLib.CustomPropsUtil.ReadCustomProperty(customProperties, "Docbase"))
+        _docbase = Galtarix.TAPCommon.TAPLib.CustomPropsUtil.ReadCustomProperty(customProperties, "Docbase")
         ' An empty or malformed Site Url value makes the Uri constructor throw.
         _siteUrl = New Uri(Galtarix.TAPCommon.TAPLib.CustomPropsUtil.ReadCustomProperty(customProperties, "Site Url"))
     End Sub

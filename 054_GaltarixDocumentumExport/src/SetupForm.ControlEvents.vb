@@ -681,7 +681,7 @@ Partial Public Class SetupForm
             Dim objPickType As UserForm = New UserForm(m_oSetup.BackendEntity, Me.m_oConnector)
 
             Using objPickType
-                Dim dlgResult As DialogResult = CType(objPickType.ShowDialog(), DialogResult)
+                Dim dlgResult As DialogResult = objPickType.ShowDialog()
 
                 ' The list is rebuilt whenever the selection is non-empty, after OK or cancel
                 ' alike. An empty selection leaves the list as shown.

@@ -128,7 +128,7 @@ Partial Public Class SetupForm
                         tmpNode = tmpNode.Nodes.Item(0)
                     End While
                     'Node insertion
-                    tmpNode = tmpNode.Nodes.Add(CStr(FOLDER_PREFIX & nIndex), My.Resources.RES_NEW_FOLDER_NAME, 2, 2)
+                    tmpNode = tmpNode.Nodes.Add(FOLDER_PREFIX & nIndex, My.Resources.RES_NEW_FOLDER_NAME, 2, 2)
                     tvwStorageLoc.SelectedNode = tmpNode
                     tvwStorageLoc.SelectedNode.Expand()
                     ' make sure the new node is visible in the treeview
