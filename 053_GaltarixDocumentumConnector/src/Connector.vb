@@ -308,26 +308,20 @@ Public Class Connector
                 Else
                     serviceBehaviors.Clear()
                     serviceBehaviors.Add(New WcfBindingBehavior(0, 10, 0, 0, 10, 0, False))
-                    Dim service As IObjectService = serviceFactory.GetRemoteService(Of IObjectService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
-                    Return service
+                    Return serviceFactory.GetRemoteService(Of IObjectService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
                 End If
 
 
             Case SERVICE_TYPE.QUERY_SERVICE
-                Dim service As IQueryService = serviceFactory.GetRemoteService(Of IQueryService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
-                Return service
+                Return serviceFactory.GetRemoteService(Of IQueryService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
             Case SERVICE_TYPE.LIFECYCLE_SERVICE
-                Dim service As Emc.Documentum.FS.Services.Core.Lifecycle.ILifecycleService = serviceFactory.GetRemoteService(Of Emc.Documentum.FS.Services.Core.Lifecycle.ILifecycleService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
-                Return service
+                Return serviceFactory.GetRemoteService(Of Emc.Documentum.FS.Services.Core.Lifecycle.ILifecycleService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
             Case SERVICE_TYPE.VIRTUAL_DOCUMENT_SERVICE
-                Dim service As Emc.Documentum.FS.Services.Core.Vdm.IVirtualDocumentService = serviceFactory.GetRemoteService(Of Emc.Documentum.FS.Services.Core.Vdm.IVirtualDocumentService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
-                Return service
+                Return serviceFactory.GetRemoteService(Of Emc.Documentum.FS.Services.Core.Vdm.IVirtualDocumentService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
             Case SERVICE_TYPE.VERSION_CONTROL_SERVICE
-                Dim service As IVersionControlService = serviceFactory.GetRemoteService(Of IVersionControlService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
-                Return service
+                Return serviceFactory.GetRemoteService(Of IVersionControlService)(m_oServiceContext, "core", serviceUrl, serviceBehaviors)
             Case SERVICE_TYPE.WORKFLOW_SERVICE
-                Dim service As IWorkflowService = serviceFactory.GetRemoteService(Of IWorkflowService)(m_oServiceContext, "bpm", serviceUrl, serviceBehaviors)
-                Return service
+                Return serviceFactory.GetRemoteService(Of IWorkflowService)(m_oServiceContext, "bpm", serviceUrl, serviceBehaviors)
 
         End Select
 
@@ -347,9 +341,7 @@ Public Class Connector
         Dim serviceUrl As String = GetServiceUrl(m_strSiteUrl)
 
         Dim svcContext As IServiceContext = InitializeContext(m_strUserName, m_strPassword, m_strDocBase, TransferMode.UCF)
-        Dim service As IObjectService = serviceFactory.GetRemoteService(Of IObjectService)(svcContext, "core", serviceUrl, serviceBehaviors)
-
-        Return service
+        Return serviceFactory.GetRemoteService(Of IObjectService)(svcContext, "core", serviceUrl, serviceBehaviors)
 
     End Function
 #End Region
@@ -1296,16 +1288,14 @@ Public Class Connector
         'get Virtualdockey
         strDocID = GetObjectID(strDocID)
         strDocID = Right(strDocID, strDocID.Length - 1)
-        Dim strCurDocID As String = GetCurrentVersionId(strDocID)
-        Return strCurDocID
+        Return GetCurrentVersionId(strDocID)
     End Function
 
     Public Function GetPermissionSets() As List(Of String) Implements IConnector.GetPermissionSets
 
         Dim result As New List(Of String)
         Try
-            Dim strQuery As String = GET_ALL_PERM
-            Dim AsObjects As List(Of DataObject) = Query(strQuery, MAX_QUERY_RESULT_FOR_OBJECT)
+            Dim AsObjects As List(Of DataObject) = Query(GET_ALL_PERM, MAX_QUERY_RESULT_FOR_OBJECT)
             For Each obj As DataObject In AsObjects
                 Dim acl As StringProperty = DirectCast(obj.Properties.Properties(0), StringProperty)
                 result.Add(acl.Value)
