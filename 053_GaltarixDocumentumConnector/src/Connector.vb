@@ -1116,8 +1116,8 @@ Public Class Connector
             Dim strQuery As String = String.Format(GET_OBJECT_ATTR, DocObject)
             Dim dataObjs As List(Of DataObject) = Query(strQuery)
             For Each dobj As DataObject In dataObjs
-                Dim result1 = DirectCast(GetProperty(dobj.Properties.Properties, "attr_name"), StringArrayProperty)
-                Dim strAttr As String = result1.Values(0)
+                Dim attrNameProperty = DirectCast(GetProperty(dobj.Properties.Properties, "attr_name"), StringArrayProperty)
+                Dim strAttr As String = attrNameProperty.Values(0)
                 'ATTRIBUTES SHOULD EXCLUDE STARTING STRING A_, I_, R_ AND ACL_
                 If (strAttr.Length >= 2 AndAlso ((strAttr.Substring(0, 2) = "a_") Or (strAttr.Substring(0, 2) = "i_") Or (strAttr.Substring(0, 2) = "r_"))) _
                 Or (strAttr.Length >= 4 AndAlso (strAttr.Substring(0, 4) = "acl_")) Then
@@ -1255,8 +1255,8 @@ Public Class Connector
             Dim StateObjects As List(Of DataObject) = Query(strQuery, 9999)
             For Each obj As DataObject In StateObjects
                 Dim objState As StringArrayProperty = DirectCast(GetProperty(obj.Properties.Properties, "state_name"), StringArrayProperty)
-                For Each strst As String In objState.Values
-                    result.Add(strst)
+                For Each strState As String In objState.Values
+                    result.Add(strState)
                 Next
             Next
 
