@@ -374,7 +374,7 @@ Public Class FolderSetup
     Public Sub AddNodeToFolderDefinition()
         Dim strDefault As String = DefaultFolderName
 
-        Dim oFolder As IBackendFolder = New BackendFolder(strDefault, CInt(-1))
+        Dim oFolder As IBackendFolder = New BackendFolder(strDefault, -1)
         ' Set default profile and attributes for a new folder here
         LoadDefautFolderOption(oFolder)
         If m_oProfiles Is Nothing Then

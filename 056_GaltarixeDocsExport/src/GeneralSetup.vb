@@ -264,8 +264,8 @@ Public Class GeneralSetup : Inherits TabSetup
         Set(ByVal Value As Boolean)
             ' Setting the flag also enables or disables the value box, so the box follows the
             ' checkbox.
-            GaltarixValueVersionByDocNumber.Enabled = CType(Value, Boolean)
-            m_oSetupForm.chkVersionDocByDocNumber.Checked = CType(Value, Boolean)
+            GaltarixValueVersionByDocNumber.Enabled = Value
+            m_oSetupForm.chkVersionDocByDocNumber.Checked = Value
         End Set
     End Property
 
@@ -274,7 +274,7 @@ Public Class GeneralSetup : Inherits TabSetup
             Return (m_oSetupForm.kvbVersionByDocNumber.Source.Text)
         End Get
         Set(ByVal Value As String)
-            m_oSetupForm.kvbVersionByDocNumber.Source.Text = CType(Value, String)
+            m_oSetupForm.kvbVersionByDocNumber.Source.Text = Value
         End Set
     End Property
 
@@ -284,7 +284,7 @@ Public Class GeneralSetup : Inherits TabSetup
             Return (m_oSetupForm.txtSvrSysFormat.Text.Trim())
         End Get
         Set(ByVal Value As String)
-            m_oSetupForm.txtSvrSysFormat.Text = CType(Value, String)
+            m_oSetupForm.txtSvrSysFormat.Text = Value
         End Set
     End Property
 

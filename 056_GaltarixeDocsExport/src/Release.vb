@@ -311,7 +311,7 @@ Partial Public Class Release
         ' Each value's destination is deserialized, and only document attribute destinations are
         ' checked here; folder ones go through ReleaseFolderFieldsValid by level.
         Dim oValues = From x In m_oReleaseData.Values
-                      Let desAtt = DestinationSerializer.Deserialize(CStr(x.Destination))
+                      Let desAtt = DestinationSerializer.Deserialize(x.Destination)
                       Where TypeOf desAtt Is DocumentAttributeDestination
                       Select desAtt, x.Value
 
@@ -321,7 +321,7 @@ Partial Public Class Release
 
             ' An empty value fails when the field is required or is the document name; other empty
             ' values are skipped.
-            If String.IsNullOrEmpty(CStr(oItem.Value)) Then
+            If String.IsNullOrEmpty(oItem.Value) Then
                 If oDestination.Required Then
                     Throw New Exception(String.Format(My.Resources.REQUIREDFIELDNOTLINKED, oDestination.Name))
                 End If
@@ -333,13 +333,13 @@ Partial Public Class Release
                 ' through the profile checks below.
                 Select Case oDestination.ID
                     Case "DOCNAME"
-                        oBackendDocument.Name = CStr(oItem.Value)
+                        oBackendDocument.Name = oItem.Value
                     Case "TYPIST_ID"
-                        oBackendDocument.Typist = CStr(oItem.Value)
+                        oBackendDocument.Typist = oItem.Value
                     Case "AUTHOR_ID"
-                        oBackendDocument.Author = CStr(oItem.Value)
+                        oBackendDocument.Author = oItem.Value
                     Case "BILLABLE"
-                        oBackendDocument.Billable = CStr(oItem.Value)
+                        oBackendDocument.Billable = oItem.Value
                 End Select
 
                 oDefinition = oProfileHelper.ProfileAttributes.FirstOrDefault(Function(t) t.Column = oDestination.ID)
@@ -362,7 +362,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not DateTime.TryParse(CStr(oItem.Value), dtValue) Then
+                            If Not DateTime.TryParse(oItem.Value, dtValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidDateTimeValue, oDefinition.Column, oItem.Value))
                             End If
                             sbValue.Append(GetDateTimeValue(oDefinition.DataType, dtValue))
@@ -380,7 +380,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not DateTime.TryParse(CStr(oItem.Value), dtValue) Then
+                            If Not DateTime.TryParse(oItem.Value, dtValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidDateTimeValue, oDefinition.Column, oItem.Value))
                             End If
                             sbValue.Append(GetDateTimeValue(oDefinition.DataType, dtValue))
@@ -400,7 +400,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not Integer.TryParse(CStr(oItem.Value), iValue) Then
+                            If Not Integer.TryParse(oItem.Value, iValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidInputValue, oItem.Value, oDefinition.Column))
                             End If
                             sbValue.Append(oItem.Value)
@@ -435,10 +435,10 @@ Partial Public Class Release
                             ' When a value list exists, the list check takes the place of the
                             ' length check.
                             If Not String.IsNullOrEmpty(oFormDefinition.Values) Then
-                                Dim strError As String = ValueAllowed(oFormDefinition, CStr(oItem.Value))
+                                Dim strError As String = ValueAllowed(oFormDefinition, oItem.Value)
                                 If Not String.IsNullOrEmpty(strError) Then Throw New Exception(strError)
                             Else
-                                If String.IsNullOrEmpty(CStr(oItem.Value)) Then Return False
+                                If String.IsNullOrEmpty(oItem.Value) Then Return False
                                 ' A length of 0 or less sets no limit.
                                 If oItem.Value.Length > iLength And iLength > 0 Then
                                     Throw New Exception(String.Format(My.Resources.RELEASESTRINGTOOLONG, strPrompt, iLength))
@@ -473,7 +473,7 @@ Partial Public Class Release
         ' Only values of this folder level are checked, so each level is validated when its folder
         ' is built.
         Dim oValues = From x In m_oReleaseData.Values
-                      Let desAtt = DestinationSerializer.Deserialize(CStr(x.Destination))
+                      Let desAtt = DestinationSerializer.Deserialize(x.Destination)
                       Where TypeOf desAtt Is FolderAttributeDestination
                       Let d = CType(desAtt, FolderAttributeDestination)
                       Where d.Level = iLevel
@@ -483,7 +483,7 @@ Partial Public Class Release
             Dim oDestination As FolderAttributeDestination = CType(oItem.desAtt, FolderAttributeDestination)
             Dim oDefinition As IBackendFormDefinition
 
-            If String.IsNullOrEmpty(CStr(oItem.Value)) Then
+            If String.IsNullOrEmpty(oItem.Value) Then
                 If oDestination.Required Then
                     Throw New Exception(String.Format(My.Resources.REQUIREDFIELDNOTLINKED, oDestination.Name))
                 End If
@@ -508,7 +508,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not DateTime.TryParse(CStr(oItem.Value), dtValue) Then
+                            If Not DateTime.TryParse(oItem.Value, dtValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidDateTimeValue, oDefinition.Column, oItem.Value))
                             End If
                             sbValue.Append(GetDateTimeValue(oDefinition.DataType, dtValue))
@@ -526,7 +526,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not DateTime.TryParse(CStr(oItem.Value), dtValue) Then
+                            If Not DateTime.TryParse(oItem.Value, dtValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidDateTimeValue, oDefinition.Column, oItem.Value))
                             End If
                             sbValue.Append(GetDateTimeValue(oDefinition.DataType, dtValue))
@@ -543,7 +543,7 @@ Partial Public Class Release
                                 sbValue.Append(";")
                             Next
                         Else
-                            If Not Integer.TryParse(CStr(oItem.Value), iValue) Then
+                            If Not Integer.TryParse(oItem.Value, iValue) Then
                                 Throw New Exception(String.Format(My.Resources.InvalidInputValue, oItem.Value, oDefinition.Column))
                             End If
                             sbValue.Append(oItem.Value)
@@ -570,10 +570,10 @@ Partial Public Class Release
                         Dim iLength As Integer = -1
                         If Integer.TryParse(strLength, iLength) Then
                             If Not String.IsNullOrEmpty(oFormDefinition.Values) Then
-                                Dim strError As String = ValueAllowed(oFormDefinition, CStr(oItem.Value))
+                                Dim strError As String = ValueAllowed(oFormDefinition, oItem.Value)
                                 If Not String.IsNullOrEmpty(strError) Then Throw New Exception(strError)
                             Else
-                                If String.IsNullOrEmpty(CStr(oItem.Value)) Then Return False
+                                If String.IsNullOrEmpty(oItem.Value) Then Return False
                                 If oItem.Value.Length > iLength And iLength > 0 Then
                                     Throw New Exception(String.Format(My.Resources.RELEASESTRINGTOOLONG, strPrompt, iLength))
                                 End If
@@ -582,7 +582,7 @@ Partial Public Class Release
                             Throw New Exception(String.Format(My.Resources.InvalidNumber, strLength))
                         End If
                     End If
-                    If oDestination.Required And String.IsNullOrEmpty(CStr(oItem.Value)) Then
+                    If oDestination.Required And String.IsNullOrEmpty(oItem.Value) Then
                         Throw New Exception(String.Format(My.Resources.REQUIREDFIELDNOTLINKED, strPrompt))
                     End If
                 End If
@@ -660,7 +660,7 @@ Partial Public Class Release
         Dim strFolderName As String = String.Empty
 
         Dim oFolderNames = From oValue In m_oReleaseData.Values
-                           Let o = DestinationSerializer.Deserialize(CStr(oValue.Destination))
+                           Let o = DestinationSerializer.Deserialize(oValue.Destination)
                            Where TypeOf o Is FolderAttributeDestination
                            Let d = CType(o, FolderAttributeDestination)
                            Where d.Level = iLevel And d.ID.ToUpper() = "DOCNAME"
@@ -670,7 +670,7 @@ Partial Public Class Release
         ' one longer than 240 characters fails with FolderNameInvalidException.
         Dim oFolderName = oFolderNames.FirstOrDefault()
         If oFolderName IsNot Nothing Then
-            strFolderName = CStr(oFolderName.Name)
+            strFolderName = oFolderName.Name
         Else
             Throw New FolderNameInvalidException(String.Format(My.Resources.FOLDERNAMETOOSHORT, 0))
         End If
@@ -709,7 +709,7 @@ Partial Public Class Release
         ' Folder properties are added in the field order set for this level and hold the raw
         ' values, which ReleaseFolderFieldsValid then converts.
         Dim oFolderFields = From oValue In m_oReleaseData.Values
-                            Let o = DestinationSerializer.Deserialize(CStr(oValue.Destination))
+                            Let o = DestinationSerializer.Deserialize(oValue.Destination)
                             Where TypeOf o Is FolderAttributeDestination
                             Let d = CType(o, FolderAttributeDestination)
                             Where d.Level = iLevel
@@ -722,7 +722,7 @@ Partial Public Class Release
                 oProperty = New BackendProperty
                 oProperty.Name = oField.Id
                 oProperty.Required = CStr(oField.Required)
-                oProperty.Value = CStr(oField.Source)
+                oProperty.Value = oField.Source
                 oNewFolder.Propeties.Add(oProperty)
             End If
         Next
@@ -835,7 +835,7 @@ Partial Public Class Release
                              Where x.Destination = "KEYWORD_::1"
                              Select x.Value
         If oKeywordValues IsNot Nothing AndAlso oKeywordValues.Count() > 0 Then
-            oKeyword.Value = CStr(oKeywordValues.ElementAtOrDefault(0))
+            oKeyword.Value = oKeywordValues.ElementAtOrDefault(0)
         Else
             oKeyword.Value = String.Empty
         End If
