@@ -150,9 +150,7 @@ Public Class SecurityHelper
     ''' present.
     ''' </summary>
     Public Function IsRights(ByVal oRightEnum As enuAccessRights, ByVal iRights As Integer) As Boolean
-        Dim bTemp As Boolean
-        bTemp = ((oRightEnum And iRights) <> 0)
-        Return bTemp
+        Return ((oRightEnum And iRights) <> 0)
     End Function
 
     ''' <summary>
