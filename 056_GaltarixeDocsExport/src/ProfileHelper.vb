@@ -107,8 +107,8 @@ Public Class ProfileHelper
             oProfileFields = m_oConnector.GetProfileFields(oBackendProfile.Name)
         End If
 
-        Dim result As IBackendFormDefinition = oProfileFields.Where(Function(oProfileField) oProfileField.HomeColumn = "%KEYWORD").FirstOrDefault()
-        If result IsNot Nothing Then
+        Dim keywordField As IBackendFormDefinition = oProfileFields.Where(Function(oProfileField) oProfileField.HomeColumn = "%KEYWORD").FirstOrDefault()
+        If keywordField IsNot Nothing Then
             m_bKeywordEnabled = True
         End If
         ' Read-only form fields are included when they are required.
@@ -116,8 +116,8 @@ Public Class ProfileHelper
 
         ' FULLTEXT is on the default ignore list, so it turns on full-text support without ever
         ' being offered for mapping.
-        Dim result2 As IBackendFormDefinition = oProfileFields.Where(Function(oProfileField) oProfileField.FtbName = "FULLTEXT").FirstOrDefault()
-        If result2 IsNot Nothing Then
+        Dim fullTextField As IBackendFormDefinition = oProfileFields.Where(Function(oProfileField) oProfileField.FtbName = "FULLTEXT").FirstOrDefault()
+        If fullTextField IsNot Nothing Then
             m_bFullTextEnable = True
         End If
         Return mappedDestinationColumns.ToList

@@ -52,10 +52,10 @@ Public Class SecuritySetup
         If StatusIsStartupProcess(StatusGroupUserAndGroup, StatusItemUserAndGroupAutomatic) Then
             Try
                 '-- Initialize security
-                Dim List1 As New List(Of IBackendSecurity)
-                Dim List2 As New List(Of IBackendSecurity)
+                Dim oDocumentRights As New List(Of IBackendSecurity)
+                Dim oFolderRights As New List(Of IBackendSecurity)
 
-                m_oDMSecurity = New SecurityHelper(List1, List2)
+                m_oDMSecurity = New SecurityHelper(oDocumentRights, oFolderRights)
                 Dim oGroups = m_oDMSecurity.GetAllGroups
                 BindingSourceGroup.DataSource = oGroups
                 ListBoxGroup.SelectedIndex = -1
