@@ -260,8 +260,7 @@ Public Class Connector
     End Function
 
     Private Function GetProperty(ByVal Propeties As List(Of [Property]), ByVal Name As String) As [Property]
-        Dim prop As [Property] = Propeties.FirstOrDefault(Function(x) x.Name = Name)
-        Return prop
+        Return Propeties.FirstOrDefault(Function(x) x.Name = Name)
     End Function
 
     ' Handing case: folder/file/parent path contains single quote  
@@ -721,15 +720,12 @@ Public Class Connector
     Private Function GetListOfChild(ByVal DocId As String) As List(Of String)
         Dim strQuery As String = String.Format(GET_ALL_DOCUMENT_IN_VIRTUAL_DOCUMENT, HandleSingleQuote(DocId))
         Dim result As List(Of DataObject) = Query(strQuery, MAX_QUERY_RESULT_FOR_OBJECT)
-        Dim listChild As List(Of String) = result.ConvertAll(Of String)(Function(obj As DataObject) DirectCast(obj.Identity.Value, ObjectId).Id)
-        Return listChild
+        Return result.ConvertAll(Of String)(Function(obj As DataObject) DirectCast(obj.Identity.Value, ObjectId).Id)
     End Function
 
     Private Function GetProcessInfo(ByVal oObjectIdentity As ObjectIdentity) As Bpm.ProcessInfo
-        Dim oProcessInfo As Bpm.ProcessInfo
         Dim svcWorkflow As IWorkflowService = DirectCast(GetService(SERVICE_TYPE.WORKFLOW_SERVICE), IWorkflowService)
-        oProcessInfo = svcWorkflow.GetProcessInfo(oObjectIdentity)
-        Return oProcessInfo
+        Return svcWorkflow.GetProcessInfo(oObjectIdentity)
     End Function
 
     Private Function GetCurrentVersionId(ByVal strDocID As String) As String
@@ -741,15 +737,13 @@ Public Class Connector
         oIdentity.ValueType = ObjectIdentityType.ObjectId
         oIdentity.valueTypeSpecified = True
 
-        Dim strCurDocID As String = String.Empty
         Dim idset As New ObjectIdentitySet()
         idset.Identities = New List(Of ObjectIdentity)()
         idset.Identities.Add(oIdentity)
 
         Dim svcVersionControl As IVersionControlService = DirectCast(GetService(SERVICE_TYPE.VERSION_CONTROL_SERVICE), IVersionControlService)
         Dim pkg As DataPackage = svcVersionControl.GetCurrent(idset, Nothing)
-        strCurDocID = DirectCast(pkg.DataObjects(0).Identity.Value, ObjectId).Id
-        Return strCurDocID
+        Return DirectCast(pkg.DataObjects(0).Identity.Value, ObjectId).Id
     End Function
 
     Private Function GetObjectID(ByRef strKey As String) As String
