@@ -216,16 +216,16 @@ Public Class Connector
             type, priority, group))
 
         'reset the modified state of the collection via reflection
-        Dim genericConfigElement As MethodInfo = GetType(System.Configuration.ConfigurationElement). _
+        Dim resetModifiedMethod As MethodInfo = GetType(System.Configuration.ConfigurationElement). _
           GetMethod("ResetModified", BindingFlags.NonPublic Or _
           BindingFlags.Instance)
-        genericConfigElement.Invoke(CurrentWebServices.SoapExtensionTypes, Nothing)
+        resetModifiedMethod.Invoke(CurrentWebServices.SoapExtensionTypes, Nothing)
 
         'Lastly, set read-only status.
-        Dim genericConfigElem2 As MethodInfo = GetType(System.Configuration.ConfigurationElement). _
+        Dim setReadOnlyMethod As MethodInfo = GetType(System.Configuration.ConfigurationElement). _
             GetMethod("SetReadOnly", BindingFlags.NonPublic Or _
             BindingFlags.Instance)
-        genericConfigElem2.Invoke(CurrentWebServices.SoapExtensionTypes, Nothing)
+        setReadOnlyMethod.Invoke(CurrentWebServices.SoapExtensionTypes, Nothing)
     End Sub
 
     Private Shared Function ResolveHandler(ByVal sender As Object, ByVal args As ResolveEventArgs) As [Assembly]
@@ -1512,7 +1512,7 @@ Public Class Connector
         objects.propertyId = "ContentElements"
         objects.listMode = FileNetMtomWs.ListOfObjectListMode.Replace
         objects.listModeSpecified = True
-        Dim al As New ArrayList
+        Dim contentElementList As New ArrayList
         Dim nCount As Integer = document.DocumentParts.Count
 
         For Each docPart As IBackendDocumentPart In document.DocumentParts
@@ -1550,9 +1550,9 @@ Public Class Connector
                 contentElement.Property = New FileNetMtomWs.PropertyType() {cdProp, retrievalName}
             End If
 
-            al.Add(contentElement)
+            contentElementList.Add(contentElement)
         Next
-        objects.Value = BuildDependentObjectTypeArrayFromArrayList(al)
+        objects.Value = BuildDependentObjectTypeArrayFromArrayList(contentElementList)
         Return objects
     End Function
 
