@@ -293,7 +293,7 @@ Public Class ActionEventHandler
 
                     ' source string getting modified
                     ' thus following for loop is required
-                    Dim iCount As Integer = Integer.Parse(CStr(folderLinks.Count))
+                    Dim iCount As Integer = folderLinks.Count
                     ' Each pass removes the first matching link and adds its converted form,
                     ' so re-running the query with ElementAt(0) yields the next unconverted
                     ' link. The count taken beforehand bounds the number of passes.
@@ -307,7 +307,7 @@ Public Class ActionEventHandler
                         ' The symbolic name is the text after the first ';' of the old
                         ' destination.
                         Dim strFolder As String = connectorData.GetFolderSymbolicName(folderLink.Destination)
-                        strDest = CStr(connectorData.ConvertFolderDestinationFromV81ToV82(strFolder, CStr(intLevel), intFolderOrder))
+                        strDest = connectorData.ConvertFolderDestinationFromV81ToV82(strFolder, CStr(intLevel), intFolderOrder)
 
                         ' Converted links are always text constants because
                         ' ConvertSourceFromV81ToV82 embeds any field reference as a token in

@@ -287,7 +287,7 @@ Public Class BackendForm
     ''' </summary>
     Public WriteOnly Property DocumentClassId() As String
         Set(ByVal value As String)
-            Me.m_oSetupForm.cboDocumentClass.SelectedValue = CStr(value)
+            Me.m_oSetupForm.cboDocumentClass.SelectedValue = value
         End Set
     End Property
 
