@@ -1745,10 +1745,10 @@ End Function
                        .FetchTrustees()
                        ' The logged-in user and the author always get access. The second argument
                        ' is 2 for users and 1 for groups, as the branches below show.
-                       .SetTrustee(m_oUser.UserName, 2, 255)
+                       .SetTrustee(m_oUser.UserName, ConstPCDIinclude.PCD_TRUSTEE_PERSON_TYPE, ConstPCDIinclude.PCD_RIGHTS_FULL)
 
                        If strAuthor <> vbNullString Then
-                           oDocObject.SetTrustee(strAuthor, 2, 255)
+                           oDocObject.SetTrustee(strAuthor, ConstPCDIinclude.PCD_TRUSTEE_PERSON_TYPE, ConstPCDIinclude.PCD_RIGHTS_FULL)
                        End If
                        Dim strUserGroup As String
 
@@ -1763,11 +1763,11 @@ End Function
                                    If Not String.IsNullOrEmpty(.UserOrGroup.Code) Then
                                        If TypeOf .UserOrGroup Is BackendUser Then
                                            strUserGroup = .UserOrGroup.Code
-                                           oDocObject.SetTrustee(strUserGroup, 2, .Trustee.AccessRights)
+                                           oDocObject.SetTrustee(strUserGroup, ConstPCDIinclude.PCD_TRUSTEE_PERSON_TYPE, .Trustee.AccessRights)
 
                                        ElseIf TypeOf .UserOrGroup Is BackendGroup Then
                                            strUserGroup = .UserOrGroup.Code
-                                           oDocObject.SetTrustee(strUserGroup, 1, .Trustee.AccessRights)
+                                           oDocObject.SetTrustee(strUserGroup, ConstPCDIinclude.PCD_TRUSTEE_GROUP_TYPE, .Trustee.AccessRights)
                                        Else
                                            ThrowException(My.Resources.INVALID_TRUSTEE_TYPE)
                                        End If

@@ -309,7 +309,7 @@ Public Class DMFolder
                     'Always set the trustee to Full rights for EasyIntegrator user
                     .SetTrustee(m_oConnector.CurrentUser.UserName, _
                                 Hummingbird.DM.Server.Interop.PCDClient.PCDApiConstants.enumPCDUserNameSearchType.PCDTRUSTEE_USER, _
-                                255)
+                                ConstPCDIinclude.PCD_RIGHTS_FULL)
 
                     ' Add others as specified in list
                     If colTrusteeList.Count > 0 Then
