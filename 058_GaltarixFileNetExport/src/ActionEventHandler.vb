@@ -257,17 +257,17 @@ Public Class ActionEventHandler
         Dim intLevel As Integer = 0
         Dim strSrc As String
         Dim strDest As String
-        Dim strData1 As String
-        Dim strData2 As String
+        Dim strUserDefinedKey As String
+        Dim strUserDefined As String
         ' Probes FCP::n::FUD from 0 up to the property count. Indexes whose value is not
         ' "True" are skipped, so levels number the user-defined folders 0, 1, 2... in key
         ' order.
         For intKey As Integer = 0 To m_oSetupData.CustomProperties.Count
-            strData1 = "FCP::" & CStr(intKey) & "::FUD"
-            strData2 = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, strData1)
-            If (String.Equals(strData2, "True")) Then
-                Dim strData3 As String = "FCP::" & CStr(intKey) & "::FOC"
-                Dim strFolderClass As String = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, strData3)
+            strUserDefinedKey = "FCP::" & CStr(intKey) & "::FUD"
+            strUserDefined = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, strUserDefinedKey)
+            If (String.Equals(strUserDefined, "True")) Then
+                Dim strFolderClassKey As String = "FCP::" & CStr(intKey) & "::FOC"
+                Dim strFolderClass As String = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, strFolderClassKey)
                 Dim fcDestination As New FolderClassDestination()
                 fcDestination.Level = intLevel
                 If Not String.IsNullOrEmpty(strFolderClass) Then
