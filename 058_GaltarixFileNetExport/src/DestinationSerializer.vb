@@ -37,13 +37,11 @@ Module DestinationSerializer
     Public Function Deserialize(Of T As Class)(destination As String) As T
         Dim destinationSerializer As XmlSerializer
         Dim destinationReader As StringReader
-        Dim outputTarget1 As Object
         Dim target As T
 
         destinationSerializer = New XmlSerializer(GetType(T))
         destinationReader = New System.IO.StringReader(destination)
-        outputTarget1 = destinationSerializer.Deserialize(destinationReader)
-        target = outputTarget1
+        target = destinationSerializer.Deserialize(destinationReader)
 
         Return target
     End Function
