@@ -658,8 +658,8 @@ Public Class BackendSetupForm
     End Select
     ' None, with type -1, is always last and is selected by default. This discards any earlier
     ' secondary choice, so a saved setting must be restored with SetSecondType afterwards.
-    m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.NoneImageType, CType(-1, AC_IMAGE_TYPE)))
-    SetSelectedSecondaryImageType(CType(-1, AC_IMAGE_TYPE))
+    m_oSetupForm.cbxSecondaryImageType.Items.Add(New ImageTypeComboBoxItem(My.Resources.Resources.NoneImageType, AC_IMAGE_TYPE.NONE))
+    SetSelectedSecondaryImageType(AC_IMAGE_TYPE.NONE)
   End Sub
 
 
