@@ -479,7 +479,7 @@ Public Class Release
 
     Private Function GetFirstName() As String
         ' CInt throws if the document id does not fit in an Integer.
-        Dim nDocumentId As Integer = CInt(m_oReleaseData.UniqueDocumentID)
+        Dim nDocumentId As Integer = m_oReleaseData.UniqueDocumentID
         Dim strFirstName As String = String.Empty
 
         If "True" = CustomPropsUtil.ReadCustomProperty(m_oReleaseData.CustomProperties, "Standard FileName") Then
