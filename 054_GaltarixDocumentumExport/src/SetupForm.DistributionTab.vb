@@ -262,7 +262,7 @@ Partial Public Class SetupForm
             For Each strDest As String In lstRemove
                 m_oSetupData.Links.Remove(strDest)
             Next
-            m_oSetupData.Links.Add(lksRouting.Source.Text, CType(1, Galtarix.ReleaseLib.KfxLinkSourceType), "Routing Links")
+            m_oSetupData.Links.Add(lksRouting.Source.Text, Galtarix.ReleaseLib.KfxLinkSourceType.KFX_REL_TEXTCONSTANT, "Routing Links")
             If _optDynWorkflow_0.Checked Then
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Workflow Name", m_oSetup.BackendEntity.RouterLoc)
                 CustomPropsUtil.WriteCustomProperty(m_oSetupData.CustomProperties, "Routing Workflow State", m_oSetup.BackendEntity.RouterID)
