@@ -190,13 +190,13 @@ Public Class ActionEventHandler
         If oMatchedLink.Count > 0 Then
             For Each itm In oMatchedLink
                 Dim newSource As String
-                Dim newValue2 As String
+                Dim newDestination As String
 
                 m_oSetupData.Links.Remove(itm.Destination)
                 newSource = itm.Source.Replace("\\", "||").Replace(oldValue, newValue).Replace("\\", "\").Replace("||", "\\").Trim
-                newValue2 = itm.Destination.Replace("\\", "||").Replace(oldValue, newValue).Replace("\\", "\").Replace("||", "\\").Trim
-                If Not String.IsNullOrEmpty(newValue2) Then
-                    m_oSetupData.Links.Add(newSource, KfxLinkSourceType.SourceLiteral, newValue2)
+                newDestination = itm.Destination.Replace("\\", "||").Replace(oldValue, newValue).Replace("\\", "\").Replace("||", "\\").Trim
+                If Not String.IsNullOrEmpty(newDestination) Then
+                    m_oSetupData.Links.Add(newSource, KfxLinkSourceType.SourceLiteral, newDestination)
                 End If
             Next
         End If
@@ -259,13 +259,13 @@ Public Class ActionEventHandler
         If oMatchedStaticLinks.Count > 0 Then
             For Each itm In oMatchedStaticLinks
                 Dim newSource As String
-                Dim newValue2 As String
+                Dim newDestination As String
 
                 m_oSetupData.Links.Remove(itm.Destination)
                 newSource = itm.Source.Replace("\\", "||").Replace(oldStringToDelete, latestNewStringToAdd).Replace("\\", "\").Replace("||", "\\").Trim
-                newValue2 = itm.Destination.Replace("\\", "||").Replace(oldStringToDelete, latestNewStringToAdd).Replace("\\", "\").Replace("||", "\\").Trim
-                If Not String.IsNullOrEmpty(newValue2) Then
-                    m_oSetupData.Links.Add(newSource, KfxLinkSourceType.SourceLiteral, newValue2)
+                newDestination = itm.Destination.Replace("\\", "||").Replace(oldStringToDelete, latestNewStringToAdd).Replace("\\", "\").Replace("||", "\\").Trim
+                If Not String.IsNullOrEmpty(newDestination) Then
+                    m_oSetupData.Links.Add(newSource, KfxLinkSourceType.SourceLiteral, newDestination)
                 End If
             Next
         End If
