@@ -258,8 +258,8 @@ Public Class SetupForm
         ' builds, where the assert is not checked.
         If destinationID <> String.Empty Then
             Debug.Assert(TypeOf ctl Is TAPLinks)
-            Dim m_tapLink As TAPLinks = DirectCast(ctl, TAPLinks)
-            m_tapLink.SetLinkFocus(destinationID)
+            Dim tapLink As TAPLinks = DirectCast(ctl, TAPLinks)
+            tapLink.SetLinkFocus(destinationID)
         End If
     End Sub
 #End Region
