@@ -441,9 +441,9 @@ Partial Public Class Release
                         If oFolderProperty IsNot Nothing Then
                             AddBackendValue(oMetaData, oFolderProperty, strBackendValue)
                         Else
-                            Dim _strMessage As String = String.Format(My.Resources.FolderPropertyMissing, oResult.FolderDestination.Name)
-                            Logger.Log(_strMessage, 0, False, Logger.TraceLevel.Error)
-                            m_oReleaseData.SendMessage(_strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
+                            Dim strMessage As String = String.Format(My.Resources.FolderPropertyMissing, oResult.FolderDestination.Name)
+                            Logger.Log(strMessage, 0, False, Logger.TraceLevel.Error)
+                            m_oReleaseData.SendMessage(strMessage, 0, KfxInfoReturnValue.KFX_REL_DOC_ERROR)
 
                             Return False
                         End If
