@@ -104,42 +104,42 @@ Public Class BackendTrustee : Implements Galtarix.eDocs.ConnectorInterface.IBack
         ' retrieve document give 1 + 4 + 8 = 13.
         Dim iRights As Integer = 0
 
-        ' These literals mirror enuAccessRights. Each bit is added at most once, so addition
+        ' These are the enuAccessRights bits. Each bit is added at most once, so addition
         ' gives the same result as Or, and the largest possible total is 511.
         If bViewProfile Then
-            iRights = iRights + 1
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_VIEWPROFILE
         End If
 
         If bEditProfile Then
-            iRights = iRights + 2
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_EDITPROFILE
         End If
 
         If bViewDocument Then
-            iRights = iRights + 4
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_VIEWDOCUMENT
         End If
 
         If bRetrieveDocument Then
-            iRights = iRights + 8
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_RETRIEVEDOCUMENT
         End If
 
         If bEditContent Then
-            iRights = iRights + 16
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_EDITCONTENT
         End If
 
         If bCopy Then
-            iRights = iRights + 32
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_COPY
         End If
 
         If bDelete Then
-            iRights = iRights + 64
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_DELETE
         End If
 
         If bAccessControl Then
-            iRights = iRights + 128
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_CONTROLACCESS
         End If
 
         If bViewPublishedOnly Then
-            iRights = iRights + 256
+            iRights = iRights + enuAccessRights.RS_DM_ACCESSRIGHT_VIEWPUBLISHEDONLY
         End If
 
         ' Stored without validation, so a set such as control access alone (128) is kept as
