@@ -539,7 +539,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                                 galtarixValue.SourceName,
                                 string.IsNullOrEmpty(galtarixValue.Destination) ? "<none>" : galtarixValue.Destination);
                         Logger.LogWarning(warning);
-                        _releaseData.SendMessage(warning, 2, 0);
+                        _releaseData.SendMessage(warning, 2, KfxInfoReturnValue.KFX_REL_DOC_MESSAGE);
                     }
                 }
             }
@@ -650,7 +650,7 @@ namespace Galtarix.Connector.TotalAgility.Runtime
                                 galtarixValue.SourceName,
                                 string.IsNullOrEmpty(destination) ? "<none>" : destination);
                         Logger.LogWarning(warning);
-                        _releaseData.SendMessage(warning, 2, 0);
+                        _releaseData.SendMessage(warning, 2, KfxInfoReturnValue.KFX_REL_DOC_MESSAGE);
                     }
                 }
             }
