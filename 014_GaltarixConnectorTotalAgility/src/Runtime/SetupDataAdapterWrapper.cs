@@ -35,23 +35,23 @@ namespace Galtarix.Connector.TotalAgility.Runtime
 
             // BatchVariableNames is untyped, so it is enumerated as objects and each item is
             // converted with ToString. A null source gives an empty list.
-            var b = new List<string>();
+            var batchVariableNames = new List<string>();
             if (_setupDataAdapter.BatchVariableNames != null)
-                b.AddRange(((IEnumerable)_setupDataAdapter.BatchVariableNames).Cast<object>().Select(batchVariableName => batchVariableName.ToString()));
+                batchVariableNames.AddRange(((IEnumerable)_setupDataAdapter.BatchVariableNames).Cast<object>().Select(batchVariableName => batchVariableName.ToString()));
 
             // Exact, case-sensitive match. If it is absent, the name is added so it can always be
             // selected, and FakeRepositoryDocumentID records that it came from here rather than
             // from the setup data.
-            if (!b.Contains(RepositoryDocumentID))
+            if (!batchVariableNames.Contains(RepositoryDocumentID))
             {
                 FakeRepositoryDocumentID = true;
                 Logger.LogInfo("The list of batch variables doesn't have Repository Document ID. Added fake one.");
-                b.Add(RepositoryDocumentID);
+                batchVariableNames.Add(RepositoryDocumentID);
             }
 
             // Sorted with the default string comparer, so the list order does not follow the
             // source order.
-            _batchVariables = b.OrderBy(s => s).ToList();
+            _batchVariables = batchVariableNames.OrderBy(s => s).ToList();
         }
 
         #endregion
