@@ -47,9 +47,7 @@ namespace Galtarix.AscOCR
       ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)
           m_wkConnectionPointContainer.Target).FindConnectionPoint(ref guidLocal,
               out connectionPointLocal);
-      m_ConnectionPoint =
-          (System.Runtime.InteropServices.ComTypes.IConnectionPoint)
-          connectionPointLocal;
+      m_ConnectionPoint = connectionPointLocal;
       m_aEventSinkHelpers = new System.Collections.ArrayList();
     }
 
