@@ -90,7 +90,7 @@ Public Class ACWorkflowController
                                         ' over just below. Without the flag, code 12000 is set
                                         ' and the outer handler takes over.
                                         If (bWorkflowAgentSkipIfCantLoad = False) Then
-                                            lErrorCode = 12000
+                                            lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentLoadFailed
                                             Throw
                                         End If
                                     End Try
@@ -110,7 +110,7 @@ Public Class ACWorkflowController
                                     Catch ex3 As Exception
                                         ' Any failure inside an agent replaces the error code
                                         ' with 12001 before the error is rethrown.
-                                        lErrorCode = 12001
+                                        lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailed
                                         Throw
 
                                     Finally
@@ -153,7 +153,7 @@ Public Class ACWorkflowController
                                             ' agent name in the message is the name from the
                                             ' last row read.
                                             lNextState = 32
-                                            lErrorCode = 12002
+                                            lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadCompleted
                                             strErrorText = GetWorkflowAgentError(lErrorCode, strWorkflowAgentName, "")
                                         End If
                                     End If
@@ -223,12 +223,12 @@ Public Class ACWorkflowController
             'Log the error - method signature, line number, error code and error message.
             ACWFLibGlobals.LogErrorToCaptureLog(String.Format("{0}.{1}", sf.GetFileName(), sf.GetMethod().ToString()), _
                                                 sf.GetFileLineNumber(), 0, _
-                                                12001, 0, 0, strError, "", "")
+                                                ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailed, 0, 0, strError, "", "")
 
             'Update the wfa agent error number and text
             If (lNextState <> 32) Then
                 lNextState = 32
-                lErrorCode = 12001
+                lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailed
                 strErrorText = strError
             End If
         End Try

@@ -363,7 +363,7 @@ Public Class ACWorkflowData
                     Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadNextModule.ToString("D"))
 
                     ' WFAgent: The next module is invalid.
-                    Err.Raise(12003, THIS_FILE, sMsg)
+                    Err.Raise(ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadNextModule, THIS_FILE, sMsg)
                 End If
             End If
             ' Passing a module directly resets the site override.
@@ -581,7 +581,7 @@ Public Class ACWorkflowData
                 Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantUserToBatch.ToString("D"))
                 sMsg = Replace(sMsg, "%s", user)
 
-                Err.Raise(12007, THIS_FILE, sMsg)
+                Err.Raise(ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantUserToBatch, THIS_FILE, sMsg)
             End Try
         End If
     End Sub
@@ -649,7 +649,7 @@ Public Class ACWorkflowData
                 Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantGroupToBatch.ToString("D"))
                 sMsg = Replace(sMsg, "%s", group)
 
-                Err.Raise(12008, THIS_FILE, sMsg)
+                Err.Raise(ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailtoGrantGroupToBatch, THIS_FILE, sMsg)
             End Try
         End If
     End Sub
@@ -690,7 +690,7 @@ Public Class ACWorkflowData
             Dim sMsg As String = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailToSetAlternateSiteOverride.ToString("D"))
             sMsg = Replace(sMsg, "%s", message)
 
-            Err.Raise(12009, THIS_FILE, sMsg)
+            Err.Raise(ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailToSetAlternateSiteOverride, THIS_FILE, sMsg)
         End Try
     End Sub
 
@@ -742,7 +742,7 @@ Public Class ACWorkflowData
             sMsg = My.Resources.ResourceManager.GetString("str" & ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadPossibleCentralSite.ToString("D"))
             sMsg = Replace(sMsg, "%s", oSite.Name)
 
-            Err.Raise(12010, , sMsg)
+            Err.Raise(ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadPossibleCentralSite, , sMsg)
         End Try
     End Sub
 
