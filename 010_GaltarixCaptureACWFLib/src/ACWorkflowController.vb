@@ -145,14 +145,14 @@ Public Class ACWorkflowController
                                     strErrorText = oWorkflowAgentData.ErrorText
 
                                     'Should I set the workflow agent in error if the current process is completed(user processing)?
-                                    If (lNextState = 64) Then
+                                    If (lNextState = ACWFLibGlobals.AbsBatchState.absBS_COMPLETED) Then
                                         'Is there a Workflow Completed agent not skipped?
                                         If ((CheckCompletedWorkflow(oBatchDatabase, oBatchInfo.BatchDefID, lNextQueue)) = False) Then
                                             ' State 64 becomes error state 32 with code 12002
                                             ' when CheckCompletedWorkflow reports false. The
                                             ' agent name in the message is the name from the
                                             ' last row read.
-                                            lNextState = 32
+                                            lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR
                                             lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentBadCompleted
                                             strErrorText = GetWorkflowAgentError(lErrorCode, strWorkflowAgentName, "")
                                         End If
@@ -166,7 +166,7 @@ Public Class ACWorkflowController
                                 If (bLastState = True) Then
                                     Throw ex
                                 Else
-                                    lNextState = 32
+                                    lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR
                                     strErrorText = GetWorkflowAgentError(lErrorCode, strWorkflowAgentName, Err.Number & " " & Err.Description)
                                     If (oWorkflowAgentData Is Nothing) Then
                                         strNextSiteGuid = ""
@@ -181,7 +181,7 @@ Public Class ACWorkflowController
 
                             Finally
                                 If (bLastState = False) Then
-                                    If (lNextState = 32) Then
+                                    If (lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR) Then
                                         ' Error state 32 takes its next process from the
                                         ' batch's exception queue row. If that lookup fails,
                                         ' the process is 2 and the failure is added to
@@ -226,8 +226,8 @@ Public Class ACWorkflowController
                                                 ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailed, 0, 0, strError, "", "")
 
             'Update the wfa agent error number and text
-            If (lNextState <> 32) Then
-                lNextState = 32
+            If (lNextState <> ACWFLibGlobals.AbsBatchState.absBS_ERROR) Then
+                lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR
                 lErrorCode = ACWFLibGlobals.WFAgentErrorValues.ErrWFAgentFailed
                 strErrorText = strError
             End If

@@ -116,7 +116,7 @@ Public Class ACWorkflowData
             ' The rescan override applies only for state 32 at the central site, for a batch
             ' created there. If the override lookup fails, error 12011 is logged and the passed
             ' GUID and name are used instead.
-            If lNextState = 32 And IsAtCentralSite() And IsBatchCreatedAtCentralSite() Then
+            If lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR And IsAtCentralSite() And IsBatchCreatedAtCentralSite() Then
                 If oAciAdCfg.GetRescanSiteOverride(oBatchInfo.BatchDefID, tempSite) Then
                     Try
                         m_oDefaultNextSite = m_oWFSites.Item(tempSite)
@@ -239,7 +239,7 @@ Public Class ACWorkflowData
     Public Property NextState() As IACWorkflowState Implements IACWorkflowData.NextState
         Get
             ' State 512 is resolved through InProgress2State rather than by a lookup on its ID.
-            If m_lNextState = 512 Then
+            If m_lNextState = ACWFLibGlobals.AbsBatchState.absBS_INPROGRESS2 Then
                 Return m_oWFStates.InProgress2State()
             Else
                 Return m_oWFStates.ItemByStateID(m_lNextState)
@@ -256,7 +256,7 @@ Public Class ACWorkflowData
 
             ' For Scan State, reset the next module to SCAN
             ' Not to do this is a black hole - wipes out the original NextQueue value.
-            If m_lNextState = 32 Then
+            If m_lNextState = ACWFLibGlobals.AbsBatchState.absBS_ERROR Then
                 NextModule = PossibleModules.Item(ACWFLibGlobals.AbsProcessID.absPID_SCAN)
             End If
 
@@ -493,7 +493,7 @@ Public Class ACWorkflowData
             End If
 
             Dim site As IACWorkflowSite
-            If NextState.StateID <> 32 Then
+            If NextState.StateID <> ACWFLibGlobals.AbsBatchState.absBS_ERROR Then
                 site = NextModule.DefaultSite
             Else
                 site = m_oWFSites.RescanSite
