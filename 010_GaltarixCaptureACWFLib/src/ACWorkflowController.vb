@@ -77,7 +77,7 @@ Public Class ACWorkflowController
                                     ' When the batch came in with state 1024, only rows
                                     ' flagged WFAOnBatchDelete run. None run at all when the
                                     ' current process is 15000.
-                                    If (bLastState = True) AndAlso ((bSkipAgent = False) OrElse (lCurrentProcess = 15000)) Then
+                                    If (bLastState = True) AndAlso ((bSkipAgent = False) OrElse (lCurrentProcess = ACWFLibGlobals.AbsProcessID.absPID_ACIS)) Then
                                         oRS.MoveNext()
                                         Continue Do
                                     End If
@@ -204,7 +204,7 @@ Public Class ACWorkflowController
                                         ' case-insensitively, sets process 15000, and it does
                                         ' so on the error path too.
                                         If (Not strNextSiteGuid.Equals(oWorkflowAgentData.AvailableRemoteSites.CurrentSite.SiteGUID, StringComparison.CurrentCultureIgnoreCase)) Then
-                                            lNextProcess = 15000
+                                            lNextProcess = ACWFLibGlobals.AbsProcessID.absPID_ACIS
                                         End If
                                     End If
                                 End If
@@ -280,7 +280,7 @@ Public Class ACWorkflowController
                         bCompletedWorkflowAgentRan = False
 
                         'has completed workflow not/already run?
-                    ElseIf ((lProcessID = 15000) Or (lProcessID = 7)) Then
+                    ElseIf ((lProcessID = ACWFLibGlobals.AbsProcessID.absPID_ACIS) Or (lProcessID = ACWFLibGlobals.AbsProcessID.absPID_RELEASE)) Then
                         bCompletedWorkflowAgentRan = False
                     End If
                 End Using

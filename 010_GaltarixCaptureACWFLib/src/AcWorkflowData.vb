@@ -332,7 +332,7 @@ Public Class ACWorkflowData
                 ' remote-site-erm-process) call.
                 ' -----------------------------------------------------------------------------------------
                 nQueue = 0
-                If Value.ProcessID = 15000 Then
+                If Value.ProcessID = ACWFLibGlobals.AbsProcessID.absPID_ACIS Then
                     ' Get the current site guid
                     Dim currentSiteGuid As String = Me.AvailableRemoteSites.CurrentSite.SiteGUID
                     Dim foundMatch As Boolean
