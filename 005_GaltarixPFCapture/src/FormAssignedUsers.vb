@@ -57,7 +57,7 @@ Friend Class FormAssignedUsers
     Public Sub LoadCaption(ByVal lTbType As TableType, ByVal lItemID As Integer, ByVal sCaption As String, ByVal sItemTitle As String, ByVal sItemName As String)
 
         m_TableType = CType(lTbType, Integer)
-        m_ItemID = CType(lItemID, Integer)
+        m_ItemID = lItemID
         m_Caption = sCaption
         m_ItemTitle = sItemTitle
         m_ItemName = sItemName
