@@ -75,8 +75,7 @@ Public Class ProfileCapture
         Try
             Dim encoding As System.Text.Encoding = System.Text.Encoding.Unicode
             Dim buffer() As Byte = Convert.FromBase64String(strEncodedText)
-            Dim result As String = encoding.GetString(buffer)
-            Return result
+            Return encoding.GetString(buffer)
         Catch ex As Exception
             Return strEncodedText
         End Try
