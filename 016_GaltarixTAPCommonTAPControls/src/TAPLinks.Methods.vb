@@ -456,8 +456,7 @@ Partial Public Class TAPLinks
     ''' <param name="ID">The destination ID corresponding to the link row</param>
     ''' <returns>return the TAPLinksRow object corresponding to the ID</returns>
     Private Function GetRowByID(ID As String) As TAPLinksRow
-        Dim row As TAPLinksRow = Rows.FirstOrDefault(Function(x) x.Destination.ID = ID)
-        Return row
+        Return Rows.FirstOrDefault(Function(x) x.Destination.ID = ID)
 
     End Function
 
