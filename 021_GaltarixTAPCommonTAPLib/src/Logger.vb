@@ -178,8 +178,7 @@ Public Class Logger
 	End Sub
 
 	Private Shared Function FormatMessage(messageDescription As String) As String
-		Dim logMessage As String = "----> " + messageDescription
-		Return logMessage
+		Return "----> " + messageDescription
 	End Function
 
 	Private Shared Function FormatMessage(messageDescription As String, methodName As String) As String

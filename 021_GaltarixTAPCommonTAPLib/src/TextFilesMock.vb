@@ -118,8 +118,7 @@ Public Class TextFilesMock : Implements ITextFilesNet
         For I = fileName.Length To 7
             pad = pad + "0"
         Next
-        Dim padded = pad + fileName
-        Return padded
+        Return pad + fileName
     End Function
 
     Private Function FindByName(ByVal name As String) As ITextFile

@@ -111,8 +111,7 @@ Namespace Mockup
             For I = fileName.Length To 7
                 pad = pad + "0"
             Next
-            Dim padded = pad + fileName
-            Return padded
+            Return pad + fileName
         End Function
 
         Private _skipPDFQueue As Boolean
