@@ -203,7 +203,6 @@ Public Class ImageSetup
         ' Type is read late-bound from an Object. A number outside the enum casts without error to
         ' an undefined value.
         Dim nImageType = Convert.ToInt32(imageType.Type)
-        Dim eImageType = CType(nImageType, AC_IMAGE_TYPE)
-        Return eImageType
+        Return CType(nImageType, AC_IMAGE_TYPE)
     End Function
 End Class
