@@ -257,18 +257,18 @@ Friend Class AddRemove
       selectedName = String.Empty
 
       ' Is the current user NOT an administrator?
-      If Not profileData.DoesProfileHaveRight(profileData.UserProfileID, 1, CStr(1)) Then
+      If Not profileData.DoesProfileHaveRight(profileData.UserProfileID, TableType.RightsTable, CStr(ProfileRight.AdminRight)) Then
 
         ' If this is a user configuration, check both the user and the group.
         ' If this is a group configuration, check just the group.
         If parentForm.IsUserForm Then
-          If profileData.DoesProfileHaveRight(profileID, 1, CStr(1)) And Not profileData.DoesProfileHaveRight(parentForm.FormProfileKey, 1, CStr(1)) Then
+          If profileData.DoesProfileHaveRight(profileID, TableType.RightsTable, CStr(ProfileRight.AdminRight)) And Not profileData.DoesProfileHaveRight(parentForm.FormProfileKey, TableType.RightsTable, CStr(ProfileRight.AdminRight)) Then
             selectedName = parentForm.txtUserID.Text
           End If
 
         Else
           ' This is a group configuration.
-          If profileData.DoesProfileHaveRight(parentForm.FormProfileKey, 1, CStr(1)) And Not profileData.DoesProfileHaveRight(profileID, 1, CStr(1)) Then
+          If profileData.DoesProfileHaveRight(parentForm.FormProfileKey, TableType.RightsTable, CStr(ProfileRight.AdminRight)) And Not profileData.DoesProfileHaveRight(profileID, TableType.RightsTable, CStr(ProfileRight.AdminRight)) Then
             selectedName = item.Text
           End If
 
