@@ -27,20 +27,20 @@ Public Class KCValueBox
         ' The Tag picks the placeholder form. A Tag of Nothing converts to 0, and any tag other
         ' than 0, 2 or 3 inserts nothing and leaves dataType unchanged.
         Select Case CInt(menuItem.Tag)
-            Case 3
+            Case KfxLinkSourceType.KFX_REL_BATCHFIELD
                 ' The placeholder follows the current selection, e.g. selected "ab" with name X
                 ' gives "ab{$X}". With no selection it goes in at the caret.
                 Me.Source.SelectedText = Me.Source.SelectedText & _
                     "{$" & menuItem.Name & "}"
-                dataType = 3
-            Case 0
+                dataType = KfxLinkSourceType.KFX_REL_BATCHFIELD
+            Case KfxLinkSourceType.KFX_REL_INDEXFIELD
                 Me.Source.SelectedText = Me.Source.SelectedText & _
                     "{@" & menuItem.Name & "}"
-                dataType = 0
-            Case 2
+                dataType = KfxLinkSourceType.KFX_REL_INDEXFIELD
+            Case KfxLinkSourceType.KFX_REL_VARIABLE
                 Me.Source.SelectedText = Me.Source.SelectedText & _
                     "{" & menuItem.Name & "}"
-                dataType = 2
+                dataType = KfxLinkSourceType.KFX_REL_VARIABLE
         End Select
 
     End Sub
