@@ -471,7 +471,7 @@ Friend Class frmMain
                         ' and compact stay available only for Standard and SQL Server, matching
                         ' InitDbInfo.
                         If tabMain.TabPages.Contains(_tabMain_TabPage4) Then
-                            tabMain.TabPages.Item(4).Enabled = _
+                            tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB).Enabled = _
                                 optDBStandard.Checked Or optDBSqlServer.Checked
                         End If
                     End If
@@ -1105,9 +1105,9 @@ Friend Class frmMain
     ''' </summary>
     Private Function RequiresValidation(ByRef TabID As Integer) As Boolean
         Select Case TabID
-            Case 1  ' Security Boost tab
+            Case SECURITY_BOOST_TAB  ' Security Boost tab
                 Return btnSBApply.Enabled
-            Case 0 'Database tab
+            Case DATA_ARCHITECTURE_TAB 'Database tab
                 Return btnDBApply.Enabled
             Case Else
                 Return False
@@ -1122,9 +1122,9 @@ Friend Class frmMain
         Try
             If RequiresValidation(TabID) Then
                 Select Case TabID
-                    Case 1  'Security boost tab
+                    Case SECURITY_BOOST_TAB  'Security boost tab
                         VerifySBChanges()
-                    Case 0  'Database tab
+                    Case DATA_ARCHITECTURE_TAB  'Database tab
                         VerifyDatabaseTabChanges()
                 End Select
             End If
@@ -1195,17 +1195,17 @@ Friend Class frmMain
         InitDbUI()
 
         If Not SupportTab Then
-            tabMain.TabPages.Remove(tabMain.TabPages.Item(5))
+            tabMain.TabPages.Remove(tabMain.TabPages.Item(SUPPORT_TAB))
         End If
 
         If IsInstallingDatabase Then
             ' Pages are removed from the highest index down so each remaining index still names
             ' its original page. Removing Item(1) first would shift the others, and Item(2) would
             ' then be the original page 3.
-            tabMain.TabPages.Remove(tabMain.TabPages.Item(4))
-            tabMain.TabPages.Remove(tabMain.TabPages.Item(3))
-            tabMain.TabPages.Remove(tabMain.TabPages.Item(2))
-            tabMain.TabPages.Remove(tabMain.TabPages.Item(1))
+            tabMain.TabPages.Remove(tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB))
+            tabMain.TabPages.Remove(tabMain.TabPages.Item(BATCH_INFORMATION_EDITOR_TAB))
+            tabMain.TabPages.Remove(tabMain.TabPages.Item(IDENTIFICATION_TAB))
+            tabMain.TabPages.Remove(tabMain.TabPages.Item(SECURITY_BOOST_TAB))
         End If
 
     End Sub
@@ -1373,19 +1373,19 @@ Friend Class frmMain
 
         If oConfig.IsAscentCaptureInstance And Not IsInstallingDatabase Then
             optDBStandard.Checked = True
-            tabMain.TabPages.Item(4).Enabled = True
+            tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB).Enabled = True
         ElseIf oConfig.IsDBMSSqlServer Then
             optDBSqlServer.Checked = True
             ctlSqlServer.Init(oConfig)
-            tabMain.TabPages.Item(4).Enabled = True
+            tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB).Enabled = True
         ElseIf oConfig.IsDBMSOracle Then
             optDBOracle.Checked = True
             ctlOracle.Init(oConfig)
-            tabMain.TabPages.Item(4).Enabled = False
+            tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB).Enabled = False
         ElseIf oConfig.IsDBMSIbmDb2 Then
             optDBIbmDb2.Checked = True
             ctlIbmDb2.Init(oConfig)
-            tabMain.TabPages.Item(4).Enabled = False
+            tabMain.TabPages.Item(REPAIR_AND_COMPACT_TAB).Enabled = False
         Else
             ' this case can happen if the ini file is misconfigured.
         End If
@@ -1545,29 +1545,29 @@ Friend Class frmMain
 
             Select Case tabMain.SelectedIndex
 
-                Case 0 'Database Configuration
+                Case DATA_ARCHITECTURE_TAB 'Database Configuration
                     EnableLblSelectedItems(False)
                     EnableLblTotalItems(False)
                     ' The tab reloads from storage only when nothing is pending, so returning to
                     ' the tab never discards unapplied edits.
-                    If Not RequiresValidation(0) Then
+                    If Not RequiresValidation(DATA_ARCHITECTURE_TAB) Then
                         InitDbInfo()
                         InitDbUI()
                     End If
 
-                Case 1 'Security Boost
+                Case SECURITY_BOOST_TAB 'Security Boost
                     EnableLblSelectedItems(False)
                     EnableLblTotalItems(False)
-                    If Not RequiresValidation(1) Then
+                    If Not RequiresValidation(SECURITY_BOOST_TAB) Then
                         InitSBInfo()
                         InitSBUI()
                     End If
 
-                Case 2 'Site/Station
+                Case IDENTIFICATION_TAB 'Site/Station
                     EnableLblSelectedItems(False)
                     EnableLblTotalItems(False)
 
-                Case 3 'Batch in Progress
+                Case BATCH_INFORMATION_EDITOR_TAB 'Batch in Progress
                     EnableLblSelectedItems(False)
                     EnableLblTotalItems(True)
                     oIBE = New BatchInfoEditor
@@ -1577,7 +1577,7 @@ Friend Class frmMain
                         oIBE.Dispose()
                     End Try
 
-                Case 4 'Repair/Compact
+                Case REPAIR_AND_COMPACT_TAB 'Repair/Compact
                     EnableLblSelectedItems(True)
                     EnableLblTotalItems(True)
 
@@ -1601,7 +1601,7 @@ Friend Class frmMain
                     SetListItemCount(lstDBInfo)
                     SetListSelectedItemsCount(lstDBInfo)
 
-                Case 5 'Special Options
+                Case SUPPORT_TAB 'Special Options
                     EnableLblSelectedItems(False)
                     EnableLblTotalItems(False)
                     ' All three counters are read fresh on each visit, so the boxes show current
