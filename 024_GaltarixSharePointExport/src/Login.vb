@@ -159,7 +159,7 @@ Partial Public Class Login
 
     _windowsCredentials = windowsCredentials
     If _windowsCredentials Then
-      Dim defaultId As String = System.Security.Principal.WindowsIdentity.GetCurrent.Name.ToString()
+      Dim defaultId As String = System.Security.Principal.WindowsIdentity.GetCurrent.Name
       'Parse the components of the current windows identity (domain\username)
       Dim userParts() As String = defaultId.Split(CChar("\"))
       _windowsCredentialsDomain = userParts(0)

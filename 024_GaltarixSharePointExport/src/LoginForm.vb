@@ -291,7 +291,7 @@ Public Class LoginForm
             Dim user As String = _login.DecryptUsername()
             Dim D As String = _login.Domain
             Dim userDom As String = D + "\" + user
-            Dim loginUser As String = System.Security.Principal.WindowsIdentity.GetCurrent().Name.ToString()
+            Dim loginUser As String = System.Security.Principal.WindowsIdentity.GetCurrent().Name
             If (userDom.Equals(loginUser, StringComparison.CurrentCultureIgnoreCase)) Then
                 Return True
             Else
@@ -320,7 +320,7 @@ Public Class LoginForm
             Dim user As String = _login.WindowsCredentialsUser
             Dim D As String = _login.WindowsCredentialsDomain
             Dim userDom As String = D + "\" + user
-            Dim loginUser As String = System.Security.Principal.WindowsIdentity.GetCurrent().Name.ToString()
+            Dim loginUser As String = System.Security.Principal.WindowsIdentity.GetCurrent().Name
 
             If (userDom.Equals(loginUser, StringComparison.CurrentCultureIgnoreCase)) Then
                 Return True
