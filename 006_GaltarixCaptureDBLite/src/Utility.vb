@@ -37,10 +37,10 @@ Friend Module Utility
                     Return
                 End If
             Catch ex As Exception
-                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(CType(4007, KfxDbError))), CType(4007, KfxDbError))
+                Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
             End Try
             ' Reached only when the braces are missing.
-            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(CType(4007, KfxDbError))), CType(4007, KfxDbError))
+            Throw New InvalidArgumentException(My.Resources.ResourceManager.GetString("str" & CStr(KfxDbError.KfxDbInvalidArgument)), KfxDbError.KfxDbInvalidArgument)
         End If
     End Sub
 #End Region
