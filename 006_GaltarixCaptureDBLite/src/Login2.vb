@@ -294,7 +294,7 @@ Public Class Login2
 			Dim nProcessID As Integer = nConnection.GetProcessID(strUniqueID)
 			Dim oProcess As BCDBCom.IProcessRow = nConnection.GetProcess(nProcessID)
 			' Monitor the idleness of the process if auto sign-out is enabled.
-			Dim nTimeOutSteadyState As Integer = CType(m_oProfile.GetTimeOut * 60, Integer)
+			Dim nTimeOutSteadyState As Integer = m_oProfile.GetTimeOut * 60
 			If oProcess.AutoSignOut And nTimeOutSteadyState > 0 Then
 				m_oRuntimeSession.InitMonitorProcess(nTimeOutSteadyState)
 			End If
