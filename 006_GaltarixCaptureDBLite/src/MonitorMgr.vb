@@ -246,8 +246,7 @@ Public Class MonitorMgr
 		GetWindowThreadProcessId(ActiveWindowHandle, procId)
 		' False when the foreground window belongs to another process, so input given to other
 		' applications never resets the idle clock.
-		Dim bIsActivated As Boolean = procId.Equals(mProcess.Id)
-		Return bIsActivated
+		Return procId.Equals(mProcess.Id)
 	End Function
 
 	''' <summary>
