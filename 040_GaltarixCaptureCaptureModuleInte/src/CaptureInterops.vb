@@ -525,7 +525,7 @@ Public Class Document
          ' The untyped array holds Object values: slot 0 is unused, slot 1 starts at 0 and slot
          ' 2 holds the following document, or the null dispatch wrapper.
          Dim avntParams(2)
-         avntParams(1) = CInt(0)
+         avntParams(1) = 0
          avntParams(2) = oNextDocumentImpl
          Me.m_oImplementation.RunMethod(340, avntParams)
       End Using
@@ -564,7 +564,7 @@ Public Class Document
             ' Slot 0 is unused, slot 1 starts at 0, slot 2 is the destination folder and slot 3
             ' is the following document.
             Dim avntParams(3)
-            avntParams(1) = CInt(0)
+            avntParams(1) = 0
             avntParams(2) = oFolderImpl
             avntParams(3) = oNextDocumentImpl
             Me.m_oImplementation.RunMethod(341, avntParams)
@@ -584,7 +584,7 @@ Public Class Document
       ' Slot 0 is unused, slot 1 is the result slot and slots 2 and 3 carry the module name and
       ' its parameter string. strParam defaults to an empty string, never Nothing.
       Dim avntParams(3)
-      avntParams(1) = CInt(0)
+      avntParams(1) = 0
       avntParams(2) = strName
       avntParams(3) = strParam
       Me.m_oImplementation.RunMethod(342, avntParams)
