@@ -36,7 +36,7 @@ Public Class AdminLogin
         Me.m_oImplementation = New Implementation
 
         Me.m_oAdminLoginProxy = New Galtarix.Kacui.AdminLoginProxyClass()
-        Dim oLogin As Object = CType(Me.m_oAdminLoginProxy.GetLogin(), Object)
+        Dim oLogin As Object = Me.m_oAdminLoginProxy.GetLogin()
         Dim pApi As Galtarix.Kacui.IOleApiBase = Nothing
 
         '/ Retrieve an API ptr and hang on to it...will be handy later...
@@ -84,7 +84,7 @@ Public Class AdminLogin
         ' This line runs only if the login call returned without throwing. Otherwise
         ' ActiveApplication stays Nothing, because Logout has already cleared it.
         Me.m_oApplication = New AdminApplication
-        Dim oApp As Object = CType(Me.m_oAdminLoginProxy.GetAdminApi(), Object)
+        Dim oApp As Object = Me.m_oAdminLoginProxy.GetAdminApi()
         Dim pApi As Galtarix.Kacui.IOleApiBase = Nothing
 
         '/ Retrieve an API ptr and hang on to it...will be handy later...

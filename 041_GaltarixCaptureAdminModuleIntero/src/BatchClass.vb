@@ -113,7 +113,7 @@ Public Class BatchClass
     Public Property SepAndFormIDProf() As ISepAndFormIDProf Implements IBatchClass.SepAndFormIDProf
         Get
             Dim oSepAndFormID As SepAndFormIDProf = Nothing
-            Dim oBC As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeSepFormIDProfile), Object)
+            Dim oBC As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeSepFormIDProfile)
             Dim oSepAndFormIDApi As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oBC, oSepAndFormIDApi)) Then
@@ -172,7 +172,7 @@ Public Class BatchClass
     Public ReadOnly Property QueueProperties() As IQueueProperties Implements IBatchClass.QueueProperties
         Get
             Dim oQueueProperties As QueueProperties = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeQueueProperties), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeQueueProperties)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -186,7 +186,7 @@ Public Class BatchClass
     Public ReadOnly Property DocumentClasses() As IDocumentClasses Implements IBatchClass.DocumentClasses
         Get
             Dim oDocClasses As DocumentClasses = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeDocTypes), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeDocTypes)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -200,7 +200,7 @@ Public Class BatchClass
     Public ReadOnly Property FolderClasses() As IFolderClasses Implements IBatchClass.FolderClasses
         Get
             Dim oFolderClasses As FolderClasses = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeFolderTypes), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeFolderTypes)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -214,7 +214,7 @@ Public Class BatchClass
     Public ReadOnly Property BatchFields() As IBatchFields Implements IBatchClass.BatchFields
         Get
             Dim oBatchFields As BatchFields = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchFields), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchFields)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -228,7 +228,7 @@ Public Class BatchClass
     Public ReadOnly Property AssignedQueues() As IQueues Implements IBatchClass.AssignedQueues
         Get
             Dim oQueues As Queues = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeQueues), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeQueues)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -242,7 +242,7 @@ Public Class BatchClass
     Public ReadOnly Property AssignedUsers() As IUsers Implements IBatchClass.AssignedUsers
         Get
             Dim oUsers As Users = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeUsers), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeUsers)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then
@@ -256,7 +256,7 @@ Public Class BatchClass
     Public ReadOnly Property AssignedGroups() As IGroups Implements IBatchClass.AssignedGroups
         Get
             Dim oGroups As Groups = Nothing
-            Dim oBC As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeGroups), Object)
+            Dim oBC As Object = Me.m_oImplementation.RefValue(AdminConst.ML_ExportBatchTypeGroups)
             Dim oGroupsApi As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oBC, oGroupsApi)) Then

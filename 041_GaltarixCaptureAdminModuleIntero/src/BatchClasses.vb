@@ -51,7 +51,7 @@ Public Class BatchClasses
     Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IBatchClass
         Get
             Dim oBatchClass As BatchClass = Nothing
-            Dim oBC As Object = CType(Me.m_oImplementation.Item(vntIndexKey), Object)
+            Dim oBC As Object = Me.m_oImplementation.Item(vntIndexKey)
             Dim oBCI As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oBC, oBCI)) Then

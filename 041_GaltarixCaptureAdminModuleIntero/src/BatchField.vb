@@ -73,7 +73,7 @@ Public Class BatchField
     Public Property FieldType() As IFieldType Implements IBatchField.FieldType
         Get
             Dim oFieldType As FieldType = Nothing
-            Dim oObj As Object = CType(Me.m_oImplementation.RefValue(AdminConst.ML_BatchFieldGetType), Object)
+            Dim oObj As Object = Me.m_oImplementation.RefValue(AdminConst.ML_BatchFieldGetType)
             Dim objIOleApiBase As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oObj, objIOleApiBase)) Then

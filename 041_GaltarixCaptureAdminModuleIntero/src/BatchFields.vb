@@ -51,7 +51,7 @@ Public Class BatchFields
     Default Public ReadOnly Property Item(ByVal vntIndexKey As Object) As IBatchField
         Get
             Dim oBatchField As BatchField = Nothing
-            Dim oBC As Object = CType(Me.m_oImplementation.Item(vntIndexKey), Object)
+            Dim oBC As Object = Me.m_oImplementation.Item(vntIndexKey)
             Dim oBCI As Galtarix.Kacui.IOleApiBase = Nothing
 
             If (Me.m_oImplementation.ConvertObjectToOleApiBase(oBC, oBCI)) Then
