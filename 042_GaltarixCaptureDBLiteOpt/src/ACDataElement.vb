@@ -1531,15 +1531,15 @@ Public Class ACDataElement
         Dim oPage As ACDataElement
         Dim nImageID As Integer
         Dim strExtension As String
-        Dim iACDataElement As SDK.Data.IACDataElement = oFolder.FindChildElementByName("Documents")
-        Dim iACDataElementCollection As SDK.Data.IACDataElementCollection = iACDataElement.FindChildElementsByName("Document")
+        Dim oDocuments As SDK.Data.IACDataElement = oFolder.FindChildElementByName("Documents")
+        Dim oDocumentElements As SDK.Data.IACDataElementCollection = oDocuments.FindChildElementsByName("Document")
         Dim oDocsEE As ACDataElement
         Dim oPagesEE As SDK.Data.IACDataElement
-        Dim iACDataElement1 As SDK.Data.IACDataElement
-        Dim iACDataElementCollection1 As SDK.Data.IACDataElementCollection
+        Dim oFolders As SDK.Data.IACDataElement
+        Dim oFolderElements As SDK.Data.IACDataElementCollection
 
 
-        For Each oDocsEE In iACDataElementCollection
+        For Each oDocsEE In oDocumentElements
             oPagesEE = oDocsEE.FindChildElementByName("Pages")
             oPages = oPagesEE.FindChildElementsByName("Page")
             For Each oPage In oPages
@@ -1556,11 +1556,11 @@ Public Class ACDataElement
 
         Next
 
-        iACDataElement1 = oFolder.FindChildElementByName("Folders")
-        iACDataElementCollection1 = iACDataElement1.FindChildElementsByName("Folder")
+        oFolders = oFolder.FindChildElementByName("Folders")
+        oFolderElements = oFolders.FindChildElementsByName("Folder")
         Dim oNewSourceFolders As ACDataElement
 
-        For Each oNewSourceFolders In iACDataElementCollection1
+        For Each oNewSourceFolders In oFolderElements
 
             CopyFolderDocImages(oNewSourceFolders, oBatchDataCopier)
         Next
