@@ -191,24 +191,24 @@ Public Class IndexField
 	Public Sub MoveIndexFieldToTable(ByRef oTableDefinition As ITableDefinition,
 									Optional ByRef oNextIndexField As IIndexField = Nothing) _
 		Implements IIndexField.MoveIndexFieldToTable
-		Dim oComObject1 As Galtarix.Kacui.IOleApiBase = Nothing
+		Dim oTableDefinitionImpl As Galtarix.Kacui.IOleApiBase = Nothing
 		If Not (oTableDefinition Is Nothing) Then
-			oComObject1 = (CType(oTableDefinition, TableDefinition)).ApiInterface
+			oTableDefinitionImpl = (CType(oTableDefinition, TableDefinition)).ApiInterface
 		End If
 
-		Dim oComObject2 As Galtarix.Kacui.IOleApiBase = Nothing
+		Dim oNextIndexFieldImpl As Galtarix.Kacui.IOleApiBase = Nothing
 		If Not (oNextIndexField Is Nothing) Then
-			oComObject2 = (CType(oNextIndexField, IndexField)).ApiInterface
+			oNextIndexFieldImpl = (CType(oNextIndexField, IndexField)).ApiInterface
 		End If
 
-		Using oComDisposer1 As New ComDisposer(oComObject1)
-			Using oComDisposer2 As New ComDisposer(oComObject2)
+		Using oTableDefinitionDisposer As New ComDisposer(oTableDefinitionImpl)
+			Using oNextIndexFieldDisposer As New ComDisposer(oNextIndexFieldImpl)
 				' Slots 2 and 3 carry the table and the next field, and either may be a null
 				' IDispatch. The disposers run in reverse order after the call.
 				Dim vntArguments(3) As Object
 				vntArguments(1) = 0
-				vntArguments(2) = Utility.GetCOMObject(oComObject1)
-				vntArguments(3) = Utility.GetCOMObject(oComObject2)
+				vntArguments(2) = Utility.GetCOMObject(oTableDefinitionImpl)
+				vntArguments(3) = Utility.GetCOMObject(oNextIndexFieldImpl)
 				m_oImplementation.RunMethod(&H4B0, vntArguments)
 			End Using
 		End Using
