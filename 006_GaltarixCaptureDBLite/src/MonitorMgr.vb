@@ -295,7 +295,7 @@ Public Class MonitorMgr
 				' if the event isn't intervened by user to cancel the timeout operation
 				If (tevt.Processed.Equals(False)) AndAlso Not (m_NativeWnd Is Nothing) Then
 					' tell the client to display a message
-					SendMessage(m_NativeWnd.Handle, 1174, CType(nMinutesTimeOut, IntPtr), CType(0, IntPtr))
+					SendMessage(m_NativeWnd.Handle, NativeWndListener.WM_TIMEOUT_MSG, CType(nMinutesTimeOut, IntPtr), CType(0, IntPtr))
 				End If
 				m_bShownMsg = False
 			End If

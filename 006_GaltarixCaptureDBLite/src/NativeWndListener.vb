@@ -123,7 +123,7 @@ Friend Class NativeWndListener
 		Select Case (m.Msg)
 			' 1174 = WM_USER (1024) + 150, the value of WM_TIMEOUT_MSG. MonitorMgr sends it
 			' with the warning minutes in WParam.
-			Case 1174
+			Case WM_TIMEOUT_MSG
 				Dim nTimeOutMinutes As Integer = CType(m.WParam, Integer)
 				Dim strMsg = String.Format(Galtarix.RENLETEC.Error.KfxResourceManager.ReplaceProductTokens(My.Resources.TimeOutMsg), nTimeOutMinutes)
 				FlashWindow(Handle, FLASHW_ALL, 5)
