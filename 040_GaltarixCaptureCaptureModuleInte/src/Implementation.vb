@@ -167,8 +167,7 @@ Public NotInheritable Class Implementation
 
    Friend ReadOnly Property Count() As Integer
       Get
-         Dim vCount As Object = Me.Value(50)
-         Return CInt(vCount)
+         Return CInt(Me.Value(50))
       End Get
    End Property
 
