@@ -188,8 +188,7 @@ Public NotInheritable Class Implementation
 				oImplementation.ApiInterface = oValueTemp
 				' 50 is the collection count and 51 the 1-based item, as in Count and Item
 				' below.
-				Dim oTemp As Object = oImplementation.Value(50)
-				Dim nCount As Integer = CInt(oTemp)
+				Dim nCount As Integer = CInt(oImplementation.Value(50))
 				For i As Integer = 1 To nCount Step 1
 					Dim oItem As Object = oImplementation.IndexedValue(51, i)
 					If Not IsNothing(oItem) Then
@@ -226,8 +225,7 @@ Public NotInheritable Class Implementation
 
 	Friend ReadOnly Property Count() As Integer
 		Get
-			Dim oTemp As Object = Me.Value(50)
-			Return CInt(oTemp)
+			Return CInt(Me.Value(50))
 		End Get
 	End Property
 
