@@ -974,7 +974,7 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
                      oDBParameter.Direction = ParameterDirection.Input;
                      break;
                }
-               oCommand.Parameters.Add((object)oDBParameter);
+               oCommand.Parameters.Add(oDBParameter);
             }
          }
       }

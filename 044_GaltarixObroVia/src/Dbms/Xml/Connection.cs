@@ -711,7 +711,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                 }
                 Exception e = new Exception();
                 throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
-                    new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+                    new ObroViaRes().GetString(ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
             }
 
             // *****************************************************************
@@ -1775,7 +1775,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
 
                     if (tokenLookAheadOneToken.TokenID != eTokenID)
                     {
-                        int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                        int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                         Exception e = new Exception();
                         // The resource text for a syntax error is used for every mismatch.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
@@ -1806,7 +1806,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             }
                             else
                             {
-                                int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                                int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                                 Exception e = new Exception();
                                 // "*" is only accepted in a SELECT.
                                 throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
@@ -1907,7 +1907,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         default:
-                            int iIdDefault = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int iIdDefault = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception eDefault = new Exception();
                             // Any other token cannot start a column reference.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
@@ -1979,7 +1979,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         default:
-                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
                             // A column reference must be followed by a comma, TOP, FROM, WHERE or the end.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT,
@@ -2324,7 +2324,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         default:
-                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
                             // Only string, numeric and Boolean literals are accepted.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
@@ -2453,7 +2453,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         else
                         {
-                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
                             // A WHERE key term outside UPDATE or DELETE is an error.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
@@ -2552,7 +2552,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         default:
-                            int iId = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int iId = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception e = new Exception();
                             // Any other token after a SET assignment is an error.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
@@ -2970,7 +2970,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             break;
 
                         default:
-                            int id = (int)ObroViaRes.ERR_KDB_SYNTAX_ERROR;
+                            int id = ObroViaRes.ERR_KDB_SYNTAX_ERROR;
                             Exception exc = new Exception();
                             // Any other opening token is not supported.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_NOT_SUPPORTED,
@@ -3138,7 +3138,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         // There is at least one column after this check; without one, no column that
                         // the select list names is the table's.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, m_oSymbolTable.ColumnNames.Count < 1 ? "" :
-                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), ((String)m_oSymbolTable.ColumnNames[0]).Trim('[', ']'),
+                            String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_COLUMN), ((String)m_oSymbolTable.ColumnNames[0]).Trim('[', ']'),
                             m_oSymbolTable.TableName), e.Source, e.StackTrace);
                     }
                     // The caller receives the live column collection of the result table, not a
@@ -3358,7 +3358,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         {
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_PARSE_ERROR,
-                                new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
+                                new ObroViaRes().GetString(ObroViaRes.ERR_KDB_SYNTAX_ERROR), e.Source, e.StackTrace);
                         }
                         ArrayList arrNext = new ArrayList();
                         foreach (object[] arrRow in arrRows)
@@ -3408,7 +3408,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                     {
                         Exception e = new Exception();
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_TABLE), strName), e.Source, e.StackTrace);
+                            String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_TABLE), strName), e.Source, e.StackTrace);
                     }
                     return oTable;
                 }
@@ -3489,7 +3489,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == oFound)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS_NOT_SELECT, String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_COLUMN),
                                 strColumn, strQualifier ?? String.Join(", ", (String[])m_oSymbolTable.TableNames.ToArray(typeof(String)))), e.Source, e.StackTrace);
                         }
                         // A name that "table.*" gave already ("SELECT t.*, u.Name AS DomainID") is
@@ -3903,7 +3903,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         if (null == dataColumn)
                         {
                             Exception e = new Exception();
-                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN),
+                            throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS, String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_COLUMN),
                                 m_oSymbolTable.ColumnNames[iIndex], dataTable.TableName), e.Source, e.StackTrace);
                         }
                         if (strValue.StartsWith("="))
@@ -4136,7 +4136,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         Exception e = new Exception();
                         // The column and value counts must be equal.
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_VALUE_COUNT), iValueCount, m_oSymbolTable.ColumnNames.Count),
+                            String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_VALUE_COUNT), iValueCount, m_oSymbolTable.ColumnNames.Count),
                             e.Source, e.StackTrace);
                     }
                     // An INSERT must list every column of the table that has no value of its own:
@@ -4149,7 +4149,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                             Exception e = new Exception();
                             // The insert must supply every other column of the table.
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_VALUE), dataTableColumn.ColumnName, dataTable.TableName),
+                                String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_VALUE), dataTableColumn.ColumnName, dataTable.TableName),
                                 e.Source, e.StackTrace);
                         }
                     }
@@ -4176,7 +4176,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 if (null == dataColumn)
                                 {
                                     throw new ArgumentException(String.Format(
-                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), strColumnName, dataTable.TableName));
+                                        new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_COLUMN), strColumnName, dataTable.TableName));
                                 }
 
                                 // A literal is converted to text for the column type, a value of a
@@ -4193,7 +4193,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         {
                             Exception e = new Exception();
                             throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                                String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_INSERT_FAILED), dataTable.TableName, oError.Message),
+                                String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_INSERT_FAILED), dataTable.TableName, oError.Message),
                                 e.Source, e.StackTrace);
                         }
                     }
@@ -4258,7 +4258,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                                 if ("ALTER" == strAction && null == oOld)
                                 {
                                     throw new ArgumentException(String.Format(
-                                        new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_NO_COLUMN), oDefinition.Name, strTable));
+                                        new ObroViaRes().GetString(ObroViaRes.ERR_KDB_NO_COLUMN), oDefinition.Name, strTable));
                                 }
                                 DataColumn oColumn = new DataColumn(null == oOld ? oDefinition.Name : oDefinition.Name + "\u0001", oDefinition.DataType);
                                 oColumn.AutoIncrement = oDefinition.AutoNumber;
@@ -4344,7 +4344,7 @@ namespace Galtarix.ObroVia.Dbms.Xml
                         }
                         Exception e = new Exception();
                         throw new ObroViaException(ObroViaErrorEnum.ERR_KDB_DATA_ACCESS,
-                            String.Format(new ObroViaRes().GetString((int)ObroViaRes.ERR_KDB_DEFINITION_FAILED), strTable, oError.Message),
+                            String.Format(new ObroViaRes().GetString(ObroViaRes.ERR_KDB_DEFINITION_FAILED), strTable, oError.Message),
                             e.Source, e.StackTrace);
                     }
                 }
