@@ -220,8 +220,7 @@ namespace Galtarix.ObroVia
 		{
 			get
 			{
-				ISchemaGetter sg = new SchemaGetter( this );
-				return sg;
+				return new SchemaGetter( this );
 			}
 		}
 

@@ -68,9 +68,7 @@ namespace Galtarix.ObroVia
         {
             // Doubling each quote makes it a literal inside a quoted SQL string; for example,
             // O'Neil becomes O''Neil. A null value throws.
-            string strReturned = strValue.Replace("'", "''");
-            
-            return strReturned;
+            return strValue.Replace("'", "''");
         }
 
         /// <summary>

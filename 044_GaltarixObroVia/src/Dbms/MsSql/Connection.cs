@@ -442,8 +442,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
                 // on and the count SQL Server reports is -1.
                 strSQL = string.Format(cm_strWantReturnFormatString, strSQL);
             }
-            int iRet = ExecuteNonQuery(strSQL);
-            return iRet;
+            return ExecuteNonQuery(strSQL);
         }
         public int ConnectionExecuteStoredProcedure(string strStatement,
                                         Galtarix.IObroVia.IDorvolinParameterList oParameterList,
@@ -1122,25 +1121,21 @@ namespace Galtarix.ObroVia.Dbms.MsSql
         {
             get
             {
-                string str = GetConnectionString(m_oConfig.SqlDatabase, m_oConfig.SqlPassword);
-                return str;
+                return GetConnectionString(m_oConfig.SqlDatabase, m_oConfig.SqlPassword);
             }
         }
         internal string MasterConnectionString
         {
             get
             {
-                string str = GetAlternateDbSqlConnectionString("master");
-                return str;
+                return GetAlternateDbSqlConnectionString("master");
             }
         }
         internal string GetAlternateDbSqlConnectionString(string strDatabase)
         {
             // Password should be the same for all databases
             // in the SQL Server instance
-            string str = GetConnectionString(strDatabase, m_oConfig.SqlPassword);
-
-            return str;
+            return GetConnectionString(strDatabase, m_oConfig.SqlPassword);
         }
         protected string GetConnectionString(string strDatabase, string strPassword)
         {

@@ -16,8 +16,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
                 return "TRUNC(SYSDATE)";
             }
             // The input must be in the form "2024-01-31 13:05:00". A 24-hour time is required.
-            string strTemp = string.Format("TO_DATE('{0}','YYYY-MM-DD HH24:MI:SS')", strDate);
-            return strTemp;
+            return string.Format("TO_DATE('{0}','YYYY-MM-DD HH24:MI:SS')", strDate);
         }
 
         public override string GuidFormat(string strValue)
