@@ -51,7 +51,7 @@ Friend Class Translator
             ' Setting the same database again, compared by name, keeps the current instance. A
             ' database with a different name is rejected through RaiseError.
             If m_oSourceDB Is Nothing = False Then
-                If CStr(m_oSourceDB.Name) <> CStr(Value.Name) Then
+                If m_oSourceDB.Name <> Value.Name Then
                     RaiseError(KfxAcXmlErr.KfxAcXmlErrNewSource)
                 Else
                     Exit Property   ' Note: Exit here...

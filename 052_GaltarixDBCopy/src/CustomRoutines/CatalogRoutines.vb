@@ -1551,7 +1551,7 @@ Namespace CustomRoutines
                 'the user string password with a Null, the password will be encrypted with the special handling of Null
                 'passwords, it will come back as Null and that will be replaced with a user string here.
                 Dim strPlain As String = oOldTable.ColumnValue(oColumn)
-                oNewTable.ColumnValue(oColumn) = oNullFix.ReplaceNulls(DirectCast(strPlain, String))
+                oNewTable.ColumnValue(oColumn) = oNullFix.ReplaceNulls(strPlain)
 
             End If
 
