@@ -631,7 +631,7 @@ namespace Galtarix.ObroVia
          {
             string strValue = oMatch.Groups[1].Value;
             string strParameterValue = ":vBatchID";
-            KfxParameter oParameter = new KfxParameter(strParameterValue,strValue,KfxDbDataTypeEnum.KfxDataReal,strValue.ToString().Length,KfxParameterDirection.Input);
+            KfxParameter oParameter = new KfxParameter(strParameterValue,strValue,KfxDbDataTypeEnum.KfxDataReal,strValue.Length,KfxParameterDirection.Input);
             oParameterList.Add(oParameter);
 
             strStatement = Regex.Replace(strStatement,@"WHERE BatchID = \d+","WHERE BatchID = " + strParameterValue,RegexOptions.IgnoreCase);
