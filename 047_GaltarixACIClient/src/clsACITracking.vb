@@ -166,7 +166,7 @@ Friend Class clsACITracking
 			Dim nCount As Integer
 			Dim koRecordset As KdoRecordset = GetStatsDatabase().OpenRecordset(strSQL)
 			Using New KcRecordset(koRecordset)
-				nCount = CInt(koRecordset.FieldValueLong("RecordCount"))
+				nCount = koRecordset.FieldValueLong("RecordCount")
 			End Using
 			If nCount <> 0 Then
 				Return True
@@ -180,7 +180,7 @@ Friend Class clsACITracking
 
 			koRecordset = GetStatsDatabase().OpenRecordset(strSQL)
 			Using New KcRecordset(koRecordset)
-				nCount = CInt(koRecordset.FieldValueLong("RecordCount"))
+				nCount = koRecordset.FieldValueLong("RecordCount")
 			End Using
 			If nCount <> 0 Then
 				Return True

@@ -542,7 +542,7 @@ Public Class clsPollingSettings
                     RSARetryMax = CLng(oRS.FieldValueLong(POLL_RSA_RETRY_MAX))
                     RSAStatusPollingInterval = CLng(oRS.FieldValueLong(POLL_RSA_STATUS_POLL_INTERVAL))
                     ' Any non-zero stored value becomes True.
-                    StartTimeDisabled = CShort(oRS.FieldValueShort(POLL_START_TIME_DISABLED))
+                    StartTimeDisabled = oRS.FieldValueShort(POLL_START_TIME_DISABLED)
                 End If
                 With oLog
                     If .Enabled Then
