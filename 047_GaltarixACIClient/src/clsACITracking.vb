@@ -848,8 +848,7 @@ Friend Class clsACITracking
     Private Function HexBatchNumber(lBatchID As Integer) As String
         ' The number is zero-padded to eight hex digits: 255 becomes "000000FF", and -1 becomes
         ' "FFFFFFFF".
-        Dim strHexBatchNumber As String = Right("00000000" & Hex(lBatchID), 8)
-        Return strHexBatchNumber
+        Return Right("00000000" & Hex(lBatchID), 8)
     End Function
     Private Function GetSystemDatabase() As KdoDatabase
 		Try
