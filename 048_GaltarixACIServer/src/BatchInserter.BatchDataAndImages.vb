@@ -122,8 +122,8 @@ Partial Friend Class BatchInserter
 				Using oKcOcrPdfRs As New KcRecordset(oRS)
 					Do While Not oRS.EOF
 
-						strDocFullOCR = CStr(oRS.FieldValueString("OcrConvertedFileName"))
-						strDocFullPDF = CStr(oRS.FieldValueString("PDFGenerationFileName"))
+						strDocFullOCR = oRS.FieldValueString("OcrConvertedFileName")
+						strDocFullPDF = oRS.FieldValueString("PDFGenerationFileName")
 						'   TTP 891: Do not set the OCRFileType field with singular formats
 						If (Len(strDocFullOCR) > 0) Or (Len(strDocFullPDF) > 0) Then
 							oKSMLog.StringLog("Old OCRFT = " & strDocFullOCR)

@@ -394,7 +394,7 @@ Partial Friend Class BatchInserter
                     Split(Mid(strACVersion, nDotPos + 1), ".")(0))
 
 
-            m_oCreateInfo.strBatchGUID = CStr(m_strTID)
+            m_oCreateInfo.strBatchGUID = m_strTID
 
             InitACSystemDatabase()
 
