@@ -165,8 +165,8 @@ Partial Friend Class BatchInserter
 				Using oKcRecordset As New Galtarix.DBCopy.KcRecordset(oRecordset), oKcCommand As New Galtarix.DBCopy.KcCommand(oCommand)
 					' CDate throws on a null CreateDateTime, which ends up in the outer handler
 					' and is raised.
-					Dim date1 As Date = CDate(oRecordset.FieldValue("CreateDateTime"))
-					oCommand.Command = "UPDATE BatchCatalog SET " + m_oKdoDbACSystem.FormatCommandFieldValue("BatchCatalog", "CreationDate", date1, oCommand) &
+					Dim dtCreateDateTime As Date = CDate(oRecordset.FieldValue("CreateDateTime"))
+					oCommand.Command = "UPDATE BatchCatalog SET " + m_oKdoDbACSystem.FormatCommandFieldValue("BatchCatalog", "CreationDate", dtCreateDateTime, oCommand) &
 									   " WHERE ExternalBatchID=" & CStr(m_oCreateInfo.lExternalBatchID)
 					oCommand.Execute()
 				End Using
