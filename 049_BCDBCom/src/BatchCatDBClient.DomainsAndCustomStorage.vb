@@ -175,7 +175,7 @@ Partial Public Class BatchCatDBClient
                         If Not oRS.EOF Then
                             ' Returns an empty string when the name has no row, so a missing entry
                             ' and an empty stored value look the same to the caller.
-                            strString = CStr(oRS.get_FieldValueString("Value"))
+                            strString = oRS.get_FieldValueString("Value")
                         End If
                     End Using
                 End Using
