@@ -411,13 +411,13 @@ Friend Module NetInstUtil
     End Sub
     Private Sub SetFileWritable(ByVal strFileName As String)
         If File.Exists(strFileName) = True Then
-            Dim obc As FileAttributes = FileAttributes.Normal
+            Dim eAttributes As FileAttributes = FileAttributes.Normal
             Try
-                obc = File.GetAttributes(strFileName)
+                eAttributes = File.GetAttributes(strFileName)
                 ' Clears only the read-only bit and keeps the other attributes. Errors are logged,
                 ' not raised.
-                obc = obc And (Not FileAttributes.ReadOnly)
-                File.SetAttributes(strFileName, obc)
+                eAttributes = eAttributes And (Not FileAttributes.ReadOnly)
+                File.SetAttributes(strFileName, eAttributes)
             Catch ex As Exception
                 AppendToLog(String.Format("SetFileWritable: strFileName: {0}", strFileName))
                 AppendToLog(String.Format("Error: {0}{1}{2}", ex.Message, Environment.NewLine, ex.StackTrace))
