@@ -112,7 +112,7 @@ Partial Friend Class BatchInserter
 
 			'   TTP 648
 			'Updating OCRFT and PDF file names
-			strTargetFolder = CStr(m_oCreateInfo.strImageDir) + "\" + Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID))
+			strTargetFolder = m_oCreateInfo.strImageDir + "\" + Convert2HexStr(m_oCreateInfo.lExternalBatchID)
 			' strTargetFolder matches the folder CopyImages fills from the same hex form of
 			' ExternalBatchID, with OCR files under "<folder>.OCR" and PDF files under
 			' "<folder>.PDF". Keep the two methods in step.
@@ -353,7 +353,7 @@ Partial Friend Class BatchInserter
 
 60:
 			' The destination folder name matches strTargetFolder in UpdateBatchData.
-			oDestAttrFolder.PushDir(Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID)))
+			oDestAttrFolder.PushDir(Convert2HexStr(m_oCreateInfo.lExternalBatchID))
 
 70:
 			oKSMLog.StringLog("Attempting Images Copy")
@@ -397,7 +397,7 @@ Partial Friend Class BatchInserter
 230:
 					If kfsimages.FileExists(individualcab, False) = True Then
 240:
-						oDestAttrFolder.PushDir(Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID)) & ".OCR")
+						oDestAttrFolder.PushDir(Convert2HexStr(m_oCreateInfo.lExternalBatchID) & ".OCR")
 
 						unzipper.DecompressFolder(individualcab, oDestAttrFolder.Path)
 
@@ -409,7 +409,7 @@ Partial Friend Class BatchInserter
 290:
 					If kfsimages.FileExists(individualcab, False) = True Then
 300:
-						oDestAttrFolder.PushDir(Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID)) & ".PDF")
+						oDestAttrFolder.PushDir(Convert2HexStr(m_oCreateInfo.lExternalBatchID) & ".PDF")
 
 						unzipper.DecompressFolder(individualcab, oDestAttrFolder.Path)
 
@@ -464,7 +464,7 @@ Partial Friend Class BatchInserter
 790:
 					If kfsimages.DirectoryExists(oSourceAttrFolder.Path, False) = True Then
 800:
-						oDestAttrFolder.PushDir(Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID)) & ".OCR")
+						oDestAttrFolder.PushDir(Convert2HexStr(m_oCreateInfo.lExternalBatchID) & ".OCR")
 810:
 						oKSMLog.StringLog("Attempting OCR Copy")
 820:
@@ -488,7 +488,7 @@ Partial Friend Class BatchInserter
 900:
 					If kfsimages.DirectoryExists(oSourceAttrFolder.Path, False) = True Then
 910:
-						oDestAttrFolder.PushDir(Convert2HexStr(CInt(m_oCreateInfo.lExternalBatchID)) & ".PDF")
+						oDestAttrFolder.PushDir(Convert2HexStr(m_oCreateInfo.lExternalBatchID) & ".PDF")
 920:
 						oKSMLog.StringLog("Attempting PDF Copy")
 930:
