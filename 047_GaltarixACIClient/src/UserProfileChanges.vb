@@ -215,8 +215,8 @@ Public Class UserProfileChanges
         ' Both bounds are exclusive, so a user key equal to either value is left out of the
         ' snapshot.
         strSQL = Replace(Replace("SELECT * FROM User_Group WHERE UserProfilePrimaryKey>%1 AND UserProfilePrimaryKey<%2", _
-                "%1", CType(1500000000, Integer)), _
-                "%2", CType(Integer.MaxValue, Integer))
+                "%1", 1500000000), _
+                "%2", Integer.MaxValue)
 
         Dim oGroupsOrderedByGroupId As KdoRecordset = oKdoDatabase.OpenRecordset(strSQL)
 

@@ -327,7 +327,7 @@ Public Class clsPollingSettings
             Using oCommand As KcCommand = New KcCommand(oKdoCommand)
                 ' Add the parameters
                 Using oStationIDParm As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_STATION_ID, strStationID, POLL_STATION_ID_LENGTH))
-                    Using oRSAPollingParm As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_POLLING_START, CDate(RSAPollingStart), 0))
+                    Using oRSAPollingParm As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_POLLING_START, RSAPollingStart, 0))
                         Using oRSAPollingInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_POLLING_INTERVAL, RSAPollingInterval, 0))
                             Using oRSARetryInterval As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_RETRY_INTERVAL, RSARetryInterval, 0))
                                 Using oRSARetryMax As KcParameter = New KcParameter(oKdoCommand.AddParameter(POLL_RSA_RETRY_MAX, RSARetryMax, 0))
@@ -469,7 +469,7 @@ Public Class clsPollingSettings
             ' for the entire system will be stored.
 
             ' Without central control, the converted settings are keyed to the station that Load reads them for.
-            If CBool(CentralControl) = True Then
+            If CentralControl = True Then
                 strStationID = ""
             End If
 
