@@ -672,7 +672,7 @@ Partial Friend Class BatchInserter
                 Using oNotifier As New Galtarix.AscentCapture.BatchNotification.BatchNotifier
                     ' The batch-available event is raised last, after the locks are released and
                     ' local temp files removed, so listeners see a finished batch.
-                    oNotifier.RaiseBatchAvailableEvent(CInt(m_oUnlockInfo.lProcessID))
+                    oNotifier.RaiseBatchAvailableEvent(m_oUnlockInfo.lProcessID)
                 End Using
 
             End Using

@@ -533,7 +533,7 @@ Public Class Server
             m_strErrorMsg = ""
 
             Using oBcInsert As New BatchClassInserter
-50:             nSuccess = CType(oBcInsert.ImportOldBatchClassXmlToOriginalSite(strXmlFile, nXmlFileMajorVersion, nXmlFileMinorVersion), Integer)
+50:             nSuccess = oBcInsert.ImportOldBatchClassXmlToOriginalSite(strXmlFile, nXmlFileMajorVersion, nXmlFileMinorVersion)
             End Using
 
 110:        m_strInfoMsg = ErrorCodes.LookupLogMessage(101)
@@ -772,7 +772,7 @@ Public Class Server
             If nExternalBatchID = 0 Then
                 Using oClient As New BCDBCom.BatchCatDBClient
                     oClient.OpenDatabase()
-                    nExternalBatchID = CType(oClient.GetNextExternalBatchID(), Integer)
+                    nExternalBatchID = oClient.GetNextExternalBatchID()
                 End Using
             End If
 
