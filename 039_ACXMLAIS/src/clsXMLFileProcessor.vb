@@ -1945,7 +1945,7 @@ err_Handler:
             If m_oImportLogin IsNot Nothing Then
                 ' The logged number is the code plus 9000, so code 5 is logged as 9005. Failures
                 ' of LogError itself are ignored.
-                m_oImportLogin.LogError(CInt(lErrorCode), CInt(9000), CInt(lErrorCode + 9000), strMessage, Err.Source, Err.Erl)
+                m_oImportLogin.LogError(CInt(lErrorCode), 9000, CInt(lErrorCode + 9000), strMessage, Err.Source, Err.Erl)
             End If
         Catch
         End Try
