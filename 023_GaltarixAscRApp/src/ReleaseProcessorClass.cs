@@ -145,7 +145,7 @@ namespace Galtarix.AscRApp {
 
         /// <summary>A script method returns KFX_REL_SUCCESS (0) when it worked.</summary>
         private static void CheckResult(object result, string method) {
-            if (result != null && Convert.ToInt32(result) != 0) {
+            if (result != null && Convert.ToInt32(result) != (int)KfxReturnValue.KFX_REL_SUCCESS) {
                 throw new COMException(method + " returned " + result + ".", E_FAIL);
             }
         }
