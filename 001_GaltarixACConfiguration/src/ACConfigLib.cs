@@ -231,8 +231,7 @@ namespace Galtarix.ACConfiguration {
 
       try {
 
-        DateTime v = File.GetLastWriteTime(m_strServerXmlFile);
-        return v;
+        return File.GetLastWriteTime(m_strServerXmlFile);
       }
       catch (Exception e) 
       {
@@ -467,8 +466,7 @@ namespace Galtarix.ACConfiguration {
     private string GetCurrentProcessUniqueAsKey()
     {
       Process p = Process.GetCurrentProcess();
-      string s = (p == null) ? "DefaultProcessKey" : string.Format("{0} {1}", p.ProcessName, p.Id);
-      return s;
+      return (p == null) ? "DefaultProcessKey" : string.Format("{0} {1}", p.ProcessName, p.Id);
     }
 
     private DateTime RetrieveProcessLastReadConfigDateTime(string strProcessKey)
