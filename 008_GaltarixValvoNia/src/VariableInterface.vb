@@ -211,8 +211,7 @@ Public Class VariableInterface
         Dim Entry As Galtarix.IValvoNia.IMacroEntry = BindMacro(Name.ToUpperInvariant)
         If Not Entry Is Nothing Then
             If CanTranslate(Entry) Then
-                Value = Translate(Entry)
-                Return Value
+                Return Translate(Entry)
             End If
         End If
         ' Unknown names, or names that need a batch, document or batch class that is not set,
