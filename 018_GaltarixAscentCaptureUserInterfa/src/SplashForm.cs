@@ -193,8 +193,7 @@ namespace Galtarix.AscentCapture.UserInterface
 
         private string GetRegistrySplashScreenSetting()
         {
-            string value = AscentInfo.GetRegistrySetting(cm_strSplashScreen);
-            return value;
+            return AscentInfo.GetRegistrySetting(cm_strSplashScreen);
         }
 
         /// <summary>
