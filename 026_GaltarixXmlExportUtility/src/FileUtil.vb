@@ -379,8 +379,7 @@ Public Class FileUtil : Implements IFileUtil
                 'seems file info not guarantee open file stream, so we use this function to ensure the stream existence
                 RawExists2(filePath)
             End If
-            Dim oFileInfo As System.IO.FileInfo = New System.IO.FileInfo(filePath)
-            Return oFileInfo
+            Return New System.IO.FileInfo(filePath)
         Catch ex As IO.IOException
             If IsNetworkErrorCode(ex, filePath) Then
                 Throw New RetryingFileException(ex.Message.Trim, ex)
