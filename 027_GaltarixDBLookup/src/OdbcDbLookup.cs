@@ -375,8 +375,7 @@ namespace Galtarix.DBLookup
         {
             // The quote is doubled around the identifier but not escaped within it, so an
             // identifier containing the quote character breaks the query text.
-            string strQuoted = $"{IdentifierQuote}{strIdentifier}{IdentifierQuote}";
-            return strQuoted;
+            return $"{IdentifierQuote}{strIdentifier}{IdentifierQuote}";
         }
     }
 }
