@@ -11,14 +11,12 @@ namespace Galtarix.AC_RENLETEC
 	{
 		public string ReplaceNulls(string strInput)
 		{
-			string strOutput = strInput.Replace('\0','Ā');			
-			return strOutput;
+			return strInput.Replace('\0','Ā');
 		}
 
 		public string RestoreNulls(string strInput)
 		{
-			string strOutput = strInput.Replace('Ā','\0');
-			return strOutput;
+			return strInput.Replace('Ā','\0');
 		}
 	}
 }
