@@ -74,8 +74,7 @@ namespace Galtarix.AscentCapture.Scripting.NetScript
 			// \W matches every character that is not a letter, digit or underscore, so "My
 			// Field-1" becomes "My_Field_1".
 			Regex oRegEx = new Regex(@"\W");
-			string strConverted = oRegEx.Replace(strSource, "_");
-			return strConverted;
+			return oRegEx.Replace(strSource, "_");
 		}
 
 		/// <summary>
