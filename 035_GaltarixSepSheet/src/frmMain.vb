@@ -738,11 +738,9 @@ Partial Friend Class frmMain
   End Class
 
   Private Function TruncateCaption(ByVal strCaption As String) As String
-    Dim returnValue As String
     ' This keeps at most 32 characters and returns shorter strings unchanged. A Nothing argument
     ' throws.
-    returnValue = strCaption.Substring(0, Math.Min(strCaption.Length, 32))
-    Return returnValue
+    Return strCaption.Substring(0, Math.Min(strCaption.Length, 32))
   End Function
 
 
