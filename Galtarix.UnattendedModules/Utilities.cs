@@ -224,10 +224,10 @@ namespace Galtarix.UnattendedModules
         public static void OfLabelParseEventHandler(object sender, ConvertEventArgs e)
         {
             var binding = (Binding)sender;
-            e.Value = TypeDescriptor(binding).GetValue(binding.DataSource);
+            e.Value = BoundPropertyDescriptor(binding).GetValue(binding.DataSource);
         }
 
-        private static System.ComponentModel.PropertyDescriptor TypeDescriptor(Binding binding)
+        private static System.ComponentModel.PropertyDescriptor BoundPropertyDescriptor(Binding binding)
         {
             return System.ComponentModel.TypeDescriptor.GetProperties(binding.DataSource)[binding.BindingMemberInfo.BindingField];
         }
