@@ -37,9 +37,8 @@ Public Class VariableInterface
             If Not m_varVarNames Is Nothing Then
                 Return m_varVarNames
             Else
-                Dim tmp As New VarNames
-                m_varVarNames = tmp
-                Return tmp
+                m_varVarNames = New VarNames
+                Return m_varVarNames
 
             End If
         End Get
