@@ -154,6 +154,33 @@ public class MachineSettingsTests : IClassFixture<InstallationFixture>
         Assert.Equal("", AscentInfo.FindLanguagePackPath("en-GB"));
     }
 
+    internal static void ReadLanguage()
+    {
+        AppDomain.CurrentDomain.SetData("language", AscentInfo.GetCultureInfoName());
+    }
+
+    [Fact]
+    public void UILanguage_OfAnUpgrade_MapsThePreviousTwoLetterLanguageToItsInstalledPack()
+    {
+        Directory.CreateDirectory(Path.Combine(m_oInst.Exe, "de-DE"));
+        Directory.CreateDirectory(Path.Combine(m_oInst.Exe, "Languages"));
+        File.WriteAllText(Path.Combine(m_oInst.Exe, "Languages", "de.xml"), "<Language id=\"de-DE\">Deutsch</Language>");
+        using (RegistryKey k = Registry.CurrentUser.OpenSubKey(AscentInfo.AscentHKCU, true)) k?.DeleteValue("CIName", false);
+        AscentInfo.SetRegistrySetting("PreviousLanguage", "de", false);
+        // A new domain is a process's first call: its language caches are empty.
+        AppDomain oDomain = AppDomain.CreateDomain("language", null, AppDomain.CurrentDomain.SetupInformation);
+        try
+        {
+            oDomain.DoCallBack(ReadLanguage);
+            Assert.Equal("de-DE", (string)oDomain.GetData("language"));
+        }
+        finally
+        {
+            AppDomain.Unload(oDomain);
+            using (RegistryKey k = Registry.LocalMachine.OpenSubKey(AscentInfo.AscentHKLM, true)) k.DeleteValue("PreviousLanguage");
+        }
+    }
+
     [Fact]
     public void ProductTokens_AreReplaced_AlsoThroughTheLateBoundLookupOfConnectors()
     {
@@ -208,4 +235,5 @@ public class MachineSettingsTests : IClassFixture<InstallationFixture>
         Assert.Equal("", new INIFile(strIni).GetSetting("Main", "Missing"));
         KdbLog.Enabled = false;
     }
+
 }

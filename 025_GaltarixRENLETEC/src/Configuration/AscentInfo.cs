@@ -648,9 +648,9 @@ namespace Galtarix.RENLETEC.Configuration
                     if (!string.IsNullOrEmpty(strLanguage))
                     {
                         // A PreviousLanguage value such as "de" is mapped to the first cached
-                        // language pack id starting with "de-". Because RefreshLanguagesCache has
-                        // not run yet at this point in a fresh process, the cache may still be
-                        // empty, in which case the value passes through unchanged.
+                        // language pack id starting with "de-". With no such pack the value
+                        // passes through unchanged.
+                        RefreshLanguagesCache();
                         strLanguage = SelectBestLanguageFromPreviousLanguage(strLanguage);
                     }
                 }
