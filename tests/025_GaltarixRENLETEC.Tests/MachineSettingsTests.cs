@@ -236,4 +236,18 @@ public class MachineSettingsTests : IClassFixture<InstallationFixture>
         KdbLog.Enabled = false;
     }
 
+    [Fact]
+    public void KdbTrace_EntryAndExitLinesNameOnlyTheTracedMethod()
+    {
+        string strTrace = Path.Combine(m_oInst.Root, "kdb-lines.txt");
+        File.WriteAllText(Path.Combine(m_oInst.Root, "win.ini"), "[KDB]\nFILE=ON\nFILENAME=" + strTrace + "\n");
+        using (new KdbLog())
+        {
+        }
+        KdbLog.Enabled = false;
+        string[] astrLines = File.ReadAllLines(strTrace);
+        Assert.Equal(2, astrLines.Length);
+        Assert.Contains("--> MachineSettingsTests.KdbTrace_EntryAndExitLinesNameOnlyTheTracedMethod", astrLines[0]);
+        Assert.Contains("<-- MachineSettingsTests.KdbTrace_EntryAndExitLinesNameOnlyTheTracedMethod", astrLines[1]);
+    }
 }

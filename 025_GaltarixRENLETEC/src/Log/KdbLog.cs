@@ -33,8 +33,8 @@ namespace Galtarix.RENLETEC.Log
 				// StackTrace(1) skips this constructor, so the first frame belongs to the method
 				// that created the object.
 				string strFrameRaw = new StackTrace(1).ToString().Trim();
-				// .. the next method call is split up by tabs, the pertinent information is in the first one
-				string[] strFrames = strFrameRaw.Split('\t');
+				// .. the next method call is split up by lines, the pertinent information is in the first one
+				string[] strFrames = strFrameRaw.Split('\n');
 				if (strFrames.Length > 0)
 				{
 					// .. strip off the intro and the line and add a much more readable intro
