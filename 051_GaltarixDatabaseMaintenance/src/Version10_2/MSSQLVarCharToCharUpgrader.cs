@@ -132,8 +132,8 @@ namespace Galtarix.DatabaseMaintenance.Version10_2
                 for (int j = 0; j < table.FieldCount; j++)
                 {
                     KfxField field = table.get_Field(j);
-                    // A field counts here whenever its type is memo, text or CLOB, so every such
-                    // column in every table is collected.
+                    // A field counts here whenever its type is one of the CHAR38 identifier types,
+                    // so every such column in every table is collected.
                     if (IsGuidField(field))
                     {
                             m_oGuidColumnList.Add(field);
@@ -384,9 +384,9 @@ namespace Galtarix.DatabaseMaintenance.Version10_2
             // A null field, such as one that lookup by name did not find, counts as not an
             // identifier column.
             return oKfxField != null && (
-                oKfxField.DataType == KfxDataType.kfxDataMemo
-                || oKfxField.DataType == KfxDataType.kfxDataText
-                || oKfxField.DataType == KfxDataType.kfxDataCLOB
+                oKfxField.DataType == KfxDataType.KfxFIELD_CHAR38
+                || oKfxField.DataType == KfxDataType.KfxFIELD_CHAR38I
+                || oKfxField.DataType == KfxDataType.KfxFIELD_CHAR38L
                 );
         }
 
