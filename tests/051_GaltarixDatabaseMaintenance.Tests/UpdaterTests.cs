@@ -87,7 +87,8 @@ public class UpdaterTests : IDisposable
         Assert.Equal("alice", Value("SELECT UserProfile FROM BatchFilter WHERE ProcessID = 4"));
         Assert.Null(Value("SELECT UserID FROM BatchFilter WHERE ProcessID = 15001"));
         Assert.Equal("1", Value("SELECT EnableAdminAudit FROM KGlobal"));
-        Assert.Equal("Tungsten PDF", Value("SELECT Name FROM ImgCompressOpt WHERE ImgCompressOptID = 2"));
+        // No OEM assembly names the Tungsten edition here, so the shipped profiles keep their names.
+        Assert.Equal("Galtarix PDF", Value("SELECT Name FROM ImgCompressOpt WHERE ImgCompressOptID = 2"));
         Assert.Empty(ErrorLogs());
     }
 

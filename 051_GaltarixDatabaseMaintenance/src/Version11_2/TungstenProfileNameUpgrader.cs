@@ -26,9 +26,9 @@ namespace Galtarix.DatabaseMaintenance.Version11_2
         private void UpgradeImgProcOpt()
         {
             //check the product name, if the product name is not "Tungsten", skip this step 
-            bool isTungstenProduct = true;
-            // Tungsten is assumed when the OEM assembly is missing or cannot be read. The rename
-            // is skipped only when a product name is read and it does not contain "Tungsten".
+            bool isTungstenProduct = false;
+            // Tungsten is not assumed when the OEM assembly is missing or cannot be read. The rename
+            // is done only when a product name is read and it contains "Tungsten".
             try
             {
                 string strOemAssemblyPath = AscentInfo.ExePath + "\\Galtarix.OEM.dll";
@@ -41,8 +41,8 @@ namespace Galtarix.DatabaseMaintenance.Version11_2
                     ResourceManager rm = new ResourceManager("OEM.Resources", oemAssembly);
                     string productName = rm.GetString("ProductName");
                     // The Contains check is case-sensitive.
-                    if (String.IsNullOrEmpty(productName) || (productName.Contains("Tungsten") == false))
-                        isTungstenProduct = false;
+                    if (!String.IsNullOrEmpty(productName) && productName.Contains("Tungsten"))
+                        isTungstenProduct = true;
                 }
             }
             // Failed to retrieve the product name, 
