@@ -318,8 +318,14 @@ Friend Class ACDataCustomRoutines
                         oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddFormTypeKeystrokes(GetFormTypeID(oACDataElement), FormTypeStatCache.KeystrokeTypes.lektBC_REPAIR, iCtr)
                 End Select
 
-            ' Only Batch and BatchDocument counts are cached. Any other table with a nonzero count
-            ' raises OptimizedCustomModuleException.
+            Case CustomTableName.BatchPage
+                Select Case eFieldName
+                    Case CustomFieldName.Completed
+                        oACDataElement.ACDataTable.ACDataConnection.BatchStatCache.AddCompletedLoosePages(iCtr)
+                End Select
+
+            ' Only Batch, BatchDocument and BatchPage counts are cached. Any other table with a nonzero
+            ' count raises OptimizedCustomModuleException.
             Case Else
                 strErrorDescription = Utility.GetErrorMessage(ACDataElementErrorValue.ErrNoDBAttributesExists, "Custom Routine not found: " & eTableName.ToString & "." & eFieldName.ToString)
                 Throw New OptimizedCustomModuleException(strErrorDescription, ACDataElementErrorValue.ErrNoDBAttributesExists)
