@@ -269,6 +269,12 @@ namespace Galtarix.ACService
 				ChannelServices.UnregisterChannel(m_oHttpChannel);
 				m_oHttpChannel = null;
 			}
+
+			if(m_oHttpV6Channel != null)
+			{
+				ChannelServices.UnregisterChannel(m_oHttpV6Channel);
+				m_oHttpV6Channel = null;
+			}
 		}
 
 		private IAscentCaptureService[] GetServices()
