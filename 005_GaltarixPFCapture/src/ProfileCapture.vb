@@ -121,6 +121,12 @@ Public Class ProfileCapture
                     strAdminAccountName = oPfdata.GetAdminID
                 End If
 
+                ' With no new password given, the admin's current password is kept and only
+                ' the ID is replaced.
+                If (String.IsNullOrEmpty(strAdminPassword) = True) Then
+                    strAdminNewPassword = oUserInfoAdmin.UserPwd
+                End If
+
                 ' Update the admin account. Routine will fill in other values automatically.
 
                 oPfdata.UpdateUser(lAdminPrimaryKey, strAdminAccountName, strAdminNewPassword, _
