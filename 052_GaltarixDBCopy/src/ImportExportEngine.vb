@@ -1270,7 +1270,6 @@ Partial Friend Class ImportExportEngine
                     ' This must come before ClearMembers, which zeroes m_lDestPubBatchDefID.
                     lDestPubBatchDefID = m_lDestPubBatchDefID  ' we are done so it is safe to update the ref parm
                     m_oCallStack.ExitTable()
-                    ClearMembers() ' cache objects must be cleared
 
                     ' Convert the settings here instead of relying on the client because
                     ' the XML can be imported for runtime or design time process.
@@ -1281,6 +1280,7 @@ Partial Friend Class ImportExportEngine
                             GetRegionalConverter().RuntimeDbToLocal(oDb.Database)
                         End If
                     End If
+                    ClearMembers() ' cache objects must be cleared
                 End Using
             End Using
         Finally
@@ -1397,7 +1397,6 @@ Partial Friend Class ImportExportEngine
             ' its entry value.
             lDestPubBatchDefID = DestPubBatchDefID
             m_oCallStack.ExitTable()
-            ClearMembers() ' cache objects must be cleared
 
             ' Convert the settings here instead of relying on the client because
             ' the DB can be imported for runtime or design time process.
@@ -1408,6 +1407,7 @@ Partial Friend Class ImportExportEngine
                     GetRegionalConverter().RuntimeDbToLocal(dbDest)
                 End If
             End If
+            ClearMembers() ' cache objects must be cleared
         Finally
             dbSrc.DisabledResourceLookup = bOldSrcResourceFlag  ' restore
             dbDest.DisabledResourceLookup = bOldDestResourceFlag

@@ -356,4 +356,31 @@ Public Class DBCopyTests
             oNew.Close()
         End Try
     End Sub
+
+    ' A universal-format setup import gives a number of a suggested value the user's decimal symbol.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub SetupImport_InUniversalFormat_GivesSuggestedNumbersTheLocalDecimalSymbol(ByVal bFromXml As Boolean)
+        Dim oNew As KdoDatabase = NewDatabase("universal")
+        AddRow(m_oDb, "FieldDef", "Name", "Amount", "Type", 2)
+        AddRow(m_oDb, "MenuItem", "FieldDefID", m_oDb.OpenRecordset("SELECT * FROM FieldDef WHERE Name = 'Amount'").FieldValueLong("FieldDefID"), "Text", "1.5")
+        Dim strXml As String = Path.Combine(sm_strServer, "universal.xml")
+        Using oConverter As New DbXmlConverter()
+            oConverter.ExportSetupToXml(m_oDb, strXml, 0, 0)
+        End Using
+        Dim oPrevious As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using oConverter As New DbXmlConverter()
+                oConverter.UseUniversalFormat = True
+                If bFromXml Then oConverter.ImportSetupFromXml(oNew, strXml, 0) Else oConverter.ImportSetupFromDb(m_oDb, oNew, 0)
+            End Using
+            Dim nFieldDefID As Integer = oNew.OpenRecordset("SELECT * FROM FieldDef WHERE Name = 'Amount'").FieldValueLong("FieldDefID")
+            Assert.Equal("1,5", oNew.OpenRecordset("SELECT * FROM MenuItem WHERE FieldDefID = " & nFieldDefID).FieldValueString("Text"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oPrevious
+            oNew.Close()
+        End Try
+    End Sub
 End Class
