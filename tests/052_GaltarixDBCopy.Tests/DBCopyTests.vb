@@ -383,4 +383,18 @@ Public Class DBCopyTests
             oNew.Close()
         End Try
     End Sub
+
+    ' The reference gives a long column as an integer and a character column as a string.
+    <Fact>
+    Public Sub HtmlReference_GivesLongAndCharacterColumnsTheirTypes()
+        Dim strPath As String = Path.Combine(sm_strServer, "html")
+        Directory.CreateDirectory(strPath)
+        Using oConverter As New DbXmlConverter()
+            oConverter.SchemaGenerate(m_oDb.Schema, strPath)
+        End Using
+        Dim strHtml As String = File.ReadAllText(Path.Combine(strPath, "AcSetup.htm"))
+        Assert.Contains("<TD>RelVersion&nbsp</TD>" & vbCrLf & "       <TD>Integer (Long)&nbsp</TD>", strHtml)
+        Assert.Contains("<TD>ImageDir&nbsp</TD>" & vbCrLf & "       <TD>String&nbsp</TD>", strHtml)
+    End Sub
+
 End Class

@@ -244,10 +244,9 @@ ErrHandler:
          Case Galtarix.IKdoLib.KfxDataType.kdtBool
             Return m_strTypeBoolean
 
-         ' Byte and character types are reported as Integer (Long). Any type not listed falls to
-         ' String.
-         Case Galtarix.IKdoLib.KfxDataType.kdtByte, Galtarix.IKdoLib.KfxDataType.kdtChar, _
-          Galtarix.IKdoLib.KfxDataType.kdtWChar, Galtarix.IKdoLib.KfxDataType.kdtLongWChar
+         ' Byte and long types are reported as Integer (Long). Character types, and any type not
+         ' listed, fall to String.
+         Case Galtarix.IKdoLib.KfxDataType.kdtByte, Galtarix.IKdoLib.KfxDataType.kdtLong
             Return m_strTypeLong
 
          Case Galtarix.IKdoLib.KfxDataType.kdtShort, Galtarix.IKdoLib.KfxDataType.kdtUShort
