@@ -160,6 +160,9 @@ Public Class DBCopyTests
         Assert.Contains("<!ELEMENT Document", File.ReadAllText(Path.Combine(strPath, "AcDocs.dtd")))
         Assert.Contains("BatchClass", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
         Assert.StartsWith("<!DOCTYPE HTML", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
+        ' The reference gives a long column as an integer and a character column as a string.
+        Assert.Contains("<TD>RelVersion&nbsp</TD>" & vbCrLf & "       <TD>Integer (Long)&nbsp</TD>", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
+        Assert.Contains("<TD>ImageDir&nbsp</TD>" & vbCrLf & "       <TD>String&nbsp</TD>", File.ReadAllText(Path.Combine(strPath, "AcSetup.htm")))
         Assert.True(File.Exists(Path.Combine(strPath, "BatchCat.dtd")))
         Assert.Contains("<!ELEMENT BatchClass", File.ReadAllText(Path.Combine(strPath, "Next.dtd")))
     End Sub
@@ -382,19 +385,6 @@ Public Class DBCopyTests
             Threading.Thread.CurrentThread.CurrentCulture = oPrevious
             oNew.Close()
         End Try
-    End Sub
-
-    ' The reference gives a long column as an integer and a character column as a string.
-    <Fact>
-    Public Sub HtmlReference_GivesLongAndCharacterColumnsTheirTypes()
-        Dim strPath As String = Path.Combine(sm_strServer, "html")
-        Directory.CreateDirectory(strPath)
-        Using oConverter As New DbXmlConverter()
-            oConverter.SchemaGenerate(m_oDb.Schema, strPath)
-        End Using
-        Dim strHtml As String = File.ReadAllText(Path.Combine(strPath, "AcSetup.htm"))
-        Assert.Contains("<TD>RelVersion&nbsp</TD>" & vbCrLf & "       <TD>Integer (Long)&nbsp</TD>", strHtml)
-        Assert.Contains("<TD>ImageDir&nbsp</TD>" & vbCrLf & "       <TD>String&nbsp</TD>", strHtml)
     End Sub
 
 End Class
