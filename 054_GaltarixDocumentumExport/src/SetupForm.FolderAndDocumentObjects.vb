@@ -165,7 +165,7 @@ Partial Public Class SetupForm
             If tvwStorageLoc.SelectedNode.Parent IsNot Nothing Then
                 'This handles non root folders; restore object_name from links
                 AddTaplinkRow(lksStorage, "object_name", String.Empty)
-                lksStorage.FindRowByDestinationDisplayName("object_name*").Source.AscentDataType = KfxIndexFieldType.kfxFieldTypeUndefined
+                lksStorage.FindRowByDestinationDisplayName("object_name").Source.AscentDataType = KfxIndexFieldType.kfxFieldTypeUndefined
                 lksStorage_Change()
 
                 For Each olink In m_oSetupData.Links
