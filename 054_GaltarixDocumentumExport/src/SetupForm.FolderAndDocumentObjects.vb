@@ -191,7 +191,7 @@ Partial Public Class SetupForm
                                 'Load attribute links
                                 AddTaplinkRow(lksStorage, olink.Destination.Substring(olink.Destination.IndexOf("::") + 2), olink.Source.ToString)
                                 'Get field type first in case that object name link is empty
-                                lksStorage.FindRowByDestinationDisplayName(olink.Destination.ToString().Substring(olink.Destination.ToString.IndexOf("::"))).Source.AscentDataType =
+                                lksStorage.FindRowByDestinationDisplayName(olink.Destination.ToString().Substring(olink.Destination.ToString.IndexOf("::") + 2)).Source.AscentDataType =
                                                                                     olink.SourceType
                                 lksStorage_Change()
                             End If
