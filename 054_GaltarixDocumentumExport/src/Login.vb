@@ -183,8 +183,7 @@ Public Class Login
 
     Friend Sub SaveLoginInformation()
         ' Only the setup constructor sets _setupData, so saving from a release instance fails
-        ' here. Every exception is logged and swallowed, so callers cannot tell that the save
-        ' failed.
+        ' here. Every exception is logged and passed on, for the caller to report and cancel.
         Try
             _setupData.UserName = Username
             _crypto.SaveObjectID()
@@ -195,7 +194,8 @@ Public Class Login
             Galtarix.TAPCommon.TAPLib.CustomPropsUtil.WriteCustomProperty(_setupData.CustomProperties, "Site Url", SiteUrl.AbsoluteUri)
             _setupData.Apply()
         Catch ex As Exception
-            Galtarix.TAPCommon.TAPLib.Logger.Log(ex.ToString, True, Galtarix.TAPCommon.TAPLib.Logger.TraceLevel.Error)
+            Galtarix.TAPCommon.TAPLib.Logger.Log(ex.ToString, False, Galtarix.TAPCommon.TAPLib.Logger.TraceLevel.Error)
+            Throw
         End Try
     End Sub
 
