@@ -1447,6 +1447,8 @@ ErrorExit:
         ' here as both source and destination.
         ImportRuntimeFromDb2(oKdoSrcDb, oKdoDestDb, lPubBatchDefID, lPubBatchDefID, lBatchID)
         oKdoDestDb.CommitTransaction()
+        oKdoSrcDb.Close()
+        oKdoDestDb.Close()
 
         Exit Sub
 
@@ -1456,6 +1458,8 @@ ErrorExit:
         If Not oKdoDestDb Is Nothing AndAlso oKdoDestDb.IsInTransaction Then
             oKdoDestDb.RollbackTransaction()
         End If
+        If Not oKdoSrcDb Is Nothing Then oKdoSrcDb.Close()
+        If Not oKdoDestDb Is Nothing Then oKdoDestDb.Close()
         HandleError()
     End Sub
 

@@ -387,4 +387,31 @@ Public Class DBCopyTests
         End Try
     End Sub
 
+    ' Cleaning a database pair copies the batch class and the batch and closes both databases, so neither stays in use.
+    <Fact>
+    Public Sub CleanDatabasePair_CopiesTheBatchClassAndClosesBothDatabases()
+        Dim strDb As String = Path.Combine(sm_strServer, "Database", "ACSystem.xml")
+        Dim strDest As String = Path.Combine(sm_strServer, "clean-dest.xml")
+        File.Copy(strDb, strDest)
+        AddBatchClass(m_oDb, "Orders")
+        AddRow(m_oDb, "FormDef", "FormDefID", 1, "DocDefID", m_oDb.OpenRecordset("SELECT * FROM DocumentDef").FieldValueLong("DocDefID"), "Name", "Invoice")
+        Dim nBatchID As Integer = AddBatch(m_oDb, "Monday", "North")
+        Dim strSrc As String = Path.Combine(sm_strServer, "clean-src.xml")
+        File.Copy(strDb, strSrc)
+        Using oConverter As New DbXmlConverter()
+            oConverter.CleanDAODatabase(strSrc, strDest, 0, nBatchID)
+        End Using
+        For Each strFile As String In New String() {strSrc, strDest}
+            Assert.DoesNotContain(Process.GetCurrentProcess().Id.ToString(), File.ReadAllLines(strFile & ".users"))
+        Next
+        Dim oDest As New KdoDatabase()
+        oDest.OpenXmlFile(strDest)
+        Try
+            Assert.Equal("Orders", oDest.OpenRecordset("SELECT * FROM BatchDef").FieldValueString("Name"))
+            Assert.Equal("North", oDest.OpenRecordset("SELECT * FROM UserField").FieldValueString("Value"))
+        Finally
+            oDest.Close()
+        End Try
+    End Sub
+
 End Class
