@@ -54,7 +54,7 @@ Friend Class SemaphoreFile
 		' The semaphore is a batch semaphore keyed by batch ID and station ID.
 		m_oKdoSemaphore.Create(oKdoDb, SemaphoreType.ACISSemBatch, strBatchID, strStationID)
 		' Errors from Seize propagate to the caller. The semaphore object stays held, so a
-		' later Dispose or Relinquish still releases it.
+		' later Dispose or Relinquish still releases the object.
 		m_oKdoSemaphore.Seize(True, lRetryCount, lRetryDelay)
 	End Sub	' Seize
 	'----------------------------------------------------
@@ -80,9 +80,10 @@ L0:
 	Public Sub Relinquish()
 		If Not m_oKdoSemaphore Is Nothing Then
 			Try
+				' Only a seized semaphore is relinquished, so a failed Seize frees no other holder's lock.
 				' The Finally block releases the COM object even if Relinquish throws.
 				' Clearing the field makes repeated calls do nothing.
-				m_oKdoSemaphore.Relinquish()
+				If m_oKdoSemaphore.IsSeized Then m_oKdoSemaphore.Relinquish()
 			Finally
 				' release the object that represents the semaphore
 				If Marshal.IsComObject(m_oKdoSemaphore) Then Marshal.FinalReleaseComObject(m_oKdoSemaphore)
