@@ -96,13 +96,13 @@ Friend Module ACIErrorString
         Try
             If g_oLoginOpsLogError Is Nothing Then
                 g_oLoginOpsLogError = New Galtarix.AbsDB.CAbsLoginClass
+                bInitializeLogin = True
                 g_oLoginOpsLogError.Login("", "")
                 ' App version is recorded as major.minor.build, for example "4.8.1".
                 oFVI = FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly.Location)
                 g_oLoginOpsLogError.SetAppInfo(My.Application.Info.AssemblyName, oFVI.FileMajorPart & "." & _
                                                oFVI.FileMinorPart & "." & _
                                                oFVI.FileBuildPart)
-                bInitializeLogin = True
             End If
             g_oLoginOpsLogError.LogError(24, strSource, lLineNum, 0, lErrCode1, lErrCode2, lErrCode3, strDesc, "", "")
         Finally
