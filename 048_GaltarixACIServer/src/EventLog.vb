@@ -50,7 +50,7 @@ Friend Class EventLog
     Private Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" (ByVal dwFlags As Integer, ByRef lpSource As Object, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByRef Arguments As Integer) As Integer
     Private Declare Function RegisterEventSource Lib "advapi32.dll" Alias "RegisterEventSourceA" (ByVal strUNCServerName As String, ByVal strSourceName As String) As Integer
     Private Declare Function DeregisterEventSource Lib "advapi32.dll" (ByVal hEventLog As Integer) As Integer
-    Private Declare Function ReportEvent Lib "advapi32.dll" Alias "ReportEventA" (ByVal hEventLog As Integer, ByVal wType As Short, ByVal wCategory As Short, ByVal dwEventID As Integer, ByVal lpUserSid As Integer, ByVal wNumStrings As Short, ByVal dwDataSize As Integer, ByRef plpStrings As String, ByRef lpRawData As String) As Boolean
+    Private Declare Function ReportEvent Lib "advapi32.dll" Alias "ReportEventA" (ByVal hEventLog As Integer, ByVal wType As Short, ByVal wCategory As Short, ByVal dwEventID As Integer, ByVal lpUserSid As Integer, ByVal wNumStrings As Short, ByVal dwDataSize As Integer, ByRef plpStrings As String, ByVal lpRawData As String) As Boolean
     Private Declare Function LoadLibrary Lib "kernel32" Alias "LoadLibraryA" (ByVal lpLibFileName As String) As Integer
     Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As Integer) As Integer
     Private Declare Function GetProcAddress Lib "kernel32" (ByVal hModule As Integer, ByVal lpProcName As String) As Integer
