@@ -51,7 +51,7 @@ Public Class DocumentHandler
 			End If
 			oDirectoryUtil.CreateDirectory(strTempWorkingDirectory)
 
-			Dim bErrMess As Boolean = False
+			Dim bErrMess As Boolean = True
 			CopyImages(releaseDataNet, backendDocument, strTempWorkingDirectory, imageType, DocumentType.PRIMARY, oSingleType, bErrMess)
 			' With no image files the document has nothing to release. Otherwise the pending error
 			' moves to bNoImageFileFlag, which CopyEdocs can clear by finding electronic files.

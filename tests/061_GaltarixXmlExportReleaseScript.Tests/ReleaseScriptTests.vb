@@ -318,6 +318,16 @@ Public Class ReleaseScriptTests
     End Sub
 
     <Fact>
+    Public Sub ADocumentWithoutPagesIsNotReleasedWithoutItsImage()
+        Dim file As New BatchClassFile(BatchClassPath)
+        file.Root.Element("Batch").Elements("Document").Elements("Page").Remove()
+
+        For Each type In {AC_IMAGE_TYPE.MTIFF_G4, AC_IMAGE_TYPE.TIFF_G4}
+            Assert.Equal(New KfxReturnValue() {KfxReturnValue.KFX_REL_ERROR, KfxReturnValue.KFX_REL_ERROR}, ReleaseAll(file, Configure(file, "ImageType", type.ToString())).ToArray())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FileNameFollowsTheNamingSetting()
         Dim file As New BatchClassFile(BatchClassPath)
         ReleaseAll(file, Configure(file, "Standard FileName", "False", "Decimal FileName", "True", "Leading Zero", "True"))
