@@ -112,7 +112,6 @@ Partial Public Class Login
 
     Public Sub LoadLoginInformation()
         Dim customProps As CustomPropertiesAdapter
-        Dim encryptedPassword As String
         ' No setup data means release mode, so values come from the release data.
         If m_oSetupData Is Nothing Then
             customProps = m_oReleaseData.CustomProperties
@@ -123,7 +122,7 @@ Partial Public Class Login
             customProps = m_oSetupData.CustomProperties
             isEnhancedEncryptoForDecryption()
             m_strUsername = CType(IIf(Not m_oCrypto Is Nothing, m_oCrypto.Decrypt(m_oSetupData.UserName), m_oSetupData.UserName), String)
-            encryptedPassword = CType(IIf(Not m_oCrypto Is Nothing, m_oCrypto.Decrypt(m_oSetupData.Password), m_oSetupData.Password), String)
+            m_strPassword = CType(IIf(Not m_oCrypto Is Nothing, m_oCrypto.Decrypt(m_oSetupData.Password), m_oSetupData.Password), String)
         End If
 
         ' The key must match the one written in SaveLoginInformation, spelled the same way.
