@@ -109,7 +109,7 @@ Public Class SecuritySetup
                     m_oDMSecurity.SetDocumentActived()
                 Else
                     GroupType = CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROJECT
-                    m_oDMSecurity.SetDocumentActived()
+                    m_oDMSecurity.SetFolderActived()
                 End If
 
                 ' Binds the active list after the type is set, so the list box shows the entries
