@@ -96,10 +96,10 @@ Public Class SecuritySetup
 
                 '-- Check if last time loaded, Document or Userdefined folder option is selected
                 Dim bIsDocumentTypeSelected As Boolean = True
-                ' Only the exact text "User-Defined Folder" selects the folder type. A missing or
-                ' different value keeps the document type.
+                ' Only the folder type's number, as WriteToSetupData stores GroupType, selects the
+                ' folder type. A missing or different value keeps the document type.
                 Dim sOptionType As String = CustomPropsUtil.ReadCustomProperty(m_oSetupData.CustomProperties, "SecurityOptionType")
-                If sOptionType = "User-Defined Folder" Then
+                If sOptionType = CStr(CAP_SECURITY_GROUP_TYPE.CAP_SECURITY_GROUP_PROJECT) Then
                     bIsDocumentTypeSelected = False
                 End If
 

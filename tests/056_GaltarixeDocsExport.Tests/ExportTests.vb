@@ -123,10 +123,10 @@ Public Class ExportTests
 
 
     ''' <summary>
-    ''' Runs the setup as the Administration module does: logs in as ALICE, sets Author on the document tab to BOB and
+    ''' Runs the setup as the Administration module does: logs in as ALICE, lets onSetupForm work on the setup form and
     ''' saves with OK (Mono raises FormClosing before OK's Click, so the form asks whether to save: Yes).
     ''' </summary>
-    Private Sub SetupAuthor()
+    Private Sub RunSetup(ByVal onSetupForm As Action(Of Form))
         Dim oFile As New BatchClassFile(BatchClassPath)
         Dim oScript As New KfxReleaseSetupScript()
         oScript.SetupData = New ReleaseSetupData(oFile, "Invoice", "Galtarix.eDocs.Export.Setup.8")
@@ -135,7 +135,8 @@ Public Class ExportTests
         Dim oTimer As New Timer() With {.Interval = 500}
         AddHandler oTimer.Tick, Sub()
                                     Dim oForm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-                                    If oForm Is Nothing Then Return
+                                    ' The wait form shows while the setup loads.
+                                    If oForm Is Nothing OrElse oForm.Name = "WaitForm" Then Return
                                     If Date.Now > dtDeadline Then oForm.Close() : Return
                                     If astrSeen.Count > 5 Then Return
                                     astrSeen.Add(oForm.Name)
@@ -143,8 +144,7 @@ Public Class ExportTests
                                         oForm.Controls.Find("txtPassword", True)(0).Text = "alice-pw"
                                         Click(oForm, oForm.Controls.Find("btnOK", True)(0))
                                     ElseIf oForm.Name = "SetupForm" Then
-                                        Dim oRow As TAPLinksRow = CType(oForm.Controls.Find("tplDocument", True)(0), TAPLinks).Rows.Single(Function(r) r.Destination.DisplayName = "Author")
-                                        oRow.Source = New Source("BOB", KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty)
+                                        onSetupForm(oForm)
                                         Click(oForm, oForm.Controls.Find("btnOK", True)(0))
                                     Else
                                         Click(oForm, oForm.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes"))
@@ -163,7 +163,7 @@ Public Class ExportTests
 
     <Fact>
     Public Sub ASetupThatChangesAuthorKeepsTheOtherLinksAndTheReleaseFilesTheIndexValues()
-        SetupAuthor()
+        RunSetup(Sub(oForm) CType(oForm.Controls.Find("tplDocument", True)(0), TAPLinks).Rows.Single(Function(r) r.Destination.DisplayName = "Author").Source = New Source("BOB", KfxLinkSourceType.KFX_REL_TEXTCONSTANT, 0, String.Empty))
         Dim oSetup As XElement = XDocument.Load(BatchClassPath).Descendants("ReleaseSetup").Single()
         Assert.Equal({"{@Invoice Number}", "BOB", "{@Invoice Number}", "{@Vendor}", "", "{@Vendor}", "{$Region}"},
                      oSetup.Elements("Link").Where(Function(l) l.Attribute("Destination").Value.Contains("AttributeDestination")).Select(Function(l) l.Attribute("Source").Value).ToArray())
@@ -173,6 +173,18 @@ Public Class ExportTests
         Assert.Equal({"2|Acme|F|ALICE", "3|INV-1001|D|BOB", "4|Globex|F|ALICE", "5|INV-1002|D|BOB"}, Rows("SELECT DOCNUMBER, DOCNAME, ITEM_TYPE, AUTHOR FROM PROFILE WHERE DOCNUMBER > 1 ORDER BY 1"))
         Assert.Equal({"2|REGION|North", "3|INVOICE_NO|INV-1001", "3|VENDOR|Acme"},
                      Rows("SELECT DOCNUMBER, NAME, VALUE FROM PROFILE_DATA WHERE DOCNUMBER IN (2, 3) ORDER BY 1, 2"))
+    End Sub
+
+    <Fact>
+    Public Sub TheFolderRightsChosenInASetupAreShownWhenItIsOpenedAgain()
+        RunSetup(Sub(oForm) CType(oForm.Controls.Find("optUserDefinedType", True)(0), RadioButton).Checked = True)
+        Dim astrShown As New List(Of String)
+        RunSetup(Sub(oForm)
+                     Dim oList As ListBox = CType(oForm.Controls.Find("lstGroupUser", True)(0), ListBox)
+                     astrShown.Add(CType(oForm.Controls.Find("optUserDefinedType", True)(0), RadioButton).Checked.ToString())
+                     astrShown.AddRange(oList.Items.Cast(Of Object)().Select(Function(i) oList.GetItemText(i)))
+                 End Sub)
+        Assert.Equal({"True", "Auditors"}, astrShown)
     End Sub
 
     <Fact>
