@@ -68,7 +68,7 @@ public class MachineSettingsTests : IClassFixture<InstallationFixture>
     }
 
     [Fact]
-    public void Paths_AreReadFromTheRegistry_AndAMissingLocalFolderGivesEmpty()
+    public void Paths_AreReadFromTheRegistry_AndAMissingLocalFolderIsKept()
     {
         // A new domain has empty caches, so the registry is read (through GetShortPathName).
         AppDomain oDomain = AppDomain.CreateDomain("paths", null, AppDomain.CurrentDomain.SetupInformation);
@@ -80,7 +80,7 @@ public class MachineSettingsTests : IClassFixture<InstallationFixture>
             AscentInfo.SetRegistrySetting("LocalPath", Path.Combine(m_oInst.Root, "missing"), false);
             AppDomain oDomain2 = AppDomain.CreateDomain("paths2", null, AppDomain.CurrentDomain.SetupInformation);
             oDomain2.DoCallBack(ReadPaths);
-            Assert.Equal(m_oInst.Server + "||" + m_oInst.Exe, (string)oDomain2.GetData("paths"));
+            Assert.Equal(m_oInst.Server + "|" + Path.Combine(m_oInst.Root, "missing") + "|" + m_oInst.Exe, (string)oDomain2.GetData("paths"));
             AppDomain.Unload(oDomain2);
         }
         finally

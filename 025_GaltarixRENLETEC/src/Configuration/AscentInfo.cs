@@ -262,10 +262,14 @@ namespace Galtarix.RENLETEC.Configuration
                 {
                     lock(sm_oLock)
                     { 
-                        // GetShortPath returns an empty string when the call fails. That leaves
-                        // the cache empty, so the registry is read again on the next access, and
-                        // this getter can return an empty string.
-                        sm_strLocalPath = GetShortPath(GetRegistrySetting(cm_strLocalPath));
+                        string strLocalPath = GetRegistrySetting(cm_strLocalPath);
+                        sm_strLocalPath = GetShortPath(strLocalPath);
+
+                        // if GetShortPath fails it returns an empty string, so revert to what we got out of the registry
+                        if (string.IsNullOrEmpty(sm_strLocalPath))
+                        {
+                            sm_strLocalPath = strLocalPath;
+                        }
                     }
                 }
 
