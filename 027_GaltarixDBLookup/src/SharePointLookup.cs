@@ -78,9 +78,9 @@ namespace Galtarix.DBLookup
             // list.Fields.
             IBackendLibrary list = DeserializeLibrary(strTableData);
 
-            // The match field is null if no list field has that name. ExecuteCommand would then
-            // throw when it sets the field's value.
-            IBackendField matchField = list.Fields.Where(f => f.Name == strMatchColumn).FirstOrDefault();
+            // A match column that is no list field's name throws here, and DbLookup reports it as
+            // a failed table command.
+            IBackendField matchField = list.Fields.Where(f => f.Name == strMatchColumn).First();
             // The join keeps the column order and drops columns whose InternalName is not a field
             // name in the list.
             List<IBackendField> fields = oColumnElements.Join(list.Fields, c => c.GetStringAttribute("InternalName"), f => f.Name, (c, f) => f).ToList();

@@ -57,7 +57,7 @@ namespace Galtarix.DBLookup.Tests
         }
 
         [Fact]
-        public void ListLookup_ReturnsTheItemsWhoseMatchColumnEqualsTheValue()
+        public void ListLookup_ReturnsTheItemsWhoseMatchColumnEqualsTheValue_AndRefusesAnUnknownMatchColumn()
         {
             var oSite = new Uri("http://localhost/sites/sales/");
             // The list as a setup keeps it: read through the connector and serialized.
@@ -79,6 +79,7 @@ namespace Galtarix.DBLookup.Tests
 
                 Assert.Equal(new[] { "Title", "VendorId", "City" }, oRows.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
                 Assert.Equal(new[] { "Acme", "Initech" }, oRows.Rows.Cast<DataRow>().Select(r => (string)r["Title"]));
+                Assert.Throws<DBLookupException>(() => oLookup.GetTableCommand(null, null, strTableData, "Town", oColumns.FindAllChildElementsByName("Column")));
             }
         }
     }
