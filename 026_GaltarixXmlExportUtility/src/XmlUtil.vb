@@ -132,9 +132,17 @@ Public Class XmlUtil
         Finally
           If Not xmlTextWriter Is Nothing Then
             ' Flush comes before Close so buffered output reaches the file, even after a failed
-            ' save.
-            xmlTextWriter.Flush()
-            xmlTextWriter.Close()
+            ' save. Close runs even when the flush fails, and a network failure in either is
+            ' rewritten as in the save, so that the save can be retried.
+            Try
+              Try
+                xmlTextWriter.Flush()
+              Finally
+                xmlTextWriter.Close()
+              End Try
+            Catch ex As IOException When IsNetworkErrorCode(ex, strFilename)
+              Throw New RetryingXmlException(String.Format("Create file {0} error. {1}", strFilename, ex.Message.Trim), ex)
+            End Try
           End If
         End Try
       End If

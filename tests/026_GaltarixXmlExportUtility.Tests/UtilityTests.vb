@@ -74,4 +74,14 @@ Public Class UtilityTests
         Assert.Equal(AscW("<"), IO.File.ReadAllBytes(without)(0))
         Assert.Contains(vbLf & "  <FIELD", IO.File.ReadAllText(without))
     End Sub
+
+    <Fact>
+    Public Sub XmlThatCannotBeWrittenOutLeavesTheFileFreeForTheNextSave()
+        ' /dev/full takes the file but refuses its bytes, as a full disk does.
+        Dim save As Action = Sub() Call New XmlUtil().Save(New XDocument(New XElement("DOCUMENT")), "/dev/full", False, False, "UTF8")
+
+        Dim first As IOException = Assert.Throws(Of IOException)(save)
+
+        Assert.Equal(first.Message, Assert.Throws(Of IOException)(save).Message)
+    End Sub
 End Class
