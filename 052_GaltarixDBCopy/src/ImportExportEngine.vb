@@ -998,7 +998,8 @@ Partial Friend Class ImportExportEngine
                     GetRegionalConverter().SetupXMLToUniversal(oDataElement)
                     oDataElement.Save(strXmlFile)
                 Case DbXmlConverter.KfxAcDatabaseType.KfxAcDbBatch
-                    ' do nothing to job XML for now 
+                    ' job XML is saved as it is, not converted, for now
+                    oXmlDump.Save()
             End Select
         Else
             oXmlDump.Save()

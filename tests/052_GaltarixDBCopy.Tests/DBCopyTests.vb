@@ -74,6 +74,22 @@ Public Class DBCopyTests
         End Try
     End Sub
 
+    ' A marked batch class exported in universal format from a batch database is written to the file.
+    <Fact>
+    Public Sub MarkedSetup_ExportedInUniversalFormatFromABatchDatabase_IsWritten()
+        AddBatchClass(m_oDb, "Orders")
+        Dim strXml As String = Path.Combine(sm_strServer, "marked.xml")
+        Using oConverter As New DbXmlConverter()
+            oConverter.DatabaseType = DbXmlConverter.KfxAcDatabaseType.KfxAcDbBatch
+            oConverter.UseUniversalFormat = True
+            oConverter.MarkMdbSetupObject(m_oDb, "BatchDef", "Orders")
+            oConverter.ExportMarkedSetupObjects(strXml)
+        End Using
+        Dim oDoc As New XmlDocument()
+        oDoc.Load(strXml)
+        Assert.Equal("Orders", oDoc.SelectSingleNode("//BatchClass/@Name").Value)
+    End Sub
+
     ' An import of a batch class whose name the database holds already follows the transfer mode.
     <Theory>
     <InlineData(DbXmlConverter.KfxAcTransferModes.SkipDuplicates, 1, "old")>
