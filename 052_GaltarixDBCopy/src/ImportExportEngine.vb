@@ -150,7 +150,7 @@ Partial Friend Class ImportExportEngine
     ''' Disposes the DaoTable objects held in a recordset cache.
     ''' </summary>
     ''' <param name="oCache">Dictionary cache to dispose of</param>
-    Private Sub DisposeRecordsetCache(oCache As Dictionary(Of String, DaoTable))
+    Private Sub DisposeRecordsetCache(ByRef oCache As Dictionary(Of String, DaoTable))
 
         If Not oCache Is Nothing Then
             For Each kv As System.Collections.Generic.KeyValuePair(Of String, DaoTable) In oCache
