@@ -1264,8 +1264,8 @@ Partial Friend Class ImportExportEngine
                     oDb.UseWriteOnlyTableQueries = True  ' ticket 428
                     ' A CaptureUserProfiles document must carry a numeric DatabaseVersion
                     ' attribute, which is converted to Integer here.
-                    If oXmlDocument1.FirstChild.Name = "CaptureUserProfiles" Then
-                        m_lXMlImportDbVersion = oXmlDocument1.FirstChild.Attributes.ItemOf("DatabaseVersion").Value.ToString()
+                    If oXmlDocument1.DocumentElement.Name = "CaptureUserProfiles" Then
+                        m_lXMlImportDbVersion = oXmlDocument1.DocumentElement.Attributes.ItemOf("DatabaseVersion").Value.ToString()
                     End If
                     CopyAutomaticTable(oXmlReadTable, oDb, strRoot)
                     ' This must come before ClearMembers, which zeroes m_lDestPubBatchDefID.
