@@ -1496,7 +1496,8 @@ Public Class ProfileData
             Dim oGroupInfo As GroupInfo
             Dim oKCGroups As GroupInfoColl = GetLinkedGroupColl(Nothing)
             If Not oDomain.IsLocal Then
-                If g_oConfig.CheckTokenMembership Then
+                ' The token answers only for the user this process runs as; another user's groups come from the directory.
+                If g_oConfig.CheckTokenMembership AndAlso New SecurityIdentifier(CType(oADUser.Properties("objectSid").Value, Byte()), 0).Equals(WindowsIdentity.GetCurrent().User) Then
                     For Each oIKCGroup In oKCGroups
                         ' Check each group for current users membership in that group.
                         Dim oKCGroup As KeyValuePair(Of String, GroupInfo) = oIKCGroup
