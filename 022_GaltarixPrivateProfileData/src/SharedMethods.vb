@@ -232,15 +232,13 @@ Friend Module SharedMethods
                     OrElse bForceSSO Then
                 'SingleSignOn Case
                 adEntry = Nothing
-                ' This branch looks up Environment.UserName, not sUser. With bForceSSO, a
-                ' different sUser has no effect here.
                 If g_oConfig.CheckTokenMembership Then
                     m_oProfileDataLog.Log("GetUserDirectoryEntry2: For SingleSignOn with CheckTokenMembership=True")
                     'might have performance hit here
                     Dim pc As PrincipalContext = New PrincipalContext(ContextType.Domain)
                     Dim uPrincipal As UserPrincipal = New UserPrincipal(pc)
 
-                    uPrincipal.SamAccountName = System.Environment.UserName
+                    uPrincipal.SamAccountName = sUser
                     Dim ps As PrincipalSearcher = New PrincipalSearcher(uPrincipal)
                     Dim findPrincipal As Principal = ps.FindOne()
 
