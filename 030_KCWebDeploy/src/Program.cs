@@ -285,9 +285,9 @@ namespace KCWebDeploy
                 {
                     nNameEnd = FindResourceEndToken("\"", value, nNameIndex + strName.Length, "SETUPCFG");
                     string strPackageName = value.Substring(nNameIndex + strName.Length, nNameEnd - nNameIndex - strName.Length);
-                    // Package folders are resolved against the current directory, not the exe
-                    // folder, so the tool must be run from the prep folder.
-                    string strFolder = Path.Combine(Directory.GetCurrentDirectory(), strPackageName);
+                    // Package folders are resolved against the folder of setup.exe, whatever the
+                    // current directory.
+                    string strFolder = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(strSetupExe)), strPackageName);
                     if (!Directory.Exists(strFolder))
                     {
                         // Removes from "Begin Package" through "End Package\r\n"; resuming at the
@@ -354,9 +354,9 @@ namespace KCWebDeploy
             {
                 throw new ApplicationException(string.Format("Could not find file \"{0}\".", file));
             }
-            // Assumes the file lies under the current directory; e.g. "C:\Prep" and
+            // Assumes the file lies under the folder of setup.exe; e.g. "C:\Prep" and
             // "C:\Prep\Capture 11.0\acinsin.ini" give "Capture 11.0\acinsin.ini".
-            string shortFile = file.Substring(Directory.GetCurrentDirectory().Length + 1);
+            string shortFile = file.Substring(Path.GetDirectoryName(Path.GetFullPath(strSetupExe)).Length + 1);
             int start_of_file = value.IndexOf("Name=\"" + shortFile, StringComparison.OrdinalIgnoreCase);
             // Zero also fails, since a matching entry always follows earlier text in the resource.
             if (start_of_file <= 0)

@@ -63,12 +63,13 @@ public class ProgramTests : IDisposable
     }
 
     // The password prompt reads keys, so the program gets a terminal (script) with the typed keys.
-    (int code, string output) Run(string args, string keys)
+    (int code, string output) Run(string args, string keys, string workDir = null)
     {
-        string command = "mono KCWebDeploy.exe " + args;
-        var psi = new ProcessStartInfo(keys == null ? "mono" : "script", keys == null ? "KCWebDeploy.exe " + args : "-qec \"" + command + "\" /dev/null")
+        string exe = "'" + Path.Combine(m_prep, "KCWebDeploy.exe") + "' ";
+        string command = "mono " + exe + args;
+        var psi = new ProcessStartInfo(keys == null ? "mono" : "script", keys == null ? exe + args : "-qec \"" + command + "\" /dev/null")
         {
-            UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardInput = true, WorkingDirectory = m_prep
+            UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardInput = true, WorkingDirectory = workDir ?? m_prep
         };
         psi.EnvironmentVariables["TERM"] = "xterm";
         psi.EnvironmentVariables["MONO_IOMAP"] = "all";
@@ -108,6 +109,17 @@ public class ProgramTests : IDisposable
         Assert.Contains("Capture.msi\"\r\n\t\t\tPublicKey=\"KEY\"\r\n\t\t\tSize=\"3\"", cfg);
         Assert.Contains("Name=\"Capture 1.0 Lang1\"", cfg);
         Assert.DoesNotContain("Capture 1.0 Lang2", cfg);
+    }
+
+    [Fact]
+    public void NoArguments_FromAnotherWorkingFolder_HashesPackageFilesAndKeepsPresentPackages()
+    {
+        var run = Run("", "secret\r", m_capture);
+
+        Assert.Contains("updated successfully", run.output);
+        string cfg = ReadSetupCfg();
+        Assert.Contains("acinsin.ini\"\r\n\t\t\tHash=\"" + Sha1(Path.Combine(m_capture, "acinsin.ini")) + "\"", cfg);
+        Assert.Contains("Name=\"Capture 1.0 Lang1\"", cfg);
     }
 
     [Fact]
