@@ -17,6 +17,7 @@ namespace Galtarix.CaptureDataObjects
         /// </summary>
         private IKdoDatabase systemDatabase;
         private IKdoSemaphore adminSemaphore;
+        private string semaphoreName;
         private bool seized;
         private bool bDisposed;
 
@@ -79,16 +80,17 @@ namespace Galtarix.CaptureDataObjects
 
         protected void SeizeWithName(string strName, int nRetryCount) {
             try {
-                // The connection and semaphore are made on the first seize and reused by later
-                // seizes on this instance. A database given to the constructor is used instead of
-                // opening a new one.
-                if(adminSemaphore == null) {
+                // The connection is made on the first seize and reused by later seizes on this
+                // instance, the semaphore while they seize the same name. A database given to the
+                // constructor is used instead of opening a new one.
+                if(adminSemaphore == null || semaphoreName != strName) {
                     if (systemDatabase == null) {
                         systemDatabase = new KdoDatabaseClass();
                         systemDatabase.ActivatePassword = mc_KdoDbPassword;
                         systemDatabase.OpenWithName("BaseAdminSemaphore::SeizeWithName");
                     }
                     adminSemaphore = systemDatabase.GetSemaphore(SemaphoreType.SemaphoreTypeExplicit, strName);
+                    semaphoreName = strName;
                 }
 
                 adminSemaphore.Seize(true, nRetryCount, 500);

@@ -206,4 +206,18 @@ public class CaptureDataObjectsTests : IDisposable
         }
         AssertFree("DocumentClassID=3");
     }
+
+    [Fact]
+    public void ClassSemaphore_SeizingAnotherID_LocksThatIDInTheDatabase()
+    {
+        using (var oBatchClass = new BatchClassSemaphore(OpenAgain()))
+        {
+            oBatchClass.Seize(9);
+            oBatchClass.Relinquish();
+            oBatchClass.Seize(10);
+            AssertFree("BatchClassID=9");
+            KdoSemaphore oOther = m_oDatabase.GetSemaphore(SemaphoreType.SemaphoreTypeExplicit, "BatchClassID=10");
+            Assert.Throws<System.Runtime.InteropServices.COMException>(() => oOther.Seize(true, 0, 0));
+        }
+    }
 }
