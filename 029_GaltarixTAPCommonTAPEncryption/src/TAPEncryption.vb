@@ -71,11 +71,11 @@ Namespace Galtarix.TAPCommon.TAPEncryption
     Public Class Crypto
         Const PREFIX_LEN As Integer = 4
         Private salt As Byte() = New Byte(8) {0, 0, 0, 0, 0, 0, 0, 0, 0}
-        Dim initializationVector As Byte() = New Byte(8) {0, 0, 0, 0, 0, 0, 0, 0, 0}
-        Private tripleDESService As New TripleDESCryptoServiceProvider
+        Protected initializationVector As Byte() = New Byte(8) {0, 0, 0, 0, 0, 0, 0, 0, 0}
+        Protected cryptoService As SymmetricAlgorithm = New TripleDESCryptoServiceProvider
 
         Private Function GetKey(ByVal key As String) As Byte()
-            Dim byteLen As Integer = CInt(tripleDESService.KeySize / 8)
+            Dim byteLen As Integer = CInt(cryptoService.KeySize / 8)
 
             Dim keyGenerator As New Rfc2898DeriveBytes(key, initializationVector)
             Return keyGenerator.GetBytes(byteLen)
@@ -85,7 +85,7 @@ Namespace Galtarix.TAPCommon.TAPEncryption
             Dim Encoder As New UnicodeEncoding
             Dim byteData As Byte() = Encoder.GetBytes(inputString)
 
-            Dim encryptedBytes As Byte() = Transform(byteData, tripleDESService.CreateEncryptor(GetKey(key), initializationVector))
+            Dim encryptedBytes As Byte() = Transform(byteData, cryptoService.CreateEncryptor(GetKey(key), initializationVector))
             Return Convert.ToBase64String(encryptedBytes)
         End Function
 
@@ -93,7 +93,7 @@ Namespace Galtarix.TAPCommon.TAPEncryption
             Dim Encoder As New UnicodeEncoding
             Dim inputbyteData As Byte() = Convert.FromBase64String(inputString)
 
-            Dim decryptedBytes As Byte() = Transform(inputbyteData, tripleDESService.CreateDecryptor(GetKey(key), initializationVector))
+            Dim decryptedBytes As Byte() = Transform(inputbyteData, cryptoService.CreateDecryptor(GetKey(key), initializationVector))
             Return Encoder.GetString(decryptedBytes)
         End Function
 
